@@ -1,0 +1,12 @@
+Namespace TypeConverters
+
+    ''' <summary>
+    ''' Shared String type used by the converters for type checks.
+    ''' </summary>
+    Friend Class TypeContants
+
+        Public Shared ReadOnly StringType As Type = GetType(String)
+
+    End Class
+
+End Namespace

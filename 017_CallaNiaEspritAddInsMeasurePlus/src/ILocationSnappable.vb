@@ -1,0 +1,10 @@
+Public Interface ILocationSnappable
+    Inherits ILocation
+    Event SnapLocationChanged(snapLocation As Integer)
+
+    ''' <summary>
+    ''' Hides ILocation.Clone with the narrower snappable return type.
+    ''' </summary>
+    Function Clone() As ILocationSnappable
+
+End Interface

@@ -1,0 +1,172 @@
+#Region " Imports "
+
+Imports System.ComponentModel
+Imports System.Windows.Forms
+Imports EspritConstants
+Imports CallaNia.ClassExtensions.ValueType
+Imports CallaNia.CollectionsExtension
+Imports CallaNia.AnnexLibraries.EspritAnnex
+Imports CallaNia.AnnexLibraries.EspritAnnex.MeasureAction
+Imports CallaNia.AnnexLibraries.EspritAnnex.GraphicsSelectors
+Imports CallaNia.AnnexLibraries.MeasureAnnex
+Imports Microsoft.VisualBasic.CompilerServices
+
+#End Region
+
+<DesignerGenerated()>
+Partial Public Class MeasureControl
+    Inherits System.Windows.Forms.UserControl
+
+
+#Region " Component Designer generated code "
+
+    'Required by the Component Designer
+    Private components As System.ComponentModel.IContainer
+
+    'This control is used in Windows.Forms Designer.  It does not function if it is modified
+    'using the VB code editor.
+    Friend WithEvents GetShorty As System.Windows.Forms.Button
+    Friend WithEvents TotalDistanceLabel As System.Windows.Forms.Label
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents CreateMenuButton As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents PlusMenuButton As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ClearHistoryMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LogTotalDistance As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OptionsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ModeButton As ToolStripSplitButton
+    Friend WithEvents Datum1Mode As ToolStripMenuItem
+    Friend WithEvents Datum2Mode As ToolStripMenuItem
+    Friend WithEvents QueueSelectionsMode As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Friend WithEvents mnuEnablePropertyGridInteraction As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuContextEnablePropertyGridInteraction As System.Windows.Forms.ToolStripMenuItem
+
+#End Region
+
+    ''' <summary>
+    ''' ReadOnly fixes only the array reference; its elements can still be replaced after
+    ''' construction.
+    ''' </summary>
+    Private ReadOnly masks As EspritConstants.espDigitizeType()
+    Private _BoxAttributeColor As System.Drawing.Color()
+    Private _CoordinateGrid As PropertyGrid()
+    Private _CreatePointContextMenuItem As ToolStripMenuItem()
+    Private _CreatePointMenuItem As ToolStripMenuItem()
+    ''' <summary>
+    ''' ReadOnly keeps the list instance fixed, but its contents can still be added, removed or
+    ''' cleared.
+    ''' </summary>
+    Private ReadOnly DatumGroupText As List(Of String)
+    Private ReadOnly MostRecentGroupText As List(Of String)
+    Private _ElementGroup As GroupBox()
+    Private _ElementItemIndex As NumericUpDown()
+    Private _ElementLayoutPanel As TableLayoutPanel()
+    ''' <summary>
+    ''' Column spans for the element selection box. The with-item span is one column narrower than
+    ''' the default (3 - 1 = 2).
+    ''' </summary>
+    Private Const ElementSelectionDefaultColumnSpan As Integer = 3
+    Private Const ElementSelectionWithItemColumnSpan As Integer = 2
+    Private _ElementSelection As ComboBox()
+    Private _GoToUVContextMenuItem As ToolStripMenuItem()
+    Private _GoToUVMenuItem As ToolStripMenuItem()
+    Private _GroupElementContextMenuItem As ToolStripMenuItem()
+    Private _GroupElementMenuItem As ToolStripMenuItem()
+    Private _LengthBox As TextBox()
+    Private _LengthOrFaceUGroup As GroupBox()
+    Private _LocationOrFaceVGroup As GroupBox()
+    Private _SelectElementButton As Button()
+    Private _SmashElementContextMenuItem As ToolStripMenuItem()
+    Private _SmashElementMenuItem As ToolStripMenuItem()
+    Private _SnapBox As ComboBox()
+    ''' <summary>
+    ''' These are arrays of lists. ReadOnly guards only the outer array reference, so each list and
+    ''' each slot of the array can still change.
+    ''' </summary>
+    Private ReadOnly _SnapLocationsBase As List(Of KeyValuePair(Of String, Integer))()
+    Private ReadOnly _SnapLocationsDigitized As List(Of KeyValuePair(Of String, Integer))()
+    Private ReadOnly _SnapLocationsArcCircleBase As List(Of KeyValuePair(Of String, Integer))()
+    Private ReadOnly _SnapLocationsArcCircleDigitized As List(Of KeyValuePair(Of String, Integer))()
+    ''' <summary>
+    ''' ReadOnly, so this can be assigned only in its declaration or in a constructor.
+    ''' </summary>
+    Private ReadOnly document As Esprit.Document
+    Private optionsDialog As OptionsDialog
+    Private activeAngleMeasurements As AngleMeasurements
+    Private activeDistanceMeasurements As DistanceMeasurements
+    Private activeDistanceMeasurements2D As DistanceMeasurements2D
+    Private ReadOnly activeCoordinates As LocationCoordinates()
+    Private activeElementIndex As Integer
+    Private inactiveElementIndex As Integer
+    ''' <summary>
+    ''' Nullable, so it can hold no mode at all. Reading .Value while HasValue is False throws
+    ''' InvalidOperationException.
+    ''' </summary>
+    Private activeMeasureMode As MeasureMode?
+    Private visualElement As Esprit.VisualAttribute()
+    Private visualLocation As Esprit.VisualAttribute()
+    Private visualMeasurement As Esprit.VisualAttribute
+    Private measurementSegment As EspritGeometryBase.IComSegment
+    ''' <summary>
+    ''' Integer array elements start at 0 once the array is allocated, until they are assigned.
+    ''' </summary>
+    Private ReadOnly previousSnapLocation As Integer()
+    Private ReadOnly previousSnapLocationArcCircle As Integer()
+    Private previousSelectionWasFace As Boolean()
+    Private refreshDataEnabled As Boolean
+    Private visualizationVisible As Boolean
+    Private Const snapTypeDigitized As Integer = 4
+    Private ReadOnly faceUVControlsInitialized As Boolean()
+    ''' <summary>
+    ''' With the default comparer these String keys are case-sensitive. Add throws ArgumentException
+    ''' on a duplicate key, the indexer setter overwrites it, and the indexer getter throws
+    ''' KeyNotFoundException for a missing key.
+    ''' </summary>
+    Private selectionHistory As Dictionary(Of String, ILocation)
+    Private selectedParentObjects As Dictionary(Of String, Object)
+    ''' <summary>
+    ''' The per-element UV controls and face locations are ReadOnly arrays, so only their slots
+    ''' change after construction.
+    ''' </summary>
+    Private ReadOnly u As NumericUpDown()
+    Private ReadOnly v As NumericUpDown()
+    Private ReadOnly uIncrement As TextBox()
+    Private ReadOnly vIncrement As TextBox()
+    Private ReadOnly uTable As TableLayoutPanel()
+    Private ReadOnly vTable As TableLayoutPanel()
+    Private ReadOnly locationOnFace As LocationOnFace()
+    ''' <summary>
+    ''' Nullable like activeMeasureMode. Check HasValue before reading .Value.
+    ''' </summary>
+    Private activeDelta1MatrixType As DeltaMatrixType?
+    Private activeDelta2MatrixType As DeltaMatrixType?
+    ''' <summary>
+    ''' Boolean array elements start as False when the array is allocated.
+    ''' </summary>
+    Private ReadOnly ignoreElementItemIndexChanged As Boolean()
+    Private ReadOnly previousElementItemIndex As Integer()
+    ''' <summary>
+    ''' A ReadOnly delegate field. Invoking it while it is Nothing throws NullReferenceException.
+    ''' </summary>
+    Private ReadOnly addSelectionAction As Action(Of String, ILocationSnappable, Esprit.IGraphicObject)
+    ''' <summary>
+    ''' Looking up an enum value that has no entry through the indexer throws KeyNotFoundException,
+    ''' so every mode that is looked up needs an entry.
+    ''' </summary>
+    Private ReadOnly MeasureModes As Dictionary(Of MeasureMode, String)
+    ''' <summary>
+    ''' The list instance is fixed, but the visual attributes it holds can still be added or
+    ''' cleared.
+    ''' </summary>
+    Private ReadOnly delta1Visualization As List(Of Esprit.VisualAttribute)
+    Private mostRecentDelta1Matrix As EspritGeometryBase.IComMatrix
+    Private mostRecentDelta1Direction As Delta1Direction
+    Private ReadOnly delta2Visualization As List(Of Esprit.VisualAttribute)
+    Private mostRecentDelta2Matrix As EspritGeometryBase.IComMatrix
+    Private mostRecentDelta2Direction As Delta2Direction
+
+End Class
