@@ -6,6 +6,8 @@ Public Class TrigonometryUtilities
 	Public Const PiHalves As Double = Math.PI / 2.0
 	''' <summary>2 times Pi, also 360 degrees in radians.</summary>
 	Public Const TwicePi As Double = 2.0 * Math.PI
+	''' <summary>3 times Pi divided by 2, also 270 degrees in radians.</summary>
+	Public Const THREE_PI_2 As Double = 3.0 * Math.PI / 2.0
 	''' <summary>Used to convert degrees as radians, as in angle1 * TrigUtilities.D2RConversionFactor.</summary>
 	Public Const D2RConversionFactor As Double = Math.PI / 180.0
 	''' <summary>Used to convert radians to degrees, as in angle1 * TrigUtilities.R2DConversionFactor.</summary>
