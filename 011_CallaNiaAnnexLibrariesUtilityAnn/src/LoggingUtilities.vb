@@ -143,6 +143,7 @@ End Class
 ''' </summary>
 Public Module LoggingExtensions
 
+    <System.Runtime.CompilerServices.Extension>
     Public Sub Clear(ByVal log As Log, Optional ByVal resetMessage As String = Nothing)
         LoggingUtilities.ClearLog(log, resetMessage)
     End Sub

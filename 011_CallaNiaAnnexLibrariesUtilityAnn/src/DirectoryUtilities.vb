@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 Imports System.IO
-Namespace AnnexLibraries.UtilityAnnex
+Namespace Global.CallaNia.AnnexLibraries.UtilityAnnex
 ''' <summary>
 ''' Folder checks, searches and pickers. Search overloads that take a BackgroundWorker report
 ''' progress and honour cancellation.

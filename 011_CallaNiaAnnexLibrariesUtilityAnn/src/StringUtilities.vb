@@ -2,7 +2,7 @@ Imports System.Text
 Imports CallaNia.AnnexLibraries.UtilityAnnex
 Imports System.Globalization
 Imports System.Text.RegularExpressions
-Namespace AnnexLibraries.UtilityAnnex
+Namespace Global.CallaNia.AnnexLibraries.UtilityAnnex
 ''' <summary>
 ''' Every member is Shared, so these helpers are called on the class without an instance.
 ''' </summary>

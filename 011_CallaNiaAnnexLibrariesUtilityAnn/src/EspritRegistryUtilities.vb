@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Microsoft.Win32
 
-Namespace AnnexLibraries.UtilityAnnex
+Namespace Global.CallaNia.AnnexLibraries.UtilityAnnex
 ''' <summary>
 ''' This class provides a set of utility functions for reading the
 ''' ESPRIT settings from the Windows registry.
