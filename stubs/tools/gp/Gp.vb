@@ -1,0 +1,102 @@
+' Stand-in for the host's post processor gp.exe; not the host's program. It turns a CL file
+' (APT-style records such as PARTNO, LOAD/TOOL, SPINDL, FEDRAT, RAPID, GOTO, COOLNT, FINI) into
+' NC code, or lists the CL file, as the calls of Post Test Automation (016) expect:
+'   gp [-l | -x] "post.pst" "file.cl" ["lookup"] "out.nc"   standard, long or extended NC code
+'   gp -d "file.cl" ["lookup"] "listing.txt"                  numbered listing of the CL file
+' The post's file name heads the NC program; long output adds the CL line number to each block,
+' extended output adds the CL record itself. Exit code 0 on success, 1 on bad arguments or input.
+Imports System.Globalization
+Imports System.IO
+
+Module Program
+    Function Main(args As String()) As Integer
+        Try
+            Dim mode As String = String.Empty
+            Dim files As New List(Of String)(args)
+            If files.Count > 0 AndAlso files(0).StartsWith("-") Then
+                mode = files(0).ToLowerInvariant()
+                files.RemoveAt(0)
+            End If
+            If mode = "-d" Then
+                If files.Count < 2 Then Return Usage()
+                File.WriteAllLines(files.Last(), ListClFile(File.ReadAllLines(files(0))))
+            Else
+                If files.Count < 3 Then Return Usage()
+                File.WriteAllLines(files.Last(), PostClFile(Path.GetFileNameWithoutExtension(files(0)), File.ReadAllLines(files(1)), mode))
+            End If
+            Return 0
+        Catch ex As Exception
+            Console.Error.WriteLine("gp: " & ex.Message)
+            Return 1
+        End Try
+    End Function
+
+    Private Function Usage() As Integer
+        Console.Error.WriteLine("usage: gp [-l|-x] post cl-file [lookup] output | gp -d cl-file [lookup] output")
+        Return 1
+    End Function
+
+    Function ListClFile(clLines As IList(Of String)) As List(Of String)
+        Dim listing As New List(Of String)
+        For i As Integer = 0 To clLines.Count - 1
+            listing.Add((i + 1).ToString().PadLeft(6) & "  " & clLines(i).Trim())
+        Next
+        Return listing
+    End Function
+
+    Function PostClFile(postName As String, clLines As IList(Of String), mode As String) As List(Of String)
+        Dim blocks As New List(Of String) From {"%", "O0001 (" & postName.ToUpperInvariant() & ")"}
+        Dim sequence As Integer = 0
+        Dim rapid As Boolean = False
+        Dim feed As String = Nothing
+        For i As Integer = 0 To clLines.Count - 1
+            Dim record As String = clLines(i).Trim()
+            If record.Length = 0 Then Continue For
+            Dim slash As Integer = record.IndexOf("/"c)
+            Dim word As String = If(slash >= 0, record.Substring(0, slash), record.Split(" "c)(0)).Trim().ToUpperInvariant()
+            Dim values() As String = If(slash >= 0, record.Substring(slash + 1).Split(","c).Select(Function(value) value.Trim()).ToArray(), New String() {})
+            Dim block As String
+            Select Case word
+                Case "PARTNO"
+                    block = "(" & record.Substring(6).Trim() & ")"
+                Case "LOAD"
+                    block = "T" & values.Last() & " M6"
+                Case "SPINDL"
+                    block = If(values.Length > 0 AndAlso values(0).ToUpperInvariant() = "OFF", "M5", "S" & values(0) & " M3")
+                Case "FEDRAT"
+                    feed = values(0)
+                    Continue For
+                Case "RAPID"
+                    rapid = True
+                    Continue For
+                Case "GOTO"
+                    block = If(rapid, "G0", "G1")
+                    Dim axes() As String = {"X", "Y", "Z"}
+                    For axis As Integer = 0 To Math.Min(values.Length, 3) - 1
+                        block &= " " & axes(axis) & FormatNumber(values(axis))
+                    Next
+                    If Not rapid AndAlso feed IsNot Nothing Then block &= " F" & feed
+                    rapid = False
+                Case "COOLNT"
+                    block = If(values.Length > 0 AndAlso values(0).ToUpperInvariant() = "OFF", "M9", "M8")
+                Case "FINI", "END"
+                    block = "M30"
+                Case Else
+                    block = "(" & record & ")"
+            End Select
+            sequence += 10
+            block = "N" & sequence & " " & block
+            If mode = "-l" Then block &= " (CL " & (i + 1) & ")"
+            If mode = "-x" Then block &= " (" & record & ")"
+            blocks.Add(block)
+        Next
+        blocks.Add("%")
+        Return blocks
+    End Function
+
+    Private Function FormatNumber(text As String) As String
+        Dim value As Double
+        If Double.TryParse(text, NumberStyles.Float, CultureInfo.InvariantCulture, value) Then Return value.ToString("0.0###", CultureInfo.InvariantCulture)
+        Return text
+    End Function
+End Module
