@@ -12,6 +12,7 @@ Public Module StringExtensions
     ''' <param name="value">String to indicates presence.</param>
     ''' <returns>Index of substring.</returns>
     ''' <remarks>Returns 0-based index or minus 1 if substring does not appear in value.</remarks>
+    <System.Runtime.CompilerServices.Extension>
     Public Function IndexIn(subString As String, value As String) As Integer
         ' Arguments run opposite to String.IndexOf: subString is sought inside value, so
         ' IndexIn("B", "abcb") = 1. A Nothing value throws NullReferenceException, and a
@@ -138,4 +139,13 @@ Public Module StringExtensions
         Return value.LastIndexOf(subString, If(caseSensitive, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase))
     End Function
 #End Region
+
+    ''' <summary>
+    ''' StringUtilities.QuoteMe, called on the text.
+    ''' </summary>
+    <System.Runtime.CompilerServices.Extension>
+    Public Function QuoteMe(text As String) As String
+        Return StringUtilities.QuoteMe(text)
+    End Function
+
 End Module

@@ -1,0 +1,33 @@
+Imports CallaNia.AnnexLibraries.UtilityAnnex
+Imports Xunit
+
+Public Class ProcessUtilitiesTests
+
+    <Fact>
+    Public Sub RunProcessReturnsExitCodeAndBothStreams()
+        Dim output As List(Of String) = Nothing, errors As List(Of String) = Nothing
+        Dim exitCode = ProcessUtilities.RunProcess("/bin/sh", "-c ""echo one; echo two; echo bad >&2; exit 3""", output, errors)
+        Assert.Equal(3, exitCode)
+        Assert.Equal({"one", "two"}, output)
+        Assert.Equal({"bad"}, errors)
+    End Sub
+
+    <Fact>
+    Public Sub HelpInvokedOnlyByAHelpSwitch()
+        Assert.True(ProcessUtilities.HelpInvoked({"prog.exe", "-q", "/HELP"}))
+        Assert.True(ProcessUtilities.HelpInvoked({"prog.exe", "-?"}))
+        Assert.False(ProcessUtilities.HelpInvoked({"prog.exe", "-q", "-help.asc", "help"}))
+    End Sub
+
+End Class
+
+Public Class StringExtensionsTests
+
+    <Fact>
+    Public Sub IndexInAndQuoteMeBindAsExtensions()
+        Assert.Equal(1, "B".IndexIn("abcb"))
+        Assert.Equal("""C:\my posts\a.asc""", "C:\my posts\a.asc".QuoteMe())
+        Assert.Equal("""a b""", """a b".QuoteMe())
+    End Sub
+
+End Class
