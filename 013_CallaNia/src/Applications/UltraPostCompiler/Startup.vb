@@ -165,14 +165,14 @@ Namespace Applications.UltraPostCompiler
                     'Compile the post
                     Select Case PostCompilerUtilities.ContainsSecurityKeywords(singleFile)
                         Case PostCompilerUtilities.ContainsSecurityKeywordsResult.NoSecurityKeywords
-                            compilationResult = UltraPostCompiler.UltraCompile(singleFile, createCopy)
+                            compilationResult = InternalLibraries.ProgramAnnex.UltraPostCompiler.UltraCompile(singleFile, createCopy)
                         Case PostCompilerUtilities.ContainsSecurityKeywordsResult.ContainsSecurityKeyword
                             'Has the user cancelled entering the security key?
                             If Not cancelled Then
                                 ' Only the first secured post prompts. Later ones reuse the key.
                                 If Not gotSecurityKey Then gotSecurityKey = TryGetSecurityKey(securityKey, cancelled)
                                 If gotSecurityKey Then
-                                    compilationResult = UltraPostCompiler.UltraCompile(singleFile, createCopy, securityKey)
+                                    compilationResult = InternalLibraries.ProgramAnnex.UltraPostCompiler.UltraCompile(singleFile, createCopy, securityKey)
                                 Else
                                     compilationResult = New UltraPostCompilerResult(singleFile, -3, {My.Resources.FileWillBeSkipped})
                                     compilationResult.ConsoleOutput.Add(My.Resources.SecurityKeywordsNoSecurityKey)
@@ -184,7 +184,7 @@ Namespace Applications.UltraPostCompiler
                         Case PostCompilerUtilities.ContainsSecurityKeywordsResult.SecurityKeywordsDisabled
                             'Compile the post and alert the user if security keywords are disabled but not created at compile time
                             'Compile without creating a secure post
-                            compilationResult = UltraPostCompiler.UltraCompile(singleFile, False)
+                            compilationResult = InternalLibraries.ProgramAnnex.UltraPostCompiler.UltraCompile(singleFile, False)
                             With compilationResult
                                 ' The warning is added only when a copy was requested and the
                                 ' result is 0, the success code.
@@ -212,7 +212,7 @@ Namespace Applications.UltraPostCompiler
                             If openErrFiles Then
                                 If showErrFiles Then
                                     'Build the error list
-                                    errorList = UltraPostCompiler.GenerateErrorList(.CompilerErrorFile, useUltraEditOutputFormat)
+                                    errorList = InternalLibraries.ProgramAnnex.UltraPostCompiler.GenerateErrorList(.CompilerErrorFile, useUltraEditOutputFormat)
                                     'Display the number of compilation errors
                                     countErrorsOutput = CountErrors(errorList, useUltraEditOutputFormat)
                                     'Open the compiler error file with UE32 or N++
