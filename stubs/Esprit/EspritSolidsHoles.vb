@@ -1,0 +1,9 @@
+' Plain stand-in of the host CAM program's API (not the maker's code): only the types and
+' members that the suite calls, with plain behaviour, so the suite compiles and runs here.
+
+Namespace EspritSolidsHoles
+
+  Partial Public Class HolesRecognition
+  End Class
+
+End Namespace

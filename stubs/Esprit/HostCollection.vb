@@ -1,0 +1,51 @@
+' Plain stand-in of the host CAM program's API (not the maker's code): the list that every
+' stand-in collection keeps its items in. Items are numbered from 1, as the host's collections
+' are; a String index finds the item by its Key or Name.
+
+Namespace Esprit
+
+  Public Class HostCollection
+    Implements IEnumerable
+
+    Protected ReadOnly _items As New List(Of Object)
+
+    Public ReadOnly Property Count As Integer
+      Get
+        Return _items.Count
+      End Get
+    End Property
+
+    Protected Function ItemAt(index As Object) As Object
+      If TypeOf index Is String Then
+        For Each item In _items
+          If KeyOrName(item) = CStr(index) Then Return item
+        Next
+        Return Nothing
+      End If
+      Dim i As Integer = CInt(index)
+      If i < 1 OrElse i > _items.Count Then Throw New ArgumentOutOfRangeException(NameOf(index))
+      Return _items(i - 1)
+    End Function
+
+    Protected Sub RemoveItem(index As Object)
+      If TypeOf index Is String OrElse IsNumeric(index) Then
+        _items.Remove(ItemAt(index))
+      Else
+        _items.Remove(index)
+      End If
+    End Sub
+
+    Private Shared Function KeyOrName(item As Object) As String
+      Dim p = item.GetType().GetProperty("Key")
+      If p Is Nothing Then p = item.GetType().GetProperty("Name")
+      If p Is Nothing Then Return Nothing
+      Return CStr(p.GetValue(item))
+    End Function
+
+    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+      Return _items.GetEnumerator()
+    End Function
+
+  End Class
+
+End Namespace
