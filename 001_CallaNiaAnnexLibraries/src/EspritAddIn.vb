@@ -21,6 +21,12 @@ Public MustInherit Class EspritAddIn
 
 #Region "EspritAddIn Properties"
 
+    Protected MustOverride ReadOnly Property ConnectionManager As IConnectionManager
+    Public MustOverride ReadOnly Property Description As String
+    Public MustOverride ReadOnly Property FriendlyName As String Implements IEspritAddIn.FriendlyName
+    Public MustOverride ReadOnly Property Name As String Implements IEspritAddIn.Name
+    Protected MustOverride Property ResourcesCulture As Globalization.CultureInfo Implements IEspritAddIn.ResourcesCulture
+
     Public Shared ReadOnly Property Application As Esprit.Application
     Public Shared ReadOnly Property ApplicationWindow As IWin32Window
     ''' <summary>
@@ -47,7 +53,7 @@ Public MustInherit Class EspritAddIn
         End Get
     End Property
 
-    Public Overridable ReadOnly Property OutputWindowTraceLevel As TraceLevel
+    Public Overridable ReadOnly Property OutputWindowTraceLevel As TraceLevel Implements IEspritAddIn.OutputWindowTraceLevel
         Get
             Return My.Settings.OutputWindowTraceLevel
         End Get

@@ -7,5 +7,9 @@ Public Interface IEspritAddIn
     Inherits IDTExtensibility2
 
     Sub LocalizeRegistration()
+    ReadOnly Property Name As String
+    ReadOnly Property FriendlyName As String
+    ReadOnly Property OutputWindowTraceLevel As TraceLevel
+    Property ResourcesCulture As Globalization.CultureInfo
 
 End Interface

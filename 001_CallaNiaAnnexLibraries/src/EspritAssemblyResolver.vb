@@ -3,7 +3,6 @@ Imports System.Reflection
 Imports Microsoft.Win32
 Imports Microsoft.VisualBasic.Logging
 
-Namespace CallaNia.AnnexLibraries
 ''' <summary>
 ''' Hooks AssemblyResolve on the given domain and looks in the ESPRIT Prog folder first, then in the
 ''' AnnexLibraries folder, both for version EspritVersion.
@@ -192,4 +191,3 @@ Public NotInheritable Class EspritAssemblyResolver
     End Function
 
 End Class
-End Namespace
