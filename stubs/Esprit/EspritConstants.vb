@@ -34,8 +34,9 @@ Namespace EspritConstants
   End Enum
 
   Public Enum espExtremityType
-    espExtremityEnd = 0
-    espExtremityStart = 1
+    espExtremityStart = 0
+    espExtremityMiddle = 1
+    espExtremityEnd = 2
   End Enum
 
   Public Enum espFeatureType

@@ -9,22 +9,30 @@ Namespace Esprit
 
     Protected ReadOnly _items As New List(Of Object)
 
+    ''' <summary>What the collection holds; a view of another collection overrides it.</summary>
+    Protected Overridable ReadOnly Property Items As IList(Of Object)
+      Get
+        Return _items
+      End Get
+    End Property
+
     Public ReadOnly Property Count As Integer
       Get
-        Return _items.Count
+        Return Items.Count
       End Get
     End Property
 
     Protected Function ItemAt(index As Object) As Object
       If TypeOf index Is String Then
-        For Each item In _items
+        For Each item In Items
           If KeyOrName(item) = CStr(index) Then Return item
         Next
         Return Nothing
       End If
       Dim i As Integer = CInt(index)
-      If i < 1 OrElse i > _items.Count Then Throw New ArgumentOutOfRangeException(NameOf(index))
-      Return _items(i - 1)
+      Dim list = Items
+      If i < 1 OrElse i > list.Count Then Throw New ArgumentOutOfRangeException(NameOf(index))
+      Return list(i - 1)
     End Function
 
     Protected Sub RemoveItem(index As Object)
@@ -43,7 +51,7 @@ Namespace Esprit
     End Function
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-      Return _items.GetEnumerator()
+      Return Items.GetEnumerator()
     End Function
 
   End Class
