@@ -1,0 +1,177 @@
+' Stand-in host program (see README): one run of the stand-in host. It keeps the stand-in
+' Application, the add-ins MEF found, and the items the script named, and prints after each step
+' what changed.
+Imports System.ComponentModel.Composition.Hosting
+Imports System.IO
+Imports System.Reflection
+Imports ESPRIT.NetApi.Extensions
+Imports Extensibility
+Imports Microsoft.Win32
+
+Public Class HostSession
+
+    ''' <summary>The keys the host's installer writes, read by the code through the registry.</summary>
+    Public Const EspritKeyName As String = "Software\D.P.Technology\ESPRIT\20"
+
+    Public ReadOnly Property Application As Esprit.Application
+    Public ReadOnly Property AddIns As New List(Of IExtension)
+    ''' <summary>The items the script made, by the name the script gave them.</summary>
+    Public ReadOnly Property Items As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+
+    ''' <summary>The collections of the document whose counts are printed after each step.</summary>
+    Private Shared ReadOnly ReportedCollections As String() = {"Layers", "Planes", "Points", "Segments", "Arcs", "Circles",
+        "Lines", "Curves", "FeatureChains", "Solids", "PartOperations", "Group", "SelectionSets", "CustomProperties"}
+
+    Private ReadOnly output As TextWriter
+    Private lastCounts As New Dictionary(Of String, Integer)
+    Private lastOutputLength As Integer
+    Private lastEventCount As Integer
+
+    Public Sub New(output As TextWriter)
+        Me.output = output
+        _Application = New Esprit.Application With {.MajorVersion = 2023, .MinorVersion = 1, .ReleaseNumber = 0,
+                                                    .BuildNumber = 2320, .LicenseKey = "STAND-IN-0000"}
+        WriteInstallKeys(Application)
+    End Sub
+
+    ''' <summary>
+    ''' Writes the install path (the folder above this program's, as for a program in the host's
+    ''' Prog folder) and the current build, as the host's installer would.
+    ''' </summary>
+    Public Shared Sub WriteInstallKeys(application As Esprit.Application)
+        Dim programFolder As String = Path.GetDirectoryName(GetType(HostSession).Assembly.Location)
+        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey(EspritKeyName)
+            key.SetValue("CurrentBuild", String.Join(".", application.MajorVersion, application.MinorVersion, application.ReleaseNumber, application.BuildNumber))
+        End Using
+        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey(EspritKeyName & "\Setup")
+            key.SetValue("InstallPath", Directory.GetParent(programFolder).FullName)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Finds the add-ins the assemblies export as IExtension, connects each as the host does at
+    ''' start-up, then opens a document.
+    ''' </summary>
+    Public Sub Start(addInAssemblies As IEnumerable(Of Assembly))
+        Dim catalog As New AggregateCatalog(addInAssemblies.Select(Function(addInAssembly) New AssemblyCatalog(addInAssembly)))
+        Dim container As New CompositionContainer(catalog)
+        For Each addIn As IExtension In container.GetExportedValues(Of IExtension)()
+            AddIns.Add(addIn)
+            output.WriteLine("loaded " & addIn.GetType().FullName & " (" & addIn.Publisher & ")")
+            DirectCast(addIn, IDTExtensibility2).OnConnection(Application, ext_ConnectMode.ext_cm_Startup, addIn, Nothing)
+        Next
+        Report()
+        Run("open " & Path.Combine(Path.GetTempPath(), "StandInPart.esp"))
+    End Sub
+
+    ''' <summary>Runs one line of a script; blank lines and lines starting with # are skipped.</summary>
+    Public Sub Run(line As String)
+        Dim words As String() = line.Split({" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
+        If words.Length = 0 OrElse words(0).StartsWith("#") Then Return
+        output.WriteLine("> " & line.Trim())
+        Try
+            RunStep(words(0).ToLowerInvariant(), words.Skip(1).ToArray())
+        Catch ex As Exception
+            output.WriteLine("  failed in " & ex.TargetSite?.Name & ": " & ex.GetType().Name & ": " & ex.Message)
+        End Try
+        Report()
+    End Sub
+
+    Private Sub RunStep(action As String, args As String())
+        Dim document As Esprit.Document = Application.Document
+        Select Case action
+            Case "open" : Application.OpenDocument(args(0))
+            Case "new" : Application.NewDocument(If(args.Length > 0, args(0), ""))
+            Case "close" : Application.CloseDocument()
+            Case "point" : Items(args(0)) = document.Points.Add(Number(args(1)), Number(args(2)), Number(args(3)))
+            Case "segment" : Items(args(0)) = document.Segments.Add(NewPoint(args, 1), NewPoint(args, 4))
+            Case "arc" : Items(args(0)) = document.Arcs.Add(NewPoint(args, 1), Number(args(4)), Radians(args(5)), Radians(args(6)))
+            Case "circle" : Items(args(0)) = document.Circles.Add(NewPoint(args, 1), Number(args(4)))
+            Case "layer" : Items(args(0)) = document.Layers.Add(args(0))
+            Case "plane" : Items(args(0)) = document.Planes.Add(args(0))
+            Case "box" : Items(args(0)) = document.Solids.Add(BoxBody(NewPoint(args, 1), NewPoint(args, 4)))
+            Case "select"
+                document.Group.Clear()
+                For Each name As String In args
+                    document.Group.Add(Items(name))
+                Next
+            Case "click" : ClickRibbonButton(args(0))
+            Case "command" : RunCommand(CInt(args(0)), CInt(args(1)))
+            Case "disconnect"
+                For Each addIn As IExtension In AddIns.Where(Function(a) args.Length = 0 OrElse a.GetType().Name = args(0)).ToList()
+                    Disconnect(addIn, ext_DisconnectMode.ext_dm_UserClosed)
+                Next
+            Case "quit"
+                Application.Quit()
+                For Each addIn As IExtension In AddIns.ToList()
+                    Disconnect(addIn, ext_DisconnectMode.ext_dm_HostShutdown)
+                Next
+            Case Else
+                Throw New ArgumentException("unknown action '" & action & "'")
+        End Select
+    End Sub
+
+    Private Sub Disconnect(addIn As IExtension, mode As ext_DisconnectMode)
+        AddIns.Remove(addIn)
+        DirectCast(addIn, IDTExtensibility2).OnDisconnection(mode, Nothing)
+        output.WriteLine("  disconnected " & addIn.GetType().FullName)
+    End Sub
+
+    Private Shared Function Number(text As String) As Double
+        Return Double.Parse(text, Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    Private Shared Function Radians(text As String) As Double
+        Return Number(text) * Math.PI / 180
+    End Function
+
+    ''' <summary>A point that is not added to the document, from three numbers of the script.</summary>
+    Private Function NewPoint(args As String(), first As Integer) As Esprit.Point
+        Return Application.Document.GetPoint(Number(args(first)), Number(args(first + 1)), Number(args(first + 2)))
+    End Function
+
+    Private Shared Function BoxBody(corner1 As Esprit.Point, corner2 As Esprit.Point) As EspritSolids.SolidBody
+        Return New EspritSolids.SolidBody()
+    End Function
+
+    Private Sub ClickRibbonButton(key As String)
+        Throw New NotSupportedException()
+    End Sub
+
+    Private Sub RunCommand(cookie As Integer, userId As Integer)
+        Throw New NotSupportedException()
+    End Sub
+
+    ''' <summary>
+    ''' Prints each collection of the document whose count changed, and what the output and event
+    ''' windows got since the last step.
+    ''' </summary>
+    Private Sub Report()
+        Dim counts As New Dictionary(Of String, Integer)
+        Dim document As Esprit.Document = Application.Document
+        If document IsNot Nothing Then
+            For Each name As String In ReportedCollections
+                counts(name) = CInt(CallByName(CallByName(document, name, CallType.Get), "Count", CallType.Get))
+            Next
+        End If
+        For Each name As String In counts.Keys.Union(lastCounts.Keys)
+            Dim before As Integer = If(lastCounts.ContainsKey(name), lastCounts(name), 0)
+            Dim after As Integer = If(counts.ContainsKey(name), counts(name), 0)
+            If before <> after Then output.WriteLine("  " & name & ": " & before & " -> " & after)
+        Next
+        lastCounts = counts
+
+        Dim text As String = Application.OutputWindow.Contents.ToString()
+        If text.Length < lastOutputLength Then lastOutputLength = 0
+        For Each outputLine As String In text.Substring(lastOutputLength).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            output.WriteLine("  output window: " & outputLine)
+        Next
+        lastOutputLength = text.Length
+        Dim messages As List(Of String) = Application.EventWindow.Messages
+        For Each message As String In messages.Skip(Math.Min(lastEventCount, messages.Count))
+            output.WriteLine("  event window: " & message)
+        Next
+        lastEventCount = messages.Count
+    End Sub
+
+End Class
