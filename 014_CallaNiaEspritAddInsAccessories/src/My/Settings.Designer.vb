@@ -454,7 +454,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("1109, 394")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("929, 394")>  _
         Public Property ExpressionEditorSize() As Global.System.Drawing.Size
             Get
                 Return CType(Me("ExpressionEditorSize"),Global.System.Drawing.Size)
@@ -466,7 +466,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("747")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("567")>  _
         Public Property ExpressionEditorSplitterDistance() As Integer
             Get
                 Return CType(Me("ExpressionEditorSplitterDistance"),Integer)
