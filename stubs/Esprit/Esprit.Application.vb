@@ -86,6 +86,9 @@ Namespace Esprit
     Public Property STLFile As New STLFileSettings()
     Public Property SystemUnit As Global.EspritConstants.espUnitType = Global.EspritConstants.espUnitType.espMetric
     Public Property UseDefaultAttributes As Boolean = True
+    Public Property DefaultColor As Integer
+    Public Property DefaultLineType As Global.EspritConstants.espLineType
+    Public Property DefaultLineWeight As Global.EspritConstants.espLineWeight
 
     ''' <summary>
     ''' The folder of a kind of file: the folder named by the environment variable

@@ -51,6 +51,9 @@ Namespace Esprit
     Public ReadOnly Property Planes As Planes
     Public Property ActivePlane As Plane
     Public Property ActiveLayer As Layer
+    Public Property ActiveColor As Integer
+    Public Property ActiveLineType As espLineType
+    Public Property ActiveLineWeight As espLineWeight
     Public Property DocumentProperties As New DocumentProperties()
     Public ReadOnly Property CustomProperties As New Global.EspritProperties.CustomProperties()
     Public Property Saved As Boolean
@@ -149,6 +152,26 @@ Namespace Esprit
     Public Function ToolInUse(toolId As String) As Boolean
       Return PartOperations.Cast(Of PartOperation)().Any(Function(op) op.Technology IsNot Nothing AndAlso CStr(CallByName(op.Technology, "ToolID", CallType.Get)) = toolId)
     End Function
+
+    ''' <summary>
+    ''' Merges a file into the document. An STL file gives one STL model on the active layer;
+    ''' other kinds of file need the host's readers and add nothing. A missing file throws.
+    ''' </summary>
+    Public Sub MergeFile(fileName As String)
+      If Not IO.File.Exists(fileName) Then Throw New IO.FileNotFoundException("File not found", fileName)
+      If IO.Path.GetExtension(fileName).Equals(".stl", StringComparison.OrdinalIgnoreCase) Then
+        GraphicsCollection.Add(New STL_Model() With {.Name = IO.Path.GetFileNameWithoutExtension(fileName), .FileName = fileName})
+      End If
+    End Sub
+
+    ''' <summary>
+    ''' Exports objects to a file. The facets of STL models need the host's kernel: the stand-in
+    ''' writes the STL file with the model's name and no facets.
+    ''' </summary>
+    Public Sub ExportFile(fileName As String, objects As Object)
+      Dim names = CType(objects, IEnumerable).OfType(Of GraphicObject)().Select(Function(o) o.Name)
+      IO.File.WriteAllLines(fileName, names.SelectMany(Function(n) {"solid " & n, "endsolid " & n}))
+    End Sub
 
     ''' <summary>Tool profiles need the host's geometry kernel: the stand-in gives an empty chain.</summary>
     Public Function CreateCutterProfile(tool As Object) As FeatureChain
@@ -673,19 +696,38 @@ Namespace Esprit
       _items.Clear()
     End Sub
 
-    ''' <summary>Moves the points and segments of the set (other objects need the geometry kernel and stay).</summary>
+    ''' <summary>
+    ''' Moves the points and segments of the set (other objects need the geometry kernel and stay
+    ''' where they are). With copies, each object is copied that many times, each copy moved once
+    ''' more, and the copies join the set when AddCopiesToSelectionSet is on.
+    ''' </summary>
     Public Sub Translate(dx As Double, dy As Double, dz As Double, Optional copies As Integer = 0)
-      For Each entry In _items
-        If TypeOf entry Is Point Then
-          With CType(entry, Point)
-            .X += dx : .Y += dy : .Z += dz
-          End With
-        ElseIf TypeOf entry Is Segment Then
-          With CType(entry, Segment)
-            .XStart += dx : .YStart += dy : .ZStart += dz : .XEnd += dx : .YEnd += dy : .ZEnd += dz
-          End With
-        End If
+      If copies <= 0 Then
+        For Each entry In _items
+          Move(entry, dx, dy, dz)
+        Next
+        Return
+      End If
+      For Each original In _items.OfType(Of GraphicObject)().ToList()
+        For n = 1 To copies
+          Dim copy = original.Duplicate()
+          Move(copy, dx * n, dy * n, dz * n)
+          Document.GraphicsCollection.Add(copy)
+          If AddCopiesToSelectionSet Then _items.Add(copy)
+        Next
       Next
+    End Sub
+
+    Private Shared Sub Move(entry As Object, dx As Double, dy As Double, dz As Double)
+      If TypeOf entry Is Point Then
+        With CType(entry, Point)
+          .X += dx : .Y += dy : .Z += dz
+        End With
+      ElseIf TypeOf entry Is Segment Then
+        With CType(entry, Segment)
+          .XStart += dx : .YStart += dy : .ZStart += dz : .XEnd += dx : .YEnd += dy : .ZEnd += dz
+        End With
+      End If
     End Sub
 
     ''' <summary>Mirroring needs the geometry kernel: the stand-in leaves the objects as they are.</summary>

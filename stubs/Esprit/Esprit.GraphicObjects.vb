@@ -41,6 +41,15 @@ Namespace Esprit
     Public Property ComGraphicObject As Object
     Public ReadOnly Property CustomProperties As New Global.EspritProperties.CustomProperties() Implements IGraphicObject.CustomProperties
 
+    ''' <summary>A copy of the object, not yet in any document.</summary>
+    Friend Overridable Function Duplicate() As GraphicObject
+      Dim copy = CType(MemberwiseClone(), GraphicObject)
+      copy.Key = ""
+      copy.Document = Nothing
+      copy.Grouped = False
+      Return copy
+    End Function
+
     Private ReadOnly Property IGraphicObject_Key As String Implements IGraphicObject.Key
       Get
         Return Key
@@ -361,6 +370,8 @@ Namespace Esprit
     Public Sub New()
       MyBase.New(espGraphicObjectType.espSTL_Model)
     End Sub
+
+    Public Property FileName As String
   End Class
 
   Partial Public Interface ISolid
@@ -401,7 +412,13 @@ Namespace Esprit
     Inherits GraphicObject
     Implements IFeature, IEnumerable
 
-    Protected ReadOnly _elements As New List(Of Object)
+    Protected _elements As New List(Of Object)
+
+    Friend Overrides Function Duplicate() As GraphicObject
+      Dim copy = CType(MyBase.Duplicate(), FeatureBase)
+      copy._elements = New List(Of Object)(_elements)
+      Return copy
+    End Function
 
     Protected Sub New(graphicObjectType As espGraphicObjectType)
       MyBase.New(graphicObjectType)

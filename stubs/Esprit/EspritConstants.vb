@@ -151,7 +151,12 @@ Namespace EspritConstants
   End Enum
 
   Public Enum espPropertyType
-    espPropertyCustomProperties = 0
+    espPTText = 0
+    espPTNumeric = 1
+    espPTBoolean = 2
+    espPTCollection = 4
+    espPTList = 5
+    espPropertyCustomProperties = espPTCollection
   End Enum
 
   Public Enum espSortOrder

@@ -1,6 +1,8 @@
-' Plain stand-in of the host CAM program's API (not the maker's code): the base types of the COM
-' geometry (points, vectors, segments, arcs, ...). The classes in EspritGeometry implement them
-' and compute simple answers from their stored values.
+' Plain stand-in of the host CAM program's API (not the maker's code): the interfaces of the COM
+' geometry (points, vectors, segments, arcs, ...). The XxxClass classes in EspritGeometry
+' implement them and compute simple answers from their stored values.
+
+Imports EspritGeometry
 
 Namespace EspritGeometryBase
 
@@ -32,10 +34,38 @@ Namespace EspritGeometryBase
     geoSnapToEnd = 4
   End Enum
 
+  ''' <summary>All COM geometry: its element type and a copy of itself.</summary>
+  Partial Public Interface ComGeoBase
+    ReadOnly Property Type As geoElementType
+    Function Clone() As ComGeoBase
+  End Interface
+
+  ''' <summary>Geometry with ends; lengths along it are measured from its start.</summary>
+  Partial Public Interface ComGeoBounded
+    Inherits ComGeoBase
+    ReadOnly Property Length As Double
+    Function PointAlong(Optional lengthAlong As Double = 0) As ComPoint
+    Function LengthAlong(point As IComPoint) As Double
+    Function ExtremityPoint(extremity As geoExtremityType) As ComPoint
+    Function ExtremityTangent(extremity As geoExtremityType) As ComVector
+    Function SnapPoint(Optional snapType As geoSnapType = geoSnapType.geoSnapMean) As ComPoint
+    Function SnapTangent(snapType As geoSnapType) As ComVector
+    Function IsPointOn(point As IComPoint, tolerance As Double, Optional lengthTolerance As Double = 0, Optional ByRef returnPointOn As IComPoint = Nothing) As Boolean
+    Sub Limit(startLength As Double, endLength As Double)
+    Sub Box(ByRef minimumPoint As IComPoint, ByRef maximumPoint As IComPoint)
+  End Interface
+
+  ''' <summary>Bounded geometry that has an unbounded form (a segment's line, an arc's circle).</summary>
+  Partial Public Interface ComGeoBoundUnbound
+    Inherits ComGeoBounded
+    Function Unbound() As ComGeoBase
+  End Interface
+
   Partial Public Interface IComPoint
-    ReadOnly Property X As Double
-    ReadOnly Property Y As Double
-    ReadOnly Property Z As Double
+    Inherits ComGeoBase
+    Property X As Double
+    Property Y As Double
+    Property Z As Double
     Sub GetXyz(ByRef x As Double, ByRef y As Double, ByRef z As Double)
     Sub SetXyz(x As Double, y As Double, z As Double)
     Function IsSame(point As IComPoint) As Boolean
@@ -43,57 +73,77 @@ Namespace EspritGeometryBase
   End Interface
 
   Partial Public Interface IComVector
-    ReadOnly Property X As Double
-    ReadOnly Property Y As Double
-    ReadOnly Property Z As Double
-    Function Clone() As Global.EspritGeometry.ComVector
+    Inherits ComGeoBase
+    Property X As Double
+    Property Y As Double
+    Property Z As Double
+    Sub SetXyz(x As Double, y As Double, z As Double)
     Sub Normalize()
     Sub Reverse()
-    Sub SetXyz(x As Double, y As Double, z As Double)
+    Function IsSame(vector As IComVector) As Boolean
+    Function IsSameTolerance(vector As IComVector, tolerance As Double) As Boolean
   End Interface
 
   Partial Public Interface IComSegment
-    ReadOnly Property StartPoint As IComPoint
-    ReadOnly Property EndPoint As IComPoint
+    Inherits ComGeoBoundUnbound
+    Property StartPoint As ComPoint
+    Property EndPoint As ComPoint
+    Sub Reverse()
   End Interface
 
   Partial Public Interface IComArc
-    ReadOnly Property CenterPoint As IComPoint
-    ReadOnly Property Radius As Double
-    ReadOnly Property StartAngle As Double
-    ReadOnly Property EndAngle As Double
-    ReadOnly Property U As IComVector
-    ReadOnly Property V As IComVector
-    Function SnapPoint(snapType As geoSnapType) As Global.EspritGeometry.ComPoint
+    Inherits ComGeoBoundUnbound
+    Property CenterPoint As ComPoint
+    Property Radius As Double
+    Property StartAngle As Double
+    Property EndAngle As Double
+    Property U As ComVector
+    Property V As ComVector
   End Interface
 
   Partial Public Interface IComCircle
-    ReadOnly Property CenterPoint As IComPoint
-    ReadOnly Property Radius As Double
-    ReadOnly Property U As IComVector
-    ReadOnly Property V As IComVector
+    Inherits ComGeoBounded
+    Property CenterPoint As ComPoint
+    Property Radius As Double
+    Property U As ComVector
+    Property V As ComVector
   End Interface
 
+  ''' <summary>An arc that may be elliptic and may rise along its axis by DeltaZ.</summary>
   Partial Public Interface IComComplexArc
-    ReadOnly Property CenterPoint As IComPoint
+    Inherits ComGeoBounded
+    Property CenterPoint As ComPoint
+    Property MajorRadius As Double
+    Property MinorRadius As Double
+    Property StartParameter As Double
+    Property EndParameter As Double
+    Property DeltaZ As Double
+    Property U As ComVector
+    Property V As ComVector
   End Interface
 
   Partial Public Interface IComCurve
+    Inherits ComGeoBounded
   End Interface
 
   Partial Public Interface IComLine
-    ReadOnly Property Point As IComPoint
-    ReadOnly Property Vector As IComVector
+    Inherits ComGeoBase
+    Property Point As ComPoint
+    Property Vector As ComVector
+    Function IsCoincident(line As IComLine) As Boolean
   End Interface
 
+  ''' <summary>A frame: origin P and axes U, V, W.</summary>
   Partial Public Interface IComMatrix
+    Inherits ComGeoBase
     Property P As IComPoint
-    ReadOnly Property U As IComVector
-    ReadOnly Property V As IComVector
-    ReadOnly Property W As IComVector
+    Property U As ComVector
+    Property V As ComVector
+    Property W As ComVector
+    Function Inverse() As ComMatrix
   End Interface
 
-  ''' <summary>Moving and copying geometry by matrix, rotation, scale, symmetry and translation.</summary>
+  ''' <summary>Moving and copying geometry; each answers the moved object (a copy when asked).</summary>
   Partial Public Interface IManipulation
     Function ManipulateByMatrix(matrix As IComMatrix, createCopy As Boolean) As Object
     Function Mirror(line As Object, createCopy As Boolean) As Object
@@ -105,94 +155,5 @@ Namespace EspritGeometryBase
     Function SymmetryByPoint(point As Object, createCopy As Boolean) As Object
     Function Translate(vector As Object, createCopy As Boolean) As Object
   End Interface
-
-  ''' <summary>All COM geometry: its element type and a copy of itself.</summary>
-  Partial Public MustInherit Class ComGeoBase
-    Public MustOverride ReadOnly Property Type As geoElementType
-    Public MustOverride Function Clone() As ComGeoBase
-  End Class
-
-  ''' <summary>Geometry with ends: length, points along it, snap points and tangents.</summary>
-  Partial Public MustInherit Class ComGeoBounded
-    Inherits ComGeoBase
-
-    Public MustOverride ReadOnly Property Length As Double
-
-    ''' <summary>The point at a parameter from 0 (start) to 1 (end).</summary>
-    Public MustOverride Function PointAlong(Optional parameter As Double = 0.5) As Global.EspritGeometry.ComPoint
-
-    ''' <summary>The unit tangent at a parameter from 0 (start) to 1 (end).</summary>
-    Public MustOverride Function TangentAlong(parameter As Double) As Global.EspritGeometry.ComVector
-
-    Public Function ExtremityPoint(extremity As geoExtremityType) As Global.EspritGeometry.ComPoint
-      Return PointAlong(CInt(extremity) / 2)
-    End Function
-
-    Public Function ExtremityTangent(extremity As geoExtremityType) As Global.EspritGeometry.ComVector
-      Return TangentAlong(CInt(extremity) / 2)
-    End Function
-
-    Public Function SnapPoint(Optional snapType As geoSnapType = geoSnapType.geoSnapMean) As Global.EspritGeometry.ComPoint
-      Select Case snapType
-        Case geoSnapType.geoSnapStart, geoSnapType.geoSnapToStart
-          Return PointAlong(0)
-        Case geoSnapType.geoSnapEnd, geoSnapType.geoSnapToEnd
-          Return PointAlong(1)
-        Case Else
-          Return PointAlong(0.5)
-      End Select
-    End Function
-
-    Public Function SnapTangent(snapType As geoSnapType) As Global.EspritGeometry.ComVector
-      Select Case snapType
-        Case geoSnapType.geoSnapStart, geoSnapType.geoSnapToStart
-          Return TangentAlong(0)
-        Case geoSnapType.geoSnapEnd, geoSnapType.geoSnapToEnd
-          Return TangentAlong(1)
-        Case Else
-          Return TangentAlong(0.5)
-      End Select
-    End Function
-
-    ''' <summary>The length from the start to the point of the element nearest to a point.</summary>
-    Public Function LengthAlong(point As IComPoint) As Double
-      Return ParameterOf(point) * Length
-    End Function
-
-    ''' <summary>True when a point lies on the element within a tolerance.</summary>
-    Public Function IsPointOn(point As IComPoint, tolerance As Double, Optional ByRef parameter As Double = 0, Optional extended As Boolean = False) As Boolean
-      parameter = ParameterOf(point)
-      Return PointAlong(parameter).IsSameTolerance(point, tolerance)
-    End Function
-
-    ''' <summary>Bounds the element to its part between two parameters (needs the kernel for curves).</summary>
-    Public Overridable Sub Limit(startParameter As Double, endParameter As Double)
-    End Sub
-
-    ''' <summary>The corners of the box around the element, from sample points along it.</summary>
-    Public Sub Box(ByRef minimumPoint As Global.EspritGeometry.ComPoint, ByRef maximumPoint As Global.EspritGeometry.ComPoint)
-      Dim points = Enumerable.Range(0, 33).Select(Function(i) PointAlong(i / 32)).ToList()
-      minimumPoint = New Global.EspritGeometry.ComPointClass(points.Min(Function(p) p.X), points.Min(Function(p) p.Y), points.Min(Function(p) p.Z))
-      maximumPoint = New Global.EspritGeometry.ComPointClass(points.Max(Function(p) p.X), points.Max(Function(p) p.Y), points.Max(Function(p) p.Z))
-    End Sub
-
-    ''' <summary>The parameter of the nearest of 257 sample points along the element.</summary>
-    Protected Overridable Function ParameterOf(point As IComPoint) As Double
-      Dim best As Double, bestDistance = Double.MaxValue
-      For i = 0 To 256
-        Dim p = PointAlong(i / 256)
-        Dim d = (p.X - point.X) ^ 2 + (p.Y - point.Y) ^ 2 + (p.Z - point.Z) ^ 2
-        If d < bestDistance Then bestDistance = d : best = i / 256
-      Next
-      Return best
-    End Function
-  End Class
-
-  ''' <summary>Bounded geometry that has an unbounded form (a segment's line, an arc's circle).</summary>
-  Partial Public MustInherit Class ComGeoBoundUnbound
-    Inherits ComGeoBounded
-
-    Public MustOverride Function Unbound() As ComGeoBase
-  End Class
 
 End Namespace
