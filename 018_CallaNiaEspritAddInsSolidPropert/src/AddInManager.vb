@@ -19,10 +19,20 @@ Partial Public Class AddInManager
    Private solidsKeysDeleted As List(Of String)
    Private solidBodyTagsDeleted As List(Of Integer)
 
-   Friend ReadOnly Property Document As Esprit.Document
+   Friend Property Document As Esprit.Document
       Get
          Return _Document
       End Get
+      Set(value As Esprit.Document)
+         RemoveHandlers()
+         _Document = value
+         _GraphicsCollection = _Document?.GraphicsCollection
+         group = _Document?.Group
+         If _Document IsNot Nothing Then
+            AddSolidsPane()
+            AddHandlers()
+         End If
+      End Set
    End Property
 
    Private Sub AddSolidsPane(Optional ByVal addExistingSolids As Boolean = False)

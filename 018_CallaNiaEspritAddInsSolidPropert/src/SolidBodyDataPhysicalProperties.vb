@@ -21,7 +21,7 @@ Namespace CallaNia.EspritAddIns.SolidProperties
 
         Private ReadOnly _Parent As SolidBodyData
         <Browsable(False)>
-        Public ReadOnly Property Expanded As Boolean Implements EspritFieldMarshals.TypeConverters.IExpandableProperty.Expanded
+        Public ReadOnly Property Expanded As Boolean
 
         Private _Area As Double
         Private _AreaRounded As Double
@@ -40,7 +40,7 @@ Namespace CallaNia.EspritAddIns.SolidProperties
         End Sub
 
 
-        Public Sub Expand() Implements EspritFieldMarshals.TypeConverters.IExpandableProperty.Expand
+        Public Sub Expand()
             _CollapsedValue = Nothing
             _Expanded = True
 
@@ -88,7 +88,7 @@ Namespace CallaNia.EspritAddIns.SolidProperties
         ''' Only the gravity point and moment of inertia are read again. Area, mass and volume keep
         ''' the values from Expand.
         ''' </summary>
-        Public Sub Update() Implements EspritFieldMarshals.TypeConverters.IExpandableProperty.Update
+        Public Sub Update()
             Dim solidBody As EspritSolids.SolidBody = _Parent.TryGetEntity
             If solidBody IsNot Nothing Then
                 Dim solid As Esprit.Solid = AnnexLibraries.EspritAnnex.SolidUtilities.GetSolid(solidBody)
@@ -156,7 +156,7 @@ Namespace CallaNia.EspritAddIns.SolidProperties
             Refresh(DefaultSolidPropertyOptionsProvider.DefaultSolidPropertyOptions)
         End Sub
 
-        Public Sub Refresh(displayOptions As DisplayOptions)
+        Public Sub Refresh(displayOptions As DisplayOptions) Implements EspritFieldMarshals.TypeConverters.IExpandableProperty.Refresh
             Dim decimalPlaces As Integer = displayOptions.NumberOfDecimalPlaces
             ' Math.Round rounds half to even by default: 12.34567 to 3 places gives 12.346, and
             ' 2.5 to 0 places gives 2. Decimal places outside 0 to 15 throw

@@ -14,7 +14,7 @@ Public MustInherit Class SolidEntityData
   Implements ISolidEntityData
 
   <DisplayNameResource(NameOf(My.Resources.Identification))>
-  Public ReadOnly Property Identification As SolidEntityIdentificationData
+  Public ReadOnly Property Identification As SolidEntityIdentificationData Implements ISolidEntityIdentification.Identification
     Get
       Return _Identification
     End Get
@@ -42,6 +42,8 @@ Public MustInherit Class SolidEntityData
   Protected _Type As SolidEntityType
 
   Public MustOverride Function GetBoundingBoxGlobal(matrix As IComMatrix) As IComPoint() Implements ISolidEntityData.GetBoundingBoxGlobal
+
+  Public MustOverride ReadOnly Property BoundingBox As BoundingBoxData
 
   Public MustOverride Sub Refresh(displayOptions As SolidPropertyOptions) Implements ISolidEntityData.Refresh
 

@@ -36,7 +36,7 @@ Public Class SolidFaceCurvatureDisplay
     ''' precision back and forth loses nothing. Math.Round rounds half to even: 0.125 at two places
     ''' gives 0.12. A number of places outside 0 to 15 throws ArgumentOutOfRangeException.
     ''' </summary>
-    Public Overloads Sub Refresh(ByVal displayOptions As DisplayOptions)
+    Public Overloads Sub Refresh(ByVal displayOptions As DisplayOptions) Implements TypeConverters.IExpandableProperty.Refresh
         With displayOptions
             ' The percent has its own number of decimal places, separate from the one used for
             ' curvature and radius.

@@ -150,7 +150,7 @@ Partial Public Class SolidPropertiesControl
 
         ' The analysis is redrawn only when it is visible; otherwise the flag defers it until the
         ' Analysis tab is shown.
-        If Me.Enabled AndAlso activeMainTabIndex = MainTabIndex.Analysis Then
+        If Me.Enabled AndAlso activeMainTabIndex = SolidTabPages.Analysis Then
             RefreshAnalysisVisualization(True)
         Else
             analysisNeedsRefresh = True
@@ -175,7 +175,7 @@ Partial Public Class SolidPropertiesControl
 
         ' As with analysis, the evaluation is refreshed now only when its tab is active and the
         ' control is enabled; otherwise it is marked stale.
-        If Me.Enabled AndAlso activeMainTabIndex = MainTabIndex.Evaluate Then
+        If Me.Enabled AndAlso activeMainTabIndex = SolidTabPages.Evaluate Then
             RefreshEvaluation()
         Else
             evaluationNeedsRefresh = True
@@ -332,13 +332,13 @@ Partial Public Class SolidPropertiesControl
         If visualAttributes Is Nothing Then Return
 
         Select Case activeMainTabIndex
-            Case MainTabIndex.Analysis
+            Case SolidTabPages.Analysis
                 RefreshAnalysisVisualization(True)
-            Case MainTabIndex.Evaluate
+            Case SolidTabPages.Evaluate
                 RefreshEvaluation()
-            Case MainTabIndex.FaceTypes
+            Case SolidTabPages.FaceTypes
                 RefreshFaceTypesDetailsAndVisualization()
-            Case MainTabIndex.FaceColors
+            Case SolidTabPages.FaceColors
                 RefreshFaceColorsVisualization(Nothing)
         End Select
 
@@ -415,13 +415,13 @@ Partial Public Class SolidPropertiesControl
 
     Private Sub RemoveVisualizations()
         Select Case activeMainTabIndex
-            Case MainTabIndex.Explore
+            Case SolidTabPages.Explore
                 ' Returning here skips the document refresh when nothing was removed.
                 If Not RemoveExploreVisualizations() Then
                     Return
                 End If
 
-            Case MainTabIndex.Analysis
+            Case SolidTabPages.Analysis
                 If RemoveVisualization(analysisOriginVisualization) _
                     Or RemoveVisualizations(analysisVisualization) Then
                     document.Refresh()
@@ -430,15 +430,15 @@ Partial Public Class SolidPropertiesControl
                 analysisVisualizationVisible = False
                 Return
 
-            Case MainTabIndex.Evaluate
+            Case SolidTabPages.Evaluate
                 If Not RemoveVisualization(evaluationVisualization) Then
                     Return
                 End If
 
-            Case MainTabIndex.FaceTypes
+            Case SolidTabPages.FaceTypes
                 If Not RemoveVisualizations(activeFaceTypesVisualization) Then Return
 
-            Case MainTabIndex.FaceColors
+            Case SolidTabPages.FaceColors
                 If Not RemoveVisualizations(activeFaceColorsVisualization) Then Return
 
             Case Else

@@ -364,6 +364,13 @@ Partial Public Class SolidPropertiesControl
     X = 0
     Y = 1
     Z = 2
+    ' The signed directions that GetBoundingBoxDirection gives pick the same rows.
+    XUp = 0
+    XDown = 0
+    YUp = 1
+    YDown = 1
+    ZUp = 2
+    ZDown = 2
   End Enum
 
   Private Enum CurvatureType As Integer

@@ -36,6 +36,28 @@ Partial Public Class SolidPropertiesControl
     Friend WithEvents mnuWithPlaneRotatedAboutX As ToolStripMenuItem
     Friend WithEvents mnuWithPlaneRotatedAboutY As ToolStripMenuItem
 
+    ''' <summary>
+    ''' WithEvents means any Handles clauses on this field follow whatever dialog it holds.
+    ''' Assigning a new dialog moves them to it, and assigning Nothing detaches them all.
+    ''' </summary>
+    Private WithEvents itemBrowserDialog As ItemBrowserDialog
+    ''' <summary>
+    ''' These items sit on the browser dialog's menu and repeat the panel commands. Each needs its
+    ''' own WithEvents field so its Click can be handled here like the panel's own items.
+    ''' </summary>
+    Private WithEvents itemBrowserDialogCenterAxisMenuItem As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCenterAxisCreateFeature As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCenterAxisCreateWorkPlane As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCenterAxisCreateWorkPlaneOnly As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCenterAxisCreateWorkPlaneWithView As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCenterAxisSmash As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCreateBoundingBoxMenuItem As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCreateBoundingSolidMenuItem As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCreateFacingFeaturesMenuItem As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCreateFacingFeaturesTopOnly As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCreateFacingFeaturesAllSidesMenuItem As ToolStripMenuItem
+    Private WithEvents itemBrowserDialogCreateFacingFeaturesAllExceptBottomMenuItem As ToolStripMenuItem
+
     Private document As Esprit.Document
     ''' <summary>
     ''' Because this field is WithEvents, assigning a new Esprit.Group unhooks its Handles-bound

@@ -47,7 +47,7 @@ Public Class SurfaceBlendData
     ''' <summary>
     ''' The center axis is the only member with values to round here.
     ''' </summary>
-    Public Overloads Sub Refresh(ByVal displayOptions As DisplayOptions)
+    Public Overloads Sub Refresh(ByVal displayOptions As DisplayOptions) Implements TypeConverters.IExpandableProperty.Refresh
         _CenterAxis?.Refresh(displayOptions)
     End Sub
 

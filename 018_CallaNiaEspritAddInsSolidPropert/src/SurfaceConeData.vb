@@ -87,7 +87,7 @@ Public Class SurfaceConeData
     ''' Rounds from the unrounded fields on every call. A field with no value leaves its rounded
     ''' counterpart unchanged.
     ''' </summary>
-    Public Overloads Sub Refresh(ByVal displayOptions As DisplayOptions)
+    Public Overloads Sub Refresh(ByVal displayOptions As DisplayOptions) Implements TypeConverters.IExpandableProperty.Refresh
         _CenterAxis?.Refresh(displayOptions)
         With displayOptions
             If _DraftAngle.HasValue Then _DraftAngleRounded = Math.Round(_DraftAngle.Value, .NumberOfDecimalPlaces)

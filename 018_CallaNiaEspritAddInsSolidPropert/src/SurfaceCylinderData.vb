@@ -55,7 +55,7 @@ Public Class SurfaceCylinderData
     ''' Each rounded field is rebuilt from its unrounded value, so repeated calls with different
     ''' precisions lose nothing.
     ''' </summary>
-    Public Overloads Sub Refresh(ByVal displayOptions As DisplayOptions)
+    Public Overloads Sub Refresh(ByVal displayOptions As DisplayOptions) Implements TypeConverters.IExpandableProperty.Refresh
         _CenterAxis?.Refresh(displayOptions)
         With displayOptions
             If _Diameter.HasValue Then _DiameterRounded = Math.Round(_Diameter.Value, .NumberOfDecimalPlaces)

@@ -34,7 +34,7 @@ Public Class SurfaceOffsetData
     ''' Accepts display options like the other surface data classes so every type can be refreshed
     ''' the same way.
     ''' </summary>
-    Public Overloads Sub Refresh(ByVal displayOptions As DisplayOptions)
+    Public Overloads Sub Refresh(ByVal displayOptions As DisplayOptions) Implements TypeConverters.IExpandableProperty.Refresh
         'Nothing extra.
     End Sub
 End Class

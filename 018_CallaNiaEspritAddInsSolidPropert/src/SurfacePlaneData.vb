@@ -109,7 +109,7 @@ Public Class SurfacePlaneData
 
     <CollapsedValue()>
     <Browsable(False)>
-    Public ReadOnly Property CollapsedValue() As String
+    Public ReadOnly Property CollapsedValue() As String Implements IExpandableProperty.CollapsedValue
         Get
             Return _CollapsedValue
         End Get

@@ -67,7 +67,7 @@ Public Class SurfaceSphereData
 
     <CollapsedValue()>
     <Browsable(False)>
-    Public ReadOnly Property CollapsedValue() As String
+    Public ReadOnly Property CollapsedValue() As String Implements IExpandableProperty.CollapsedValue
         Get
             Return _CollapsedValue
         End Get

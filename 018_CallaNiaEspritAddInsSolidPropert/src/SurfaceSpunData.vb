@@ -82,7 +82,7 @@ Public Class SurfaceSpunData
 
     <CollapsedValue()>
     <Browsable(False)>
-    Public ReadOnly Property CollapsedValue() As String
+    Public ReadOnly Property CollapsedValue() As String Implements IExpandableProperty.CollapsedValue
         Get
             Return _CollapsedValue
         End Get

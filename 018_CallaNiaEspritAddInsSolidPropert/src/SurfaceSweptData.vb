@@ -38,7 +38,7 @@ Public Class SurfaceSweptData
 
     <CollapsedValue()>
     <Browsable(False)>
-    Public ReadOnly Property CollapsedValue() As String
+    Public ReadOnly Property CollapsedValue() As String Implements IExpandableProperty.CollapsedValue
         Get
             Return _CollapsedValue
         End Get

@@ -81,7 +81,7 @@ Public Class SurfaceTorusData
 
     <CollapsedValue()>
     <Browsable(False)>
-    Public ReadOnly Property CollapsedValue() As String
+    Public ReadOnly Property CollapsedValue() As String Implements IExpandableProperty.CollapsedValue
         Get
             Return _CollapsedValue
         End Get
