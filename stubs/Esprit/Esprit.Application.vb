@@ -86,7 +86,7 @@ Namespace Esprit
     Public Property STLFile As New STLFileSettings()
     Public Property SystemUnit As Global.EspritConstants.espUnitType = Global.EspritConstants.espUnitType.espMetric
     Public Property UseDefaultAttributes As Boolean = True
-    Public Property DefaultColor As Integer
+    Public Property DefaultColor As UInteger
     Public Property DefaultLineType As Global.EspritConstants.espLineType
     Public Property DefaultLineWeight As Global.EspritConstants.espLineWeight
 

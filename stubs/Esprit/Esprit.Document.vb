@@ -51,7 +51,7 @@ Namespace Esprit
     Public ReadOnly Property Planes As Planes
     Public Property ActivePlane As Plane
     Public Property ActiveLayer As Layer
-    Public Property ActiveColor As Integer
+    Public Property ActiveColor As UInteger
     Public Property ActiveLineType As espLineType
     Public Property ActiveLineWeight As espLineWeight
     Public Property DocumentProperties As New DocumentProperties()
@@ -149,8 +149,10 @@ Namespace Esprit
       IO.File.WriteAllLines(fileName, GraphicsCollection.Cast(Of GraphicObject)().Select(Function(o) o.Key & vbTab & o.GraphicObjectType.ToString() & vbTab & o.Name))
     End Sub
 
-    Public Function ToolInUse(toolId As String) As Boolean
-      Return PartOperations.Cast(Of PartOperation)().Any(Function(op) op.Technology IsNot Nothing AndAlso CStr(CallByName(op.Technology, "ToolID", CallType.Get)) = toolId)
+    ''' <summary>True when an operation of the document uses the tool (given as a tool or its id).</summary>
+    Public Function ToolInUse(tool As Object) As Boolean
+      Dim toolId As String = If(TypeOf tool Is Global.EspritTechnology.Tool, CType(tool, Global.EspritTechnology.Tool).ToolID, CStr(tool))
+      Return PartOperations.Cast(Of PartOperation)().Any(Function(op) TypeOf op.Technology Is Global.EspritTechnology.Tool AndAlso CType(op.Technology, Global.EspritTechnology.Tool).ToolID = toolId)
     End Function
 
     ''' <summary>
@@ -214,7 +216,7 @@ Namespace Esprit
       Return _items.Cast(Of GraphicObject)().FirstOrDefault(Function(o) o.Key = key)
     End Function
 
-    Public Function Add(entry As Object) As GraphicObject
+    Public Function Add(entry As Object) As Object
       Dim graphicObject = ToGraphicObject(entry)
       If graphicObject Is Nothing Then Return Nothing
       Register(graphicObject)
@@ -413,9 +415,27 @@ Namespace Esprit
     Public Function Add(comCurve As Object) As Curve
       Return AddNew(New Curve() With {.ComCurve = comCurve})
     End Function
-    ''' <summary>A helix needs the geometry kernel: the stand-in keeps its arguments on an empty curve.</summary>
-    Public Function Helix(ParamArray args As Object()) As Curve
-      Return AddNew(New Curve() With {.ComCurve = args})
+    ''' <summary>
+    ''' A helix (as COM geometry, not added) about the axis from startCenter to endCenter,
+    ''' starting at the radial point and rising by the pitch each turn (32 points a turn).
+    ''' </summary>
+    Public Function Helix(startCenter As Point, endCenter As Point, radialPoint As Point, pitch As Double, Optional taperAngle As Double = 0) As Global.EspritGeometryBase.ComGeoBounded
+      Dim axis = {endCenter.X - startCenter.X, endCenter.Y - startCenter.Y, endCenter.Z - startCenter.Z}
+      Dim height = Math.Sqrt(axis(0) ^ 2 + axis(1) ^ 2 + axis(2) ^ 2)
+      Dim k = If(height = 0, {0.0, 0.0, 1.0}, {axis(0) / height, axis(1) / height, axis(2) / height})
+      Dim r = {radialPoint.X - startCenter.X, radialPoint.Y - startCenter.Y, radialPoint.Z - startCenter.Z}
+      Dim turns = If(pitch > 0, height / pitch, 0)
+      Dim steps = Math.Max(1, CInt(Math.Ceiling(turns * 32)))
+      Dim curve As New Global.EspritGeometry.ComCurveClass()
+      For i = 0 To steps
+        Dim f = i / steps, a = 2 * Math.PI * turns * f, c = Math.Cos(a), s = Math.Sin(a)
+        Dim d = k(0) * r(0) + k(1) * r(1) + k(2) * r(2)
+        Dim x = r(0) * c + (k(1) * r(2) - k(2) * r(1)) * s + k(0) * d * (1 - c)
+        Dim y = r(1) * c + (k(2) * r(0) - k(0) * r(2)) * s + k(1) * d * (1 - c)
+        Dim z = r(2) * c + (k(0) * r(1) - k(1) * r(0)) * s + k(2) * d * (1 - c)
+        curve.Points.Add(New Global.EspritGeometry.ComPointClass(startCenter.X + x + axis(0) * f, startCenter.Y + y + axis(1) * f, startCenter.Z + z + axis(2) * f))
+      Next
+      Return curve
     End Function
   End Class
 
@@ -730,6 +750,16 @@ Namespace Esprit
       End If
     End Sub
 
+    ''' <summary>Aligning, rotating and projecting need the geometry kernel: the objects stay as they are.</summary>
+    Public Sub AlignPlane(plane As Plane, mode As espAlignPlaneMode)
+    End Sub
+
+    Public Sub Rotate(line As Object, angle As Double, Optional copies As Integer = 0)
+    End Sub
+
+    Public Sub ProjectNormal(plane As Plane)
+    End Sub
+
     ''' <summary>Mirroring needs the geometry kernel: the stand-in leaves the objects as they are.</summary>
     Public Sub Mirror(line As Object, Optional copies As Integer = 0)
     End Sub
@@ -851,12 +881,19 @@ Namespace Esprit
       RemoveItem(index)
     End Sub
 
-    Public Function GetStation(assembly As ComToolAssembly) As Station
-      Return assembly.Station
+    ''' <summary>The station the tool of that id is mounted in.</summary>
+    Public Function GetStation(toolId As String) As Station
+      Return FindTool(toolId).Station
     End Function
 
-    Public Function GetTurret(assembly As ComToolAssembly) As Turret
-      Return assembly.Turret
+    Public Function GetTurret(toolId As String) As Turret
+      Return FindTool(toolId).Turret
+    End Function
+
+    Private Function FindTool(toolId As String) As ComToolAssembly
+      Dim found = _items.Cast(Of ComToolAssembly)().FirstOrDefault(Function(a) a.Id = toolId)
+      If found Is Nothing Then Throw New ArgumentException("No tool assembly " & toolId)
+      Return found
     End Function
   End Class
 

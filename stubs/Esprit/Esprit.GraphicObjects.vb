@@ -7,7 +7,8 @@ Imports EspritConstants
 Namespace Esprit
 
   Partial Public Interface IGraphicObject
-    Property Color As Integer
+    Property Color As UInteger
+    Property Grouped As Boolean
     ReadOnly Property CustomProperties As Global.EspritProperties.CustomProperties
     ReadOnly Property GraphicObjectType As espGraphicObjectType
     ReadOnly Property Key As String
@@ -33,10 +34,10 @@ Namespace Esprit
     Public Property Name As String = ""
     Public Property Document As Document
     Public Property Layer As Layer Implements IGraphicObject.Layer
-    Public Property Color As Integer Implements IGraphicObject.Color
+    Public Property Color As UInteger Implements IGraphicObject.Color
     Public Property LineType As espLineType Implements IGraphicObject.LineType
     Public Property LineWeight As espLineWeight Implements IGraphicObject.LineWeight
-    Public Property Grouped As Boolean
+    Public Property Grouped As Boolean Implements IGraphicObject.Grouped
     Public Property GraphicsCollectionIndex As Integer
     Public Property ComGraphicObject As Object
     Public ReadOnly Property CustomProperties As New Global.EspritProperties.CustomProperties() Implements IGraphicObject.CustomProperties
@@ -312,7 +313,7 @@ Namespace Esprit
     Public Property Document As Document
     Public Property Visible As Boolean = True
     Public Property Number As Integer
-    Public Property Color As Integer
+    Public Property Color As UInteger
   End Class
 
   Partial Public Class WorkCoordinate
@@ -395,12 +396,9 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IFeature
+    Inherits IGraphicObject
     ReadOnly Property ComGraphicObject As Object
-    ReadOnly Property CustomProperties As Global.EspritProperties.CustomProperties
     ReadOnly Property Document As Document
-    ReadOnly Property GraphicObjectType As espGraphicObjectType
-    ReadOnly Property Key As String
-    Property Grouped As Boolean
     Property Name As String
   End Interface
 
@@ -444,7 +442,7 @@ Namespace Esprit
       _elements.Add(element)
     End Sub
 
-    Public Sub Insert(element As Object, index As Integer)
+    Public Sub Insert(index As Integer, element As Object)
       _elements.Insert(index - 1, element)
     End Sub
 
@@ -472,33 +470,10 @@ Namespace Esprit
         Return ComGraphicObject
       End Get
     End Property
-    Private ReadOnly Property IFeature_CustomProperties As Global.EspritProperties.CustomProperties Implements IFeature.CustomProperties
-      Get
-        Return CustomProperties
-      End Get
-    End Property
     Private ReadOnly Property IFeature_Document As Document Implements IFeature.Document
       Get
         Return Document
       End Get
-    End Property
-    Private ReadOnly Property IFeature_GraphicObjectType As espGraphicObjectType Implements IFeature.GraphicObjectType
-      Get
-        Return GraphicObjectType
-      End Get
-    End Property
-    Private ReadOnly Property IFeature_Key As String Implements IFeature.Key
-      Get
-        Return Key
-      End Get
-    End Property
-    Private Property IFeature_Grouped As Boolean Implements IFeature.Grouped
-      Get
-        Return Grouped
-      End Get
-      Set(value As Boolean)
-        Grouped = value
-      End Set
     End Property
     Private Property IFeature_Name As String Implements IFeature.Name
       Get
@@ -574,15 +549,25 @@ Namespace Esprit
       If fromIndex <= _elements.Count Then _elements.RemoveRange(fromIndex - 1, _elements.Count - fromIndex + 1)
     End Sub
 
-    ''' <summary>Splits the chain after an element; the new chain holds the rest.</summary>
-    Public Function Split(atIndex As Integer) As FeatureChain
-      Dim rest As New FeatureChain()
-      For Each element In _elements.Skip(atIndex).ToList()
-        rest.Add(element)
+    ''' <summary>
+    ''' Splits the chain at a point where one element ends and the next starts: the elements
+    ''' after it go into a new chain of the document. A point that is not such a joint leaves the
+    ''' chain as it is.
+    ''' </summary>
+    Public Function Split(splitPoint As Point) As FeatureChain
+      For i = 0 To _elements.Count - 2
+        Dim joint = ExtremityOf(_elements(i), espExtremityType.espExtremityEnd)
+        If joint IsNot Nothing AndAlso Math.Abs(joint.X - splitPoint.X) < 0.000001 AndAlso Math.Abs(joint.Y - splitPoint.Y) < 0.000001 AndAlso Math.Abs(joint.Z - splitPoint.Z) < 0.000001 Then
+          Dim rest As New FeatureChain() With {.Plane = Plane}
+          For Each element In _elements.Skip(i + 1).ToList()
+            rest.Add(element)
+          Next
+          RemoveEnd(i + 2)
+          If Document IsNot Nothing Then Document.GraphicsCollection.Add(rest)
+          Return rest
+        End If
       Next
-      RemoveEnd(atIndex + 1)
-      If Document IsNot Nothing Then Document.GraphicsCollection.Add(rest)
-      Return rest
+      Return Nothing
     End Function
   End Class
 
@@ -709,6 +694,8 @@ Namespace Esprit
 
   Partial Public Interface IPartOperation
     ReadOnly Property ToolPath As ToolPath
+    ReadOnly Property Count As Integer
+    Default ReadOnly Property Item(index As Integer) As PartOperation
   End Interface
 
   ''' <summary>A machining operation: its technology, feature, tool path and state flags.</summary>
@@ -738,6 +725,21 @@ Namespace Esprit
     Public ReadOnly Property InsertTechnologies As New List(Of Object)
     Public Property MachineSetup As New MachineSetup()
 
+    ''' <summary>The operations grouped under this one (numbered from 1).</summary>
+    Public ReadOnly Property ChildOperations As New List(Of PartOperation)
+
+    Public ReadOnly Property Count As Integer Implements IPartOperation.Count
+      Get
+        Return ChildOperations.Count
+      End Get
+    End Property
+
+    Default Public ReadOnly Property Item(index As Integer) As PartOperation Implements IPartOperation.Item
+      Get
+        Return ChildOperations(index - 1)
+      End Get
+    End Property
+
     Private ReadOnly Property IPartOperation_ToolPath As ToolPath Implements IPartOperation.ToolPath
       Get
         Return ToolPath
@@ -754,7 +756,7 @@ Namespace Esprit
       Return InsertTechnologies(index - 1)
     End Function
 
-    Public Sub InsertTechnology(technology As Object, index As Integer)
+    Public Sub InsertTechnology(index As Integer, technology As Object)
       InsertTechnologies.Insert(Math.Min(Math.Max(index - 1, 0), InsertTechnologies.Count), technology)
     End Sub
 
@@ -796,7 +798,7 @@ Namespace Esprit
     Public Property Turrets As New Turrets()
     Public Property SpindleMaxRPM As Double = 10000
 
-    Public Function WorkpieceSpindleMaxRPM(Optional spindle As Integer = 0) As Double
+    Public Function WorkpieceSpindleMaxRPM(Optional part As Part = Nothing) As Double
       Return SpindleMaxRPM
     End Function
   End Class

@@ -1,9 +1,12 @@
-' Plain stand-in of the host CAM program's API (not the maker's code): only the types and
-' members that the suite calls, with plain behaviour, so the suite compiles and runs here.
+' Plain stand-in of the host CAM program's API (not the maker's code): the knowledge base's
+' speeds and feeds lists. Filling them reads the host's knowledge-base database, which is not
+' here, so they stay empty.
 
 Namespace ESPRIT.KBMDAL.Collections.SpeedsFeeds
 
   Partial Public Class MaterialClass
+    Public Property Id As Guid
+    Public Property Name As String
   End Class
 
   Partial Public Class MaterialClasses
@@ -13,6 +16,8 @@ Namespace ESPRIT.KBMDAL.Collections.SpeedsFeeds
   End Class
 
   Partial Public Class MaterialCondition
+    Public Property Id As Guid
+    Public Property Name As String
   End Class
 
   Partial Public Class MaterialConditions
@@ -22,6 +27,8 @@ Namespace ESPRIT.KBMDAL.Collections.SpeedsFeeds
   End Class
 
   Partial Public Class Standard
+    Public Property Id As Guid
+    Public Property Name As String
   End Class
 
   Partial Public Class Standards

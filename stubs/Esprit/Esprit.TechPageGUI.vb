@@ -1,166 +1,171 @@
-' Plain stand-in of the host CAM program's API (not the maker's code): only the types and
-' members that the suite calls, with plain behaviour, so the suite compiles and runs here.
+' Plain stand-in of the host CAM program's API (not the maker's code): a technology page's layout
+' (groups, sub-groups and their controls, each control with its parameters by CL code), kept in
+' memory. Drawing the page is the host's.
+
+Imports System.Collections.ObjectModel
 
 Namespace ESPRIT.TechPageGUI
 
-  Partial Public Class CustomEnum
-    Public Function Add(Optional arg1 As Object = Nothing) As Object
-      Return Nothing
-    End Function
-    Public Sub Clear()
-    End Sub
-  End Class
-
-  Partial Public Class CustomEnumItem
-  End Class
-
-  Partial Public Class Group
-    Public Property GuiItems As Global.ESPRIT.TechPageGUI.GuiItems
-    Public Property Name As String
-    Public Property ResourceID As String
-    Public Function SubGroups(Optional arg1 As Object = Nothing) As Global.ESPRIT.TechPageGUI.SubGroups
-      Return Nothing
-    End Function
-  End Class
-
-  Partial Public Class Groups
-    Inherits Global.Esprit.HostCollection
-    Default Public ReadOnly Property Item(index As Object) As Global.ESPRIT.TechPageGUI.Group
-      Get
-        Return CType(ItemAt(index), Global.ESPRIT.TechPageGUI.Group)
-      End Get
-    End Property
-    Public Sub Remove(Optional arg1 As Object = Nothing)
-      RemoveItem(arg1)
-    End Sub
-    Public Property Add As Object
-  End Class
-
-  ''' <summary>A parameter shown on a technology page: its CL code and name.</summary>
+  ''' <summary>A parameter of a page control: its CL code and name.</summary>
   Partial Public Class Parameter
     Public Property CLCode As Integer
     Public Property Name As String
   End Class
 
-  Partial Public Class GuiItem
-    Public Property Name As String
-    Public Property Parameters As Object
+  ''' <summary>The parameters of a control, found by CL code.</summary>
+  Partial Public Class Parameters
+    Inherits KeyedCollection(Of Integer, Parameter)
+    Protected Overrides Function GetKeyForItem(item As Parameter) As Integer
+      Return item.CLCode
+    End Function
   End Class
 
+  ''' <summary>A control of the page.</summary>
+  Partial Public Class GuiItem
+    Public Property Name As String
+    Public Property HideCaption As Boolean
+    Public ReadOnly Property Parameters As New Parameters()
+  End Class
+
+  ''' <summary>The controls of a group or sub-group, in order, found by name.</summary>
   Partial Public Class GuiItems
-    Inherits Global.Esprit.HostCollection
-    Public Function Add(Optional arg1 As Object = Nothing) As Object
-      _items.Add(arg1)
-      Return arg1
+    Inherits KeyedCollection(Of String, GuiItem)
+    Protected Overrides Function GetKeyForItem(item As GuiItem) As String
+      Return item.Name
     End Function
-    Public Function Insert(Optional arg1 As Object = Nothing, Optional arg2 As Object = Nothing) As Object
-      Return Nothing
-    End Function
-    Default Public ReadOnly Property Item(index As Object) As Global.ESPRIT.TechPageGUI.GuiItem
-      Get
-        Return CType(ItemAt(index), Global.ESPRIT.TechPageGUI.GuiItem)
-      End Get
-    End Property
-    Public Sub Remove(Optional arg1 As Object = Nothing)
-      RemoveItem(arg1)
-    End Sub
   End Class
 
   Partial Public Class SubGroup
-    Public Property GuiItems As Global.ESPRIT.TechPageGUI.GuiItems
     Public Property Name As String
     Public Property ResourceID As String
+    Public ReadOnly Property GuiItems As New GuiItems()
   End Class
 
   Partial Public Class SubGroups
-    Inherits Global.Esprit.HostCollection
-    Default Public ReadOnly Property Item(index As Object) As Global.ESPRIT.TechPageGUI.SubGroup
-      Get
-        Return CType(ItemAt(index), Global.ESPRIT.TechPageGUI.SubGroup)
-      End Get
-    End Property
-    Public Sub Remove(Optional arg1 As Object = Nothing)
-      RemoveItem(arg1)
-    End Sub
-    Public Property Add As Object
+    Inherits KeyedCollection(Of String, SubGroup)
+    Protected Overrides Function GetKeyForItem(item As SubGroup) As String
+      Return item.Name
+    End Function
   End Class
 
+  Partial Public Class Group
+    Public Property Name As String
+    Public Property ResourceID As String
+    Public ReadOnly Property GuiItems As New GuiItems()
+    Public ReadOnly Property SubGroups As New SubGroups()
+  End Class
+
+  Partial Public Class Groups
+    Inherits KeyedCollection(Of String, Group)
+    Protected Overrides Function GetKeyForItem(item As Group) As String
+      Return item.Name
+    End Function
+  End Class
+
+  ''' <summary>A technology page: its groups (tabs).</summary>
   Partial Public Class TechInfo
-    Public Property Groups As Global.ESPRIT.TechPageGUI.Groups
+    Public ReadOnly Property Groups As New Groups()
+
     Public Enum DigitizeType
       Chain = 0
+      eDigitizePartOperation = 1
     End Enum
+  End Class
+
+  Partial Public Class CustomEnumItem
+    Public Sub New(text As String, value As Integer, image As Object)
+      Me.Text = text
+      Me.Value = value
+      Me.Image = image
+    End Sub
+
+    Public ReadOnly Property Text As String
+    Public ReadOnly Property Value As Integer
+    Public ReadOnly Property Image As Object
+  End Class
+
+  ''' <summary>The choices of an enumerated parameter.</summary>
+  Partial Public Class CustomEnum
+    Inherits Collection(Of CustomEnumItem)
   End Class
 
   Partial Public Class TechParameterArray
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterColorPicker
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterDBControl
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterEDMCutSettingsGrid
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterEnum
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterEnumReal
-  End Class
-
-  Partial Public Class TechParameterEnumRealDigitize
-  End Class
-
-  Partial Public Class TechParameterFileBrowse
-    Public Property BrowseType As Object
-    Public Property HideCaption As Boolean
-    Public Enum FileBrowseType
-      Geometry = 0
-      Holder = 1
-    End Enum
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterFileList
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterFontPicker
-  End Class
-
-  Partial Public Class TechParameterGraphicObjectMultiSelect
-    Public Property DigitizeTypes As Object
-    Public Property HideCaption As Boolean
-  End Class
-
-  Partial Public Class TechParameterGraphicObjectSingleSelect
-    Public Property DigitizeTypes As Object
-    Public Property HideCaption As Boolean
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterInteger
-  End Class
-
-  Partial Public Class TechParameterMultiLineText
-    Public Property Height As Double
-    Public Property HideCaption As Boolean
-    Public Property MaxLines As Integer
-    Public Property vScrollBar As Boolean
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterPercent
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterReal
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterReal2
+    Inherits GuiItem
   End Class
 
   Partial Public Class TechParameterReal3
+    Inherits GuiItem
+  End Class
+
+  Partial Public Class TechParameterText
+    Inherits GuiItem
+  End Class
+
+  Partial Public Class TechParameterToolControl
+    Inherits GuiItem
+  End Class
+
+  Partial Public Class TechParameterWorkPlanes
+    Inherits GuiItem
+  End Class
+
+  Partial Public Class TechParameterZFromPlane
+    Inherits GuiItem
+  End Class
+
+  Partial Public Class TechParameterEnumRealDigitize
+    Inherits GuiItem
+    Public Property CalculationStyle As TechParameterRealDigitize.CalculationType
   End Class
 
   Partial Public Class TechParameterRealDigitize
+    Inherits GuiItem
+    Public Property CalculationStyle As CalculationType
+
     Public Enum CalculationType
       X = 0
       Y = 1
@@ -168,30 +173,55 @@ Namespace ESPRIT.TechPageGUI
     End Enum
   End Class
 
-  Partial Public Class TechParameterText
-  End Class
+  Partial Public Class TechParameterFileBrowse
+    Inherits GuiItem
+    Public Property BrowseType As FileBrowseType
 
-  Partial Public Class TechParameterToolControl
-  End Class
-
-  Partial Public Class TechParameterToolPicture
-    Public Shared Property eToolPictureType As Object
-    Public Property HideCaption As Boolean
-    Public Property ToolPictureType As Object
-  End Class
-
-  Partial Public Class TechParameterWorkPlanes
-  End Class
-
-  Partial Public Class TechParameterXYZSelect
-    Public Property CalculationStyle As Object
-    Public Property EnableZ As Boolean
-    Public Enum ValueCalculationStyle
-      Common = 0
+    Public Enum FileBrowseType
+      Geometry = 0
+      Holder = 1
     End Enum
   End Class
 
-  Partial Public Class TechParameterZFromPlane
+  Partial Public Class TechParameterGraphicObjectMultiSelect
+    Inherits GuiItem
+    Public ReadOnly Property DigitizeTypes As New List(Of TechInfo.DigitizeType)
+  End Class
+
+  Partial Public Class TechParameterGraphicObjectSingleSelect
+    Inherits GuiItem
+    Public ReadOnly Property DigitizeTypes As New List(Of TechInfo.DigitizeType)
+  End Class
+
+  Partial Public Class TechParameterMultiLineText
+    Inherits GuiItem
+    Public Property Height As Integer
+    Public Property MaxLines As Integer
+    Public Property vScrollBar As Boolean
+  End Class
+
+  Partial Public Class TechParameterToolPicture
+    Inherits GuiItem
+    Public Property ToolPictureType As eToolPictureType
+
+    Public Enum eToolPictureType
+      Tool = 0
+      Insert = 1
+      Holder = 2
+      Shank = 3
+      MillCustom = 4
+      TurnCustom = 5
+    End Enum
+  End Class
+
+  Partial Public Class TechParameterXYZSelect
+    Inherits GuiItem
+    Public Property CalculationStyle As ValueCalculationStyle
+    Public Property EnableZ As Boolean = True
+
+    Public Enum ValueCalculationStyle
+      Common = 0
+    End Enum
   End Class
 
 End Namespace

@@ -28,7 +28,7 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IMachineAxis
-    Property Line As Global.Esprit.Line
+    Property Line As Global.EspritGeometry.ComLine
   End Interface
 
   ''' <summary>One item of a toolpath: its kind, its geometry and its numbers.</summary>

@@ -121,6 +121,24 @@ Namespace EspritConstants
     espLanguageItalian = espLanguageItalianItaly
     espLanguagePortuguese = espLanguagePortugueseBrazil
     espLanguageSpanish = espLanguageSpanishSpain
+    espLangBulgarian = espLanguageBulgarian
+    espLangChinesePrc = espLanguageChineseSimplified
+    espLangChineseTaiwan = espLanguageChineseTraditional
+    espLangCzech = espLanguageCzech
+    espLangDutchNetherlands = espLanguageDutchNetherland
+    espLangEnglish = espLanguageEnglishUs
+    espLangFrench = espLanguageFrenchFrance
+    espLangDeutsch = espLanguageGermanGermany
+    espLangHungarian = espLanguageHungarian
+    espLangItalian = espLanguageItalianItaly
+    espLangJapanese = espLanguageJapanese
+    espLangKorean = espLanguageKorean
+    espLangPolish = espLanguagePolish
+    espLangPortugueseBrazil = espLanguagePortugueseBrazil
+    espLangRussian = espLanguageRussian
+    espLangSpanish = espLanguageSpanishSpain
+    espLangSwedish = espLanguageSwedish
+    espLangTurkish = espLanguageTurkish
   End Enum
 
   Public Enum espLineType

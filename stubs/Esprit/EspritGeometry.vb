@@ -117,8 +117,15 @@ Namespace EspritGeometry
       Return Moved(createCopy, Function(p) NewPoint(p.X + t.X, p.Y + t.Y, p.Z + t.Z), Function(v) NewVector(v.X, v.Y, v.Z))
     End Function
 
-    Public Function ProjectW(createCopy As Boolean) As Object Implements IManipulation.ProjectW
-      Return Moved(createCopy, Function(p) NewPoint(p.X, p.Y, 0), Function(v) NewVector(v.X, v.Y, v.Z))
+    ''' <summary>A copy flattened along the W axis of a frame onto its U, V plane.</summary>
+    Public Function ProjectW(matrix As IComMatrix) As Object Implements IManipulation.ProjectW
+      Dim w = Unit(matrix.W)
+      Return Moved(True,
+                   Function(p)
+                     Dim h = (p.X - matrix.P.X) * w(0) + (p.Y - matrix.P.Y) * w(1) + (p.Z - matrix.P.Z) * w(2)
+                     Return NewPoint(p.X - h * w(0), p.Y - h * w(1), p.Z - h * w(2))
+                   End Function,
+                   Function(v) NewVector(v.X, v.Y, v.Z))
     End Function
 
     ''' <summary>Turns by an angle (radians, right-handed) about a line.</summary>
@@ -377,9 +384,15 @@ Namespace EspritGeometry
       Return Distance(returnPointOn, point) <= tolerance
     End Function
 
-    ''' <summary>Limiting to a part needs the geometry kernel: the element is left whole.</summary>
-    Public Overridable Sub Limit(startLength As Double, endLength As Double) Implements ComGeoBounded.Limit
+    ''' <summary>
+    ''' Moves one end (start or end) to a point on the element. Only segments are cut here; other
+    ''' elements need the geometry kernel and stay whole.
+    ''' </summary>
+    Public Overridable Sub Limit(point As IComPoint, extremity As geoExtremityType) Implements ComGeoBounded.Limit
     End Sub
+
+    ''' <summary>Runs the element the other way.</summary>
+    Public MustOverride Sub Reverse() Implements ComGeoBounded.Reverse
 
     ''' <summary>The corners of the box around 65 points along the element.</summary>
     Public Sub Box(ByRef minimumPoint As IComPoint, ByRef maximumPoint As IComPoint) Implements ComGeoBounded.Box
@@ -429,10 +442,15 @@ Namespace EspritGeometry
                                       .Vector = NewVector(EndPoint.X - StartPoint.X, EndPoint.Y - StartPoint.Y, EndPoint.Z - StartPoint.Z)}
     End Function
 
-    Public Sub Reverse() Implements IComSegment.Reverse
+    Public Overrides Sub Reverse()
       Dim s = StartPoint
       StartPoint = EndPoint
       EndPoint = s
+    End Sub
+
+    Public Overrides Sub Limit(point As IComPoint, extremity As geoExtremityType)
+      If extremity = geoExtremityType.geoStart Then StartPoint = NewPoint(point.X, point.Y, point.Z)
+      If extremity = geoExtremityType.geoEnd Then EndPoint = NewPoint(point.X, point.Y, point.Z)
     End Sub
   End Class
 
@@ -492,6 +510,14 @@ Namespace EspritGeometry
       Return NewPoint(CenterPoint.X + c * U.X + s * V.X, CenterPoint.Y + c * U.Y + s * V.Y, CenterPoint.Z + c * U.Z + s * V.Z)
     End Function
 
+    ''' <summary>The same arc run clockwise: V turned round and the angles negated and swapped.</summary>
+    Public Overrides Sub Reverse()
+      V = NewVector(-V.X, -V.Y, -V.Z)
+      Dim s = StartAngle
+      StartAngle = -EndAngle
+      EndAngle = -s
+    End Sub
+
     Public Function Unbound() As ComGeoBase Implements ComGeoBoundUnbound.Unbound
       Return New ComCircleClass() With {.CenterPoint = NewPoint(CenterPoint.X, CenterPoint.Y, CenterPoint.Z), .Radius = Radius,
                                         .U = NewVector(U.X, U.Y, U.Z), .V = NewVector(V.X, V.Y, V.Z)}
@@ -535,6 +561,10 @@ Namespace EspritGeometry
       End Get
     End Property
 
+    Public Overrides Sub Reverse()
+      V = NewVector(-V.X, -V.Y, -V.Z)
+    End Sub
+
     Protected Overrides Function PointAt(fraction As Double) As ComPoint
       Dim a = 2 * Math.PI * fraction
       Dim c = Math.Cos(a) * Radius, s = Math.Sin(a) * Radius
@@ -572,6 +602,13 @@ Namespace EspritGeometry
       CenterPoint = mapPoint(CenterPoint)
       U = mapVector(U)
       V = mapVector(V)
+    End Sub
+
+    Public Overrides Sub Reverse()
+      V = NewVector(-V.X, -V.Y, -V.Z)
+      Dim s = StartParameter
+      StartParameter = -EndParameter
+      EndParameter = -s
     End Sub
 
     Protected Overrides Sub ScaleLengths(factor As Double)
@@ -630,6 +667,10 @@ Namespace EspritGeometry
 
     Protected Overrides Sub Map(mapPoint As Func(Of IComPoint, ComPoint), mapVector As Func(Of IComVector, ComVector))
       Points = Points.Select(Function(p) mapPoint(p)).ToList()
+    End Sub
+
+    Public Overrides Sub Reverse()
+      Points.Reverse()
     End Sub
 
     Protected Overrides Function PointAt(fraction As Double) As ComPoint

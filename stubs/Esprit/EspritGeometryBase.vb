@@ -51,7 +51,8 @@ Namespace EspritGeometryBase
     Function SnapPoint(Optional snapType As geoSnapType = geoSnapType.geoSnapMean) As ComPoint
     Function SnapTangent(snapType As geoSnapType) As ComVector
     Function IsPointOn(point As IComPoint, tolerance As Double, Optional lengthTolerance As Double = 0, Optional ByRef returnPointOn As IComPoint = Nothing) As Boolean
-    Sub Limit(startLength As Double, endLength As Double)
+    Sub Limit(point As IComPoint, extremity As geoExtremityType)
+    Sub Reverse()
     Sub Box(ByRef minimumPoint As IComPoint, ByRef maximumPoint As IComPoint)
   End Interface
 
@@ -88,7 +89,6 @@ Namespace EspritGeometryBase
     Inherits ComGeoBoundUnbound
     Property StartPoint As ComPoint
     Property EndPoint As ComPoint
-    Sub Reverse()
   End Interface
 
   Partial Public Interface IComArc
@@ -147,7 +147,7 @@ Namespace EspritGeometryBase
   Partial Public Interface IManipulation
     Function ManipulateByMatrix(matrix As IComMatrix, createCopy As Boolean) As Object
     Function Mirror(line As Object, createCopy As Boolean) As Object
-    Function ProjectW(createCopy As Boolean) As Object
+    Function ProjectW(matrix As IComMatrix) As Object
     Function Rotate(line As Object, angle As Double, createCopy As Boolean) As Object
     Function Scale(point As Object, factor As Double, createCopy As Boolean) As Object
     Function ScaleXYZ(point As Object, fx As Double, fy As Double, fz As Double) As Object

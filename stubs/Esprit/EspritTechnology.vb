@@ -43,10 +43,21 @@ Namespace EspritTechnology
     Public Property Hidden As Boolean
     Public Property Locked As Boolean
     Public Property Name As String
-    Public Property OnModify As Object
+    ''' <summary>Raised when the value is set.</summary>
+    Public Event OnModify As _IParameterEvents_OnModifyEventHandler
     Public Property TechnologyCodeType As Object
     Public Property UserAdded As Boolean
+    Private _value As Object
+
     Public Property Value As Object
+      Get
+        Return _value
+      End Get
+      Set(value As Object)
+        _value = value
+        RaiseEvent OnModify()
+      End Set
+    End Property
   End Class
 
   Partial Public Class Technology
@@ -59,7 +70,7 @@ Namespace EspritTechnology
         Return CType(ItemAt(index), Object)
       End Get
     End Property
-    Public Property PostCode As String
+    Public Property PostCode As Integer
     Public Sub RemoveClCode(Optional arg1 As Object = Nothing)
     End Sub
     Public Property TechnologyType As Object
@@ -93,14 +104,17 @@ Namespace EspritTechnology
   End Class
 
   Partial Public Class TechnologyUtilityClass
+    Inherits TechnologyUtility
   End Class
 
   Partial Public Class Tool
+    Inherits Technology
     Public Property ToolID As String
     Public Property ToolStyle As Object
   End Class
 
   Partial Public Class DraftFeatureRecognition
+    Inherits Technology
     Public Property DisplayErrorMessages As Boolean
     Public Property PartType As Object
     Public Property Priority As Object
