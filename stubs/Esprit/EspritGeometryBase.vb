@@ -18,6 +18,9 @@ Namespace EspritGeometryBase
     geoEllipse = 10
     geoEllipseArc = 11
     geoComplexArc = 12
+    geoFeature = 13
+    geoFeatureElement = 14
+    geoUnknown = 0
   End Enum
 
   Public Enum geoExtremityType
