@@ -60,20 +60,118 @@ Namespace EspritTechnology
     End Property
   End Class
 
-  Partial Public Class Technology
+  ''' <summary>
+  ''' What a technology is (a stand-in helper): the parameters it holds, found by name, by the
+  ''' text of their CL code or by number from 1.
+  ''' </summary>
+  Public MustInherit Class TechnologyBase
     Inherits Global.Esprit.HostCollection
-    Public Function HasClCode(Optional arg1 As Object = Nothing) As Boolean
-      Return Nothing
+    Implements ITechnology
+
+    Private _name As String
+    Private _customProperties As New Global.EspritProperties.CustomProperties()
+    Private _subType As Object
+
+    Public Property TechnologyType As Object
+
+    Protected Function FindParameter(clCode As Object) As Parameter
+      If clCode Is Nothing OrElse Not IsNumeric(clCode) Then Return Nothing
+      Return _items.OfType(Of Parameter)().FirstOrDefault(Function(parameter) parameter.ClCode = CInt(clCode))
     End Function
-    Default Public ReadOnly Property Item(index As Object) As Object
+
+    Protected Function FindItem(index As Object) As Object
+      If TypeOf index Is String Then
+        Dim found = _items.OfType(Of Parameter)().FirstOrDefault(Function(parameter) parameter.Name = CStr(index))
+        Return If(found, FindParameter(index))
+      End If
+      Return ItemAt(index)
+    End Function
+
+    Private Function ITechnology_AddClCode(Optional arg1 As Object = Nothing, Optional arg2 As Object = Nothing, Optional arg3 As Object = Nothing) As Object Implements ITechnology.AddClCode
+      Dim parameter = New Parameter With {.ClCode = CInt(arg1), .TechnologyCodeType = arg2, .Name = CStr(arg3), .Caption = CStr(arg3), .UserAdded = True}
+      _items.Add(parameter)
+      Return parameter
+    End Function
+
+    ''' <summary>Copies the values of the parameters into the same-named parameters of the target.</summary>
+    Private Function ITechnology_CopyTo(Optional arg1 As Object = Nothing, Optional arg2 As Object = Nothing) As Object Implements ITechnology.CopyTo
+      Dim target = CType(arg1, ITechnology)
+      For Each parameter In _items.OfType(Of Parameter)()
+        Dim targetParameter = TryCast(target(parameter.Name), Parameter)
+        If targetParameter IsNot Nothing Then targetParameter.Value = parameter.Value
+      Next
+      Return target
+    End Function
+
+    Private Property ITechnology_CustomProperties As Global.EspritProperties.CustomProperties Implements ITechnology.CustomProperties
       Get
-        Return CType(ItemAt(index), Object)
+        Return _customProperties
+      End Get
+      Set(value As Global.EspritProperties.CustomProperties)
+        _customProperties = value
+      End Set
+    End Property
+
+    Private Function ITechnology_HasClCode(Optional arg1 As Object = Nothing) As Boolean Implements ITechnology.HasClCode
+      Return FindParameter(arg1) IsNot Nothing
+    End Function
+
+    Private ReadOnly Property ITechnology_Item(index As Object) As Object Implements ITechnology.Item
+      Get
+        Return FindItem(index)
       End Get
     End Property
-    Public Property PostCode As Integer
-    Public Sub RemoveClCode(Optional arg1 As Object = Nothing)
+
+    Private Property ITechnology_Name As String Implements ITechnology.Name
+      Get
+        Return _name
+      End Get
+      Set(value As String)
+        _name = value
+      End Set
+    End Property
+
+    Private Sub ITechnology_RemoveClCode(Optional arg1 As Object = Nothing) Implements ITechnology.RemoveClCode
+      _items.Remove(FindParameter(arg1))
     End Sub
-    Public Property TechnologyType As Object
+
+    Private Property ITechnology_TechnologySubType As Object Implements ITechnology.TechnologySubType
+      Get
+        Return _subType
+      End Get
+      Set(value As Object)
+        _subType = value
+      End Set
+    End Property
+
+    Private Property ITechnology_TechnologyType As Object Implements ITechnology.TechnologyType
+      Get
+        Return TechnologyType
+      End Get
+      Set(value As Object)
+        TechnologyType = value
+      End Set
+    End Property
+  End Class
+
+  Partial Public Class Technology
+    Inherits TechnologyBase
+
+    Public Function HasClCode(Optional arg1 As Object = Nothing) As Boolean
+      Return FindParameter(arg1) IsNot Nothing
+    End Function
+
+    Default Public ReadOnly Property Item(index As Object) As Object
+      Get
+        Return FindItem(index)
+      End Get
+    End Property
+
+    Public Property PostCode As Integer
+
+    Public Sub RemoveClCode(Optional arg1 As Object = Nothing)
+      _items.Remove(FindParameter(arg1))
+    End Sub
   End Class
 
   Partial Public Class TechnologyUtility
