@@ -354,7 +354,7 @@ Partial Public Class AddInManager
             .DefaultSnapLocationArcCircle = My.Settings.DefaultSnapArcCircle
             .Delta2Visualization = If(My.Settings.Delta2VisualizationBox, _
                                       VisualizationDelta2.Box, _
-                                      VisualizationDelta2.Line)
+                                      VisualizationDelta2.Rectangle)
             .EnableDatumModes = My.Settings.EnableDatumModes
             .MeasuredDistanceColor = My.Settings.MeasuredDistanceColor
             .MeasuredDistanceLineType = My.Settings.MeasuredDistanceLineType
@@ -374,6 +374,54 @@ Partial Public Class AddInManager
             .VIncrementPercent = My.Settings.VIncrementPercent
 
         End With
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Unhooks the add-in from the host and lets go of the pane's control. A disconnect while the
+    ''' host keeps running also hides the pane; at shutdown the pane is left as it is.
+    ''' </summary>
+    Friend Sub Disconnect(ByVal espritIsShuttingDown As Boolean)
+
+        RemoveHandlers()
+        RemoveHandlerOnPaneNotifyChange()
+
+        If measureControl IsNot Nothing Then
+            measureControl.OnDeactivateTab()
+            If Not espritIsShuttingDown Then measurePane.Visible = False
+            measureControl.Dispose()
+            measureControl = Nothing
+        End If
+
+    End Sub
+
+    Private Sub AddHandlers()
+
+        AddHandler addIn.OnCommandUI, AddressOf addIn_OnCommandUI
+        AddHandler espritApplication.BeforeDocumentClose, AddressOf _Document_BeforeDocumentClose
+        AddHandler espritApplication.BeforeCommandRun, AddressOf espritApplication_BeforeCommandRun
+        If Not OnPaneNotifyChangeHandlerAdded Then
+            AddHandler espritApplication.OnPaneNotifyChange, AddressOf espritApplication_OnPaneNotifyChange
+            OnPaneNotifyChangeHandlerAdded = True
+        End If
+
+    End Sub
+
+    Private Sub RemoveHandlers()
+
+        RemoveHandler addIn.OnCommandUI, AddressOf addIn_OnCommandUI
+        RemoveHandler espritApplication.BeforeDocumentClose, AddressOf _Document_BeforeDocumentClose
+        RemoveHandler espritApplication.BeforeCommandRun, AddressOf espritApplication_BeforeCommandRun
+
+    End Sub
+
+    Private Sub RemoveHandlerOnPaneNotifyChange()
+
+        If OnPaneNotifyChangeHandlerAdded Then
+            RemoveHandler espritApplication.OnPaneNotifyChange, AddressOf espritApplication_OnPaneNotifyChange
+            OnPaneNotifyChangeHandlerAdded = False
+        End If
 
     End Sub
 

@@ -34,7 +34,7 @@ Public NotInheritable Class Connect
     Private Sub _ConnectionManager_AddInConnect(espritApplication As Esprit.Application) Handles _ConnectionManager.AddInConnect
         ' Created before the licence check because the not-licensed message needs HelpFileName.
         _HelpManager = New HelpManager(Me, "Source\MeasurePlus.htm")
-        ResourcesManager.SetCulture(ResourcesCulture)
+        AnnexLibraries.EspritAnnex.ResourcesManager.SetCulture(ResourcesCulture)
 
         ' When unlicensed, no AddInManager is created. The later handlers then find Nothing and do
         ' no work.

@@ -31,15 +31,15 @@ Public Class LocationOnCurve
 
         ' With no default snap set, the pick snaps to the nearer end. For example, on a curve of
         ' length 10, a pick at 3 gives Start, at 7 gives End, and at exactly 5 gives Middle.
-        If DefaultMeasureOptionsProvider.DefaultMeasureOptions.DefaultSnapLocation = SnapType.None Then
+        If DefaultMeasureOptionsProvider.DefaultMeasureOptions.DefaultSnapLocation = SnapType.NearestExtremity Then
             Dim halfLength = Me._RawLength / 2
             Dim halfLengthAlong = Me.initialDistanceAlongFromStart
             If halfLengthAlong < halfLength Then
-                SnapLocation = SnapType.Start
+                SnapLocation = SnapType.StartPoint
             ElseIf halfLengthAlong > halfLength Then
-                SnapLocation = SnapType.End
+                SnapLocation = SnapType.EndPoint
             Else
-                SnapLocation = SnapType.Middle
+                SnapLocation = SnapType.MidPoint
             End If
         Else
             ' A configured default snap overrides the nearest-end choice, whatever the pick
@@ -207,19 +207,19 @@ Public Class LocationOnCurve
                 Dim tryGetExtremityResult = Me.TryGetExtremity(espExtremityType.espExtremityStart, newLocation)
                 If tryGetExtremityResult Then
                     Me._Location = newLocation
-                    Me._SnapLocation = SnapType.Start
+                    Me._SnapLocation = SnapType.StartPoint
                 End If
             Case 50
                 Dim tryGetExtremityResult = Me.TryGetExtremity(espExtremityType.espExtremityMiddle, newLocation)
                 If tryGetExtremityResult Then
                     Me._Location = newLocation
-                    Me._SnapLocation = SnapType.Middle
+                    Me._SnapLocation = SnapType.MidPoint
                 End If
             Case 100
                 Dim tryGetExtremityResult = Me.TryGetExtremity(espExtremityType.espExtremityEnd, newLocation)
                 If tryGetExtremityResult Then
                     Me._Location = newLocation
-                    Me._SnapLocation = SnapType.End
+                    Me._SnapLocation = SnapType.EndPoint
                 End If
             Case Else
                 ' The raw distance from the start drives the sample, not the rounded or displayed
@@ -231,9 +231,9 @@ Public Class LocationOnCurve
                     ' OnCurve is kept only while the distance still equals the original pick. Any
                     ' edited distance marks the location as unsnapped.
                     If Me._RawDistanceAlongFromStart <> Me.initialDistanceAlongFromStart Then
-                        Me._SnapLocation = SnapType.None
+                        Me._SnapLocation = SnapType.NearestExtremity
                     Else
-                        Me._SnapLocation = SnapType.OnCurve
+                        Me._SnapLocation = SnapType.Digitized
                     End If
                 End If
         End Select

@@ -158,7 +158,7 @@ Public MustInherit Class LocationOnElementBoundedBase : Inherits LocationSnappab
         End If
     End Function
 
-    Public Overridable Overloads Sub Refresh()
+    Public Overridable Overloads Sub Refresh() Implements ILocationOnElement.Refresh
         MyBase.Refresh()
 
         ' Rounded copies are rebuilt from the raw values. The raw values themselves are not
@@ -181,14 +181,14 @@ Public MustInherit Class LocationOnElementBoundedBase : Inherits LocationSnappab
         Set(value As SnapType)
             If _SnapLocation = value Then Return
             Select Case value
-                Case SnapType.Start, SnapType.Center, SnapType.Ending
+                Case SnapType.StartPoint, SnapType.MidPoint, SnapType.EndPoint
                     _SnapLocation = value
-                    ' (value - 1) * 50 gives 0, 50 and 100 percent only while Start, Center
-                    ' and Ending are 1, 2 and 3.
+                    ' (value - 1) * 50 gives 0, 50 and 100 percent only while StartPoint,
+                    ' MidPoint and EndPoint are 1, 2 and 3.
                     OnPercentAlongFromStartChanged((value - 1) * 50)
-                Case SnapType.None
+                Case SnapType.Digitized
                     _SnapLocation = value
-                    ' None returns to the digitized distance.
+                    ' Digitized returns to the digitized distance.
                     OnDistanceAlongFromStartChanged(initialDistanceAlongFromStart)
             End Select
         End Set
@@ -286,21 +286,21 @@ Public MustInherit Class LocationOnElementBoundedBase : Inherits LocationSnappab
         Select Case _PercentAlongFromStart
             Case 0
                 _Location = g.SnapPoint(geoSnapType.geoSnapStart)
-                _SnapLocation = SnapType.Start
+                _SnapLocation = SnapType.StartPoint
             Case 50
                 _Location = g.SnapPoint(geoSnapType.geoSnapCenter)
-                _SnapLocation = SnapType.Center
+                _SnapLocation = SnapType.MidPoint
             Case 100
                 _Location = g.SnapPoint(geoSnapType.geoSnapEnd)
-                _SnapLocation = SnapType.Ending
+                _SnapLocation = SnapType.EndPoint
             Case Else
                 _Location = g.PointAlong(_RawDistanceAlongFromStart)
-                ' 0 marks a position entered by value. None is kept only while the point sits
-                ' at the digitized distance.
+                ' 0 marks a position entered by value. Digitized is kept only while the point
+                ' sits at the digitized distance.
                 If _RawDistanceAlongFromStart <> initialDistanceAlongFromStart Then
                     _SnapLocation = 0
                 Else
-                    _SnapLocation = SnapType.None
+                    _SnapLocation = SnapType.Digitized
                 End If
         End Select
         OnLocationChanged()

@@ -113,7 +113,7 @@ Public MustInherit Class LocationOnElementBoundedArcBase : Inherits LocationOnEl
                 Case 0
                 ' The centre is off the element, so distance, percent and angle are cleared
                 ' instead of computed. The point takes the stored centre coordinates.
-                Case SnapTypeWithCenter.Center
+                Case SnapTypeWithCenter.CenterPoint
                     _SnapLocation = value
                     _Angle = Nothing
                     _DistanceAlongFromStart = Nothing
@@ -145,16 +145,16 @@ Public MustInherit Class LocationOnElementBoundedArcBase : Inherits LocationOnEl
     ''' </summary>
     Private Sub SetAngles()
         Select Case _SnapLocation
-            Case SnapTypeWithCenter.None
+            Case SnapTypeWithCenter.Digitized
                 _RawAngle = initialRawAngle
                 OnDistanceAlongFromStartChanged(initialDistanceAlongFromStart)
-            Case SnapTypeWithCenter.Start
+            Case SnapTypeWithCenter.StartPoint
                 _RawAngle = _RawStartAngle
                 OnDistanceAlongFromStartChanged(0)
-            Case SnapTypeWithCenter.Ending
+            Case SnapTypeWithCenter.EndPoint
                 _RawAngle = _RawEndAngle
                 OnDistanceAlongFromEndChanged(0)
-            Case SnapTypeWithCenter.Middle
+            Case SnapTypeWithCenter.MidPoint
                 _RawAngle = bisectorAngle
                 OnPercentAlongFromStartChanged(50)
         End Select

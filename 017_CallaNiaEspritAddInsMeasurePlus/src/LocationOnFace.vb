@@ -21,7 +21,7 @@ Public Class LocationOnFace
     Private WithEvents textBoxVIncrement As TextBox
 
     Private parentForm As Control
-    Private ReadOnly solidSurface As ISolidSurface
+    Private ReadOnly solidSurface As SolidSurface
 
 
     Private _SolidFace As SolidFace
@@ -376,12 +376,12 @@ Public Class LocationOnFace
     End Sub
 
     Private Sub NumericUpDown_EnterOrMouseUp(ByVal sender As Object, ByVal e As EventArgs)
-        DirectCast(sender, NumericUpDown).SelectAllText()
+        FormControlUtilities.SelectAllText(DirectCast(sender, NumericUpDown))
     End Sub
 
     Private Sub NumericUpDown_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs)
         If e.KeyCode = Keys.Down OrElse e.KeyCode = Keys.Up Then
-            DirectCast(sender, NumericUpDown).SelectAllText()
+            FormControlUtilities.SelectAllText(DirectCast(sender, NumericUpDown))
         Else
             CheckForTabKey(e, sender, True)
         End If

@@ -47,7 +47,7 @@ Public Class LocationSnappableBase
 
 #Region " Properties "
 
-    Public Property SnapLocation As Integer
+    Public Property SnapLocation As Integer Implements ILocationSnappable.SnapLocation
         Get
             Return _SnapLocation
         End Get

@@ -148,7 +148,7 @@ Partial Public Class MeasureControl
                 ' Me(0) is the default SnapLocationsBase property, so reading it first builds the
                 ' base lists if they are missing. Digitized is added after the three base entries.
                 _SnapLocationsDigitized(0) = New List(Of KeyValuePair(Of String, Integer))(Me(0))
-                _SnapLocationsDigitized(0).Add(New KeyValuePair(Of String, Integer)(My.Resources.SnapLocationDigitized, SnapMode.Digitized))
+                _SnapLocationsDigitized(0).Add(New KeyValuePair(Of String, Integer)(My.Resources.SnapLocationDigitized, SnapTypeWithCenter.Digitized))
                 _SnapLocationsDigitized(1) = New List(Of KeyValuePair(Of String, Integer))(_SnapLocationsDigitized(0))
             End If
             Return _SnapLocationsDigitized(index)
@@ -161,7 +161,7 @@ Partial Public Class MeasureControl
                 _SnapLocationsArcCircleBase(0) = New List(Of KeyValuePair(Of String, Integer))(Me(0))
                 ' Center point is inserted at index 0, so arcs and circles list it before start,
                 ' mid and end.
-                _SnapLocationsArcCircleBase(0).Insert(0, New KeyValuePair(Of String, Integer)(My.Resources.SnapLocationCenterPoint, SnapMode.CenterPoint))
+                _SnapLocationsArcCircleBase(0).Insert(0, New KeyValuePair(Of String, Integer)(My.Resources.SnapLocationCenterPoint, SnapTypeWithCenter.CenterPoint))
                 _SnapLocationsArcCircleBase(1) = New List(Of KeyValuePair(Of String, Integer))(_SnapLocationsArcCircleBase(0))
             End If
             Return _SnapLocationsArcCircleBase(index)
@@ -174,7 +174,7 @@ Partial Public Class MeasureControl
                 ' Built from the arc/circle base list, so the order is center, start, mid, end,
                 ' then digitized.
                 _SnapLocationsArcCircleDigitized(0) = New List(Of KeyValuePair(Of String, Integer))(SnapLocationsArcCircleBase(0))
-                _SnapLocationsArcCircleDigitized(0).Add(New KeyValuePair(Of String, Integer)(My.Resources.SnapLocationDigitized, SnapMode.Digitized))
+                _SnapLocationsArcCircleDigitized(0).Add(New KeyValuePair(Of String, Integer)(My.Resources.SnapLocationDigitized, SnapTypeWithCenter.Digitized))
                 _SnapLocationsArcCircleDigitized(1) = New List(Of KeyValuePair(Of String, Integer))(_SnapLocationsArcCircleDigitized(0))
             End If
             Return _SnapLocationsArcCircleDigitized(index)

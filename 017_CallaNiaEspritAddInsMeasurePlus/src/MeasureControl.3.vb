@@ -8,7 +8,6 @@ Imports EspritConstants
 Imports EspritGeometry
 Imports EspritSolids
 Imports System.Runtime.InteropServices
-Imports CallaNia.EspritAddIns.MeasurePlus.Connect.HelpManager
 #End Region ' Imports
 
 Partial Public Class MeasureControl
@@ -24,9 +23,9 @@ Partial Public Class MeasureControl
    ''' </summary>
    Private Function AreAdjacent(firstSolidFace As SolidFace, secondSolidFace As SolidFace) As Boolean
 
-      For Each solidLoop As SolidLoop In firstSolidFace.SolidLoops.ToList
+      For Each solidLoop As SolidLoop In SolidEntityUtilities.ToList(firstSolidFace.SolidLoops)
 
-         If solidLoop.AdjacentSolidFaces.ToList.Contains(secondSolidFace) Then
+         If SolidEntityUtilities.ToList(solidLoop.AdjacentSolidFaces).Contains(secondSolidFace) Then
 
             Return True
 
@@ -310,7 +309,7 @@ Partial Public Class MeasureControl
          AreAdjacent(locationOnFace(0).SolidFace, locationOnFace(1).SolidFace) Then
 
          Using form As Form = GetHiddenForm(FormStartPosition.CenterScreen)
-            ShowMessage(form, My.Resources.FacesAreAdjacent, My.Resources.AddInFriendlyName, "GetShortest")
+            Connect.HelpManager.ShowMessage(form, My.Resources.FacesAreAdjacent, My.Resources.AddInFriendlyName, "GetShortest")
          End Using
 
          Exit Sub
@@ -418,7 +417,7 @@ Partial Public Class MeasureControl
 
          ' An empty traversal means no pairing produced minimum distance data.
          If Not traversal.Any Then
-            ShowError(Me, My.Resources.GetShortestFailed, My.Resources.AddInFriendlyName, "GetShortest")
+            Connect.HelpManager.ShowError(Me, My.Resources.GetShortestFailed, My.Resources.AddInFriendlyName, "GetShortest")
             Exit Sub
          End If
 
@@ -436,7 +435,7 @@ Partial Public Class MeasureControl
          ' Guards against the case where no candidate was chosen; the failure message matches the
          ' empty traversal case.
          If Not traverseMinimumDistance.HasValue Then
-            ShowError(Me, My.Resources.GetShortestFailed, My.Resources.AddInFriendlyName, "GetShortest")
+            Connect.HelpManager.ShowError(Me, My.Resources.GetShortestFailed, My.Resources.AddInFriendlyName, "GetShortest")
             Exit Sub
          End If
 
@@ -579,7 +578,7 @@ Partial Public Class MeasureControl
 
    Private Sub HelpMenuItem_Click(sender As Object, e As EventArgs) Handles HelpMenuItem.Click, ContextHelp.Click
 
-      ShowHelpAt(Me, "Measuretab", Nothing)
+      Connect.HelpManager.ShowHelpAt(Me, "Measuretab", Nothing)
 
    End Sub ' HelpMenuItem_Click
 

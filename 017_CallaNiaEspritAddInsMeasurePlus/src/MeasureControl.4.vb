@@ -340,7 +340,7 @@ Partial Public Class MeasureControl
                             ElementItemIndex(controlIndex).Value = elementIndex
                         End If
                     Else  'Use the element that it is on
-                        If MeasurementUtilities.TryGetLengthAlong(.Element, newLocation, lengthAlong) Then
+                        If MeasurementUtilities.TryGetLengthAlong(CType(.Element, EspritGeometryBase.ComGeoBounded), newLocation, lengthAlong) Then
                             newDistance = lengthAlong
                         ElseIf TypeOf .Element Is EspritGeometryBase.IComCurve Then
                             Dim newCurve As Esprit.IGraphicObject = Nothing
@@ -357,7 +357,7 @@ Partial Public Class MeasureControl
                             ' If the add failed, newDistance stays Nothing and the function
                             ' returns False.
                             If Not newCurve Is Nothing Then
-                                If MeasurementUtilities.TryGetLengthAlong(newCurve, newLocation, lengthAlong) Then newDistance = lengthAlong
+                                If MeasurementUtilities.TryGetLengthAlong(CType(newCurve, Esprit.ICurve), newLocation, lengthAlong) Then newDistance = lengthAlong
                                 document.GraphicsCollection.Remove(newCurve.GraphicsCollectionIndex)
                             End If
                         End If

@@ -57,7 +57,7 @@ Partial Public Class MeasureControl
             Case EspritConstants.espGraphicObjectType.espDRAFTCONICFEATURE
 
                 Dim draftConicFeature As Esprit.IDraftConicFeature = digitizedObject
-                If draftConicFeature.TryGetElementObjectAlong(digitizedPoint, selectedElement(0), elementIndex) Then
+                If FeatureUtilities.TryGetElementObjectAlong(draftConicFeature, digitizedPoint, selectedElement(0), elementIndex) Then
                     measurementElement = GetLocationOn(selectedElement(0), digitizedPoint, elementIndex,
                                                        draftConicFeature.Count)
                 End If
@@ -70,7 +70,7 @@ Partial Public Class MeasureControl
             Case EspritConstants.espGraphicObjectType.espFeatureChain
 
                 Dim featureChain As Esprit.IFeatureChain = digitizedObject
-                If featureChain.TryGetElementObjectAlong(digitizedPoint, selectedElement(0), elementIndex) Then
+                If FeatureUtilities.TryGetElementObjectAlong(featureChain, digitizedPoint, selectedElement(0), elementIndex) Then
                     measurementElement = GetLocationOn(selectedElement(0), digitizedPoint, elementIndex,
                                                        featureChain.Count)
                 End If
@@ -82,7 +82,7 @@ Partial Public Class MeasureControl
 
                 Dim featurePtop As Esprit.IFeaturePtop = digitizedObject
                 measurementElement =
-                        New LocationIndexable(featurePtop.GetNearestPointAlong(digitizedPoint, elementIndex),
+                        New LocationIndexable(FeatureUtilities.GetNearestPointAlong(featurePtop, digitizedPoint, elementIndex),
                                               elementIndex, featurePtop.Count)
                 elementName = StringUtilities.SafeFormat(My.Resources.ElementLabelFeaturePtop,
                                                          "Feature Ptop {0}", digitizedObject.Key,
@@ -98,7 +98,7 @@ Partial Public Class MeasureControl
 
                 Dim digitizedOperation As Esprit.PartOperation = digitizedObject
                 Dim digitizedToolPath As Esprit.ToolPath = digitizedOperation.ToolPath
-                If digitizedToolPath.TryGetElementAlong(digitizedPoint, selectedElement(0), elementIndex) Then
+                If ToolPathUtilities.TryGetElementAlong(digitizedToolPath, digitizedPoint, selectedElement(0), elementIndex) Then
                     ' Tool path item indices are stored one lower than TryGetElementAlong
                     ' returns them. ElementItemIndexChanged adds the one back before reading
                     ' items and subtracts it again afterwards, so a pick on tool path item 5
@@ -120,7 +120,7 @@ Partial Public Class MeasureControl
             Case EspritConstants.espGraphicObjectType.espRULEDFEATURE
 
                 Dim ruledFeature As Esprit.IRuledFeature = digitizedObject
-                If ruledFeature.TryGetElementObjectAlong(digitizedPoint, selectedElement(0), elementIndex) Then
+                If FeatureUtilities.TryGetElementObjectAlong(ruledFeature, digitizedPoint, selectedElement(0), elementIndex) Then
                     measurementElement = GetLocationOn(selectedElement(0), digitizedPoint, elementIndex,
                                                        ruledFeature.Count)
                 End If
@@ -573,8 +573,8 @@ Partial Public Class MeasureControl
                         ' points found by TryGetNextPoint5x. The index that call returns is
                         ' shifted down by one, the same as every other tool path index.
                         If elementIncrement < 0 Then
-                            If operation.ToolPath.TryGetNextPoint5x(elementItemIndex - 1, points(1), True, elementIndex) _
-                                AndAlso operation.ToolPath.TryGetNextPoint5x(elementIndex - 1, points(0), True) Then
+                            If ToolPathUtilities.TryGetNextPoint5x(operation.ToolPath, elementItemIndex - 1, points(1), True, elementIndex) _
+                                AndAlso ToolPathUtilities.TryGetNextPoint5x(operation.ToolPath, elementIndex - 1, points(0), True) Then
                                 selectedElement = ComGeometryUtilities.GetComSegment(points(0), points(1))
                                 elementIndex = elementIndex - 1
                             End If
@@ -582,7 +582,7 @@ Partial Public Class MeasureControl
                             points(0) =
                                 ComGeometryUtilities.GetComPoint(toolPathItem.ElementData(0),
                                                                  toolPathItem.ElementData(1), toolPathItem.ElementData(2))
-                            If operation.ToolPath.TryGetNextPoint5x(elementItemIndex + 1, points(1), elementIndex) Then
+                            If ToolPathUtilities.TryGetNextPoint5x(operation.ToolPath, elementItemIndex + 1, points(1), elementIndex) Then
                                 selectedElement = _
                                     ComGeometryUtilities.GetComSegment(points(0), points(1))
                                 elementIndex = elementIndex - 1

@@ -899,7 +899,7 @@ Partial Public Class MeasureControl
         End If
         Dim segment As IComSegment = TryCast(locationOnElementBounded.Element, IComSegment)
 
-        Return If(segment Is Nothing, Nothing, ComGeometryUtilities.GetComLine(segment.StartPoint, segment.GetVector()))
+        Return If(segment Is Nothing, Nothing, ComGeometryUtilities.GetComLine(segment.StartPoint, ComGeometryUtilities.GetComVector(segment)))
 
     End Function
 

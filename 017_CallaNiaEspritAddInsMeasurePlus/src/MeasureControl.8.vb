@@ -70,7 +70,7 @@ Partial Public Class MeasureControl
         Dim geometry(,) As EspritGeometry.ComSegment = ComGeometryUtilities.CreateBox(mPoints(0), mPoints(1), matrix, mIsFlatBox)
         With Me.delta2Visualization
 
-            If DefaultMeasureOptionsProvider.DefaultMeasureOptions.Delta2Visualization = EspritFieldMarshals.VisualizationDelta2.ShowBoxes Then
+            If DefaultMeasureOptionsProvider.DefaultMeasureOptions.Delta2Visualization = EspritFieldMarshals.VisualizationDelta2.Box Then
                 For i As Integer = geometry.GetLowerBound(0) To geometry.GetUpperBound(0)
                     For j As Integer = geometry.GetLowerBound(1) To geometry.GetUpperBound(1)
                         If geometry(i, j) IsNot Nothing Then

@@ -169,4 +169,99 @@ Partial Public Class MeasureControl
     Private mostRecentDelta2Matrix As EspritGeometryBase.IComMatrix
     Private mostRecentDelta2Direction As Delta2Direction
 
+
+    ''' <summary>
+    ''' Builds the pane's control for the document of the application: the two-slot arrays, the
+    ''' arrays of paired controls, the pick masks and mode texts, and the measurements; then clears
+    ''' the history and applies the saved settings.
+    ''' </summary>
+    Public Sub New(ByVal espritApplication As Esprit.Application)
+
+        InitializeComponent()
+
+        document = espritApplication.Document
+
+        activeCoordinates = New LocationCoordinates(1) {}
+        visualElement = New Esprit.VisualAttribute(1) {}
+        visualLocation = New Esprit.VisualAttribute(1) {}
+        previousSnapLocation = New Integer(1) {}
+        previousSnapLocationArcCircle = New Integer(1) {}
+        previousSelectionWasFace = New Boolean(1) {}
+        faceUVControlsInitialized = New Boolean(1) {}
+        u = New NumericUpDown(1) {}
+        v = New NumericUpDown(1) {}
+        uIncrement = New TextBox(1) {}
+        vIncrement = New TextBox(1) {}
+        uTable = New TableLayoutPanel(1) {}
+        vTable = New TableLayoutPanel(1) {}
+        locationOnFace = New LocationOnFace(1) {}
+        ignoreElementItemIndexChanged = New Boolean(1) {}
+        previousElementItemIndex = New Integer(1) {}
+        _SnapLocationsBase = New List(Of KeyValuePair(Of String, Integer))(1) {}
+        _SnapLocationsDigitized = New List(Of KeyValuePair(Of String, Integer))(1) {}
+        _SnapLocationsArcCircleBase = New List(Of KeyValuePair(Of String, Integer))(1) {}
+        _SnapLocationsArcCircleDigitized = New List(Of KeyValuePair(Of String, Integer))(1) {}
+
+        _CoordinateGrid = {Coordinates0, Coordinates1}
+        _ElementSelection = {Element0, Element1}
+        _SnapBox = {Snap0, Snap1}
+        _LengthBox = {Length0, Length1}
+        _ElementGroup = {FirstElementGroup, SecondElementGroup}
+        _LengthOrFaceUGroup = {Element1Group1, Element2Group1}
+        _LocationOrFaceVGroup = {Element1Group2, Element2Group2}
+        _ElementItemIndex = {Element0Item, Element1Item}
+        _ElementLayoutPanel = {TableLayoutPanelFirstElement, TableLayoutPanelSecondElement}
+        _SelectElementButton = {SelectElement0, SelectElement1}
+        _CreatePointMenuItem = {CreatePointAtFirstLocation, CreatePointAtSecondLocation}
+        _CreatePointContextMenuItem = {ContextCreatePointAtFirstLocation, ContextCreatePointAtSecondLocation}
+        _GoToUVMenuItem = {GoToUVFirstFace, GoToUVSecondFace}
+        _GoToUVContextMenuItem = {ContextGoToUVFirstFace, ContextGoToUVSecondFace}
+        _GroupElementMenuItem = {GroupFirstElement, GroupSecondElement}
+        _GroupElementContextMenuItem = {ContextGroupFirstElement, ContextGroupSecondElement}
+        _SmashElementMenuItem = {SmashFirstElementItem, SmashSecondElementItem}
+        _SmashElementContextMenuItem = {ContextSmashFirstElement, ContextSmashSecondElement}
+
+        ' Every kind of element that AddSelection turns into a location can be picked.
+        masks = {espDigitizeType.espDigitizePoints, espDigitizeType.espDigitizeSegments, espDigitizeType.espDigitizeArcs,
+                 espDigitizeType.espDigitizeCircles, espDigitizeType.espDigitizeLines, espDigitizeType.espDigitizeCurves,
+                 espDigitizeType.espDigitizeFeatures, espDigitizeType.espDigitizeOperations, espDigitizeType.espDigitizeSolidEdges,
+                 espDigitizeType.espDigitizeSolidFaces, espDigitizeType.espDigitizeSolidVertices, espDigitizeType.espDigitizeWorkCoordinates}
+        MeasureModes = New Dictionary(Of MeasureMode, String) From {{MeasureMode.Datum1, Datum1Mode.Text},
+                                                                  {MeasureMode.Datum2, Datum2Mode.Text},
+                                                                  {MeasureMode.Queue, QueueSelectionsMode.Text}}
+        DatumGroupText = New List(Of String) From {"Datum Element", "Datum Element and Item"}
+        MostRecentGroupText = New List(Of String) From {"Most Recent Element", "Most Recent Element and Item"}
+        delta1Visualization = New List(Of Esprit.VisualAttribute)
+        delta2Visualization = New List(Of Esprit.VisualAttribute)
+        addSelectionAction = AddressOf AddSelection
+
+        ' The coordinates of every location are read in the active plane and work coordinate.
+        Dim activeWorkCoordinate As Esprit.WorkCoordinate = WorkCoordinateUtilities.GetActiveWorkCoordinate()
+        LocationCoordinates.ActivePlane = document.ActivePlane
+        LocationCoordinates.ActiveWorkCoordinate = activeWorkCoordinate
+        activeAngleMeasurements = New AngleMeasurements(document.ActivePlane, activeWorkCoordinate)
+        activeDistanceMeasurements = New DistanceMeasurements(document.ActivePlane, activeWorkCoordinate)
+        activeDistanceMeasurements2D = New DistanceMeasurements2D(document.ActivePlane, activeWorkCoordinate)
+
+        ClearHistory()
+
+        With My.Settings
+            If .DetailsSelectedTabIndex >= 0 AndAlso .DetailsSelectedTabIndex < DetailsTabControl.TabCount Then
+                DetailsTabControl.SelectedIndex = .DetailsSelectedTabIndex
+            End If
+            LogTotalDistance.Checked = .LogTotalDistance
+            ContextLogTotalDistance.Checked = .LogTotalDistance
+            SetPropertyGridsEnabled(.EnablePropertyGridInteraction)
+        End With
+        HideShowDelta2Tab()
+        If Not DefaultMeasureOptionsProvider.DefaultMeasureOptions.EnableDatumModes Then
+            TableLayoutPanelFirstElement.Controls.Remove(SelectElement0)
+            TableLayoutPanelSecondElement.Controls.Remove(SelectElement1)
+        End If
+        SetModeButton()
+
+        AddHandler document.OnActiveWorkCoordinateChanged, AddressOf _Document_OnActiveWorkCoordinateChanged
+
+    End Sub
+
 End Class

@@ -108,13 +108,12 @@ Public Class MeasureOptions
     End Property
 
     ''' <summary>
-    ''' The default, MeasuredDistance, is also the item that the colour, line type and weight
-    ''' settings further down provide for.
+    ''' The default, Box, draws every edge of the delta boxes.
     ''' </summary>
     Private _Delta2Visualization As VisualizationDelta2
     <CategoryResource("UserInterface", False),
     DisplayNameResource("Delta2Visualization", False),
-    DefaultValue(VisualizationDelta2.MeasuredDistance)>
+    DefaultValue(VisualizationDelta2.Box)>
     Public Property Delta2Visualization As VisualizationDelta2
         Get
 
@@ -219,7 +218,7 @@ Public Class MeasureOptions
     Private _MeasuredDistanceLineType As VisualizationLineType
     <CategoryResource("VisualizationLineTypes", False),
     DisplayNameResource("MeasuredDistance", False),
-    DefaultValue(VisualizationLineType.Font)>
+    DefaultValue(VisualizationLineType.Dashed)>
     Public Property MeasuredDistanceLineType As VisualizationLineType
         Get
 
@@ -233,14 +232,14 @@ Public Class MeasureOptions
     End Property
 
     ''' <summary>
-    ''' By default, elements and the measured distance use weight Fourth, while datum and
-    ''' most-recent locations use Sixth. This keeps points distinct from the elements they lie
+    ''' By default, elements and the measured distance use weight Bold, while datum and
+    ''' most-recent locations use Thick. This keeps points distinct from the elements they lie
     ''' on.
     ''' </summary>
     Private _DatumElementWeight As VisualizationLineWeight
     <CategoryResource("VisualizationWeights", False),
     DisplayNameResource("DatumElement", False),
-    DefaultValue(VisualizationLineWeight.Fourth)>
+    DefaultValue(VisualizationLineWeight.Bold)>
     Public Property DatumElementWeight As VisualizationLineWeight
         Get
 
@@ -256,7 +255,7 @@ Public Class MeasureOptions
     Private _DatumLocationWeight As VisualizationLineWeight
     <CategoryResource("VisualizationWeights", False),
     DisplayNameResource("DatumLocation", False),
-    DefaultValue(VisualizationLineWeight.Sixth)>
+    DefaultValue(VisualizationLineWeight.Thick)>
     Public Property DatumLocationWeight As VisualizationLineWeight
         Get
 
@@ -272,7 +271,7 @@ Public Class MeasureOptions
     Private _MostRecentElementWeight As VisualizationLineWeight
     <CategoryResource("VisualizationWeights", False),
     DisplayNameResource("MostRecentElement", False),
-    DefaultValue(VisualizationLineWeight.Fourth)>
+    DefaultValue(VisualizationLineWeight.Bold)>
     Public Property MostRecentElementWeight As VisualizationLineWeight
         Get
 
@@ -288,7 +287,7 @@ Public Class MeasureOptions
     Private _MostRecentLocationWeight As VisualizationLineWeight
     <CategoryResource("VisualizationWeights", False),
     DisplayNameResource("MostRecentLocation", False),
-    DefaultValue(VisualizationLineWeight.Sixth)>
+    DefaultValue(VisualizationLineWeight.Thick)>
     Public Property MostRecentLocationWeight As VisualizationLineWeight
         Get
 
@@ -304,7 +303,7 @@ Public Class MeasureOptions
     Private _MeasuredDistanceWeight As VisualizationLineWeight
     <CategoryResource("VisualizationWeights", False),
     DisplayNameResource("MeasuredDistance", False),
-    DefaultValue(VisualizationLineWeight.Fourth)>
+    DefaultValue(VisualizationLineWeight.Bold)>
     Public Property MeasuredDistanceWeight As VisualizationLineWeight
         Get
 

@@ -15,11 +15,11 @@ Public Class OptionsDialog
             ' Built once on first read. Keys are resource display strings, so two equal resource
             ' strings would make the initializer throw on the duplicate key.
             If Me._DefaultSnapLocations Is Nothing Then
-                Me._DefaultSnapLocations = New Dictionary(Of String, SnapType) From {{My.Resources.SnapLocationNearestExtremity, SnapType.snapLocationNearestExtremity},
-                                                                    {My.Resources.SnapLocationStartPoint, SnapType.snapLocationStart},
-                                                                    {My.Resources.SnapLocationMidPoint, SnapType.snapLocationMid},
-                                                                    {My.Resources.SnapLocationEndPoint, SnapType.snapLocationEnd},
-                                                                    {My.Resources.SnapLocationDigitized, SnapType.snapLocationDigitized}}
+                Me._DefaultSnapLocations = New Dictionary(Of String, SnapType) From {{My.Resources.SnapLocationNearestExtremity, SnapType.NearestExtremity},
+                                                                    {My.Resources.SnapLocationStartPoint, SnapType.StartPoint},
+                                                                    {My.Resources.SnapLocationMidPoint, SnapType.MidPoint},
+                                                                    {My.Resources.SnapLocationEndPoint, SnapType.EndPoint},
+                                                                    {My.Resources.SnapLocationDigitized, SnapType.Digitized}}
             End If
             Return Me._DefaultSnapLocations
         End Get
@@ -31,12 +31,12 @@ Public Class OptionsDialog
             If Me._DefaultSnapLocationsArcCircle Is Nothing Then
                 ' Same as DefaultSnapLocations, with the centre point added as the first entry for
                 ' arcs and circles.
-                Me._DefaultSnapLocationsArcCircle = New Dictionary(Of String, SnapTypeWithCenter) From {{My.Resources.SnapLocationCenterPoint, SnapTypeWithCenter.snapLocationCenterPoint},
-                                                                                            {My.Resources.SnapLocationNearestExtremity, SnapTypeWithCenter.snapLocationNearestExtremity},
-                                                                                            {My.Resources.SnapLocationStartPoint, SnapTypeWithCenter.snapLocationStart},
-                                                                                            {My.Resources.SnapLocationMidPoint, SnapTypeWithCenter.snapLocationMid},
-                                                                                            {My.Resources.SnapLocationEndPoint, SnapTypeWithCenter.snapLocationEnd},
-                                                                                            {My.Resources.SnapLocationDigitized, SnapTypeWithCenter.snapLocationDigitized}}
+                Me._DefaultSnapLocationsArcCircle = New Dictionary(Of String, SnapTypeWithCenter) From {{My.Resources.SnapLocationCenterPoint, SnapTypeWithCenter.CenterPoint},
+                                                                                            {My.Resources.SnapLocationNearestExtremity, SnapTypeWithCenter.NearestExtremity},
+                                                                                            {My.Resources.SnapLocationStartPoint, SnapTypeWithCenter.StartPoint},
+                                                                                            {My.Resources.SnapLocationMidPoint, SnapTypeWithCenter.MidPoint},
+                                                                                            {My.Resources.SnapLocationEndPoint, SnapTypeWithCenter.EndPoint},
+                                                                                            {My.Resources.SnapLocationDigitized, SnapTypeWithCenter.Digitized}}
             End If
             Return Me._DefaultSnapLocationsArcCircle
         End Get
@@ -106,7 +106,7 @@ Public Class OptionsDialog
             .DefaultSnapArcCircle = CType(DefaultMeasureOptions.DefaultSnapLocationArcCircle, Int32)
             ' Saved as a Boolean that is True only for ShowBoxes; any other Delta2Visualization
             ' value is saved as False.
-            .Delta2VisualizationBox = (DefaultMeasureOptions.Delta2Visualization = VisualizationDelta2.ShowBoxes)
+            .Delta2VisualizationBox = (DefaultMeasureOptions.Delta2Visualization = VisualizationDelta2.Box)
             .EnableDatumModes = DefaultMeasureOptions.EnableDatumModes
             .MeasuredDistanceColor = DefaultMeasureOptions.MeasuredDistanceColor
             .MeasuredDistanceLineType = DefaultMeasureOptions.MeasuredDistanceLineType
@@ -169,16 +169,16 @@ Public Class OptionsDialog
         Dim options As MeasureOptions = DefaultMeasureOptions
         options.ColorLabels = False
         options.DatumElementColor = Color.Orange
-        options.DatumElementWeight = VisualizationLineWeight.Four
+        options.DatumElementWeight = VisualizationLineWeight.Bold
         options.DatumLocationColor = Color.Magenta
-        options.DatumLocationWeight = VisualizationLineWeight.Six
-        options.DefaultSnapLocation = SnapType.snapLocationNearestExtremity
-        options.DefaultSnapLocationArcCircle = SnapTypeWithCenter.snapLocationNearestExtremity
-        options.Delta2Visualization = VisualizationDelta2.ShowBoxes
+        options.DatumLocationWeight = VisualizationLineWeight.Thick
+        options.DefaultSnapLocation = SnapType.NearestExtremity
+        options.DefaultSnapLocationArcCircle = SnapTypeWithCenter.NearestExtremity
+        options.Delta2Visualization = VisualizationDelta2.Box
         options.EnableDatumModes = False
         options.MeasuredDistanceColor = Color.Yellow
-        options.MeasuredDistanceLineType = VisualizationLineType.Two
-        options.MeasuredDistanceWeight = VisualizationLineWeight.Six
+        options.MeasuredDistanceLineType = VisualizationLineType.Dashed
+        options.MeasuredDistanceWeight = VisualizationLineWeight.Thick
         options.NumberOfDecimalPlacesForAngle = 2
         options.NumberOfDecimalPlacesForPercent = 0
         options.NumberOfDecimalPlacesInch = 6
@@ -186,9 +186,9 @@ Public Class OptionsDialog
         options.NumberOfDecimalPlacesParametricUV = 6
         options.ShowDelta2Tab = True
         options.MostRecentElementColor = Color.DeepSkyBlue
-        options.MostRecentElementWeight = VisualizationLineWeight.Four
+        options.MostRecentElementWeight = VisualizationLineWeight.Bold
         options.MostRecentLocationColor = Color.Lime
-        options.MostRecentLocationWeight = VisualizationLineWeight.Six
+        options.MostRecentLocationWeight = VisualizationLineWeight.Thick
         options.UIncrementPercent = 20D
         options.VIncrementPercent = 20D
         ' The grid does not redraw the changed values without this.

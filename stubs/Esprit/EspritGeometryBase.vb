@@ -20,6 +20,9 @@ Namespace EspritGeometryBase
     geoComplexArc = 12
     geoFeature = 13
     geoFeatureElement = 14
+    geoSpline = 15
+    geoPolyline = 16
+    geoConic = 17
     geoUnknown = 0
   End Enum
 

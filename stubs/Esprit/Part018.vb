@@ -141,6 +141,10 @@ Namespace EspritConstants
     espPaneNotifyActivate = 1
     espPaneNotifyHide = 2
     espPaneNotifySetControlAndVisibleFalse = 3
+    espPaneAfterShow = espPaneNotifyActivate
+    espPaneAfterHide = espPaneNotifyHide
+    espPaneCanHide = 4
+    espPaneAfterReposition = 5
   End Enum
 
   Public Enum espViewModeType

@@ -1,0 +1,14 @@
+Imports System.Drawing
+
+''' <summary>Bold and regular copies of fonts.</summary>
+Public Class FontUtilities
+
+    Public Shared Function Bold(font As Font) As Font
+        Return New Font(font, font.Style Or FontStyle.Bold)
+    End Function
+
+    Public Shared Function UnBold(font As Font) As Font
+        Return New Font(font, font.Style And Not FontStyle.Bold)
+    End Function
+
+End Class
