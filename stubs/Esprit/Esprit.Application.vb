@@ -159,17 +159,23 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IWindows
+    Inherits IEnumerable
   End Interface
 
   Partial Public Class Windows
     Inherits HostCollection
     Implements IWindows
 
-    Public ReadOnly Property ActiveWindow As Window
+    ''' <summary>The first window; making a window active brings it to the front.</summary>
+    Public Property ActiveWindow As Window
       Get
         If _items.Count = 0 Then _items.Add(New Window())
         Return CType(_items(0), Window)
       End Get
+      Set(value As Window)
+        _items.Remove(value)
+        _items.Insert(0, value)
+      End Set
     End Property
 
     Default Public ReadOnly Property Item(index As Object) As Window

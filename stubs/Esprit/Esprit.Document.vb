@@ -340,10 +340,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IPoints
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As Point
   End Interface
   Partial Public Class Points
     Inherits DocumentCollection(Of Point)
     Implements IPoints
+    Private ReadOnly Property IPoints_Item(index As Object) As Point Implements IPoints.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -353,10 +360,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ISegments
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As Segment
   End Interface
   Partial Public Class Segments
     Inherits DocumentCollection(Of Segment)
     Implements ISegments
+    Private ReadOnly Property ISegments_Item(index As Object) As Segment Implements ISegments.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -366,10 +380,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IArcs
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As Arc
   End Interface
   Partial Public Class Arcs
     Inherits DocumentCollection(Of Arc)
     Implements IArcs
+    Private ReadOnly Property IArcs_Item(index As Object) As Arc Implements IArcs.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -379,10 +400,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ICircles
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As Circle
   End Interface
   Partial Public Class Circles
     Inherits DocumentCollection(Of Circle)
     Implements ICircles
+    Private ReadOnly Property ICircles_Item(index As Object) As Circle Implements ICircles.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -392,10 +420,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ILines
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As Line
   End Interface
   Partial Public Class Lines
     Inherits DocumentCollection(Of Line)
     Implements ILines
+    Private ReadOnly Property ILines_Item(index As Object) As Line Implements ILines.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -405,10 +440,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ICurves
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As Curve
   End Interface
   Partial Public Class Curves
     Inherits DocumentCollection(Of Curve)
     Implements ICurves
+    Private ReadOnly Property ICurves_Item(index As Object) As Curve Implements ICurves.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -440,10 +482,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IFeatureChains
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As FeatureChain
   End Interface
   Partial Public Class FeatureChains
     Inherits DocumentCollection(Of FeatureChain)
     Implements IFeatureChains
+    Private ReadOnly Property IFeatureChains_Item(index As Object) As FeatureChain Implements IFeatureChains.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -454,10 +503,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IFeaturePtops
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As FeaturePtop
   End Interface
   Partial Public Class FeaturePtops
     Inherits DocumentCollection(Of FeaturePtop)
     Implements IFeaturePtops
+    Private ReadOnly Property IFeaturePtops_Item(index As Object) As FeaturePtop Implements IFeaturePtops.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -469,10 +525,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IFeatureSets
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As FeatureSet
   End Interface
   Partial Public Class FeatureSets
     Inherits DocumentCollection(Of FeatureSet)
     Implements IFeatureSets
+    Private ReadOnly Property IFeatureSets_Item(index As Object) As FeatureSet Implements IFeatureSets.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -484,30 +547,51 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IDraftConicFeatures
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As DraftConicFeature
   End Interface
   Partial Public Class DraftConicFeatures
     Inherits DocumentCollection(Of DraftConicFeature)
     Implements IDraftConicFeatures
+    Private ReadOnly Property IDraftConicFeatures_Item(index As Object) As DraftConicFeature Implements IDraftConicFeatures.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
   End Class
 
   Partial Public Interface IRuledFeatures
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As RuledFeature
   End Interface
   Partial Public Class RuledFeatures
     Inherits DocumentCollection(Of RuledFeature)
     Implements IRuledFeatures
+    Private ReadOnly Property IRuledFeatures_Item(index As Object) As RuledFeature Implements IRuledFeatures.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
   End Class
 
   Partial Public Interface IFreeFormFeatures
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As FreeFormFeature
   End Interface
   Partial Public Class FreeFormFeatures
     Inherits DocumentCollection(Of FreeFormFeature)
     Implements IFreeFormFeatures
+    Private ReadOnly Property IFreeFormFeatures_Item(index As Object) As FreeFormFeature Implements IFreeFormFeatures.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -535,10 +619,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IPartOperations
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As PartOperation
   End Interface
   Partial Public Class PartOperations
     Inherits DocumentCollection(Of PartOperation)
     Implements IPartOperations
+    Private ReadOnly Property IPartOperations_Item(index As Object) As PartOperation Implements IPartOperations.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(Optional document As Document = Nothing)
       MyBase.New(document)
     End Sub
@@ -550,10 +641,17 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ISolids
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As Solid
   End Interface
   Partial Public Class Solids
     Inherits DocumentCollection(Of Solid)
     Implements ISolids
+    Private ReadOnly Property ISolids_Item(index As Object) As Solid Implements ISolids.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -563,18 +661,29 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IWorkCoordinates
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As WorkCoordinate
   End Interface
   Partial Public Class WorkCoordinates
     Inherits DocumentCollection(Of WorkCoordinate)
     Implements IWorkCoordinates
+    Private ReadOnly Property IWorkCoordinates_Item(index As Object) As WorkCoordinate Implements IWorkCoordinates.Item
+      Get
+        Return Item(index)
+      End Get
+    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
   End Class
 
   Partial Public Interface IAnnotations
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As Annotation
   End Interface
   Partial Public Interface IMachineOperations
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As MachineOperation
   End Interface
 
   ''' <summary>The planes of a document; the first one is the XYZ plane.</summary>
@@ -757,7 +866,7 @@ Namespace Esprit
     Public Sub Rotate(line As Object, angle As Double, Optional copies As Integer = 0)
     End Sub
 
-    Public Sub ProjectNormal(plane As Plane)
+    Public Sub ProjectNormal(plane As Plane, Optional keepOriginal As Boolean = False)
     End Sub
 
     ''' <summary>Mirroring needs the geometry kernel: the stand-in leaves the objects as they are.</summary>

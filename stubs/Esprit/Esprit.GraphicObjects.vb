@@ -15,6 +15,7 @@ Namespace Esprit
     Property Layer As Layer
     Property LineType As espLineType
     Property LineWeight As espLineWeight
+    ReadOnly Property Document As Document
   End Interface
 
   ''' <summary>What every object of a document has: key, layer, attributes and custom properties.</summary>
@@ -50,6 +51,12 @@ Namespace Esprit
       copy.Grouped = False
       Return copy
     End Function
+
+    Private ReadOnly Property IGraphicObject_Document As Document Implements IGraphicObject.Document
+      Get
+        Return Document
+      End Get
+    End Property
 
     Private ReadOnly Property IGraphicObject_Key As String Implements IGraphicObject.Key
       Get
@@ -398,7 +405,6 @@ Namespace Esprit
   Partial Public Interface IFeature
     Inherits IGraphicObject
     ReadOnly Property ComGraphicObject As Object
-    ReadOnly Property Document As Document
     Property Name As String
   End Interface
 
@@ -468,11 +474,6 @@ Namespace Esprit
     Private ReadOnly Property IFeature_ComGraphicObject As Object Implements IFeature.ComGraphicObject
       Get
         Return ComGraphicObject
-      End Get
-    End Property
-    Private ReadOnly Property IFeature_Document As Document Implements IFeature.Document
-      Get
-        Return Document
       End Get
     End Property
     Private Property IFeature_Name As String Implements IFeature.Name
