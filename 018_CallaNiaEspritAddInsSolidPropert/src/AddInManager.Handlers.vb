@@ -17,7 +17,7 @@ Partial Public Class AddInManager
       RemoveHandlerOnPaneNotifyChange()
       If Not applicationShutdown AndAlso Me.solidsControl IsNot Nothing Then
          Me.solidsControl.HideSolidsTab(True)
-         EspritAnnex.PaneUtilities.ResetControl(Me.solidsPane)
+         CallaNia.AnnexLibraries.EspritAnnex.PaneUtilities.ResetControl(Me.solidsPane)
       End If
       Me.solidsControl = Nothing
       _Document = Nothing

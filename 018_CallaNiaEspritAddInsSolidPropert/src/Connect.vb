@@ -95,7 +95,7 @@ Public NotInheritable Class Connect : Inherits EspritAddIn
     ' The help manager is set up before the licence check because the not-licensed message below
     ' reads its HelpFileName.
     _HelpManager = New HelpManager(Me, "Source\SolidProperties.htm", Nothing)
-    ResourcesManager.SetCulture(ResourcesCulture)
+    EspritAnnex.ResourcesManager.SetCulture(ResourcesCulture)
     ' When unlicensed this returns before addInManager is created. The document and disconnect
     ' handlers then find it Nothing and do nothing.
     If Not licensed Then

@@ -256,7 +256,8 @@ Public Class ItemBrowserDialog
     Public Sub SetItemIndexValue(browsableItems As IBrowsableItems)
         Me.Enabled = True
 
-        With browsableItems
+        ' Items is a member of the BrowsableItems class, which every browsable item derives from.
+        With CType(browsableItems, BrowsableItems)
             Me.ItemTypeLabel.Text = .ItemDescription
             Me.ItemSelector.DataSource = .Items
             Me.ItemsCount.Text = .Items.Count.ToString

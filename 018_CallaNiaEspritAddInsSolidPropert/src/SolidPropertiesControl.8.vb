@@ -479,7 +479,7 @@ Partial Public Class SolidPropertiesControl
     Private Sub TryAdd(geometry As Object)
         Try
             document.OpenUndoTransaction()
-            document.GraphicsCollection.Add(geometry).CheckAttributes()
+            CType(document.GraphicsCollection.Add(geometry), Esprit.IGraphicObject).CheckAttributes()
             document.CloseUndoTransaction()
         Catch ex As Exception
             document.CloseUndoTransaction(False)
