@@ -19,7 +19,7 @@ Public Module PlaneStructureComparerProvider
         End Function
 
         Public Overloads Function Equals(x As ESPPLANE, y As ESPPLANE) As Boolean Implements IEqualityComparer(Of ESPPLANE).Equals
-            Return Values(x).Zip(Values(y), Function(a, b) EqualWithinTolerance(a, b)).All(Function(equal) equal)
+            Return Values(x).Zip(Values(y), Function(a, b) SystemToleranceProvider.EqualWithinTolerance(a, b)).All(Function(equal) equal)
         End Function
 
         ''' <summary>Equal planes within the tolerance may differ in their values, so all share one code.</summary>

@@ -65,7 +65,7 @@ Namespace ESPRIT.NetApi.Ribbon
   End Class
 
   ''' <summary>The ribbon the stand-in application hands out (a stand-in class).</summary>
-  Public Class RibbonStandIn
+  Partial Public Class RibbonStandIn
     Implements IRibbon
 
     Public ReadOnly Property Tabs As IRibbonTabs = New RibbonTabs() Implements IRibbon.Tabs
@@ -179,7 +179,7 @@ Namespace ESPRIT.NetApi.Ribbon
     End Function
   End Class
 
-  Public Class RibbonButton
+  Partial Public Class RibbonButton
     Implements IRibbonButton
 
     Public Sub New(key As String, caption As String)
