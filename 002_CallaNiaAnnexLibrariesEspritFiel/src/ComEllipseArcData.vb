@@ -97,7 +97,7 @@ Public Class ComEllipseArcData
         End With
     End Sub
 
-    Public Overloads Sub CopyTo(ByRef comEllipseArc As EspritGeometry.ComEllipseArc)
+    Public Overloads Sub CopyTo(ByRef comEllipseArc As EspritGeometry.ComEllipseArc) Implements IComGeometryData(Of EspritGeometry.ComEllipseArc).CopyTo
         CopyTo(CType(comEllipseArc, EspritGeometryBase.IComEllipseArc))
     End Sub
 
@@ -105,7 +105,7 @@ Public Class ComEllipseArcData
     ''' The Boolean argument is ignored. It only gives this member a signature distinct from the
     ''' typed CopyToNew, since VB cannot overload on return type alone.
     ''' </summary>
-    Protected Friend Shadows Function CopyToNew(bogus As Boolean) As EspritGeometryBase.ComGeoBase Implements IComGeometryData.CopyToNew
+    Protected Friend Overloads Function CopyToNew(bogus As Boolean) As EspritGeometryBase.ComGeoBase Implements IComGeometryData.CopyToNew
         Return CopyToNew()
     End Function
 

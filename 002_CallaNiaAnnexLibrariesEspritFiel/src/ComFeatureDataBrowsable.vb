@@ -54,8 +54,8 @@ Public Class ComFeatureElementDataBrowsable
     Dim custProps = CType(comFeatureElement.CustomProperties, CustomProperties)
     ' Reuses an existing "Feature_OpenEdge" property so its earlier value survives. Otherwise it
     ' adds one defaulting to False.
-    If Not custProps.HasCustomBoolean("Feature_OpenEdge", _OpenEdgeProperty) Then
-      _OpenEdgeProperty = custProps.AddCustomBoolean("Feature_OpenEdge", False, False, True, Nothing, Nothing)
+    If Not CustomPropertyUtilities.HasCustomBoolean(custProps, "Feature_OpenEdge", _OpenEdgeProperty) Then
+      _OpenEdgeProperty = CustomPropertyUtilities.AddCustomBoolean(custProps, "Feature_OpenEdge", False, False, True, Nothing, Nothing)
     End If
   End Sub
 End Class
@@ -215,23 +215,23 @@ Public Class DraftConicFeatureElementDataBrowsable
     Dim custProps = CType(comFeatureElement.CustomProperties, CustomProperties)
     ' Each value reuses an existing custom property so earlier values survive. When one is
     ' absent, it is created with a default of 0.
-    If Not custProps.HasCustomDouble("DraftConicFeature_LandOffsetStart", _LandOffsetStartProperty) Then
-      _LandOffsetStartProperty = custProps.AddCustomDouble("DraftConicFeature_LandOffsetStart", 0, False, True, Nothing, Nothing)
+    If Not CustomPropertyUtilities.HasCustomDouble(custProps, "DraftConicFeature_LandOffsetStart", _LandOffsetStartProperty) Then
+      _LandOffsetStartProperty = CustomPropertyUtilities.AddCustomDouble(custProps, "DraftConicFeature_LandOffsetStart", 0, False, True, Nothing, Nothing)
     End If
-    If Not custProps.HasCustomDouble("DraftConicFeature_LandOffsetEnd", _LandOffsetEndProperty) Then
-      _LandOffsetEndProperty = custProps.AddCustomDouble("DraftConicFeature_LandOffsetEnd", 0, False, True, Nothing, Nothing)
+    If Not CustomPropertyUtilities.HasCustomDouble(custProps, "DraftConicFeature_LandOffsetEnd", _LandOffsetEndProperty) Then
+      _LandOffsetEndProperty = CustomPropertyUtilities.AddCustomDouble(custProps, "DraftConicFeature_LandOffsetEnd", 0, False, True, Nothing, Nothing)
     End If
-    If Not custProps.HasCustomDouble("DraftConicFeature_TaperAngleStart", _TaperAngleStartProperty) Then
-      _TaperAngleStartProperty = custProps.AddCustomDouble("DraftConicFeature_TaperAngleStart", 0, False, True, Nothing, Nothing)
+    If Not CustomPropertyUtilities.HasCustomDouble(custProps, "DraftConicFeature_TaperAngleStart", _TaperAngleStartProperty) Then
+      _TaperAngleStartProperty = CustomPropertyUtilities.AddCustomDouble(custProps, "DraftConicFeature_TaperAngleStart", 0, False, True, Nothing, Nothing)
     End If
-    If Not custProps.HasCustomDouble("DraftConicFeature_TaperAngleEnd", _TaperAngleEndProperty) Then
-      _TaperAngleEndProperty = custProps.AddCustomDouble("DraftConicFeature_TaperAngleEnd", 0, False, True, Nothing, Nothing)
+    If Not CustomPropertyUtilities.HasCustomDouble(custProps, "DraftConicFeature_TaperAngleEnd", _TaperAngleEndProperty) Then
+      _TaperAngleEndProperty = CustomPropertyUtilities.AddCustomDouble(custProps, "DraftConicFeature_TaperAngleEnd", 0, False, True, Nothing, Nothing)
     End If
     ' Only arc elements get a radius style. On other elements RadiusStyle reads 0 and ignores
     ' writes.
     If TypeOf ElementObject Is IComArc Then
-      If Not custProps.HasCustomDouble("DraftConicFeature_RadiusStyle", _RadiusStyleProperty) Then
-        _RadiusStyleProperty = custProps.AddCustomDouble("DraftConicFeature_RadiusStyle", 0, False, True, Nothing, Nothing)
+      If Not CustomPropertyUtilities.HasCustomDouble(custProps, "DraftConicFeature_RadiusStyle", _RadiusStyleProperty) Then
+        _RadiusStyleProperty = CustomPropertyUtilities.AddCustomDouble(custProps, "DraftConicFeature_RadiusStyle", 0, False, True, Nothing, Nothing)
       End If
     End If
   End Sub

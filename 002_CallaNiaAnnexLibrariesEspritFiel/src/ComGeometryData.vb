@@ -13,6 +13,7 @@ End Interface
 Public Interface IComGeometryData(Of T As EspritGeometryBase.ComGeoBase)
     Inherits IComGeometryData
     Function CopyToNew() As T
+    Sub CopyTo(ByRef destination As T)
 End Interface
 
 ''' <summary>

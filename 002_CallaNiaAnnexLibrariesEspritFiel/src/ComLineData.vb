@@ -60,11 +60,11 @@ Public Class ComLineData
         End With
     End Sub
 
-    Public Overloads Sub CopyTo(ByRef comLine As EspritGeometry.ComLine)
+    Public Overloads Sub CopyTo(ByRef comLine As EspritGeometry.ComLine) Implements IComGeometryData(Of EspritGeometry.ComLine).CopyTo
         CopyTo(CType(comLine, EspritGeometryBase.IComLine))
     End Sub
 
-    Protected Friend Shadows Function CopyToNew(bogus As Boolean) As EspritGeometryBase.ComGeoBase Implements IComGeometryData.CopyToNew
+    Protected Friend Overloads Function CopyToNew(bogus As Boolean) As EspritGeometryBase.ComGeoBase Implements IComGeometryData.CopyToNew
         Return CopyToNew()
     End Function
 

@@ -74,13 +74,13 @@ Public Class ComPointData
         ' Writes the full-precision values. The rounded ones are for display only.
         comPoint.SetXyz(Me.X, Me.Y, Me.Z)
     End Sub
-    Public Overloads Sub CopyTo(comPoint As EspritGeometry.ComPoint)
+    Public Overloads Sub CopyTo(ByRef comPoint As EspritGeometry.ComPoint) Implements IComGeometryData(Of EspritGeometry.ComPoint).CopyTo
         CopyTo(CType(comPoint, EspritGeometryBase.IComPoint))
     End Sub
     Public Overloads Sub CopyTo(point As Esprit.IPoint)
         CopyTo(CType(point, EspritGeometryBase.IComPoint))
     End Sub
-    Protected Friend Shadows Function CopyToNew(bogus As Boolean) As EspritGeometryBase.ComGeoBase Implements IComGeometryData.CopyToNew
+    Protected Friend Overloads Function CopyToNew(bogus As Boolean) As EspritGeometryBase.ComGeoBase Implements IComGeometryData.CopyToNew
         Return CopyToNew()
     End Function
     Public Overloads Function CopyToNew() As EspritGeometry.ComPoint Implements IComGeometryData(Of EspritGeometry.ComPoint).CopyToNew

@@ -59,10 +59,10 @@ Public Class ComSegmentData
         End With
     End Sub
 
-    Public Overloads Sub CopyTo(ByRef comSegment As EspritGeometry.ComSegment)
+    Public Overloads Sub CopyTo(ByRef comSegment As EspritGeometry.ComSegment) Implements IComGeometryData(Of EspritGeometry.ComSegment).CopyTo
         CopyTo(CType(comSegment, EspritGeometryBase.IComSegment))
     End Sub
-    Protected Friend Shadows Function CopyToNew(bogus As Boolean) As EspritGeometryBase.ComGeoBase Implements IComGeometryData.CopyToNew
+    Protected Friend Overloads Function CopyToNew(bogus As Boolean) As EspritGeometryBase.ComGeoBase Implements IComGeometryData.CopyToNew
         Return CopyToNew()
     End Function
     Public Overloads Function CopyToNew() As EspritGeometry.ComSegment Implements IComGeometryData(Of EspritGeometry.ComSegment).CopyToNew

@@ -123,7 +123,7 @@ Public Class ComVectorData
 	''' Copies to a new <see cref="EspritGeometry.ComVector"/> and 
 	''' returns it.
 	''' </summary>
-	Public Function CopyToNew() As EspritGeometry.ComVector
+	Public Function CopyToNew() As EspritGeometry.ComVector Implements IComGeometryData(Of EspritGeometry.ComVector).CopyToNew
 		Dim result As EspritGeometry.ComVector = New EspritGeometry.ComVectorClass
 		CopyTo(result)
 		Return result

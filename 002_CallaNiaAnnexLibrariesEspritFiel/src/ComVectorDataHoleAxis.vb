@@ -112,7 +112,7 @@ Public Class ComVectorDataHoleAxis
 	''' <summary>
 	''' Copies to a new <see cref="EspritGeometry.ComSegment"/> and returns it.
 	''' </summary>
-	Public Function CopyToNew() As EspritGeometry.ComSegment
+	Public Function CopyToNew() As EspritGeometry.ComSegment Implements IComGeometryData(Of EspritGeometry.ComSegment).CopyToNew
 		Dim result As EspritGeometry.ComSegment = New EspritGeometry.ComSegmentClass()
 		CopyTo(result)
 		Return result

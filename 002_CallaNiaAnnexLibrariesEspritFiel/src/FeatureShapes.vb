@@ -47,6 +47,20 @@ Partial Public Class FeatureShapes
         End Get
     End Property ' StartPointTypeDescriptions
 
+    Private Shared _ShapeFeatureDirectionDescriptions As Dictionary(Of ShapeFeatureDirection, String)
+
+    ''' <summary>Descriptions of the feature directions.</summary>
+    Public Shared ReadOnly Property ShapeFeatureDirectionDescriptions() As Dictionary(Of ShapeFeatureDirection, String)
+        Get
+            If _ShapeFeatureDirectionDescriptions Is Nothing Then
+                _ShapeFeatureDirectionDescriptions = New Dictionary(Of ShapeFeatureDirection, String) From {
+                    {ShapeFeatureDirection.CW, My.Resources.DirectionClockwise},
+                    {ShapeFeatureDirection.CCW, My.Resources.DirectionCounterClockwise}}
+            End If
+            Return _ShapeFeatureDirectionDescriptions
+        End Get
+    End Property ' ShapeFeatureDirectionDescriptions
+
 #Region " Interfaces "
 
     Public Interface IFeatureShapeData
@@ -933,8 +947,8 @@ Partial Public Class FeatureShapes
             ' the direction of the flat itself, and Direction picks which side of the center
             ' it lies on. The arc always runs from the smaller to the larger angle. The
             ' profile's travel direction is settled later, when the feature is added.
-            Dim startAngle As Double = flatAngle - CInt(Me._Data.Direction) * HalfPI + flatTheta
-            Dim endAngle As Double = flatAngle - CInt(Me._Data.Direction) * HalfPI - flatTheta + TwoPI
+            Dim startAngle As Double = flatAngle - CInt(Me._Data.Direction) * PiHalves + flatTheta
+            Dim endAngle As Double = flatAngle - CInt(Me._Data.Direction) * PiHalves - flatTheta + TwicePi
             Dim arc As ComArc = ComGeometryUtilities.GetComArc(ComOrigin, Me._Data.Radius, startAngle, endAngle, Nothing, Nothing)
             Dim comEndPoints() As IComPoint = ComGeometryUtilities.GetExtremityPoints(arc)
             ' The flat is split at its midpoint, so the profile starts and ends in the middle
@@ -987,13 +1001,13 @@ Partial Public Class FeatureShapes
             ' Each of the two arcs sweeps what is left of a half turn once both half-gaps are
             ' taken away. For radius 0.5 and offset 0.25, θ is 60° and each arc sweeps 60°,
             ' leaving the two flats 0.5 apart.
-            Dim flatPhi As Double = Pi - 2 * flatTheta
+            Dim flatPhi As Double = Math.PI - 2 * flatTheta
 
             ' The two flats are centered on flatAngle - Direction·90° and flatAngle +
             ' Direction·90°, half a turn apart. Arc 0 ends θ short of the second flat's center
             ' and arc 1 starts θ past it, so the segment between them is the second flat.
-            Dim startArcAngles() As Double = {flatAngle - CInt(Me._Data.Direction) * HalfPI + flatTheta,
-                                              flatAngle + CInt(Me._Data.Direction) * HalfPI + flatTheta}
+            Dim startArcAngles() As Double = {flatAngle - CInt(Me._Data.Direction) * PiHalves + flatTheta,
+                                              flatAngle + CInt(Me._Data.Direction) * PiHalves + flatTheta}
 
             ' generate arcs around the origin
             Dim comArcs(1) As ComArc
@@ -1099,10 +1113,10 @@ Partial Public Class FeatureShapes
                                                       ComGeometryUtilities.GetComPoint(pX, pY, 0.0R),
                                                       ComGeometryUtilities.GetComPoint(-pX, pY, 0.0R),
                                                       ComGeometryUtilities.GetComPoint(-pX, -pY, 0.0R)}
-                    Dim filletArcs() As ComArc = {ComGeometryUtilities.GetComArc(cornerPoints(0), radius, -HalfPI, 0.0R, Nothing, Nothing),
-                                                  ComGeometryUtilities.GetComArc(cornerPoints(1), radius, 0.0R, HalfPI, Nothing, Nothing),
-                                                  ComGeometryUtilities.GetComArc(cornerPoints(2), radius, HalfPI, Pi, Nothing, Nothing),
-                                                  ComGeometryUtilities.GetComArc(cornerPoints(3), radius, -Pi, -HalfPI, Nothing, Nothing)}
+                    Dim filletArcs() As ComArc = {ComGeometryUtilities.GetComArc(cornerPoints(0), radius, -PiHalves, 0.0R, Nothing, Nothing),
+                                                  ComGeometryUtilities.GetComArc(cornerPoints(1), radius, 0.0R, PiHalves, Nothing, Nothing),
+                                                  ComGeometryUtilities.GetComArc(cornerPoints(2), radius, PiHalves, Math.PI, Nothing, Nothing),
+                                                  ComGeometryUtilities.GetComArc(cornerPoints(3), radius, -Math.PI, -PiHalves, Nothing, Nothing)}
                     Dim comEndPoints()() As IComPoint = {ComGeometryUtilities.GetExtremityPoints(filletArcs(0)),
                                                           ComGeometryUtilities.GetExtremityPoints(filletArcs(1)),
                                                           ComGeometryUtilities.GetExtremityPoints(filletArcs(2)),
@@ -1154,7 +1168,7 @@ Partial Public Class FeatureShapes
             ' but the start point moves to the middle of the top edge.
             Dim angle As Double = D2R(Me._Data.Angle)
             If Me._Data.Direction = ShapeFeatureDirection.CW Then
-                angle += Pi
+                angle += Math.PI
             End If
             For Each element As ComGeoBounded In comFeatureElements
                 CType(element, IManipulation).Rotate(ComZAxis, angle, False)
@@ -1212,7 +1226,7 @@ Partial Public Class FeatureShapes
                 radius = height / 2
                 atX = (length / 2) - radius
             Else
-                angle += HalfPI
+                angle += PiHalves
                 radius = length / 2
                 atX = (height / 2) - radius
             End If
@@ -1222,8 +1236,8 @@ Partial Public Class FeatureShapes
                                          ComGeometryUtilities.GetComPoint(-atX, 0.0R, 0.0R)}
             ' Arc 0 is the right end, from -90° to 90°, and arc 1 is the left end, from 90° to
             ' 270°. Both run counterclockwise.
-            Dim arcs() As ComArc = {ComGeometryUtilities.GetComArc(origins(0), radius, -HalfPI, HalfPI, Nothing, Nothing),
-                                    ComGeometryUtilities.GetComArc(origins(1), radius, HalfPI, 3 * HalfPI, Nothing, Nothing)}
+            Dim arcs() As ComArc = {ComGeometryUtilities.GetComArc(origins(0), radius, -PiHalves, PiHalves, Nothing, Nothing),
+                                    ComGeometryUtilities.GetComArc(origins(1), radius, PiHalves, 3 * PiHalves, Nothing, Nothing)}
 
             Dim comEndPoints()() As IComPoint = {ComGeometryUtilities.GetExtremityPoints(arcs(0)),
                                                  ComGeometryUtilities.GetExtremityPoints(arcs(1))}
@@ -1240,7 +1254,7 @@ Partial Public Class FeatureShapes
             ' As with the rectangle, CW adds 180°. This keeps the outline but moves the start
             ' point to the middle of the top edge.
             If Me._Data.Direction = ShapeFeatureDirection.CW Then
-                angle += Pi
+                angle += Math.PI
             End If
 
             ' Add both Facet and Arc elements to element collection for proper geometry construction 
@@ -1317,7 +1331,7 @@ Partial Public Class FeatureShapes
             ' This is the signed turn between consecutive sides, and Direction is +1 or -1, so
             ' CW turns the other way. For 6 sides it is 60° CCW or -60° CW. The n turns add up
             ' to a full circle, which is what brings the last side back to the first vertex.
-            Dim deltaTheta As Double = CInt(Me._Data.Direction) * TwoPI / CDbl(numberOfSide)
+            Dim deltaTheta As Double = CInt(Me._Data.Direction) * TwicePi / CDbl(numberOfSide)
             Dim halfDeltaTheta As Double = Math.Abs(deltaTheta / 2)
             Dim startAngle As Double = D2R(Me._Data.StartAngle)
             Dim translationVector As ComVector = Nothing
@@ -1332,12 +1346,12 @@ Partial Public Class FeatureShapes
                     ' Example: a square of side 2, start angle 0, CCW. Theta is 45° and the
                     ' translation is (-1, -1). The first side runs from (-1, -1) to (1, -1),
                     ' and the center sits at the origin.
-                    Dim theta As Double = startAngle + CInt(Me._Data.Direction) * (HalfPI - halfDeltaTheta)
-                    translationVector = GetComVector(-r * Math.Cos(theta), -r * Math.Sin(theta), 0.0R, False)
+                    Dim theta As Double = startAngle + CInt(Me._Data.Direction) * (PiHalves - halfDeltaTheta)
+                    translationVector = ComGeometryUtilities.GetComVector(-r * Math.Cos(theta), -r * Math.Sin(theta), 0.0R, False)
                 Case PolygonStartPointType.SideMidpoint
                     ' Shifts back by half a side along the first side's direction, so the
                     ' origin falls at the middle of side 0.
-                    translationVector = GetComVector(-halfSideLength * Math.Cos(startAngle), -halfSideLength * Math.Sin(startAngle), 0.0R, False)
+                    translationVector = ComGeometryUtilities.GetComVector(-halfSideLength * Math.Cos(startAngle), -halfSideLength * Math.Sin(startAngle), 0.0R, False)
                 ' With Vertex the first side starts at the origin, so the origin is a corner
                 ' of the polygon.
                 Case PolygonStartPointType.Vertex

@@ -14,3 +14,17 @@ Public Interface IBrowsableItems
 
     ReadOnly Property [Type] As Integer
 End Interface
+
+''' <summary>
+''' Browsable items whose Items are Int32 values.
+''' </summary>
+Public Interface IBrowsableItemsInt32
+    Inherits IBrowsableItems
+End Interface
+
+''' <summary>
+''' Browsable items whose Items are strings.
+''' </summary>
+Public Interface IBrowsableItemsString
+    Inherits IBrowsableItems
+End Interface

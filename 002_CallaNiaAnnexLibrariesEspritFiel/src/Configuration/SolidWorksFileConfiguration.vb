@@ -109,9 +109,9 @@ Public Class SolidWorksFileConfiguration
 
         If debugMode Then
 
-            WriteLine($"configurationCount = {configurationCount}")
+            EspritAnnex.OutputWindowUtilities.WriteLine($"configurationCount = {configurationCount}")
 
-            WriteLine(String.Join(ControlChars.Tab,
+            EspritAnnex.OutputWindowUtilities.WriteLine(String.Join(ControlChars.Tab,
                                   "#",
                                   "Available",
                                   "Name",
@@ -146,7 +146,7 @@ Public Class SolidWorksFileConfiguration
 
                 End If
 
-                WriteLine(String.Join(ControlChars.Tab,
+                EspritAnnex.OutputWindowUtilities.WriteLine(String.Join(ControlChars.Tab,
                                       configurationIndex + 1,
                                       available,
                                       configurationName,
@@ -164,7 +164,7 @@ Public Class SolidWorksFileConfiguration
 
         If debugMode Then
 
-            WriteLine($"Found {availableConfigurationCount} available configurations out of {configurationCount.Value} total configurations.")
+            EspritAnnex.OutputWindowUtilities.WriteLine($"Found {availableConfigurationCount} available configurations out of {configurationCount.Value} total configurations.")
 
         End If
 

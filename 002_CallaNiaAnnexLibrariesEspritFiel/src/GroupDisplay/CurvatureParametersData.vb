@@ -24,6 +24,11 @@ Namespace GroupDisplay
       End With
     End Sub
 
+    Public Overrides Sub CopyTo(ByRef curvatureParameters As Esprit.CurvatureParameters)
+      ' The whole map is written back, in the order it was read.
+      curvatureParameters.Map = Map.Select(Function(item) item.CopyToNew()).ToArray()
+    End Sub
+
     <DataMember()>
     Public Property Map As List(Of ColorValuePairData)
 
