@@ -36,6 +36,8 @@ Namespace Esprit
     Public Property OutputWindow As New OutputWindow()
     Public Property EventWindow As New EventWindow()
     Public Property Menus As New Global.EspritMenus.Menus()
+    Public Property SolidSession As New Global.EspritSolids.SolidSession()
+    Public Property HolesRecognition As New Global.EspritSolidsHoles.HolesRecognition()
 
     ''' <summary>The host's licence check: no option is licensed here.</summary>
     Public Function OptionLicensed(optionNumber As Integer) As Boolean

@@ -32,6 +32,7 @@ Namespace EspritSolids
     espSolidLoop = 2004
     espSolidEdge = 2005
     espSolidVertex = 2010
+    esoSolidLoop = 2004
   End Enum
 
   Public Enum SolidSurfaceType
@@ -41,6 +42,45 @@ Namespace EspritSolids
     geoSurfaceTypeCone = 3
     geoSurfaceTypeSphere = 4
     geoSurfaceTypeTorus = 5
+    ' The names 018 uses (bare, esp...SurfaceType, geoSurface..., sws...Surface).
+    Plane = 0
+    Cylinder = 2
+    Cone = 3
+    Sphere = 4
+    Torus = 5
+    Blend = 6
+    Nurb = 7
+    Offset = 8
+    Spun = 9
+    Swept = 10
+    Unknown = 11
+    espBlendSurfaceType = 6
+    espConeSurfaceType = 3
+    espCylinderSurfaceType = 2
+    espOffsetSurfaceType = 8
+    espNURBSurfaceType = 7
+    geoSurfacePlane = 0
+    swsPlaneSurface = 0
+    geoSurfaceCylinder = 2
+    swsCylinderSurface = 2
+    geoSurfaceCone = 3
+    swsConeSurface = 3
+    geoSurfaceSphere = 4
+    swsSphereSurface = 4
+    geoSurfaceTorus = 5
+    swsTorusSurface = 5
+    geoSurfaceBlend = 6
+    swsBlendSurface = 6
+    geoSurfaceNurbs = 7
+    swsNurbSurface = 7
+    geoSurfaceOffset = 8
+    swsOffsetSurface = 8
+    geoSurfaceSpun = 9
+    swsSpunSurface = 9
+    geoSurfaceSwept = 10
+    swsSweptSurface = 10
+    geoSurfaceUnknown = 11
+    swsUnknownSurface = 11
   End Enum
 
   Partial Public Interface ISolidEntity
@@ -273,7 +313,13 @@ Namespace EspritSolids
 
   ''' <summary>The solid session: finds the solid entities of the document's solids by tag.</summary>
   Partial Public Class SolidSession
+    Implements ISolidSelections
+
     Public ReadOnly Property Entities As New Dictionary(Of Integer, SolidEntity)
+
+    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+      Return Entities.Values.GetEnumerator()
+    End Function
 
     Public Function GetSolidEntity(tag As Integer) As SolidEntity
       Dim entity As SolidEntity = Nothing
