@@ -89,14 +89,14 @@ Public Class HostSession
             Case "circle" : Items(args(0)) = document.Circles.Add(NewPoint(args, 1), Number(args(4)))
             Case "layer" : Items(args(0)) = document.Layers.Add(args(0))
             Case "plane" : Items(args(0)) = document.Planes.Add(args(0))
-            Case "box" : Items(args(0)) = document.Solids.Add(BoxBody(NewPoint(args, 1), NewPoint(args, 4)))
+            Case "box" : Items(args(0)) = document.Solids.Add(New EspritSolids.SolidBodyClass(ComPoint(args, 1), ComPoint(args, 4)))
             Case "select"
                 document.Group.Clear()
                 For Each name As String In args
                     document.Group.Add(Items(name))
                 Next
-            Case "click" : ClickRibbonButton(args(0))
-            Case "command" : RunCommand(CInt(args(0)), CInt(args(1)))
+            Case "click" : CType(Application.Ribbon, ESPRIT.NetApi.Ribbon.RibbonStandIn).ClickButton(args(0))
+            Case "command" : Application.AddIn.RunCommand(CInt(args(0)), CInt(args(1)))
             Case "disconnect"
                 For Each addIn As IExtension In AddIns.Where(Function(a) args.Length = 0 OrElse a.GetType().Name = args(0)).ToList()
                     Disconnect(addIn, ext_DisconnectMode.ext_dm_UserClosed)
@@ -130,17 +130,9 @@ Public Class HostSession
         Return Application.Document.GetPoint(Number(args(first)), Number(args(first + 1)), Number(args(first + 2)))
     End Function
 
-    Private Shared Function BoxBody(corner1 As Esprit.Point, corner2 As Esprit.Point) As EspritSolids.SolidBody
-        Return New EspritSolids.SolidBody()
+    Private Shared Function ComPoint(args As String(), first As Integer) As EspritGeometry.ComPointClass
+        Return New EspritGeometry.ComPointClass(Number(args(first)), Number(args(first + 1)), Number(args(first + 2)))
     End Function
-
-    Private Sub ClickRibbonButton(key As String)
-        Throw New NotSupportedException()
-    End Sub
-
-    Private Sub RunCommand(cookie As Integer, userId As Integer)
-        Throw New NotSupportedException()
-    End Sub
 
     ''' <summary>
     ''' Prints each collection of the document whose count changed, and what the output and event
