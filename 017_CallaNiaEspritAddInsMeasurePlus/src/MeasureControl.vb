@@ -177,8 +177,6 @@ Partial Public Class MeasureControl
     ''' </summary>
     Public Sub New(ByVal espritApplication As Esprit.Application)
 
-        InitializeComponent()
-
         document = espritApplication.Document
 
         activeCoordinates = New LocationCoordinates(1) {}
@@ -201,6 +199,14 @@ Partial Public Class MeasureControl
         _SnapLocationsDigitized = New List(Of KeyValuePair(Of String, Integer))(1) {}
         _SnapLocationsArcCircleBase = New List(Of KeyValuePair(Of String, Integer))(1) {}
         _SnapLocationsArcCircleDigitized = New List(Of KeyValuePair(Of String, Integer))(1) {}
+
+        ' The controls come after the arrays their handlers read; setting the item spin boxes'
+        ' minimum raises ValueChanged, which is ignored here.
+        ignoreElementItemIndexChanged(0) = True
+        ignoreElementItemIndexChanged(1) = True
+        InitializeComponent()
+        ignoreElementItemIndexChanged(0) = False
+        ignoreElementItemIndexChanged(1) = False
 
         _CoordinateGrid = {Coordinates0, Coordinates1}
         _ElementSelection = {Element0, Element1}
