@@ -27,7 +27,7 @@ Public Class MeasurePlusTests
         host.Start({GetType(Connect).Assembly})
         document = host.Application.Document
         control = CType(host.Application.Panes(PaneKey).Control, MeasureControl)
-        For Each line As String In {"segment s1 0 0 0 10 0 0", "point p1 3 4 12", "segment s2 2 5 0 8 2 0", "arc a1 20 0 0 5 0 90"}
+        For Each line As String In {"segment s1 0 0 0 10 0 0", "point p1 3 4 12", "segment s2 2 5 0 8 2 0", "arc a1 20 0 0 5 0 90", "circle c1 40 0 0 4"}
             host.Run(line)
         Next
     End Sub
@@ -106,6 +106,9 @@ Public Class MeasurePlusTests
         control.Snap0.SelectedValue = 5
         Raise("Snap0_SelectionChangeCommitted", control.Snap0, EventArgs.Empty)
         Assert.Equal({20.0, 0.0}, {Coordinates(0).XAbsolute, Coordinates(0).YAbsolute})
+
+        Pick(Item("c1"), 44, 0, 0)
+        Assert.Equal(8, Coordinates(1).Diameter)
     End Sub
 
     <Fact>
@@ -124,6 +127,39 @@ Public Class MeasurePlusTests
         Assert.Equal("Segment " & CType(Item("s1"), Esprit.Segment).Key, control.Element0.Text)
         Assert.Equal("Segment " & CType(Item("s2"), Esprit.Segment).Key, control.Element1.Text)
         DefaultMeasureOptionsProvider.DefaultMeasureOptions.EnableDatumModes = False
+    End Sub
+
+    <Fact>
+    Public Sub TheItemOfAFeatureCanBeStepped()
+        Dim ptop As Esprit.FeaturePtop = document.FeaturePtops.Add(Nothing)
+        For Each x As Double In {0, 10, 20}
+            ptop.Add(New ComPointClass(x, 5, 0))
+        Next
+
+        Pick(ptop, 11, 5, 0)
+        Assert.Equal({2D, 3D}, {control.Element0Item.Value, control.Element0Item.Maximum})
+        Assert.Equal(10, Coordinates(0).XAbsolute)
+
+        control.Element0Item.Value = 3
+        Assert.Equal(20, Coordinates(0).XAbsolute)
+    End Sub
+
+    <Fact>
+    Public Sub TheItemOfAToolPathCanBeStepped()
+        Dim operation As Esprit.PartOperation = document.PartOperations.Add(New EspritTechnology.Technology())
+        Dim corners As ComPointClass() = {New ComPointClass(0, 0, 0), New ComPointClass(10, 0, 0), New ComPointClass(10, 10, 0), New ComPointClass(0, 10, 0)}
+        For index As Integer = 0 To 2
+            operation.ToolPath.Items.Add(New Esprit.ToolPathItem With {.Type = EspritConstants.espToolPathItemType.espLINEAR,
+                                         .data = New ComSegmentClass With {.StartPoint = corners(index), .EndPoint = corners(index + 1)}})
+        Next
+
+        ' The pick on the second item shows as item 1: the code keeps tool path items one lower.
+        Pick(operation, 10, 5, 0)
+        Assert.Equal(1D, control.Element0Item.Value)
+        Assert.Equal({10.0, 5.0}, {Coordinates(0).XAbsolute, Coordinates(0).YAbsolute})
+
+        control.Element0Item.Value = 2
+        Assert.Equal({10.0, 10.0}, {Coordinates(0).XAbsolute, Coordinates(0).YAbsolute})
     End Sub
 
     <Fact>
@@ -276,7 +312,7 @@ Public Class MeasurePlusTests
     End Sub
 
     <Fact>
-    Public Sub WorkCoordinateAndPlaneChangesUpdateTheValues()
+    Public Sub WorkCoordinatePlaneAndUnitChangesUpdateTheValues()
         Pick(Item("p1"), 3, 4, 12)
 
         Dim workCoordinate As New Esprit.WorkCoordinate()
@@ -291,6 +327,10 @@ Public Class MeasurePlusTests
         document.ActivePlane = side
         host.Application.AddIn.UpdateCommandUI()
         Assert.Equal(7, Coordinates(0).ZFromActivePlane)
+
+        document.SystemUnit = EspritConstants.espUnitType.espInch
+        host.Application.AddIn.UpdateCommandUI()
+        Assert.Equal(EspritConstants.espUnitType.espInch, DefaultMeasureOptionsProvider.DefaultMeasureOptions.ActiveSystemUnit)
     End Sub
 
     <Fact>
