@@ -39,16 +39,12 @@ Namespace GraphicsSelectors
     End Sub
 
     ''' <summary>
-    ''' A pick without digitize information (a plain group add) has the object itself as the
-    ''' digitized object and no digitized point.
+    ''' Each pick comes with its digitize information; objects grouped without it were selected,
+    ''' not picked.
     ''' </summary>
     Private Sub group_OnAdd(ByRef objects As Array, digitizedInfo As Object) Handles group.OnAdd
-      If objects Is Nothing OrElse objects.Length = 0 Then Return
       Dim information As DigitizeInformation = TryCast(digitizedInfo, DigitizeInformation)
-      If information Is Nothing Then
-        information = New DigitizeInformation With {.DigitizedObject = objects.GetValue(0),
-                                                    .DigitizedGraphicObject = TryCast(objects.GetValue(0), IGraphicObject)}
-      End If
+      If information Is Nothing OrElse objects Is Nothing OrElse objects.Length = 0 Then Return
       selection.Remove(objects.GetValue(0))
       selection.Add(objects.GetValue(0), information)
       RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(selection))
