@@ -98,7 +98,7 @@ Public Class MeasurePlusTests
     End Sub
 
     <Fact>
-    Public Sub AnArcSnapsToItsNearestEndOrToItsCentre()
+    Public Sub ArcsAndCirclesSnapToTheirNearerEndOrCentre()
         Pick(Item("a1"), 24, 1, 0)
         Assert.Equal({25.0, 0.0}, {Coordinates(0).XAbsolute, Coordinates(0).YAbsolute})
         Assert.Equal(5, Coordinates(0).Radius)
