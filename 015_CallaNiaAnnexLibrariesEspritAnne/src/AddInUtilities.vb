@@ -156,7 +156,7 @@ Public Class AddInUtilities
 
     With addIn
 
-      For Each command In commands
+      For Each command As Integer In commands
         ' Each delete has its own Try, so one missing command does not stop the remaining commands
         ' from being deleted.
         Try
@@ -203,7 +203,7 @@ Public Class AddInUtilities
 
     ' The message is looked up in the resources by the constant's name; when that returns Nothing
     ' the constant itself is used.
-    Dim memberDoesNotExistErrorString As String = If(ResourcesUtilities.GetString(My.Resources.ResourceManager, NameOf(MemberDoesNotExistError), My.Resources.Culture),
+    Dim memberDoesNotExistErrorString As String = If(ResourcesExtensions.TryGetString(My.Resources.ResourceManager, NameOf(MemberDoesNotExistError), My.Resources.Culture),
                                                      MemberDoesNotExistError)
 
     ' There is no Return on this path, so after the trace is written the function yields False.

@@ -2591,6 +2591,8 @@ Partial Public Class CLCodes
         ShankDiameter = 851
         ShankExtension = 2533
         ShankGeometry = 2546
+        ''' <summary>The custom shank's profile is its geometry, code 2546.</summary>
+        ShankProfile = 2546
         ShankTopDiameter = 2521
         ShankType = 2520
         SharpCorner = 7770

@@ -3008,6 +3008,7 @@ Partial Public Class CLCodes
         Public Const ShankDiameter As String = "851"
         Public Const ShankExtension As String = "2533"
         Public Const ShankGeometry As String = "2546"
+        Public Const ShankProfile As String = "2546"
         Public Const ShankTopDiameter As String = "2521"
         Public Const ShankType As String = "2520"
         Public Const SharpCorner As String = "7770"

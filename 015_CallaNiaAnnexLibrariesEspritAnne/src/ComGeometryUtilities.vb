@@ -1300,12 +1300,12 @@ Public Class ComGeometryUtilities
             ' Shifts by 2 PI so the new arc runs from the old end forward to the old start. For
             ' example, 0 to PI/2 becomes PI/2 to 2 PI, a sweep of 3 PI/2. Likewise 3 PI/2 to 5
             ' PI/2 becomes PI/2 to 3 PI/2, a sweep of PI.
-            If .EndAngle > TrigonometryUtilities.TwoPI Then
-                endAngle = .EndAngle - TrigonometryUtilities.TwoPI
+            If .EndAngle > TrigonometryUtilities.TwicePi Then
+                endAngle = .EndAngle - TrigonometryUtilities.TwicePi
                 startAngle = .StartAngle
             Else
                 endAngle = .EndAngle
-                startAngle = .StartAngle + TrigonometryUtilities.TwoPI
+                startAngle = .StartAngle + TrigonometryUtilities.TwicePi
             End If
             ' U and V are not passed, so the complement is built on the default X and Y axes, not
             ' on the arc's own axes.
@@ -1769,6 +1769,13 @@ Public Class ComGeometryUtilities
             ' Normalized by GetComVector.
             Return GetComVector(.Wx, .Wy, .Wz)
         End With
+    End Function
+
+    ''' <summary>
+    ''' A host arc may also be its COM arc; its normal is still the one of its W axis.
+    ''' </summary>
+    Public Shared Function GetNormal(ByVal arc As Esprit.Arc) As EspritGeometry.ComVector
+        Return GetNormal(CType(arc, Esprit.IArc))
     End Function
 
     Public Shared Function GetNormal(ByVal comArc As EspritGeometryBase.IComArc) As EspritGeometryBase.IComVector

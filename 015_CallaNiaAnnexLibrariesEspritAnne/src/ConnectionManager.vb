@@ -65,5 +65,43 @@ Public NotInheritable Class ConnectionManager
 	Public Event DocumentInitialize As IConnectionManager.DocumentInitializeEventHandler Implements IConnectionManager.DocumentInitialize
 	Public Event EspritApplicationShutdown As IConnectionManager.EspritApplicationShutdownEventHandler Implements IConnectionManager.EspritApplicationShutdown
 	#End Region
+
+	#Region " Methods"
+	''' <summary>
+	''' Keeps the add-in and the host application, follows the host's document and quit events,
+	''' registers the connection and raises AddInConnect; a document that is already open is
+	''' announced at once through DocumentInitialize.
+	''' </summary>
+	Public Sub OnConnection(espritAddIn As IEspritAddIn, callingApplication As Object) Implements IConnectionManager.OnConnection
+		_EspritAddIn = espritAddIn
+		espritApplication = DirectCast(callingApplication, Esprit.Application)
+		AddHandler espritApplication.AfterDocumentClose, AddressOf espritApplication_AfterDocumentClose
+		AddHandler espritApplication.AfterDocumentOpen, AddressOf espritApplication_AfterDocumentOpen
+		AddHandler espritApplication.AfterTemplateOpen, AddressOf espritApplication_AfterTemplateOpen
+		AddHandler espritApplication.BeforeQuit, AddressOf espritApplication_BeforeQuit
+		ConnectionsManager.Add(Me, espritApplication)
+		RaiseEvent AddInConnect(espritApplication)
+		If espritApplication.Document IsNot Nothing Then
+			RaiseEvent DocumentInitialize(espritApplication.Document, espritApplication.Document.DocumentProperties.Path)
+		End If
+	End Sub
+
+	''' <summary>
+	''' Mode 0 is the host shutting down: EspritApplicationShutdown is raised, and once the last
+	''' add-in has gone the shared host objects are released.
+	''' </summary>
+	Public Sub OnDisconnection(removeMode As Integer) Implements IConnectionManager.OnDisconnection
+		ConnectionsManager.Remove(Me, removeMode)
+		If espritApplication IsNot Nothing Then
+			RemoveHandler espritApplication.AfterDocumentClose, AddressOf espritApplication_AfterDocumentClose
+			RemoveHandler espritApplication.AfterDocumentOpen, AddressOf espritApplication_AfterDocumentOpen
+			RemoveHandler espritApplication.AfterTemplateOpen, AddressOf espritApplication_AfterTemplateOpen
+			RemoveHandler espritApplication.BeforeQuit, AddressOf espritApplication_BeforeQuit
+		End If
+		RaiseEvent AddInDisconnect()
+		If removeMode = 0 Then RaiseEvent EspritApplicationShutdown()
+		If myConnectionsManager.ShutdownFinished Then myConnectionsManager.Dispose()
+	End Sub
+	#End Region
 	#End Region
 End Class

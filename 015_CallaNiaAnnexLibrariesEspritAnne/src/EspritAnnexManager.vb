@@ -94,6 +94,32 @@ Partial Public NotInheritable Class EspritAnnexManager
     End If
     Return _EspritAnnexManager
   End Function
+  ''' <summary>
+  ''' A document has opened: its saves, creations and deletions are followed, its selections get
+  ''' a manager, and the original keys of its operations and solids are recorded.
+  ''' </summary>
+  Private Shared Sub InitializeDocumentHandler(fileName As String)
+    _OriginalKeysLastRecorded = Nothing
+    _STL_Models = Nothing
+    AddHandler EspritManager.Document.BeforeDocumentSave, AddressOf Document_BeforeDocumentSave
+    AddHandler EspritManager.GraphicsCollection.OnCreate, AddressOf GraphicsCollection_OnCreate
+    AddHandler EspritManager.GraphicsCollection.OnDelete, AddressOf GraphicsCollection_OnDelete
+    _SelectionsManager = New SelectionsManager(EspritManager.Document)
+    RecordOriginalKeys()
+  End Sub
+  ''' <summary>
+  ''' The document is closing: its events are no longer followed and what was kept of it goes.
+  ''' </summary>
+  Private Shared Sub BeforeDocumentCloseHandler()
+    If EspritManager.Document IsNot Nothing Then
+      RemoveHandler EspritManager.Document.BeforeDocumentSave, AddressOf Document_BeforeDocumentSave
+      RemoveHandler EspritManager.GraphicsCollection.OnCreate, AddressOf GraphicsCollection_OnCreate
+      RemoveHandler EspritManager.GraphicsCollection.OnDelete, AddressOf GraphicsCollection_OnDelete
+    End If
+    _SelectionsManager = Nothing
+    _OriginalKeysLastRecorded = Nothing
+    _STL_Models = Nothing
+  End Sub
   Protected Friend Shared Sub FinalReleaseComObjects()
     If _OriginalKeysLastRecorded Is Nothing = False Then
       System.Runtime.InteropServices.Marshal.FinalReleaseComObject(_OriginalKeysLastRecorded)
@@ -255,7 +281,7 @@ Partial Public NotInheritable Class EspritAnnexManager
       End If
       If OriginalKeysNeedRecording(EspritConstants.espGraphicObjectType.espSolid) = True Then
         For Each solid As Esprit.Solid In .Solids
-          GraphicObjectUtilities.RecordOriginalKey(solid)
+          RecordOriginalKey(solid)
         Next
       End If
     End With
@@ -280,7 +306,7 @@ Partial Public NotInheritable Class EspritAnnexManager
             End If
 
           Case EspritConstants.espGraphicObjectType.espSolid
-            GraphicObjectUtilities.RecordOriginalKey(graphicObject)
+            RecordOriginalKey(graphicObject)
 
         End Select
       Next

@@ -21,13 +21,13 @@ Public Class FeatureShapesUtilities
     ''' The literal is used only when the resource lookup returns Nothing. These fields are shared
     ''' and writable, so changing one renames every feature made after it.
     ''' </summary>
-    Public Shared DDHoleFeatureBaseName As String = If(GetString(My.Resources.Resources.ResourceManager, "FeatureShapesUtilities_DDHoleFeatureBaseName", My.Resources.Resources.Culture), "DD-Hole")
+    Public Shared DDHoleFeatureBaseName As String = If(UtilityAnnex.ResourcesExtensions.TryGetString(My.Resources.Resources.ResourceManager, "FeatureShapesUtilities_DDHoleFeatureBaseName", My.Resources.Resources.Culture), "DD-Hole")
 
-    Public Shared DHoleFeatureBaseName As String = If(GetString(My.Resources.Resources.ResourceManager, "FeatureShapesUtilities_DHoleFeatureBaseName", My.Resources.Resources.Culture), "D-Hole")
+    Public Shared DHoleFeatureBaseName As String = If(UtilityAnnex.ResourcesExtensions.TryGetString(My.Resources.Resources.ResourceManager, "FeatureShapesUtilities_DHoleFeatureBaseName", My.Resources.Resources.Culture), "D-Hole")
 
-    Public Shared RectangleFeatureBaseName As String = If(GetString(My.Resources.Resources.ResourceManager, "FeatureShapesUtilities_RectangleFeatureBaseName", My.Resources.Resources.Culture), "Rectangle")
+    Public Shared RectangleFeatureBaseName As String = If(UtilityAnnex.ResourcesExtensions.TryGetString(My.Resources.Resources.ResourceManager, "FeatureShapesUtilities_RectangleFeatureBaseName", My.Resources.Resources.Culture), "Rectangle")
 
-    Public Shared SlotFeatureBaseName As String = If(GetString(My.Resources.Resources.ResourceManager, "FeatureShapesUtilities_SlotFeatureBaseName", My.Resources.Resources.Culture), "Slot")
+    Public Shared SlotFeatureBaseName As String = If(UtilityAnnex.ResourcesExtensions.TryGetString(My.Resources.Resources.ResourceManager, "FeatureShapesUtilities_SlotFeatureBaseName", My.Resources.Resources.Culture), "Slot")
 
     ''' <summary>
     ''' Double-flat hole: two arcs of the given radius joined by two parallel flats. Each flat lies
@@ -55,10 +55,10 @@ Public Class FeatureShapesUtilities
         ' acos(0.8) ≈ 0.6435 rad (36.87°). With flatAngle 0 the arcs span -53.13° to 53.13° and
         ' 126.87° to 233.13°, and the flats lie on y = ±8.
         Dim deltaAngle As Double = Math.Acos(distanceToFlat / radius)
-        Dim startAngle#() = {flatAngle - HALF_PI + deltaAngle, PI}
+        Dim startAngle#() = {flatAngle - PiHalves + deltaAngle, Math.PI}
         ' The second arc is the first turned half a turn, so it faces the opposite side.
         startAngle(1) += startAngle(0)
-        Dim finishAngle#() = {flatAngle + HALF_PI - deltaAngle, PI}
+        Dim finishAngle#() = {flatAngle + PiHalves - deltaAngle, Math.PI}
         finishAngle(1) += finishAngle(0)
         Dim arcs As Esprit.Arc() = New Esprit.Arc(1) {}
         Dim vertex As Esprit.Point() = New Esprit.Point(4) {}
@@ -170,11 +170,11 @@ Public Class FeatureShapesUtilities
         End If
 
         Dim deltaAngle As Double = Math.Acos(distanceToFlat / radius)
-        Dim startAngle As Double = flatAngle - HALF_PI + deltaAngle
+        Dim startAngle As Double = flatAngle - PiHalves + deltaAngle
         ' Adding TWO_PI keeps finish above start, so the arc runs the long way round and leaves
         ' out only the part the flat cuts. Example: radius 10, distance 8 and flatAngle 0 give an
         ' arc from -53.13° to 233.13° and a flat along y = -8.
-        Dim finishAngle As Double = flatAngle - HALF_PI - deltaAngle + TWO_PI
+        Dim finishAngle As Double = flatAngle - PiHalves - deltaAngle + TwicePi
         Dim arc As Esprit.Arc
         Dim vertex As Esprit.Point() = New Esprit.Point(2) {}
         Dim sides As Esprit.Segment() = New Esprit.Segment(1) {}
@@ -291,13 +291,13 @@ Public Class FeatureShapesUtilities
         ' Each fillet is a quarter turn: bottom right, top right, top left, then bottom left.
         If filletRadius > 0 Then
             arcs(0) = document.GetArc(vertex(1),
-                                      filletRadius, -HALF_PI, 0)
+                                      filletRadius, -PiHalves, 0)
             arcs(1) = document.GetArc(vertex(3),
-                                      filletRadius, 0, HALF_PI)
+                                      filletRadius, 0, PiHalves)
             arcs(2) = document.GetArc(vertex(5),
-                                      filletRadius, HALF_PI, PI)
+                                      filletRadius, PiHalves, Math.PI)
             arcs(3) = document.GetArc(vertex(7),
-                                      filletRadius, PI, THREE_PI_2)
+                                      filletRadius, Math.PI, THREE_PI_2)
 
             Dim arc As Esprit.Arc
 
@@ -424,7 +424,7 @@ Public Class FeatureShapesUtilities
             Y = height / 2
             X = length / 2 - Y
         Else
-            theAngle = angle + HALF_PI
+            theAngle = angle + PiHalves
             Y = length / 2
             X = height / 2 - Y
         End If
@@ -441,7 +441,7 @@ Public Class FeatureShapesUtilities
         Dim document As Esprit.Document = center.Document
 
         arcs(0) = document.GetArc(document.GetPoint(xr, yr, 0),
-                                  Y, theAngle - HALF_PI, theAngle + HALF_PI)
+                                  Y, theAngle - PiHalves, theAngle + PiHalves)
         ' Arc 1 starts at arc 0's end angle, so both ends share the same angular boundary across
         ' the long axis.
         arcs(1) = document.GetArc(document.GetPoint(-xr, -yr, 0),

@@ -1,4 +1,3 @@
-Imports ESPRIT = EspritTechnology
 
 ''' <summary>
 ''' Events could not be added to and removed from Parameter Collections because the Parameters are recreated when requesting the collection from ESPRIT (Parameters is not a static collection).
@@ -12,8 +11,8 @@ Public Class ParameterEventManager
     ''' </summary>
     Private ReadOnly OnModifyManagers As New Dictionary(Of Integer, ParameterOnModifyManager)
 
-    Public Sub AddOnModifyHandler(ByVal parameter As ESPRIT.Parameter _
-                            , ByVal OnModifyEventHandler As ESPRIT._IParameterEvents_OnModifyEventHandler)
+    Public Sub AddOnModifyHandler(ByVal parameter As EspritTechnology.Parameter _
+                            , ByVal OnModifyEventHandler As EspritTechnology._IParameterEvents_OnModifyEventHandler)
         If parameter IsNot Nothing Then
             Dim OnModifyManager As ParameterOnModifyManager = Nothing
             If OnModifyManagers.TryGetValue(parameter.ClCode, OnModifyManager) = False Then
@@ -25,7 +24,7 @@ Public Class ParameterEventManager
         End If
     End Sub
 
-    Public Function OnModifyEventHandlerAdded(ByVal parameter As ESPRIT.Parameter) As Boolean
+    Public Function OnModifyEventHandlerAdded(ByVal parameter As EspritTechnology.Parameter) As Boolean
         Dim OnModifyManager As ParameterOnModifyManager = Nothing
         Return OnModifyManagers.TryGetValue(parameter.ClCode, OnModifyManager) = True AndAlso OnModifyManager.OnModifyHandlerAdded
     End Function
@@ -39,7 +38,7 @@ Public Class ParameterEventManager
                          End Sub)
     End Sub
 
-    Public Sub RemoveOnModifyHandler(ByVal parameter As ESPRIT.Parameter)
+    Public Sub RemoveOnModifyHandler(ByVal parameter As EspritTechnology.Parameter)
         If parameter IsNot Nothing Then
             Dim OnModifyManager As ParameterOnModifyManager = Nothing
             If OnModifyManagers.TryGetValue(parameter.ClCode, OnModifyManager) = True Then
@@ -52,7 +51,7 @@ Public Class ParameterEventManager
     ''' Tries to set a Value without triggering events. Must be followed by SetValue of correct Type.
     ''' </summary>
     ''' <returns>True if SetValue succeeds, otherwise false.</returns>
-    Public Function TrySetValue(ByVal parameter As ESPRIT.Parameter, ByVal newValue As Object) As Boolean
+    Public Function TrySetValue(ByVal parameter As EspritTechnology.Parameter, ByVal newValue As Object) As Boolean
         If parameter Is Nothing Then
             Return False
         End If
@@ -74,7 +73,7 @@ Public Class ParameterEventManager
     End Function
 
     ''' <returns>True if SetValue succeeds and returnConfirmedValue equals newValue, otherwise false.</returns>
-    Public Function TrySetValue(ByVal parameter As ESPRIT.Parameter, ByVal newValue As Double, ByRef returnConfirmedValue As Double) As Boolean
+    Public Function TrySetValue(ByVal parameter As EspritTechnology.Parameter, ByVal newValue As Double, ByRef returnConfirmedValue As Double) As Boolean
         If TrySetValue(parameter, newValue) Then
             returnConfirmedValue = CDbl(parameter.Value)
             ' Exact comparison: if ESPRIT rounds 0.1 to 0.1000001, this returns False while the
@@ -84,7 +83,7 @@ Public Class ParameterEventManager
     End Function
 
     ''' <returns>True if SetValue succeeds and returnConfirmedValue equals newValue, otherwise false.</returns>
-    Public Function TrySetValue(ByVal parameter As ESPRIT.Parameter, ByVal newValue As Integer, ByRef returnConfirmedValue As Integer) As Boolean
+    Public Function TrySetValue(ByVal parameter As EspritTechnology.Parameter, ByVal newValue As Integer, ByRef returnConfirmedValue As Integer) As Boolean
         If TrySetValue(parameter, newValue) Then
             returnConfirmedValue = CInt(parameter.Value)
             Return returnConfirmedValue = newValue
@@ -96,8 +95,8 @@ Public Class ParameterEventManager
     ''' object.
     ''' </summary>
     Private Class ParameterOnModifyManager
-        Public Sub New(ByVal parameter As ESPRIT.Parameter _
-                            , ByVal OnModifyEventHandler As ESPRIT._IParameterEvents_OnModifyEventHandler)
+        Public Sub New(ByVal parameter As EspritTechnology.Parameter _
+                            , ByVal OnModifyEventHandler As EspritTechnology._IParameterEvents_OnModifyEventHandler)
             _Parameter = parameter
             _OnModifyEventHandler = OnModifyEventHandler
             AddOnModifyHandler()
@@ -116,14 +115,14 @@ Public Class ParameterEventManager
                 _OnModifyHandlerAdded = False
             End If
         End Sub
-        Private _Parameter As ESPRIT.Parameter
-        Public ReadOnly Property Parameter As ESPRIT.Parameter
+        Private _Parameter As EspritTechnology.Parameter
+        Public ReadOnly Property Parameter As EspritTechnology.Parameter
             Get
                 Return _Parameter
             End Get
         End Property
-        Private _OnModifyEventHandler As ESPRIT._IParameterEvents_OnModifyEventHandler
-        Public ReadOnly Property OnModifyEventHandler As ESPRIT._IParameterEvents_OnModifyEventHandler
+        Private _OnModifyEventHandler As EspritTechnology._IParameterEvents_OnModifyEventHandler
+        Public ReadOnly Property OnModifyEventHandler As EspritTechnology._IParameterEvents_OnModifyEventHandler
             Get
                 Return _OnModifyEventHandler
             End Get

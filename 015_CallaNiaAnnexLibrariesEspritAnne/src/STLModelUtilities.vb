@@ -162,4 +162,14 @@ Partial Public Class STLModelUtilities
 
 #End Region
 
+  ''' <summary>Exports one STL model to a file; False when the host refuses it.</summary>
+  Public Shared Function ExportSTLModel(ByVal stlModel As GraphicObject, ByVal filePath As String) As Boolean
+    Try
+      stlModel.Document.ExportFile(filePath, New Object() {stlModel})
+      Return True
+    Catch ex As Exception
+      Return False
+    End Try
+  End Function
+
 End Class

@@ -1,4 +1,3 @@
-Imports Esprit = ESPRIT
 Imports System.Text.RegularExpressions
 Imports CallaNia.AnnexLibraries.UtilityAnnex
 
@@ -11,6 +10,16 @@ Public Class SelectionsManager
 
     Private document As Esprit.Document
     Private Shared documentCustomProperties As EspritProperties.CustomProperties
+
+    ''' <summary>
+    ''' One manager a document: the selections are read again from this document's properties.
+    ''' </summary>
+    Public Sub New(document As Esprit.Document)
+        Me.document = document
+        documentCustomProperties = EspritManager.DocumentCustomProperties
+        _SavedSelections = Nothing
+        selectionObjects = Nothing
+    End Sub
     Private Shared ReadOnly selectionManagerPropertiesName As String = "Accessories.SelectionManager"
     Private Shared selectionManagerProperties As EspritProperties.CustomProperties
 

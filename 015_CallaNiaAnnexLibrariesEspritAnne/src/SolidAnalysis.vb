@@ -879,6 +879,19 @@ Public Class SolidAnalysis
 			End Get
 		End Property
 
+		''' <summary>
+		''' The corners of the face's box in the centre axis frame (local coordinates), measured once
+		''' and kept until the frame moves.
+		''' </summary>
+		Private ReadOnly Property BoundingBoxLocal As EspritGeometryBase.IComPoint()
+			Get
+				If _BoundingBoxLocal Is Nothing Then
+					_BoundingBoxLocal = GetBoundingBox(CenterAxisMatrix)
+				End If
+				Return _BoundingBoxLocal
+			End Get
+		End Property
+
 		<Browsable(False)>
 		Public ReadOnly Property BoundingBoxLocalCenterZ As Double
 			Get

@@ -513,6 +513,39 @@ Partial Public Class SolidEntityUtilities
    End Function
 
    ''' <summary>
+   ''' The box around several faces in the coordinates of a matrix: the smallest and largest
+   ''' coordinates of the faces' own boxes.
+   ''' </summary>
+   Public Shared Function GetBoundingBox(solidFaces As IEnumerable(Of SolidFace), matrix As IComMatrix) As IComPoint()
+      Return CombineBoxes(solidFaces.Select(Function(face) GetBoundingBox(face, matrix)))
+   End Function
+
+   ''' <summary>
+   ''' The box around several edges in the coordinates of a matrix, from points along each edge
+   ''' (CombineBoxes takes the smallest and largest of all the points).
+   ''' </summary>
+   Public Shared Function GetBoundingBox(solidEdges As IEnumerable(Of SolidEdge), matrix As IComMatrix) As IComPoint()
+      Return CombineBoxes(solidEdges.Select(Function(edge)
+                                               Dim geometry = TryCast(edge.EdgeGeometry, ComGeoBounded)
+                                               If geometry Is Nothing Then Return Nothing
+                                               Dim localPoints = Enumerable.Range(0, 33).Select(
+                                                  Function(i)
+                                                     Dim x, y, z As Double
+                                                     PlaneUtilities.GetXYZLocal(geometry.PointAlong(geometry.Length * i / 32), matrix, x, y, z)
+                                                     Return ComGeometryUtilities.GetComPoint(x, y, z)
+                                                  End Function)
+                                               Return localPoints.ToArray()
+                                            End Function))
+   End Function
+
+   Private Shared Function CombineBoxes(boxes As IEnumerable(Of IComPoint())) As IComPoint()
+      Dim corners = boxes.Where(Function(box) box IsNot Nothing AndAlso box(0) IsNot Nothing AndAlso box(1) IsNot Nothing).SelectMany(Function(box) box).ToList()
+      If corners.Count = 0 Then Return New IComPoint(1) {}
+      Return {ComGeometryUtilities.GetComPoint(corners.Min(Function(p) p.X), corners.Min(Function(p) p.Y), corners.Min(Function(p) p.Z)),
+              ComGeometryUtilities.GetComPoint(corners.Max(Function(p) p.X), corners.Max(Function(p) p.Y), corners.Max(Function(p) p.Z))}
+   End Function
+
+   ''' <summary>
    ''' Delegate for solid entity box method.
    ''' </summary>
    ''' <param name="matrix">The work plane.</param>
@@ -1891,14 +1924,14 @@ Partial Public Class SolidEntityUtilities
             Return returnGraphicObject IsNot Nothing
          Catch ex As Exception
             ' Does not work for all edge geometry (ellipses and B-splines, at least as of v6.0).
-            Dim warning As String = If(ResourcesUtilities.GetString(My.Resources.ResourceManager, "SolidEntityUtilities_EdgeTypeNotSupported", My.Resources.Culture), EdgeTypeNotSupported)
+            Dim warning As String = If(ResourcesExtensions.TryGetString(My.Resources.ResourceManager, "SolidEntityUtilities_EdgeTypeNotSupported", My.Resources.Culture), EdgeTypeNotSupported)
             ' The warning text comes from the resources when present, otherwise from
             ' EdgeTypeNotSupported. The method then returns False.
             OutputWindowUtilities.WriteTrace(TraceLevel.Warning, StringUtilities.SafeFormat(warning, EdgeTypeNotSupported, edgeGeoItem.[Type].ToString()), Nothing)
          End Try
       Else
          ' We don't yet know ALL possible edge types unless specifically handled above.
-         Dim warning As String = If(ResourcesUtilities.GetString(My.Resources.ResourceManager, "SolidEntityUtilities_EdgeTypeNotSupported", My.Resources.Culture), EdgeTypeNotSupported)
+         Dim warning As String = If(ResourcesExtensions.TryGetString(My.Resources.ResourceManager, "SolidEntityUtilities_EdgeTypeNotSupported", My.Resources.Culture), EdgeTypeNotSupported)
          ' The geometry is not a ComGeoBase, so TypeName reports the COM type name instead of a
          ' Type property.
          OutputWindowUtilities.WriteTrace(TraceLevel.Warning, StringUtilities.SafeFormat(warning, EdgeTypeNotSupported, TypeName(solidEdge.EdgeGeometry)), Nothing)

@@ -886,6 +886,17 @@ Partial Public Class TechPageUtilities
 	''' Only the CalculationType differs between these six wrappers. Each sets X, Y or Z on the
 	''' given item.
 	''' </summary>
+	''' <summary>
+	''' Sets how the digitized point gives the value (its X, Y or Z, or another calculation).
+	''' </summary>
+	Public Shared Sub SetDigitizePoint(realDigitize As TechParameterEnumRealDigitize, calculationStyle As TechParameterRealDigitize.CalculationType)
+		realDigitize.CalculationStyle = calculationStyle
+	End Sub
+
+	Public Shared Sub SetDigitizePoint(realDigitize As TechParameterRealDigitize, calculationStyle As TechParameterRealDigitize.CalculationType)
+		realDigitize.CalculationStyle = calculationStyle
+	End Sub
+
 	Public Shared Sub SetDigitizePointX(realDigitize As TechParameterEnumRealDigitize)
 		SetDigitizePoint(realDigitize, TechParameterRealDigitize.CalculationType.X)
 	End Sub

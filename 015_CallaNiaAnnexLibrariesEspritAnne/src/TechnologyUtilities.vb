@@ -764,7 +764,7 @@ Public Class TechnologyUtilities
 
         Try
             Dim newTechnology = CreateDefaultTechnology(technologyType, unit)
-            returnTechnology = newTechnology
+            returnTechnology = CType(CObj(newTechnology), T)
         Catch ex As Exception
         End Try
 

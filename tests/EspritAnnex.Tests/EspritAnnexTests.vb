@@ -1,0 +1,77 @@
+Imports CallaNia.AnnexLibraries.EspritAnnex
+Imports EspritProperties
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Rules of the annex that the add-in start does not reach: typed custom properties, the
+''' document the manager keeps, and layers removed with their objects.
+''' </summary>
+Public Class EspritAnnexTests
+
+    ' The manager keeps the first application for the whole process, as in the host.
+    Private Shared ReadOnly application As New Esprit.Application()
+
+    Shared Sub New()
+        EspritAnnexManager.GetEspritAnnexManager(application)
+    End Sub
+
+    <Fact>
+    Public Sub CustomPropertiesKeepOneValueOfOneTypeUnderEachName()
+        Dim properties As New CustomProperties()
+        Dim nested = CustomPropertyUtilities.AddCustomProperties(properties, "Set", False, True, Nothing, Nothing)
+        Assert.Same(nested, CustomPropertyUtilities.AddCustomProperties(properties, "Set", False, True, Nothing, Nothing))
+
+        CustomPropertyUtilities.AddCustomDouble(nested, "Radius", 2.5, True, True, Nothing, Nothing)
+        CustomPropertyUtilities.AddCustomDouble(nested, "Radius", 4.0, True, True, Nothing, Nothing)
+        Assert.Equal(4.0, CustomPropertyUtilities.GetCustomDoubleValue(nested, "Radius").Value)
+        Assert.Null(CustomPropertyUtilities.AddCustomString(nested, "Radius", "four", False, True, Nothing, Nothing))
+        Assert.False(CustomPropertyUtilities.HasCustomString(nested, "Radius"))
+        Assert.False(CustomPropertyUtilities.TrySetCustomBooleanValue(nested, "Radius", True))
+
+        Assert.True(CustomPropertyUtilities.RemoveCustomProperty(properties, "Set"))
+        Assert.False(CustomPropertyUtilities.HasCustomProperties(properties, "Set"))
+    End Sub
+
+    <Fact>
+    Public Sub TheManagerKeepsEachOpenDocumentOnceAndLetsItGoWhenItCloses()
+        Dim initialized As New List(Of String)
+        Dim handler As EspritManager.InitializeDocumentEventHandler = Sub(fileName) initialized.Add(fileName)
+        AddHandler EspritManager.InitializeDocument, handler
+        Try
+            Dim opened = application.OpenDocument("part.esp")
+            Assert.Same(opened, EspritManager.Document)
+            Assert.Same(opened.GraphicsCollection, EspritManager.GraphicsCollection)
+            Assert.Equal({"part.esp"}, initialized)
+
+            application.CloseDocument()
+            Assert.Null(EspritManager.GraphicsCollection)
+            Assert.Null(EspritManager.Document)
+
+            application.NewDocument("template.esp")
+            Assert.Equal({"part.esp", "template.esp"}, initialized)
+        Finally
+            RemoveHandler EspritManager.InitializeDocument, handler
+            application.CloseDocument()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RemovingALayerRemovesItsObjectsAndActivatesAnother()
+        Dim document = application.OpenDocument("layers.esp")
+        Try
+            Dim kept = document.Points.Add(0, 0, 0)
+            Dim layer = LayerUtilities.GetLayer("Temporary", False, True)
+            Dim onLayer = document.Points.Add(1, 1, 1)
+            Assert.Same(layer, onLayer.Layer)
+
+            Assert.True(LayerUtilities.RemoveLayer("Temporary"))
+            Assert.Equal({kept}, document.Points.Cast(Of Esprit.Point)())
+            Assert.False(LayerUtilities.LayerExists("Temporary"))
+            Assert.Same(document.Layers.Item(1), document.ActiveLayer)
+        Finally
+            application.CloseDocument()
+        End Try
+    End Sub
+
+End Class
