@@ -48,6 +48,11 @@ Partial Public Class PlaneUtilities
         Return LocalZ(ComGeometryUtilities.GetComPoint(point.X, point.Y, point.Z), plane)
     End Function
 
+    ''' <summary>A host point may also be its COM point; either way its height is the same.</summary>
+    Public Shared Function LocalZ(point As Point, plane As Plane) As Double
+        Return LocalZ(CType(point, IPoint), plane)
+    End Function
+
     ''' <summary>The plane structure with an origin and U, V, W axes.</summary>
     Public Shared Function GetPlaneStructure(point As IComPoint, u As IComVector, v As IComVector, w As IComVector) As ESPPLANE
         Return New ESPPLANE With {.X = point.X, .Y = point.Y, .Z = point.Z,
