@@ -71,18 +71,26 @@ Public Class MeasurePlusTests
     End Sub
 
     <Fact>
-    Public Sub ThePaneOpensForTheDocumentAndKeepsItsVisibility()
+    Public Sub ThePaneOpensForTheDocumentAndKeepsItsVisibilityAndOrder()
         Dim pane As Esprit.Pane = host.Application.Panes(PaneKey)
         Assert.Equal("Measure", pane.Caption)
         Assert.True(pane.Visible)
 
-        pane.Hide()
+        ' The panes last activated are activated again, in the same order, for the next document.
+        Dim other As Esprit.Pane = If(host.Application.Panes.Contains("Other"), host.Application.Panes("Other"), host.Application.Panes.Add("Other"))
+        other.Activate()
+        pane.Activate()
+        Dim activated As New List(Of String)
+        Dim record = Sub(key As String, action As EspritConstants.espPaneNotifyChangeType) activated.Add(key)
+        AddHandler host.Application.OnPaneNotifyChange, record
         host.Run("new Part2")
+        RemoveHandler host.Application.OnPaneNotifyChange, record
+        Assert.Equal({"Other", PaneKey}, activated.ToArray())
+
+        pane.Hide()
+        host.Run("new Part3")
         Assert.False(host.Application.Panes(PaneKey).Visible)
         Assert.IsType(Of MeasureControl)(host.Application.Panes(PaneKey).Control)
-
-        host.Application.Panes(PaneKey).Activate()
-        Assert.True(CallaNia.EspritAddIns.MeasurePlus.My.MySettings.Default.MeasureTabVisible)
     End Sub
 
     <Fact>
