@@ -23,6 +23,7 @@ Public Class HostSession
         "Lines", "Curves", "FeatureChains", "Solids", "PartOperations", "Group", "SelectionSets", "CustomProperties"}
 
     Private ReadOnly output As TextWriter
+    Private ReadOnly mainWindow As Form
     Private lastCounts As New Dictionary(Of String, Integer)
     Private lastOutputLength As Integer
     Private lastEventCount As Integer
@@ -31,6 +32,13 @@ Public Class HostSession
         Me.output = output
         _Application = New Esprit.Application With {.MajorVersion = 2023, .MinorVersion = 1, .ReleaseNumber = 0,
                                                     .BuildNumber = 2320, .LicenseKey = "STAND-IN-0000"}
+        ' The host's main window, owner of the add-ins' dialogs; without a display there is none.
+        Try
+            mainWindow = New Form With {.Text = "Stand-in host", .ShowInTaskbar = False}
+            Application.HWND = mainWindow.Handle.ToInt32()
+        Catch noDisplay As Exception
+            output.WriteLine("no main window: " & noDisplay.GetBaseException().Message)
+        End Try
         WriteInstallKeys(Application)
     End Sub
 
@@ -91,9 +99,13 @@ Public Class HostSession
             Case "plane" : Items(args(0)) = document.Planes.Add(args(0))
             Case "box" : Items(args(0)) = document.Solids.Add(New EspritSolids.SolidBodyClass(ComPoint(args, 1), ComPoint(args, 4)))
             Case "select"
+                ' The pick goes to the group and, as the stand-in always has one, to the active
+                ' selection set.
                 document.Group.Clear()
+                document.ActiveSelectionSet.RemoveAll()
                 For Each name As String In args
                     document.Group.Add(Items(name))
+                    document.ActiveSelectionSet.Add(Items(name))
                 Next
             Case "click" : CType(Application.Ribbon, ESPRIT.NetApi.Ribbon.RibbonStandIn).ClickButton(args(0))
             Case "command" : Application.AddIn.RunCommand(CInt(args(0)), CInt(args(1)))
@@ -102,7 +114,7 @@ Public Class HostSession
                     Disconnect(addIn, ext_DisconnectMode.ext_dm_UserClosed)
                 Next
             Case "quit"
-                Application.Quit()
+                Application.Shutdown()
                 For Each addIn As IExtension In AddIns.ToList()
                     Disconnect(addIn, ext_DisconnectMode.ext_dm_HostShutdown)
                 Next
