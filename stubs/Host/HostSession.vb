@@ -24,6 +24,7 @@ Public Class HostSession
 
     Private ReadOnly output As TextWriter
     Private ReadOnly mainWindow As Form
+    Private ReadOnly addInFolders As New List(Of String)
     Private lastCounts As New Dictionary(Of String, Integer)
     Private lastOutputLength As Integer
     Private lastEventCount As Integer
@@ -40,6 +41,7 @@ Public Class HostSession
             output.WriteLine("no main window: " & noDisplay.GetBaseException().Message)
         End Try
         WriteInstallKeys(Application)
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveFromAddInFolders
     End Sub
 
     ''' <summary>
@@ -61,6 +63,7 @@ Public Class HostSession
     ''' start-up, then opens a document.
     ''' </summary>
     Public Sub Start(addInAssemblies As IEnumerable(Of Assembly))
+        addInFolders.AddRange(addInAssemblies.Select(Function(addInAssembly) Path.GetDirectoryName(addInAssembly.Location)))
         Dim catalog As New AggregateCatalog(addInAssemblies.Select(Function(addInAssembly) New AssemblyCatalog(addInAssembly)))
         Dim container As New CompositionContainer(catalog)
         For Each addIn As IExtension In container.GetExportedValues(Of IExtension)()
@@ -71,6 +74,18 @@ Public Class HostSession
         Report()
         Run("open " & Path.Combine(Path.GetTempPath(), "StandInPart.esp"))
     End Sub
+
+    ''' <summary>
+    ''' What an add-in loads by name is also looked for beside the add-ins, as the host looks in
+    ''' its own folders.
+    ''' </summary>
+    Private Function ResolveFromAddInFolders(sender As Object, args As ResolveEventArgs) As Assembly
+        For Each folder As String In addInFolders
+            Dim fileName As String = Path.Combine(folder, New AssemblyName(args.Name).Name & ".dll")
+            If File.Exists(fileName) Then Return Assembly.LoadFrom(fileName)
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>Runs one line of a script; blank lines and lines starting with # are skipped.</summary>
     Public Sub Run(line As String)
