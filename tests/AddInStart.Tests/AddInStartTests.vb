@@ -130,4 +130,23 @@ Partial Public Class AddInStartTests
         Assert.Equal(5.0, document.Arcs(2).Radius, 6)
     End Sub
 
+    <Fact>
+    Public Sub OnlyALanguageOfTheHostIsSavedAsThePreviousLanguage()
+        Dim addIn As RecordingAddIn = host.AddIns.OfType(Of FirstTestAddIn)().Single()
+        addIn.SavedLanguage = EspritConstants.espLanguage.espLanguageGermanGermany
+        addIn.SavedLanguage = 99
+        addIn.SavedLanguage = Nothing
+        Assert.Equal(CInt(EspritConstants.espLanguage.espLanguageGermanGermany), addIn.SavedLanguage)
+    End Sub
+
+    <Fact>
+    Public Sub ResolverDropsTheLastNamePartsUntilAnAssemblyFileIsFound()
+        Dim folder As String = Path.GetDirectoryName(GetType(Extensibility.IDTExtensibility2).Assembly.Location)
+        Dim found As Reflection.Assembly = Nothing
+        Dim pathName As String = Nothing
+        Assert.True(EspritAssemblyResolver.TryResolveReference("Extensibility.Interop.Other, Version=1.0.0.0", folder, found, pathName))
+        Assert.Equal(Path.Combine(folder, "Extensibility.dll"), pathName)
+        Assert.False(EspritAssemblyResolver.TryResolveReference("Missing.Assembly", folder, found))
+    End Sub
+
 End Class

@@ -55,6 +55,16 @@ Public MustInherit Class RecordingAddIn
         End Set
     End Property
 
+    ''' <summary>The base's saved host language, for the tests.</summary>
+    Public Property SavedLanguage As Integer?
+        Get
+            Return PreviousLanguage
+        End Get
+        Set(value As Integer?)
+            PreviousLanguage = value
+        End Set
+    End Property
+
     ''' <summary>What the add-in got, kept for the tests and written to the host's output window.</summary>
     Protected Sub Record(text As String)
         Events.Add(Name & ": " & text)
