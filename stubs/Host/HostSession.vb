@@ -71,6 +71,9 @@ Public Class HostSession
             output.WriteLine("loaded " & addIn.GetType().FullName & " (" & addIn.Publisher & ")")
             DirectCast(addIn, IDTExtensibility2).OnConnection(Application, ext_ConnectMode.ext_cm_Startup, addIn, Nothing)
         Next
+        For Each addIn As IExtension In AddIns
+            DirectCast(addIn, IDTExtensibility2).OnStartupComplete(Nothing)
+        Next
         Report()
         Run("open " & Path.Combine(Path.GetTempPath(), "StandInPart.esp"))
     End Sub
@@ -129,6 +132,9 @@ Public Class HostSession
                     Disconnect(addIn, ext_DisconnectMode.ext_dm_UserClosed)
                 Next
             Case "quit"
+                For Each addIn As IExtension In AddIns
+                    DirectCast(addIn, IDTExtensibility2).OnBeginShutdown(Nothing)
+                Next
                 Application.Shutdown()
                 For Each addIn As IExtension In AddIns.ToList()
                     Disconnect(addIn, ext_DisconnectMode.ext_dm_HostShutdown)
