@@ -1,6 +1,6 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): the .NET extension
 ' contract that the host finds its add-ins by (MEF Export(GetType(IExtension))), and the COM
-' geometry types that its segments, arcs and lines also are.
+' geometry types that its points, segments, arcs and lines also are.
 
 Namespace ESPRIT.NetApi.Extensions
 
@@ -26,6 +26,72 @@ Namespace Esprit
 
   Partial Public Class Line
     Implements Global.EspritGeometry.ComLine
+  End Class
+
+  ''' <summary>A point of the document is also a COM point: its answers are those of a COM copy.</summary>
+  Partial Public Class Point
+    Implements Global.EspritGeometry.ComPoint
+
+    Private Function AsComPoint() As Global.EspritGeometry.ComPoint
+      Return New Global.EspritGeometry.ComPointClass(X, Y, Z)
+    End Function
+
+    Private Property ComX As Double Implements Global.EspritGeometryBase.IComPoint.X
+      Get
+        Return X
+      End Get
+      Set(value As Double)
+        X = value
+      End Set
+    End Property
+
+    Private Property ComY As Double Implements Global.EspritGeometryBase.IComPoint.Y
+      Get
+        Return Y
+      End Get
+      Set(value As Double)
+        Y = value
+      End Set
+    End Property
+
+    Private Property ComZ As Double Implements Global.EspritGeometryBase.IComPoint.Z
+      Get
+        Return Z
+      End Get
+      Set(value As Double)
+        Z = value
+      End Set
+    End Property
+
+    Private ReadOnly Property ComType As Global.EspritGeometryBase.geoElementType Implements Global.EspritGeometryBase.ComGeoBase.Type
+      Get
+        Return Global.EspritGeometryBase.geoElementType.geoPoint
+      End Get
+    End Property
+
+    Private Function ComClone() As Global.EspritGeometryBase.ComGeoBase Implements Global.EspritGeometryBase.ComGeoBase.Clone
+      Return AsComPoint()
+    End Function
+
+    Private Sub ComGetXyz(ByRef x As Double, ByRef y As Double, ByRef z As Double) Implements Global.EspritGeometryBase.IComPoint.GetXyz
+      x = Me.X : y = Me.Y : z = Me.Z
+    End Sub
+
+    Private Sub ComSetXyz(x As Double, y As Double, z As Double) Implements Global.EspritGeometryBase.IComPoint.SetXyz
+      Me.X = x : Me.Y = y : Me.Z = z
+    End Sub
+
+    Private Function ComIsSame(point As Global.EspritGeometryBase.IComPoint) As Boolean Implements Global.EspritGeometryBase.IComPoint.IsSame
+      Return AsComPoint().IsSame(point)
+    End Function
+
+    Private Function ComIsSameTolerance(point As Global.EspritGeometryBase.IComPoint, tolerance As Double) As Boolean Implements Global.EspritGeometryBase.IComPoint.IsSameTolerance
+      Return AsComPoint().IsSameTolerance(point, tolerance)
+    End Function
+
+    Private Function ComLocalPoint(matrix As Global.EspritGeometryBase.IComMatrix) As Global.EspritGeometry.ComPoint Implements Global.EspritGeometryBase.IComPoint.LocalPoint
+      Return AsComPoint().LocalPoint(matrix)
+    End Function
   End Class
 
 End Namespace
