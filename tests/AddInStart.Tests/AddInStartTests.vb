@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Windows.Forms
 Imports CallaNia.AnnexLibraries
 Imports CallaNia.AnnexLibraries.EspritAnnex
 Imports CallaNia.AnnexLibraries.EspritExtensions
@@ -15,6 +14,10 @@ Imports CallaNia.StandInHost
 Partial Public Class AddInStartTests
     Implements IDisposable
 
+    ' The install keys that the host writes go to a registry of this run only (Mono's emulated
+    ' registry), where no other test's keys are.
+    Private Shared ReadOnly registryFolder As String = UseOwnRegistry()
+
     ' One host application for the whole run, as in the host's process; each test connects the
     ' add-ins anew and disconnects them at its end.
     Private Shared ReadOnly output As New StringWriter()
@@ -29,6 +32,13 @@ Partial Public Class AddInStartTests
     Public Sub Dispose() Implements IDisposable.Dispose
         host.Run("disconnect")
     End Sub
+
+    Private Shared Function UseOwnRegistry() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "AddInStart.Tests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", folder)
+        Return folder
+    End Function
 
     <Fact>
     Public Sub ConnectingReachesTheAnnexAndOnlyTheLastDisconnectClearsTheHost()
