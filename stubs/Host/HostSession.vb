@@ -117,13 +117,13 @@ Public Class HostSession
             Case "plane" : Items(args(0)) = document.Planes.Add(args(0))
             Case "box" : Items(args(0)) = document.Solids.Add(New EspritSolids.SolidBodyClass(ComPoint(args, 1), ComPoint(args, 4)))
             Case "select"
-                ' The pick goes to the group and, as the stand-in always has one, to the active
-                ' selection set.
+                ' The pick goes to the group, and to the active selection set where there is one.
+                Dim activeSelectionSet As Esprit.SelectionSet = document.ActiveSelectionSet
                 document.Group.Clear()
-                document.ActiveSelectionSet.RemoveAll()
+                activeSelectionSet?.RemoveAll()
                 For Each name As String In args
                     document.Group.Add(Items(name))
-                    document.ActiveSelectionSet.Add(Items(name))
+                    activeSelectionSet?.Add(Items(name))
                 Next
             Case "click" : CType(Application.Ribbon, ESPRIT.NetApi.Ribbon.RibbonStandIn).ClickButton(args(0))
             Case "command" : Application.AddIn.RunCommand(CInt(args(0)), CInt(args(1)))
