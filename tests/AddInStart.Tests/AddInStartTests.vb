@@ -60,7 +60,7 @@ Partial Public Class AddInStartTests
     End Sub
 
     <Fact>
-    Public Sub HostShutdownClosesTheDocumentAndReleasesTheApplication()
+    Public Sub HostShutdownClosesTheDocumentAndComesToTheReleaseOfTheApplication()
         host.Run("quit")
         Assert.Contains("FirstTestAddIn: DocumentClosed True", RecordingAddIn.Events)
         Assert.Contains("SecondTestAddIn: EspritApplicationShutdown", RecordingAddIn.Events)
