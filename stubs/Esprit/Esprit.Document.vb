@@ -94,7 +94,7 @@ Namespace Esprit
 
     ''' <summary>A point that is not added to the document.</summary>
     Public Function GetPoint(x As Double, y As Double, z As Double) As Point
-      Return New Point(x, y, z) With {.Document = Me}
+      Return New DocumentPoint(x, y, z) With {.Document = Me}
     End Function
 
     Public Function GetSegment(startPoint As Point, endPoint As Point) As Segment
@@ -282,6 +282,8 @@ Namespace Esprit
           Return d.GetLine(d.GetPoint(l.Point.X, l.Point.Y, l.Point.Z), l.Vector.X, l.Vector.Y, l.Vector.Z)
         Case TypeOf entry Is Global.EspritGeometryBase.IComCurve
           Return New Curve() With {.ComCurve = entry}
+        Case TypeOf entry Is Global.EspritFeatures.ComFeature
+          Return FeatureChain.FromComFeature(CType(entry, Global.EspritFeatures.ComFeature), AddressOf ToGraphicObject, d)
       End Select
       Return Nothing
     End Function
@@ -355,7 +357,7 @@ Namespace Esprit
       MyBase.New(document)
     End Sub
     Public Function Add(x As Double, y As Double, z As Double) As Point
-      Return AddNew(New Point(x, y, z))
+      Return AddNew(New DocumentPoint(x, y, z))
     End Function
   End Class
 

@@ -739,3 +739,98 @@ Namespace EspritProperties
   End Class
 
 End Namespace
+
+Namespace Esprit
+
+  Partial Public Class FeatureChain
+    ''' <summary>
+    ''' The chain that a feature built in memory becomes when it is added to a document: its name,
+    ''' depth and draft, and its elements as the document's own objects, in order.
+    ''' </summary>
+    Friend Shared Function FromComFeature(comFeature As Global.EspritFeatures.ComFeature, toGraphicObject As Func(Of Object, GraphicObject), document As Document) As FeatureChain
+      Dim chain As New FeatureChain() With {.Name = comFeature.Name, .Plane = document.ActivePlane}
+      Dim chainFeature = TryCast(comFeature, Global.EspritFeatures.IComChainFeature)
+      If chainFeature IsNot Nothing Then
+        chain.Depth = chainFeature.Depth
+        chain.DraftAngle = chainFeature.DraftAngle
+      End If
+      For Each element In comFeature
+        Dim featureElement = TryCast(element, Global.EspritFeatures.ComFeatureElement)
+        chain.Add(toGraphicObject(If(featureElement Is Nothing, element, featureElement.ElementObject)))
+      Next
+      Return chain
+    End Function
+  End Class
+
+End Namespace
+
+Namespace Esprit
+
+  ''' <summary>
+  ''' A point of a document, which also answers as COM point geometry, as the host's points do
+  ''' when they are asked for it (the type Point itself does not, so that overloads taking either
+  ''' stay apart).
+  ''' </summary>
+  Public Class DocumentPoint
+    Inherits Point
+    Implements ComPoint
+
+    Public Sub New(x As Double, y As Double, z As Double)
+      MyBase.New(x, y, z)
+    End Sub
+
+    Private Property IComPoint_X As Double Implements IComPoint.X
+      Get
+        Return X
+      End Get
+      Set(value As Double)
+        X = value
+      End Set
+    End Property
+    Private Property IComPoint_Y As Double Implements IComPoint.Y
+      Get
+        Return Y
+      End Get
+      Set(value As Double)
+        Y = value
+      End Set
+    End Property
+    Private Property IComPoint_Z As Double Implements IComPoint.Z
+      Get
+        Return Z
+      End Get
+      Set(value As Double)
+        Z = value
+      End Set
+    End Property
+
+    Private Function ToComPoint() As ComPointClass
+      Return New ComPointClass(X, Y, Z)
+    End Function
+
+    Private ReadOnly Property ComGeoBase_Type As geoElementType Implements ComGeoBase.Type
+      Get
+        Return geoElementType.geoPoint
+      End Get
+    End Property
+    Private Function ComGeoBase_Clone() As ComGeoBase Implements ComGeoBase.Clone
+      Return ToComPoint()
+    End Function
+    Public Sub GetXyz(ByRef x As Double, ByRef y As Double, ByRef z As Double) Implements IComPoint.GetXyz
+      x = Me.X : y = Me.Y : z = Me.Z
+    End Sub
+    Public Sub SetXyz(x As Double, y As Double, z As Double) Implements IComPoint.SetXyz
+      Me.X = x : Me.Y = y : Me.Z = z
+    End Sub
+    Public Function IsSame(point As IComPoint) As Boolean Implements IComPoint.IsSame
+      Return ToComPoint().IsSame(point)
+    End Function
+    Public Function IsSameTolerance(point As IComPoint, tolerance As Double) As Boolean Implements IComPoint.IsSameTolerance
+      Return ToComPoint().IsSameTolerance(point, tolerance)
+    End Function
+    Public Function LocalPoint(matrix As IComMatrix) As ComPoint Implements IComPoint.LocalPoint
+      Return ToComPoint().LocalPoint(matrix)
+    End Function
+  End Class
+
+End Namespace
