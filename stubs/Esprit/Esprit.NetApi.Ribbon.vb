@@ -152,7 +152,7 @@ Namespace ESPRIT.NetApi.Ribbon
     End Function
   End Class
 
-  Public Class RibbonGroup
+  Partial Public Class RibbonGroup
     Implements IRibbonGroup
 
     Public Sub New(parent As IRibbonTab, key As String, caption As String)

@@ -12,7 +12,7 @@ Namespace Esprit
     Public Property MinPointz As Double
   End Class
 
-  Partial Public Class ESPPLANE
+  Partial Public Structure ESPPLANE
     Public Property Ux As Double
     Public Property Uy As Double
     Public Property Uz As Double
@@ -25,7 +25,7 @@ Namespace Esprit
     Public Property X As Double
     Public Property Y As Double
     Public Property Z As Double
-  End Class
+  End Structure
 
   Partial Public Interface IMachineAxis
     Property Line As Global.EspritGeometry.ComLine

@@ -26,6 +26,7 @@ Namespace EspritConstants
     espCoolantOff = 7
     espCoolantOn = 8
     espOnThroughSpindle = 9
+    espCoolantNone = 10
   End Enum
 
   Public Enum espCustomSettingType
@@ -610,6 +611,7 @@ Namespace EspritConstants
     espInsertByProfile = 2
     espLatheCustom = 3
     espLatheFullRadius = 4
+    espPath_Operation = 20
     espLatheGroove = 5
     espLatheLayDown = 6
     espLatheMiniBoring = 7

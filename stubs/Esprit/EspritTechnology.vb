@@ -31,7 +31,7 @@ Namespace EspritTechnology
   Partial Public Interface ITool
     Property Coolant As Object
     Property ToolID As String
-    Function ToolStyle() As Object
+    Property ToolStyle As Object
   End Interface
 
   Partial Public Class Parameter
