@@ -47,6 +47,43 @@ Public Class AddInManager
     Private Const helpFileName As String = "eMerge.chm"
     Private Const helpFileTopic As String = "Source\eMerge.htm#Licensing"
 
+    ''' <summary>
+    ''' The licence is read once from the host for the accessory bit. Every command is registered
+    ''' under this add-in's cookie, and the ribbon group is built after the settings are upgraded.
+    ''' </summary>
+    Public Sub New(espritApplication As Esprit.Application)
+        application = espritApplication
+        licensed = ApplicationUtilities.AccessoryLicensed(licenseBit)
+        addIn = application.AddIn
+        myCookie = addIn.GetCookie()
+        commandPrefix = My.Resources.AddInFriendlyName & "."
+        commands = New Dictionary(Of CommandId, Integer)
+        commandActive = New Dictionary(Of CommandId, Boolean)
+        For Each id As CommandId In [Enum].GetValues(GetType(CommandId))
+            commands.Add(id, addIn.AddCommand(myCookie, id, commandPrefix & id.ToString))
+            commandActive.Add(id, False)
+        Next
+        AddHandler addIn.OnCommand, AddressOf addIn_OnCommand
+        eMergeButton = New IRibbonButton(1) {}
+        UpgradeSettings()
+        RefreshRibbon()
+    End Sub
+
+    ''' <summary>
+    ''' Removes the command handler, the ribbon group and the commands (last, as the host asks),
+    ''' and disposes the manager dialog.
+    ''' </summary>
+    Public Sub Disconnect()
+        RemoveHandler addIn.OnCommand, AddressOf addIn_OnCommand
+        ribbon = Nothing
+        RibbonUtilities.RemoveGroup(eMergeGroup)
+        If eMergeManager IsNot Nothing Then
+            eMergeManager.Dispose()
+            eMergeManager = Nothing
+        End If
+        AddInUtilities.DeleteCommands(addIn, commands.Values)
+    End Sub
+
     Public Sub Reconnect()
         RefreshRibbon()
     End Sub

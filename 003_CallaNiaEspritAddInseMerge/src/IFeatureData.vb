@@ -63,7 +63,7 @@ Public MustInherit Class IFeatureDataBase(Of T As IFeature, TdataWrapper As {New
     End Sub
 
     <Browsable(False)>
-    Public ReadOnly Property Feature As IFeature
+    Public ReadOnly Property Feature As IFeature Implements IFeatureDataBase.Feature
         Get
             ' Falls back to _GraphicObject, which AssignFrom and CopyTo set. After
             ' deserialization, both stay Nothing until one of them runs.
@@ -79,18 +79,18 @@ Public MustInherit Class IFeatureDataBase(Of T As IFeature, TdataWrapper As {New
 
     <Browsable(False)>
     <DataMember>
-    Public Property GraphicObjectType As espGraphicObjectType
+    Public Property GraphicObjectType As espGraphicObjectType Implements IFeatureDataBase.GraphicObjectType
 
     <CategoryResource("Type", False)>
     <DisplayNameResource("FeatureType", False)>
-    Public ReadOnly Property GraphicObjectTypeDescription As String
+    Public ReadOnly Property GraphicObjectTypeDescription As String Implements IFeatureDataBase.GraphicObjectTypeDescription
 
     <DataMember>
     <CategoryResource("Machining", False)>
     <DisplayNameResource("Name", False)>
-    Public Property Name As String
+    Public Property Name As String Implements IFeatureDataBase.Name
 
-    Public Overrides Property Selected As Boolean
+    Public Overrides Property Selected As Boolean Implements IFeatureDataBase.Selected
         Get
             Return MyBase.Selected
         End Get
@@ -112,11 +112,11 @@ Public MustInherit Class IFeatureDataBase(Of T As IFeature, TdataWrapper As {New
     ''' </summary>
     <Browsable(False)>
     <DataMember(IsRequired:=False)>
-    Public Property Type As espFeatureType?
+    Public Property Type As espFeatureType? Implements IFeatureDataBase.Type
 
     <CategoryResource("Type", False)>
     <DisplayNameResource("SubType", False)>
-    Public ReadOnly Property TypeDescription As String
+    Public ReadOnly Property TypeDescription As String Implements IFeatureDataBase.TypeDescription
 End Class
 
 <DataContract(Namespace:="http://www.callania.com/xmlns")> _

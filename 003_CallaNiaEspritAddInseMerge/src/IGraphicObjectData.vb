@@ -106,7 +106,7 @@ Public MustInherit Class IGraphicObjectData(Of T As IGraphicObject, TdataWrapper
     <CategoryResource("Attributes", False)>
     <DisplayNameResource("Layer", False)>
     <[ReadOnly](True)>
-    Public Property LayerName As String
+    Public Property LayerName As String Implements IGraphicObjectData.LayerName
 
     <Browsable(False)>
     <DataMember>

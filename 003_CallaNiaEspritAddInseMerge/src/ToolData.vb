@@ -116,6 +116,15 @@ Public Class ToolData
       End Try
    End Sub
 
+   ''' <summary>
+   ''' Adds a tool of this style to the document's tools and copies this data onto it.
+   ''' </summary>
+   Public Function CopyToNew(document As Esprit.Document) As ITool
+      Dim tool As ITool = CType(document.Tools, EspritTools.Tools).Add(ToolStyle)
+      CopyTo(tool)
+      Return tool
+   End Function
+
    Private Sub GetCoolant(tool As ITool)
       If EnumDescriptions.TryGetCoolantTypeDescription(tool.Coolant, _CoolantDescription) Then
          Coolant = tool.Coolant

@@ -469,6 +469,9 @@ Public Class eMergeDetails
       .BringToFront()
       .ShowDialog(Me)
     End With
+    For Each column As DataGridViewColumn In activeDataGridView.Columns
+      UpdateColumn(column, activeDataGridView.ColumnCount - 1)
+    Next
     ' Runs after the modal chooser closes, so its edits are written to disk.
     SaveSettings() ' need to save column info
   End Sub
@@ -520,6 +523,12 @@ Public Class eMergeDetails
       For i As Integer = 0 To .ColumnCount - 1
         UpdateColumn(.Columns(i))
       Next
+      ' A saved layout of this grid is restored.
+      If AllColumnsInfo.TryGetValue(.Name, activeColumnsInfo) Then
+        For i As Integer = 0 To .ColumnCount - 1
+          UpdateColumn(.Columns(i), .ColumnCount - 1)
+        Next
+      End If
 
       displayIndex = 0
       ' Moves the frozen columns to the front in the order of frozenColumnNames. Missing names are

@@ -1,0 +1,273 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports CallaNia.AnnexLibraries.UtilityAnnex
+Imports CallaNia.EspritAddIns.eMerge
+Imports CallaNia.StandInHost
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The jobs of eMerge on a document that the stand-in host makes. The host's licence check
+''' refuses the add-in, so each job but the refusal starts where the command hands on: at the
+''' manager dialog the command opens, or at its Auto methods.
+''' </summary>
+Public Class eMergeTests
+    Implements IDisposable
+
+    Private Shared ReadOnly output As New StringWriter()
+    Private Shared ReadOnly host As New HostSession(output)
+    Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "eMerge.Tests", Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly document As Esprit.Document
+
+    Public Sub New()
+        host.Start({GetType(eMergeManager).Assembly})
+        document = MakeDocument()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        host.Run("disconnect")
+    End Sub
+
+    ''' <summary>
+    ''' Two layers, a work plane, a work coordinate, a feature chain in a feature set, a box solid,
+    ''' a tool and an operation on the chain.
+    ''' </summary>
+    Private Function MakeDocument() As Esprit.Document
+        For Each line As String In {"layer Sketch", "layer Holes", "plane Side", "box b1 0 0 0 10 10 5"}
+            host.Run(line)
+        Next
+        Dim doc As Esprit.Document = host.Application.Document
+        Dim side As Esprit.Plane = doc.Planes("Side")
+        side.IsWork = True
+        side.Z = 5
+        doc.ActivePlane = side
+        doc.WorkCoordinates.Add("Setup 1")
+        Dim chain As Esprit.FeatureChain = doc.FeatureChains.Add(doc.GetPoint(0, 0, 0))
+        chain.Name = "Contour"
+        chain.Layer = doc.Layers("Sketch")
+        Dim featureSet As Esprit.FeatureSet = doc.FeatureSets.Add()
+        featureSet.Name = "Set"
+        featureSet.Add(chain)
+        doc.Tools = New EspritTools.Tools()
+        Dim tool As EspritTechnology.Tool = CType(doc.Tools, EspritTools.Tools).Add(EspritConstants.espToolType.espMillEndMill)
+        tool.ToolID = "EM10"
+        doc.PartOperations.Add(New EspritTechnology.Technology(), chain).Name = "Rough"
+        Return doc
+    End Function
+
+    <Fact>
+    Public Sub ExportWritesTheChosenItemsWithWhatTheyNeed()
+        Dim packagePath As String = Path.Combine(folder, "Chosen.emp")
+        Using manager As New eMergeManager()
+            manager.SetDocument(document, Nothing)
+            RunDialog(Sub() manager.ShowDialog(),
+                      Sub() Find(Of Button)(manager, "CustomizeButton").PerformClick(),
+                      Sub()
+                          Dim details As Form = Newest()
+                          Dim features As DataGridView = Find(Of DataGridView)(details, "FeaturesGrid")
+                          Dim sketch As LayerData = Rows(Of LayerData)(details, "LayersGrid").Single(Function(l) l.Name = "Sketch")
+                          SelectRow(features, "Contour")
+                          ClickMenu(features, "CheckMenuItem")
+                          Assert.True(sketch.Selected)
+                          Assert.True(Rows(Of PlaneData)(details, "WorkPlanesGrid").Single().Selected)
+                          ClickMenu(features, "UncheckMenuItem")
+                          Assert.False(sketch.Selected)
+                          ClickMenu(features, "CheckAllMenuItem")
+                          Assert.True(Rows(Of IFeatureDataBase)(details, "FeaturesGrid").All(Function(f) f.Selected))
+                          Assert.True(sketch.Selected)
+                          details.Close()
+                      End Sub,
+                      Sub() Find(Of Button)(manager, "AcceptDialogButton").PerformClick(),
+                      Sub() SaveFileAs(packagePath),
+                      Sub() Answer("No"))
+            Assert.Equal(DialogResult.OK, manager.DialogResult)
+        End Using
+
+        Dim data As String = ReadMasterData(packagePath)
+        Assert.Contains("Contour", data)
+        Assert.Contains("Sketch", data)
+        Assert.DoesNotContain("Holes", data)
+    End Sub
+
+    <Fact>
+    Public Sub ImportMergesThePackageIntoANewDocument()
+        Dim packagePath As String = Path.Combine(folder, "All.emp")
+        Using manager As New eMergeManager()
+            manager.AutoExport(document, packagePath, Nothing)
+            host.Run("new")
+            Dim target As Esprit.Document = host.Application.Document
+            manager.SetDocument(target, packagePath)
+            Assert.True(manager.ImportPackageOpened)
+            RunDialog(Sub() manager.ShowDialog(),
+                      Sub()
+                          Find(Of CheckBox)(manager, "RebuildOperationsCheckBox").Checked = True
+                          Find(Of Button)(manager, "AcceptDialogButton").PerformClick()
+                      End Sub)
+            Assert.Equal(DialogResult.OK, manager.DialogResult)
+            Assert.Contains(target.Layers.Cast(Of Esprit.Layer), Function(l) l.Name = "Holes")
+            Assert.Contains(target.Planes.Cast(Of Esprit.Plane), Function(p) p.Name = "Side" AndAlso p.Z = 5)
+            Assert.Equal(1, target.Solids.Count)
+            Assert.Equal(1, target.FeatureSets.Count)
+            Assert.Contains(CType(target.Tools, EspritTools.Tools).Cast(Of EspritTechnology.Tool), Function(t) t.ToolID = "EM10")
+            Assert.Equal("Rough", target.PartOperations.Cast(Of Esprit.PartOperation).Single().Name)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyOrUnreadablePackageIsNotOpened()
+        Dim empty As String = Path.Combine(folder, "Empty.emp")
+        Dim unreadable As String = Path.Combine(folder, "Unreadable.emp")
+        File.WriteAllBytes(empty, {})
+        File.WriteAllText(unreadable, New String("x"c, 200))
+        Using manager As New eMergeManager()
+            manager.SetDocument(document, empty)
+            Assert.Null(manager.ImportPackageOpened)
+            manager.SetDocument(document, unreadable)
+            Assert.False(manager.ImportPackageOpened)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoExportAndAutoImportWithAndWithoutRebuild()
+        Dim packagePath As String = Path.Combine(folder, "Auto.emp")
+        Using manager As New eMergeManager()
+            Dim machineName As String = Nothing
+            manager.AutoExport(document, packagePath, machineName)
+            Assert.True(File.Exists(packagePath))
+            Assert.Equal(Environment.MachineName, machineName)
+
+            host.Run("new")
+            Assert.True(manager.AutoImport(host.Application.Document, packagePath, True))
+            Assert.Equal(1, host.Application.Document.PartOperations.Count)
+            host.Run("new")
+            Assert.True(manager.AutoImport(host.Application.Document, packagePath, False))
+            Assert.Equal(1, host.Application.Document.Solids.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ColumnChooserHidesAColumnAndTheLayoutIsRestored()
+        Dim configFolder As String = Nothing
+        EspritAddInUtilities.HasConfigFolder("CallaNia.EspritAddIns.eMerge", configFolder)
+        File.Delete(Path.Combine(configFolder, "ColumnsInfo.xml"))
+        Const column As String = "GraphicObjectTypeDescription"
+
+        For Each pass As Integer In {1, 2}
+            Using manager As New eMergeManager()
+                manager.SetDocument(document, Nothing)
+                Dim steps As New List(Of Action) From {Sub() Find(Of Button)(manager, "CustomizeButton").PerformClick()}
+                If pass = 1 Then
+                    steps.Add(Sub()
+                                  Assert.True(Find(Of DataGridView)(Newest(), "FeaturesGrid").Columns(column).Visible)
+                                  ClickMenu(Find(Of DataGridView)(Newest(), "FeaturesGrid"), "ColumnsMenuItem")
+                              End Sub)
+                    steps.Add(Sub()
+                                  Dim list As CheckedListBox = Find(Of CheckedListBox)(Newest(), "ColumnsList")
+                                  list.SetItemChecked(list.Items.Cast(Of ColumnInfo).ToList.FindIndex(Function(c) c.Name = column), False)
+                                  Newest().Close()
+                              End Sub)
+                End If
+                steps.Add(Sub()
+                              Assert.False(Find(Of DataGridView)(Newest(), "FeaturesGrid").Columns(column).Visible)
+                              Newest().Close()
+                          End Sub)
+                steps.Add(Sub() manager.Close())
+                RunDialog(Sub() manager.ShowDialog(), steps.ToArray())
+            End Using
+        Next
+        Assert.Contains(column, File.ReadAllText(Path.Combine(configFolder, "ColumnsInfo.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub UnlicensedRibbonButtonsShowTheNotLicensedMessage()
+        Dim caption As String = Nothing
+        Dim ribbon = CType(host.Application.Ribbon, ESPRIT.NetApi.Ribbon.RibbonStandIn)
+        RunDialog(Sub() ribbon.ClickButton("eMerge.Import"),
+                  Sub()
+                      caption = Newest().Text
+                      Newest().Close()
+                  End Sub)
+        Assert.Equal("Not licensed caption", caption)
+        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) TypeOf f Is eMergeManager)
+    End Sub
+
+#Region "Driving the dialogs"
+
+    ''' <summary>
+    ''' Opens a modal dialog and runs the steps one a timer tick, each inside the message loop of
+    ''' the dialogs then open; forms still open when the steps are done are closed.
+    ''' </summary>
+    Private Shared Sub RunDialog(open As Action, ParamArray steps As Action())
+        Dim pending As New Queue(Of Action)(steps)
+        Dim failure As Exception = Nothing
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    If pending.Count = 0 Then
+                        If Application.OpenForms.Count > 0 Then Newest().Close()
+                        Return
+                    End If
+                    Try
+                        pending.Dequeue()()
+                    Catch ex As Exception
+                        failure = If(failure, ex)
+                        pending.Clear()
+                    End Try
+                End Sub
+            timer.Start()
+            open()
+            While Application.OpenForms.Count > 0 OrElse pending.Count > 0
+                Application.DoEvents()
+            End While
+        End Using
+        If failure IsNot Nothing Then Throw New Exception("A dialog step failed.", failure)
+    End Sub
+
+    Private Shared Function Newest() As Form
+        Return Application.OpenForms.Cast(Of Form).Last()
+    End Function
+
+    Private Shared Function Find(Of T As Control)(parent As Control, name As String) As T
+        Return parent.Controls.Find(name, True).OfType(Of T).Single()
+    End Function
+
+    Private Shared Function Rows(Of T)(form As Form, gridName As String) As IEnumerable(Of T)
+        Return CType(Find(Of DataGridView)(form, gridName).DataSource, IEnumerable).Cast(Of T)()
+    End Function
+
+    Private Shared Sub SelectRow(grid As DataGridView, name As String)
+        grid.ClearSelection()
+        grid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, IFeatureDataBase).Name = name).Selected = True
+    End Sub
+
+    Private Shared Sub ClickMenu(grid As DataGridView, itemName As String)
+        grid.ContextMenuStrip.Items(itemName).PerformClick()
+    End Sub
+
+    ''' <summary>Answers the message box on top with the button of that text.</summary>
+    Private Shared Sub Answer(buttonText As String)
+        AllControls(Newest()).OfType(Of Button)().
+            First(Function(b) b.Text.Replace("&", "") = buttonText).PerformClick()
+    End Sub
+
+    ''' <summary>Types the file name into the save dialog on top and saves.</summary>
+    Private Shared Sub SaveFileAs(fileName As String)
+        Dim dialog As Form = Newest()
+        AllControls(dialog).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+        AllControls(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+    End Sub
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>The master data of a package (a ZIP here: CabArc's cabinet needs Windows paths).</summary>
+    Private Function ReadMasterData(packagePath As String) As String
+        Dim unpacked As String = Path.Combine(folder, Path.GetFileNameWithoutExtension(packagePath))
+        Assert.True(ZipUtilities.Unzip(packagePath, unpacked))
+        Return IO.File.ReadAllText(Path.Combine(unpacked, "eMergeData.xml"))
+    End Function
+
+#End Region
+
+End Class
