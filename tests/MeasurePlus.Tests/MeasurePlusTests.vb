@@ -260,7 +260,7 @@ Public Class MeasurePlusTests
         Assert.Equal(0, TotalDistance(), 4)
 
         Dim workCoordinate As New Esprit.WorkCoordinate()
-        workCoordinate.Plane.Z = 5
+        workCoordinate.Plane = New Esprit.ESPPLANE With {.Z = 5, .Ux = 1, .Vy = 1, .Wz = 1}
         document.GraphicsCollection.Add(workCoordinate)
         Pick(workCoordinate, 0, 0, 5)
         Assert.Equal(5, Coordinates(1).ZAbsolute)
@@ -324,8 +324,7 @@ Public Class MeasurePlusTests
         Pick(Item("p1"), 3, 4, 12)
 
         Dim workCoordinate As New Esprit.WorkCoordinate()
-        workCoordinate.Plane.X = 1
-        workCoordinate.Plane.Z = 2
+        workCoordinate.Plane = New Esprit.ESPPLANE With {.X = 1, .Z = 2, .Ux = 1, .Vy = 1, .Wz = 1}
         document.ActiveWorkCoordinate = workCoordinate
         Assert.Equal(2, Coordinates(0).XFromActiveWorkCoordinate)
         Assert.Equal(10, Coordinates(0).ZFromActiveWorkCoordinate)
