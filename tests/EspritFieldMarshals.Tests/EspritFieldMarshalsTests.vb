@@ -146,6 +146,35 @@ Public Class EspritFieldMarshalsTests
         Assert.Equal("Direction clockwise", FeatureShapes.ShapeFeatureDirectionDescriptions(ShapeFeatureDirection.CW))
     End Sub
 
+    <Fact>
+    Public Sub RulesTheJobsRestOn()
+        ' A D-hole's flat must cut its circle: an offset at or past the radius, or a radius at or
+        ' below the offset, is ignored.
+        Dim hole As New DHoleData() With {.Diameter = 10, .FlatOffset = 3}
+        hole.FlatOffset = 5
+        hole.Diameter = 6
+        Assert.Equal({10.0, 3.0}, {hole.Diameter, hole.FlatOffset})
+
+        ' A technology type has one owner: adding it to a second group moves it, removing it makes
+        ' it available again.
+        Dim scheme As New CustomSettingCaptionsScheme()
+        Dim first As New CustomSettingCaptionsGroup(scheme.AddGroup("First"), False)
+        Dim second As New CustomSettingCaptionsGroup(scheme.AddGroup("Second"), False)
+        scheme.Groups.Add(first.Name, first)
+        scheme.Groups.Add(second.Name, second)
+        Dim drill As New List(Of espTechnologyType) From {espTechnologyType.espMillCenterDrill}
+        scheme.AddTechnologyTypes(first, drill)
+        scheme.AddTechnologyTypes(second, drill)
+        Assert.Empty(first.TechnologyTypes)
+        Assert.Same(second, scheme.AssignedTechnologyTypes(espTechnologyType.espMillCenterDrill))
+        scheme.RemoveGroup(second)
+        Assert.Contains(espTechnologyType.espMillCenterDrill, scheme.AvailableTechnologyTypes)
+        Assert.False(scheme.AssignedTechnologyTypes.ContainsKey(espTechnologyType.espMillCenterDrill))
+
+        ' Text that is no description is read as a member name.
+        Assert.Equal(ShapeFeatureDirection.CW, TypeDescriptor.GetConverter(GetType(ShapeFeatureDirection)).ConvertFromString("CW"))
+    End Sub
+
 End Class
 
 ''' <summary>The OLE font that the host hands out for annotations: it keeps what is set.</summary>
