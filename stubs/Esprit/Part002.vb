@@ -194,8 +194,7 @@ Namespace Esprit
         Return ActiveWindow
       End Get
       Set(value As Window)
-        _items.Remove(value)
-        _items.Insert(0, value)
+        ActiveWindow = value
       End Set
     End Property
 
