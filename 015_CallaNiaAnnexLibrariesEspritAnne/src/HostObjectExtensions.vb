@@ -27,10 +27,9 @@ Public Module HostObjectExtensions
     End Function
 
     ''' <summary>
-    ''' The same for COM points: a caller that imports both this namespace and ComGeometryUtilities
-    ''' finds GetComVector here first.
+    ''' The same for COM points, called unqualified: a caller that imports both this namespace and
+    ''' ComGeometryUtilities finds GetComVector here first.
     ''' </summary>
-    <Extension()>
     Public Function GetComVector(fromPoint As IComPoint, toPoint As IComPoint, Optional makeUnitVector As Boolean = True) As ComVector
         Return ComGeometryUtilities.GetComVector(fromPoint, toPoint, makeUnitVector)
     End Function

@@ -25,8 +25,4 @@ Partial Public Class PlaneUtilities
         plane.SetOriginAndVectors(origin.X, origin.Y, origin.Z, u, v, w)
     End Sub
 
-    Public Shared Sub SetOriginAndVectors(plane As Plane, origin As IPoint, u As IComVector, v As IComVector, w As IComVector)
-        plane.SetOriginAndVectors(origin.X, origin.Y, origin.Z, u, v, w)
-    End Sub
-
 End Class

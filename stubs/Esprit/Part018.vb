@@ -551,12 +551,20 @@ Namespace Esprit
     Friend Sub RaiseModify(objects As Object())
       RaiseEvent OnModify(objects)
     End Sub
+
+    ''' <summary>Takes an object out without OnDelete: a delete of the group tells only the group's handlers.</summary>
+    Friend Sub RemoveDeleted(graphicObject As GraphicObject)
+      If Not _items.Remove(graphicObject) Then Return
+      For i = 0 To _items.Count - 1
+        CType(_items(i), GraphicObject).GraphicsCollectionIndex = i + 1
+      Next
+    End Sub
   End Class
 
   ''' <summary>
   ''' The group raises OnChanged after each change, OnRemove for what a removal takes out, and
-  ''' BeforeDelete/AfterDelete around a delete of its items (which leaves the graphics
-  ''' collection, raising OnDelete).
+  ''' BeforeDelete/AfterDelete around a delete of its items; a group delete raises no OnDelete of
+  ''' the graphics collection.
   ''' </summary>
   Partial Public Class Group
     Public Event OnChanged()
@@ -585,7 +593,7 @@ Namespace Esprit
       Dim deleted = _items.OfType(Of GraphicObject)().ToList()
       Clear()
       For Each deletedObject As GraphicObject In deleted
-        _document.GraphicsCollection.Remove(deletedObject)
+        _document.GraphicsCollection.RemoveDeleted(deletedObject)
       Next
       RaiseEvent AfterDelete()
     End Sub
@@ -1104,7 +1112,7 @@ Namespace EspritSolids
     ''' The point and its derivatives, derivative (i, j) at index j * (uDerivatives + 1) + i:
     ''' the point, U and V directions, and zero for higher derivatives of a plane.
     ''' </summary>
-    Public Function Evaluate(u As Double, v As Double, uDerivatives As Integer, vDerivatives As Integer) As Object Implements SolidSurface.Evaluate
+    Public Function Evaluate(u As Double, v As Double, uDerivatives As Integer, vDerivatives As Integer) As Array Implements SolidSurface.Evaluate
       Dim result As New List(Of ComPoint)
       For j As Integer = 0 To vDerivatives
         For i As Integer = 0 To uDerivatives

@@ -1,0 +1,137 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports CallaNia
+Imports CallaNia.EspritAddIns.SolidProperties
+Imports CallaNia.StandInHost
+Imports EspritSolids
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The jobs of the Solid Properties add-in, run as the host runs them: the stand-in host loads
+''' the add-in through MEF, connects it and opens a document with two box solids; the user's
+''' actions are group selections, tab changes, menu clicks and grid edits on the Solids pane.
+''' </summary>
+Public Class SolidPropertiesTests
+    Implements IDisposable
+
+    Private Shared ReadOnly output As New StringWriter()
+    Private Shared ReadOnly host As New HostSession(output)
+
+    Private ReadOnly form As New Form()
+    Private ReadOnly document As Esprit.Document
+    Private ReadOnly pane As SolidPropertiesControl
+    Private ReadOnly box1 As Esprit.Solid
+    Private ReadOnly box2 As Esprit.Solid
+
+    Public Sub New()
+        output.GetStringBuilder().Clear()
+        host.Start({GetType(Connect).Assembly})
+        document = host.Application.Document
+        box1 = document.Solids.Add(Box(0, 0, 0, 10, 20, 5))
+        box2 = document.Solids.Add(Box(30, 0, 0, 40, 10, 10))
+        pane = CType(host.Application.Panes("CallaNia.EspritAddIns.SolidProperties").Control, SolidPropertiesControl)
+        ' The host shows the pane in its own window; here a form stands for it.
+        form.Controls.Add(pane)
+        form.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        host.Run("disconnect")
+        form.Dispose()
+    End Sub
+
+    Private Shared Function Box(x1 As Double, y1 As Double, z1 As Double, x2 As Double, y2 As Double, z2 As Double) As SolidBody
+        Return New SolidBodyClass(New EspritGeometry.ComPointClass(x1, y1, z1), New EspritGeometry.ComPointClass(x2, y2, z2))
+    End Function
+
+    ''' <summary>A control or field of the pane, which the add-in keeps Friend or Private.</summary>
+    Private Function Member(Of T)(name As String) As T
+        Dim flags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim p = GetType(SolidPropertiesControl).GetProperty(name, flags)
+        If p IsNot Nothing Then Return CType(p.GetValue(pane), T)
+        Return CType(GetType(SolidPropertiesControl).GetField(name, flags).GetValue(pane), T)
+    End Function
+
+    Private Sub Click(menuItem As String)
+        Member(Of ToolStripMenuItem)(menuItem).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Sub SelectTab(name As String)
+        Dim tabs = Member(Of TabControl)("MainTabControl")
+        tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(page) page.Name = name)
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function AllItems(item As GridItem) As IEnumerable(Of GridItem)
+        Return item.GridItems.Cast(Of GridItem).SelectMany(Function(child) {child}.Concat(AllItems(child)))
+    End Function
+
+    Private Shared Function FaceOf(solid As Esprit.Solid, index As Integer) As SolidFace
+        Return solid.SolidBody.SolidFaces(index)
+    End Function
+
+    <Fact>
+    Public Sub SolidsPaneListsTheSolidsAndFollowsCreatedDeletedAndModifiedSolids()
+        Dim bodies = pane.SolidEntitiesData.SolidBodiesData
+        Assert.Equal(2, bodies.Items.Count)
+
+        document.Solids.Add(Box(0, 50, 0, 1, 51, 1))
+        Assert.Equal(3, bodies.Items.Count)
+
+        document.Group.Clear()
+        document.Group.Add(box2)
+        document.Group.Delete()
+        Assert.Equal(2, bodies.Items.Count)
+        Assert.DoesNotContain(box2.SolidBody.Tag, bodies.Tags)
+    End Sub
+
+    <Fact>
+    Public Sub ExploreShowsTheSelectedEntityAndVisualisesItsBoundingBox()
+        SelectTab("ExploreTabPage")
+        Dim grid = Member(Of PropertyGrid)("ExploreDetailsGrid")
+        Dim face = FaceOf(box1, 6)
+        document.Group.Clear()
+        document.Group.Add(face)
+        Dim faceData = Assert.IsType(Of SolidFaceData)(grid.SelectedObject)
+        Assert.Equal(face.Tag, faceData.Tag)
+
+        Dim edge As SolidEdge = face.SolidEdges()(1)
+        document.Group.Clear()
+        document.Group.Add(edge)
+        Assert.IsType(Of SolidEdgeData)(grid.SelectedObject)
+
+        document.Group.Clear()
+        document.Group.Add(box1)
+        Dim bodyData = Assert.IsType(Of SolidBodyData)(grid.SelectedObject)
+        ' Picking a corner of the bounding box draws its twelve edges and the corner.
+        Dim root = grid.SelectedGridItem
+        While root.Parent IsNot Nothing
+            root = root.Parent
+        End While
+        Dim boxItem = AllItems(root).First(Function(item) TypeOf item.Value Is BoundingBoxData)
+        boxItem.Expanded = True
+        AllItems(boxItem).First(Function(item) item.Label IsNot Nothing AndAlso TypeOf item.Value Is AnnexLibraries.EspritFieldMarshals.ComPointData).Select()
+        Application.DoEvents()
+        Assert.Equal(12, document.VisualAttributes.Cast(Of Esprit.VisualAttribute).Count(Function(item) TypeOf item.Object Is EspritGeometry.ComSegment))
+        ' The physical properties are worked out when asked for: a 10 x 20 x 5 box.
+        bodyData.PhysicalProperties.Expand()
+        Assert.Equal(1000, bodyData.PhysicalProperties.Volume)
+    End Sub
+
+    <Fact>
+    Public Sub BodyAndFaceColoursAreEditedInTheGrid()
+        Dim bodyData = pane.SolidEntitiesData.SolidBodiesData.Items.First(Function(item) item.Tag = box1.SolidBody.Tag)
+        bodyData.Color = Drawing.Color.Red
+        Assert.Equal(CUInt(Drawing.ColorTranslator.ToOle(Drawing.Color.Red)), box1.Color)
+
+        Dim face = FaceOf(box1, 1)
+        Dim faceData = pane.SolidEntitiesData.SolidFacesData.GetData(face)
+        faceData.General.Color = Drawing.Color.Blue
+        Assert.Equal(CUInt(Drawing.ColorTranslator.ToOle(Drawing.Color.Blue)), CType(face, SolidFace).Color)
+        Assert.True(box1.FaceColors)
+    End Sub
+End Class
