@@ -603,6 +603,7 @@ Namespace EspritConstants
     espLEADOUT = 17
     espTP_LINE5X = 18
     espTP_LINELMCODE5X = 19
+    espPath_Operation = 20
   End Enum
 
   Public Enum espToolType
@@ -611,7 +612,6 @@ Namespace EspritConstants
     espInsertByProfile = 2
     espLatheCustom = 3
     espLatheFullRadius = 4
-    espPath_Operation = 20
     espLatheGroove = 5
     espLatheLayDown = 6
     espLatheMiniBoring = 7
