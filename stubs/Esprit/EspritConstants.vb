@@ -6,6 +6,8 @@ Namespace EspritConstants
   Public Enum espAlignPlaneMode
     espAlignFromPlane = 0
     espAlignPlaneToFeatureSet = 1
+    espAlignPlaneModeIntoExistingSystem = 2
+    espAlignPlaneModeIntoNewSystem = 3
   End Enum
 
   Public Enum espClockDirection
@@ -49,6 +51,11 @@ Namespace EspritConstants
     espExtremityStart = 0
     espExtremityMiddle = 1
     espExtremityEnd = 2
+    espExtremityA = 0
+    espBegin = 0
+    espEnd = 2
+    espExtremityFirst = 0
+    espExtremityLast = 2
   End Enum
 
   Public Enum espFeatureType
@@ -66,6 +73,13 @@ Namespace EspritConstants
     espAdditive = 11
     espFreeForm = 12
     espWall = 13
+    espFeatureFacing = 1
+    espFeatureExpose = 2
+    espChainFeatureSet = 14
+    espFeatureChain = 15
+    espMiscFeatureSet = 16
+    espNullFeature = 17
+    espPtopFeatureSet = 18
   End Enum
 
   Public Enum espFileLocationType
@@ -79,10 +93,25 @@ Namespace EspritConstants
     espFileLibrary = 2
     espTechnologyFile = 3
     espFileTechnology = 4
+    espFileTypeConfiguration = 5
+    espFixtures = 6
+    espGeneral = 7
+    espMachines = 8
+    espNCHolders = 9
+    espPost = 10
+    espTECH = 11
+    espTechDirectory = 12
+    espTechnology = 13
+    espTemplate = 14
+    espToolLibrary = 15
+    espToolPage = 16
+    espTools = 17
   End Enum
 
   Public Enum espGraphicObjectReturnType
     espGraphicObjectReturnTypeSelectionSet = 0
+    espFeatureChain = 1
+    espReturnFeature = 2
   End Enum
 
   Public Enum espGraphicObjectType
@@ -128,10 +157,14 @@ Namespace EspritConstants
     espPmiAnnotation = 37
     espPolyline = 38
     espTurningChainFeature = 39
+    espAnyGraphicObjectType = 40
+    espDrawingDimension = 41
+    espSpline = 42
   End Enum
 
   Public Enum espGuiReturnVal
     espGUI_OK = 0
+    espGuiOK = 0
   End Enum
 
   Public Enum espLanguage
@@ -191,6 +224,9 @@ Namespace EspritConstants
     espHidden = 7
     espPhantom = 8
     espSolid = 9
+    espLineDashed = 2
+    espLTContinuous = 10
+    espLineTypeNormal = 11
   End Enum
 
   Public Enum espLineWeight
@@ -205,6 +241,15 @@ Namespace EspritConstants
     espThick = 10
     espUltraThin = 11
     espVeryThin = 12
+    espLineWeightNormal = 1
+    espLineWeightDouble = 2
+    espLineWeightTriple = 3
+    espLineWeight6 = 6
+    espHeavyLine = 13
+    espMediumLine = 14
+    espThickest = 15
+    espThin3 = 16
+    espThin4 = 17
   End Enum
 
   Public Enum espMenuItemType
@@ -262,6 +307,8 @@ Namespace EspritConstants
     TechParType_INT = 15
     TechParType_REAL = 16
     TechParType_STRING = 17
+    espBoolean = 18
+    espDrillReturnPlane = 19
   End Enum
 
   Public Enum espTechnologyType
@@ -576,6 +623,12 @@ Namespace EspritConstants
     espMill5xSurfaceSwarf = 1300
     espMillPocketTrochoid = 1301
     espLatheMillPocketTrochoid = 1302
+    espLatheFinishContour = 1303
+    espLatheFinishGroove2 = 1304
+    espTechDrill = 1305
+    espTechMillAdvanced = 1306
+    espTechROBIA = 1307
+    espTechTaps = 1308
   End Enum
 
   Public Enum espToolMillShankType
@@ -604,6 +657,26 @@ Namespace EspritConstants
     espTP_LINE5X = 18
     espTP_LINELMCODE5X = 19
     espPath_Operation = 20
+    espCLCodeChange = 21
+    espGrooveEnd = 22
+    espGrooveStart = 23
+    espPosition = 24
+    espSweep = 25
+    espTPITraverse = 26
+    espTPITurnFastApproach = 27
+    espTPITurnFastDepart = 28
+    espToolPathCCWArc = 29
+    espToolPathCWArc = 30
+    espToolPathCanonicalSegment = 31
+    espToolPathFeedArc = 32
+    espToolPathItemTypeTechnology = 33
+    espToolPathNC = 34
+    espToolPathThreadEndPoint = 35
+    espToolPathThreadSegment = 36
+    espToolPathThreadStartPoint = 37
+    espToolPathToolSwitch = 38
+    espToolPath_Project = 39
+    espToolPath_ProjectCircArc = 40
   End Enum
 
   Public Enum espToolType
@@ -640,12 +713,17 @@ Namespace EspritConstants
     espAdditiveCustom = 30
     espMillCircleSegment = 31
     espMillProbe = 32
+    espAdditiveToolTotalCustom = 33
   End Enum
 
   Public Enum espUnitType
     espInch = 0
     espMetric = 1
     espENGLISH = espInch
+    espINCHES = 0
+    espUnitTypeInch = 0
+    espUnitTypeMetric = 1
+    espUnitTypeMillimeter = 1
   End Enum
 
 End Namespace

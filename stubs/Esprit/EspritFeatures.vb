@@ -55,6 +55,7 @@ Namespace EspritFeatures
   Public Enum geoFeatureType
     geoChain = 0
     geoDraftConic = 1
+    espFeatureChainSegment = 2
   End Enum
 
   Partial Public Interface IComChainFeature

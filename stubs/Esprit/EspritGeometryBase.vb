@@ -24,12 +24,18 @@ Namespace EspritGeometryBase
     geoPolyline = 16
     geoConic = 17
     geoUnknown = 0
+    geoArcType = 18
+    geoSegmentType = 19
   End Enum
 
   Public Enum geoExtremityType
     geoStart = 0
     geoMiddle = 1
     geoEnd = 2
+    geoEndPoint = 2
+    geoExtremityEnd = 2
+    geoExtremityStart = 0
+    geoStartPoint = 0
   End Enum
 
   Public Enum geoSnapType
@@ -38,6 +44,12 @@ Namespace EspritGeometryBase
     geoSnapEnd = 2
     geoSnapToStart = 3
     geoSnapToEnd = 4
+    geoSnapCenter = 5
+    geoSnapEndPoint = 2
+    geoSnapMid = 1
+    geoSnapStartPoint = 0
+    snapLeft = 9
+    snapRight = 10
   End Enum
 
   ''' <summary>All COM geometry: its element type and a copy of itself.</summary>

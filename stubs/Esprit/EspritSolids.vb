@@ -33,6 +33,10 @@ Namespace EspritSolids
     espSolidEdge = 2005
     espSolidVertex = 2010
     esoSolidLoop = 2004
+    igSolidEdge = 2011
+    igSolidFace = 2012
+    igSolidLoop = 2013
+    igSolidVertex = 2014
   End Enum
 
   Public Enum SolidSurfaceType
@@ -81,6 +85,7 @@ Namespace EspritSolids
     swsSweptSurface = 10
     geoSurfaceUnknown = 11
     swsUnknownSurface = 11
+    escSolidSurfaceCylindrical = 12
   End Enum
 
   Partial Public Interface ISolidEntity
@@ -205,7 +210,7 @@ Namespace EspritSolids
     ReadOnly Property SurfaceType As SolidSurfaceType
     Function PointAlong(u As Double, v As Double) As ComPoint
     Function NormalAlong(u As Double, v As Double) As ComVector
-    Function Evaluate(u As Double, v As Double, uDerivatives As Integer, vDerivatives As Integer) As Object
+    Function Evaluate(u As Double, v As Double, uDerivatives As Integer, vDerivatives As Integer) As Array
   End Interface
 
   ''' <summary>A list of solid entities (a stand-in helper).</summary>

@@ -187,8 +187,15 @@ Namespace EspritTechnology
     Public Function OpenProcess(Optional arg1 As Object = Nothing) As Object
       Return Nothing
     End Function
+    ''' <summary>
+    ''' The technologies of a text that SaveToString wrote (one, a CL record a line), with the feed
+    ''' parameter (CL code 613) every operation's technology has.
+    ''' </summary>
     Public Function OpenProcessFromString(Optional arg1 As Object = Nothing) As Object
-      Return Nothing
+      Dim technology As New Technology()
+      technology.OpenFromString(CStr(arg1))
+      technology.AddParameter(New Parameter() With {.Name = "Feed", .Caption = "Feed", .ClCode = 613, .Expression = ""})
+      Return New List(Of Technology) From {technology}
     End Function
     Public Function RegisterIcon(Optional arg1 As Object = Nothing, Optional arg2 As Object = Nothing, Optional arg3 As Object = Nothing, Optional arg4 As Object = Nothing) As Object
       Return Nothing

@@ -1031,14 +1031,18 @@ Namespace EspritTechnology
   Partial Public Class Technology
     ''' <summary>Fills this technology from the text SaveToString wrote.</summary>
     Public Sub OpenFromString(text As String)
-      Dim loaded As Object = New TechnologyUtilityClass().OpenProcessFromString(text)
-      Dim source As ITechnology = CType(CType(loaded, IEnumerable).Cast(Of Object)().First(), ITechnology)
-      source.CopyTo(Me)
+      ClRecords.Clear()
+      ClRecords.AddRange(text.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries))
     End Sub
   End Class
 
   Partial Public Class Tool
     Implements ITool
+
+    ''' <summary>A new tool holds its coolant parameter (CL code 7254), off.</summary>
+    Public Sub New()
+      AddParameter(New Parameter() With {.Name = "Coolant", .Caption = "Coolant", .ClCode = 7254, .Value = 0})
+    End Sub
     Public Property Coolant As Object Implements ITool.Coolant
     Private Property ITool_ToolID As String Implements ITool.ToolID
       Get

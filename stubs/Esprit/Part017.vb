@@ -406,6 +406,9 @@ Namespace EspritConstants
     espDigitizeSolidVertices = 11
     espDigitizeWorkCoordinates = 12
     espSolids = 13
+    espDIM = 14
+    espFACE = 15
+    espNotes = 16
   End Enum
 
 End Namespace

@@ -209,6 +209,7 @@ Namespace EspritConstants
 
   Public Enum espWireFrameElementType
     espWireFrameElementAll = 0
+    elmNone = 1
   End Enum
 
 End Namespace
@@ -664,17 +665,21 @@ Namespace Esprit
 
   ''' <summary>Feature recognition needs the host's kernel: the stand-in chains segments end to end.</summary>
   Partial Public Class FeatureRecognition
-    Friend Owner As Document
 
-    ''' <summary>One closed chain of the segments given, in their order.</summary>
-    Public Function CreateAutoChains1(segments As Object) As Object()
+    ''' <summary>One chain of the segments given, in their order, on the active plane of the segments' document.</summary>
+    Public Function CreateAutoChains1(segments As Object) As FeatureChain()
       Dim items = CType(segments, IEnumerable).Cast(Of Object)().ToList()
-      If Not items.Any() Then Return New Object() {}
+      If Not items.Any() Then Return New FeatureChain() {}
       Dim chain As New FeatureChain()
       For Each item In items
         chain.Add(item)
       Next
-      Return New Object() {chain}
+      Dim document = TryCast(items(0), GraphicObject)?.Document
+      If document IsNot Nothing Then
+        chain.Plane = document.ActivePlane
+        document.GraphicsCollection.Add(chain)
+      End If
+      Return {chain}
     End Function
 
     ''' <summary>Wall features need the host's kernel: none here.</summary>
@@ -689,6 +694,8 @@ Namespace EspritConstants
 
   Public Enum espCommands
     espCmdUndo = 57643
+    espEndOfCommand = 57644
+    espModificationFinished = 57645
   End Enum
 
 End Namespace
