@@ -314,7 +314,7 @@ Partial Public Class EspritApplicationManager
 
             With EspritApplication
                 ' Missing.Value leaves the optional COM argument omitted.
-                .New(System.Reflection.Missing.Value)
+                .[New](System.Reflection.Missing.Value)
 
                 ' 0 is DocumentSavedState.NotSaved, so this is True only when the document was
                 ' unsaved both before and after New.

@@ -45,11 +45,18 @@ Public Enum TextFileLineComparisonResult
    SingleLineChanged     ' One line in File1 is replaced by a modified line in File2.
    SectionChanged        ' One or more consecutive lines in File1 are replaced by one or more consecutive lines
    '     in the same block in File2.
+   ' The names the comparers record a matched line pair under:
+   Equal = LinesIdentical              ' The pair is exactly equal.
+   NotCompared = LinesIdentical        ' Counted with the identical lines.
+   Changed = CosmeticChange            ' Matched on the text compared, but the raw lines differ.
+   IgnoredBlankLine = SingleLineChanged ' A single pair between matches that is not blank on both sides.
+   ChangedNcWordOrder = 7              ' NC blocks matched without their feed and speed words, which differ
+   '     (NcCodeComparisonResult.BlockFeedSpeedChange).
 End Enum
 
 ''' <summary>
-''' The numbering also starts at 0, so SectionModified = 6 and BlockFeedSpeedChange = 7. Value 7 has
-''' no counterpart in TextFileLineComparisonResult.
+''' The numbering also starts at 0, so SectionModified = 6 and BlockFeedSpeedChange = 7. Value 7 is
+''' TextFileLineComparisonResult.ChangedNcWordOrder.
 ''' </summary>
 Public Enum NcCodeComparisonResult
    BlocksIdentical        ' No difference.

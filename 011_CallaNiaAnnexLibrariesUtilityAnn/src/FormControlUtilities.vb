@@ -53,10 +53,12 @@ Partial Public Module FormControlUtilities
     End Sub
 
     ''' <summary>
-    ''' The grid's column of that name, or Nothing.
+    ''' The grid's column of that name; a text column of that name is added when the grid has none
+    ''' (an unbound column beside the bound ones).
     ''' </summary>
     Public Function GetColumn(ByVal grid As DataGridView, ByVal columnName As String) As DataGridViewColumn
-        Return If(grid.Columns.Contains(columnName), grid.Columns(columnName), Nothing)
+        If Not grid.Columns.Contains(columnName) Then grid.Columns.Add(New DataGridViewTextBoxColumn With {.Name = columnName, .HeaderText = columnName})
+        Return grid.Columns(columnName)
     End Function
 
     ''' <summary>
