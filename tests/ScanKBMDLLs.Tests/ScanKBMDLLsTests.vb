@@ -94,9 +94,14 @@ Public Class ScanKBMDLLsTests
         Return Run(work, "mono", """" & Path.Combine(OutputFolder, "ScanKBMDLLs.exe") & """ silent")
     End Function
 
-    ' No argument: the program asks; AnsweringRunner answers under a virtual display.
+    ' No argument: the program asks; AnsweringRunner answers on the display the tests run under, or
+    ' under a virtual display of its own when there is none.
     Private Shared Function RunAnswering(work As String, answer As String) As (ExitCode As Integer, Errors As String)
-        Return Run(work, "xvfb-run", "-a mono """ & Path.Combine(OutputFolder, "CallaNia.Tests.ScanKBMDLLs.exe") & """", answer)
+        Dim runner = """" & Path.Combine(OutputFolder, "CallaNia.Tests.ScanKBMDLLs.exe") & """"
+        If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("DISPLAY")) Then
+            Return Run(work, "xvfb-run", "-a mono " & runner, answer)
+        End If
+        Return Run(work, "mono", runner, answer)
     End Function
 
     <Fact>
