@@ -41,14 +41,14 @@ Partial Friend Class CLFileManager
 
 		' An earlier backup may be read-only, so it is cleared first so the overwrite can replace
 		' it.
-		FileUtilities.ClearReadOnly(filePath:=backupFileName)
-		If Not FileUtilities.TryOverwriteFile(sourceFile:=_partFile.Path, destinationFile:=backupFileName) Then Return False
+		FileUtilities.ClearReadOnly(path:=backupFileName)
+		If Not FileUtilities.TryOverwriteFile(source:=_partFile.Path, destination:=backupFileName) Then Return False
 
 		'	Overwriting a hidden or read only file fails silently at Post Test Automation site.
-		FileUtilities.ClearReadOnly(filePath:=backupFileName)
+		FileUtilities.ClearReadOnly(path:=backupFileName)
 
-		Main.BackgroundWorker.ReportProgress(progressPercentage:=5,
-			userState:=StringUtilities.SafeFormat(format:=My.Resources.SuccessfullyCreatedBackupFile, defaultFormat:="Backup file created: {0}", arg0:=Main.GetRelativePath(filePath:=backupFileName)))
+		Main.BackgroundWorker.ReportProgress(percentProgress:=5,
+			userState:=StringUtilities.SafeFormat(customFormat:=My.Resources.SuccessfullyCreatedBackupFile, defaultFormat:="Backup file created: {0}", arg0:=Main.GetRelativePath(path:=backupFileName)))
 
 		' Cached CL data is backed up only when it was produced by the same build that last saved
 		' the part, so the backup folder holds matching files.
@@ -58,16 +58,16 @@ Partial Friend Class CLFileManager
 
 			' Back up previous CL file data
 			For Each clDataFileExtension As String In clDataFileExtensions
-				If Not FileUtilities.TryOverwriteFile(sourceFile:=clBasePath & clDataFileExtension,
-				destinationFile:=Path.Combine(backupCLPath, partName & clDataFileExtension), makeDestination:=True) Then
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=5,
-						userState:=StringUtilities.SafeFormat(format:=My.Resources.WarningUnableToBackUpPreviousCLFileData, defaultFormat:="Warning: unable to backup previous CL File data to: {0}", arg0:=Main.GetRelativePath(filePath:=backupCLPath)))
+				If Not FileUtilities.TryOverwriteFile(source:=clBasePath & clDataFileExtension,
+				destination:=Path.Combine(backupCLPath, partName & clDataFileExtension), getDirectoryIfNecessary:=True) Then
+					Main.BackgroundWorker.ReportProgress(percentProgress:=5,
+						userState:=StringUtilities.SafeFormat(customFormat:=My.Resources.WarningUnableToBackUpPreviousCLFileData, defaultFormat:="Warning: unable to backup previous CL File data to: {0}", arg0:=Main.GetRelativePath(path:=backupCLPath)))
 					' A failed CL data copy only warns and still reports a successful backup.
 					' Extensions after the failing one are not copied.
 					Return True
 				End If
 			Next
-			Main.BackgroundWorker.ReportProgress(progressPercentage:=5, userState:=My.Resources.PreviousCLFileDataSuccessfullyBackedUp)
+			Main.BackgroundWorker.ReportProgress(percentProgress:=5, userState:=My.Resources.PreviousCLFileDataSuccessfullyBackedUp)
 
 		End If
 
@@ -124,15 +124,15 @@ Partial Friend Class CLFileManager
 			' "a.b" and "a.b.0" count as different.
 			If Enumerable.SequenceEqual(GetVersionInfo(.BuildLastSaved), CurrentEspritVersion) Then
 
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-					userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.FileVersionIsCurrent,
-					defaultformat:="Build last saved = {0}; file version is current.", arg0:=.BuildLastSaved)})
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+					userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.FileVersionIsCurrent,
+					defaultFormat:="Build last saved = {0}; file version is current.", arg0:=.BuildLastSaved)})
 
 			Else
 
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-					userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.OlderFileVersionDetected,
-					defaultformat:="Build last saved = {0}; older file version detected.", arg0:=.BuildLastSaved)})
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+					userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.OlderFileVersionDetected,
+					defaultFormat:="Build last saved = {0}; older file version detected.", arg0:=.BuildLastSaved)})
 
 				' This is set before the early returns below, so an older build is still flagged
 				' when the CL file or its XML is missing.
@@ -148,7 +148,7 @@ Partial Friend Class CLFileManager
 			Dim cachedFileProperties As PartFileProperties = Nothing
 
 			' An unreadable properties XML also forces an update.
-			If Not SerializationUtilities.TryReadXml(Of PartFileProperties)(filePath:=filePropertiesPath, output:=cachedFileProperties) Then Return True
+			If Not SerializationUtilities.TryReadXml(Of PartFileProperties)(xmlFileName:=filePropertiesPath, returnObject:=cachedFileProperties) Then Return True
 
 			' This is set before the needsRebuild return so that CreateBackup still knows whether
 			' the cached CL data came from the same build as the part file being backed up.
@@ -159,16 +159,16 @@ Partial Friend Class CLFileManager
 			' A changed save date means the part was edited after its CL file was generated.
 			If .DateLastSaved <> cachedFileProperties.DateLastSaved Then
 
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-						userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.FileChanged,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.FileChanged,
 						defaultFormat:="Date last saved = {0}; file has changed since last tested.", arg0:= .DateLastSaved)})
 
 				Return True
 
 			End If
 
-			Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-				userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.FileNotChanged,
+			Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.FileNotChanged,
 				defaultFormat:="Date last saved = {0}; file has not changed since last tested.", arg0:= .DateLastSaved)})
 
 		End With
@@ -241,7 +241,7 @@ Partial Friend Class CLFileManager
 	End Function
 
 	Private Sub ReportException(areaPrefix As String, operation As PartOperation, ex As Exception)
-		Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+		Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 		userState:={_machineToolName, partName, areaPrefix & " threw exception on " & GetKeyAndName(operation) & ex.Message})
 	End Sub
 
@@ -250,7 +250,7 @@ Partial Friend Class CLFileManager
 	''' </summary>
 	Private Function CheckStockAutomationStatus() As Boolean
 
-		Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+		Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 			userState:={_machineToolName, partName, My.Resources.CheckingStockAutomationStatus})
 
 		Dim problemCount As Integer = 0
@@ -270,7 +270,7 @@ Partial Friend Class CLFileManager
 					Select Case stockAutomationState
 
 						Case espStockAutomationState.espStockAutomationStateWaiting, espStockAutomationState.espStockAutomationStateWaitingForMillTurn
-							Main.BackgroundWorker.ReportProgress(progressPercentage:=5,
+							Main.BackgroundWorker.ReportProgress(percentProgress:=5,
 								userState:=My.Resources.StockAutomationWaitingOn & vbCrLf & GetKeyAndName(operation))
 							activeDocument.FlushEvents()
 
@@ -291,11 +291,11 @@ Partial Friend Class CLFileManager
 		Next
 
 		If problemCount = 0 Then
-			Main.BackgroundWorker.ReportProgress(progressPercentage:=5, userState:=My.Resources.StockAutomationComplete)
+			Main.BackgroundWorker.ReportProgress(percentProgress:=5, userState:=My.Resources.StockAutomationComplete)
 			Return True
 		End If
 
-		Main.BackgroundWorker.ReportProgress(progressPercentage:=5, userState:=StringUtilities.SafeFormat(format:=My.Resources.StockAutomationIssuesReported, defaultFormat:="{0} operations report stock automation issues" & problemOperations, arg0:=problemCount))
+		Main.BackgroundWorker.ReportProgress(percentProgress:=5, userState:=StringUtilities.SafeFormat(customFormat:=My.Resources.StockAutomationIssuesReported, defaultFormat:="{0} operations report stock automation issues" & problemOperations, arg0:=problemCount))
 
 		Return False
 
@@ -317,7 +317,7 @@ Partial Friend Class CLFileManager
 
 		With _partFile
 
-			fileProperties = New EspritFileProperties(filePath:=.Path)
+			fileProperties = New EspritFileProperties(espritFilePath:=.Path)
 			partFilesFolder = Path.GetDirectoryName(path:= .Path)
 			partName = .FriendlyName
 
@@ -327,38 +327,38 @@ Partial Friend Class CLFileManager
 
 		If Not clFileUpdateNeeded Then
 			If Main.RebuildAlways Then
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, My.Resources.CLFileWillBeUpdatedForAlwaysRebuildEspritEdge})
 			ElseIf Main.ForceCLFileUpdate Then
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, My.Resources.CLFileWillBeUpdatedByForceEspritEdge})
 			ElseIf machineSetupCheckRequired OrElse processCleanupRequired OrElse toolsCleanupRequired Then
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, My.Resources.FileOpenRequiredForSelectedOutputEspritEdge})
 			Else
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, My.Resources.FilesAreUpToDateUsingExistingCL})
 				' Only this path leaves the document unopened and keeps the existing CL file.
 				Return TriState.UseDefault
 			End If
 		Else
-			Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+			Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 				userState:={_machineToolName, partName, My.Resources.CLFileNeedsUpdatingEspritEdge})
 		End If
 
 		' Only parts after the first do this. A failure only warns, and opening continues.
 		If Not _firstPart Then
 			If Not EspritApplicationManager.TrySetSaved(saved:=True) Then
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, My.Resources.WarningUnableToSetSavedFlag})
 			End If
 		End If
 
 		activeDocument = Nothing
 		If Main.EspritManager Is Nothing Then Main.EspritManager = EspritManager.GetEspritManager(EspritApplication:=EspritApplicationManager.EspritApplication)
-		If Not EspritApplicationManager.TryOpenDocument(filePath:=_partFile.Path, document:=activeDocument) Then
+		If Not EspritApplicationManager.TryOpenDocument(path:=_partFile.Path, returnDocument:=activeDocument) Then
 
-			Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+			Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 				userState:={_machineToolName, partName, My.Resources.ErrorUnableToOpenEspritEdge})
 			Return TriState.False
 
@@ -386,8 +386,8 @@ Partial Friend Class CLFileManager
 				' fails, the file is skipped before any operation is rebuilt.
 				If Main.ResaveRebuiltFiles AndAlso Main.BackupBeforeOverwrite Then
 					If Not CreateBackup() Then
-						Main.BackgroundWorker.ReportProgress(progressPercentage:=5,
-							userState:=StringUtilities.SafeFormat(format:=My.Resources.ErrorUnableToBackup, defaultFormat:="Error: skipping; unable to backup file to: {0}", arg0:=Main.GetRelativePath(filePath:=backupFileName)))
+						Main.BackgroundWorker.ReportProgress(percentProgress:=5,
+							userState:=StringUtilities.SafeFormat(customFormat:=My.Resources.ErrorUnableToBackup, defaultFormat:="Error: skipping; unable to backup file to: {0}", arg0:=Main.GetRelativePath(path:=backupFileName)))
 						' The file is marked saved so the skipped document has no pending changes.
 						.Saved = True
 						Return TriState.False
@@ -397,10 +397,10 @@ Partial Friend Class CLFileManager
 				Dim rebuildFailureCount As Integer = 0
 
 				If Main.RebuildAlways Then
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=8,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=8,
 						userState:={_machineToolName, partName, My.Resources.RebuildingOperations})
 				Else
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=8,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=8,
 						userState:={_machineToolName, partName, My.Resources.RebuildingOperationsOlderFile})
 				End If
 
@@ -420,20 +420,20 @@ Partial Friend Class CLFileManager
 				If rebuildFailureCount = 0 Then
 
 					If Main.RebuildAlways Then
-						Main.BackgroundWorker.ReportProgress(progressPercentage:=10,
+						Main.BackgroundWorker.ReportProgress(percentProgress:=10,
 							userState:={_machineToolName, partName, My.Resources.RebuiltAll})
 					Else
-						Main.BackgroundWorker.ReportProgress(progressPercentage:=10,
+						Main.BackgroundWorker.ReportProgress(percentProgress:=10,
 							userState:={_machineToolName, partName, My.Resources.RebuiltAllOlderFile})
 					End If
 
 				ElseIf Main.RebuildAlways Then
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=10,
-						userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.RebuildFinishedWithFailures,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=10,
+						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.RebuildFinishedWithFailures,
 						defaultFormat:="Rebuild finished ('Always Rebuild' option is turned on); {0} operations failed to rebuild.", arg0:=rebuildFailureCount)})
 				Else
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=10,
-						userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.RebuildOlderFileFinishedWithFailures,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=10,
+						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.RebuildOlderFileFinishedWithFailures,
 						defaultFormat:="Rebuild finished ('Rebuild Older File Versions Only' option is turned on); {0} operations failed to rebuild.", arg0:=rebuildFailureCount)})
 				End If
 
@@ -444,7 +444,7 @@ Partial Friend Class CLFileManager
 					' A cancelled links calculation stops the run before the file is resaved.
 					If LinksCalculationCancelled() Then Return TriState.False
 
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 						userState:={_machineToolName, partName, My.Resources.ResavingAfterRebuildEspritEdge})
 
 					' A save exception is only logged, so success is judged by whether
@@ -458,23 +458,23 @@ Partial Friend Class CLFileManager
 
 					Try
 						' Save would fail on a read-only part file.
-						FileUtilities.ClearReadOnly(filePath:= .DocumentProperties.Path)
+						FileUtilities.ClearReadOnly(path:= .DocumentProperties.Path)
 						.Save()
 					Catch ex As Exception
 						ExceptionLog.AddItem(_machineToolName, partName, My.Resources.WarningUnableToSaveAfterRebuild, ex)
 					End Try
 
 					If Convert.ToDateTime(.DocumentProperties.DateLastSaved) > lastSavedDate Then
-						Main.BackgroundWorker.ReportProgress(progressPercentage:=5, userState:=My.Resources.SuccessfullyResavedAfterRebuildEspritEdge)
+						Main.BackgroundWorker.ReportProgress(percentProgress:=5, userState:=My.Resources.SuccessfullyResavedAfterRebuildEspritEdge)
 					Else
-						Main.BackgroundWorker.ReportProgress(progressPercentage:=5, userState:=My.Resources.WarningUnableToSaveAfterRebuild)
+						Main.BackgroundWorker.ReportProgress(percentProgress:=5, userState:=My.Resources.WarningUnableToSaveAfterRebuild)
 					End If
 
 				End If
 
 			Else
 
-				If needsRebuild Then Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				If needsRebuild Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, My.Resources.WarningFileVersionOlderMayNeedRebuildEspritEdge})
 
 				For Each espritPart As Part In .Parts
@@ -503,25 +503,25 @@ Partial Friend Class CLFileManager
 			' file is requested, or when every file is being rebuilt.
 			If clFileUpdateNeeded OrElse Main.ForceCLFileUpdate OrElse processRequested OrElse Main.RebuildAlways Then
 
-				Dim outputName As String = PostOutputType.OutputTypeNames(index:=5), techUtility As EspritTechnology.TechnologyUtility = New EspritTechnology.TechnologyUtilityClass
+				Dim outputName As String = PostOutputType.OutputTypeNames(5), techUtility As EspritTechnology.TechnologyUtility = New EspritTechnology.TechnologyUtilityClass
 
 				' The list stays empty when every operation is suppressed, so no process file is
 				' written.
 				If operationOutputTechnologies.Any Then
 					Try
 						CreateFile(processFile, processList)
-						Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-							userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.ProcessFileSuccessfullySaved, defaultFormat:="Processes saved to: {0}", arg0:=processFile)})
-						If processRequested Then Main.BackgroundWorker.ReportProgress(progressPercentage:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputSuccessfullyCreated})
+						Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+							userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.ProcessFileSuccessfullySaved, defaultFormat:="Processes saved to: {0}", arg0:=processFile)})
+						If processRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputSuccessfullyCreated})
 					Catch ex As Exception
-						Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-							userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.WarningUnableToSaveProcessFile, defaultFormat:="Warning: unable to save process file: {0}", arg0:=processFile)})
-						If processRequested Then Main.BackgroundWorker.ReportProgress(progressPercentage:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
+						Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+							userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.WarningUnableToSaveProcessFile, defaultFormat:="Warning: unable to save process file: {0}", arg0:=processFile)})
+						If processRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
 					End Try
 				Else
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 						userState:={_machineToolName, partName, My.Resources.WarningNoUnsuppressedOperations})
-					If processRequested Then Main.BackgroundWorker.ReportProgress(progressPercentage:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
+					If processRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
 				End If
 
 				techUtility = Nothing
@@ -530,7 +530,7 @@ Partial Friend Class CLFileManager
 
 			If clFileUpdateNeeded OrElse Main.ForceCLFileUpdate OrElse toolsRequested Then
 
-				Dim outputName As String = PostOutputType.OutputTypeNames(index:=6)
+				Dim outputName As String = PostOutputType.OutputTypeNames(6)
 
 				With CType(.Tools, EspritTools.Tools)
 					' With no tools, nothing is saved and no test output result is reported, even
@@ -538,13 +538,13 @@ Partial Friend Class CLFileManager
 					If .Count > 0 Then
 						Try
 							.Save(toolsFile)
-							Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-								userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.ToolsSuccessfullySaved, defaultFormat:="Tools saved to: {0}", arg0:= toolsFile)})
-							If toolsRequested Then Main.BackgroundWorker.ReportProgress(progressPercentage:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputSuccessfullyCreated})
+							Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+								userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.ToolsSuccessfullySaved, defaultFormat:="Tools saved to: {0}", arg0:= toolsFile)})
+							If toolsRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputSuccessfullyCreated})
 						Catch ex As Exception
-							Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-								userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.WarningUnableToSaveToolsFile, defaultFormat:="Warning: unable to save tools file: {0}", arg0:=toolsFile)})
-							If toolsRequested Then Main.BackgroundWorker.ReportProgress(progressPercentage:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
+							Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+								userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.WarningUnableToSaveToolsFile, defaultFormat:="Warning: unable to save tools file: {0}", arg0:=toolsFile)})
+							If toolsRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
 						End Try
 					End If
 				End With
@@ -561,7 +561,7 @@ Partial Friend Class CLFileManager
 				Return TriState.False
 			End If
 
-			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 				userState:={_machineToolName, partName, "Trying to create CL File via CreateProgramNCOutput API call..."})
 
 			Try
@@ -569,9 +569,9 @@ Partial Friend Class CLFileManager
 				' caller.
 				programNCCode.CreateProgramNCOutput(Output:=Nothing, OutputType:=espNCCodeType.espNCCodeTypeActivePostFile, ShowPostMessages:=False)
 			Catch ex As COMException
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-					userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.ErrorUnableToCreateNCOutput, defaultFormat:="Error: Unable to create NC Output: {0}", arg0:=ex.Message)})
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+					userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.ErrorUnableToCreateNCOutput, defaultFormat:="Error: Unable to create NC Output: {0}", arg0:=ex.Message)})
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, My.Resources.CheckingPartOperationStates})
 				' This runs only after NC output fails, to list operations whose state explains
 				' the failure.
@@ -581,35 +581,35 @@ Partial Friend Class CLFileManager
 					For Each kvp As KeyValuePair(Of PartOperation, String) In problemOperations
 						operationsReportedProblems &= vbCrLf & String.Format("{0}: ({1}): {2}", kvp.Key.Key, kvp.Key.Name, kvp.Value)
 					Next
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=5,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=5,
 					userState:=operationsReportedProblems)
 				Else
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=5, userState:=My.Resources.NoOperationsReportedProblems)
+					Main.BackgroundWorker.ReportProgress(percentProgress:=5, userState:=My.Resources.NoOperationsReportedProblems)
 				End If
 				Return TriState.False
 			End Try
 
-			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 				userState:={_machineToolName, partName, "CreateProgramNCOutput exited without throwing exception."})
 
 
 			If Main.DebugMode Then
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, "CL File .Path = " & programNCCode.Path})
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, "CF File exists = " & CStr(File.Exists(path:=programNCCode.Path))})
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, "Trying to copy CL File to destination @ " & returnClFile})
 			End If
 
 			' When the CL file cannot be copied to the cache path, a temporary file is used and
 			' the XML properties are not written further down, so the cache still looks stale and
 			' the next run regenerates the CL file.
-			If Not FileUtilities.TryOverwriteFile(sourceFile:=programNCCode.Path, destinationFile:=returnClFile) Then
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-						userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.WarningUnableToOverwriteCLFile, defaultFormat:="Warning: using temporary CL File; unable to overwrite: {0}", arg0:=returnClFile)})
+			If Not FileUtilities.TryOverwriteFile(source:=programNCCode.Path, destination:=returnClFile) Then
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.WarningUnableToOverwriteCLFile, defaultFormat:="Warning: using temporary CL File; unable to overwrite: {0}", arg0:=returnClFile)})
 				returnClFile = Path.GetTempFileName()
-				FileUtilities.TryOverwriteFile(sourceFile:=programNCCode.Path, destinationFile:=returnClFile)
+				FileUtilities.TryOverwriteFile(source:=programNCCode.Path, destination:=returnClFile)
 				returnClFileDestinationFileExists = False
 			End If
 
@@ -617,41 +617,41 @@ Partial Friend Class CLFileManager
 
 			If returnClFileDestinationFileExists Then
 
-				If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, "Trying to update XML data @ " & filePropertiesPath})
 
 				Try
 					' These saved properties are what CLFileNeedsUpdate compares on the next run.
 					' They are written after any resave, so they carry the date of the rebuilt
 					' file.
-					SerializationUtilities.SerializeDataContract(obj:=New PartFileProperties(documentProperties:= .DocumentProperties), path:=filePropertiesPath)
+					SerializationUtilities.SerializeDataContract(obj:=New PartFileProperties(documentProperties:= .DocumentProperties), filePath:=filePropertiesPath)
 				Catch ex As Exception
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-						userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.WarningUnableToUpdateFileProperties, defaultFormat:="Warning: unable to update file properties: {0}", arg0:=filePropertiesPath)})
+					Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.WarningUnableToUpdateFileProperties, defaultFormat:="Warning: unable to update file properties: {0}", arg0:=filePropertiesPath)})
 				End Try
 
 			End If
 
-			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 				userState:={_machineToolName, partName, "Setting .Saved flag..."})
 
 			' This is set whether or not the rebuilt document was resaved.
 			.Saved = True
 
 			If Main.DebugMode Then
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, ".Saved = " & CStr(.Saved)})
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, "returnClFile = " & returnClFile})
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 					userState:={_machineToolName, partName, "returnClFile exists = " & CStr(File.Exists(returnClFile))})
 			End If
 
 			If File.Exists(returnClFile) Then
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-						userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.CLFileSuccessfullyUpdated, defaultFormat:="CL File successfully updated to {0}", arg0:=.DocumentProperties.BuildLastSaved)})
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.CLFileSuccessfullyUpdated, defaultFormat:="CL File successfully updated to {0}", arg0:=.DocumentProperties.BuildLastSaved)})
 			Else
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 						userState:={_machineToolName, partName, My.Resources.ErrorCLFileNotUpdated})
 				Return TriState.False
 			End If
@@ -675,20 +675,20 @@ Partial Friend Class CLFileManager
 					.Rebuild()
 				Catch ex As Exception
 					rebuildFailureCount += 1
-					Dim extendedMessage As String = StringUtilities.SafeFormat(format:=My.Resources.ErrorRebuildingOperation, defaultFormat:="Error rebuilding operation, operation.key = {0}; operation.name = {1}", arg0:=.Key, arg1:=.Name)
+					Dim extendedMessage As String = StringUtilities.SafeFormat(customFormat:=My.Resources.ErrorRebuildingOperation, defaultFormat:="Error rebuilding operation, operation.key = {0}; operation.name = {1}", arg0:=.Key, arg1:=.Name)
 					ExceptionLog.AddItem(_machineToolName, partName, extendedMessage, ex)
-					Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 						userState:={_machineToolName, partName, extendedMessage & "; " & ex.Message})
 					If Main.SkipFilesWithRebuildErrors Then
-						Main.BackgroundWorker.ReportProgress(progressPercentage:=10, userState:={_machineToolName, partName, My.Resources.SkippingFileDueToRebuildErrors})
-						If Not EspritApplicationManager.TrySetSaved(saved:=True) Then Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
+						Main.BackgroundWorker.ReportProgress(percentProgress:=10, userState:={_machineToolName, partName, My.Resources.SkippingFileDueToRebuildErrors})
+						If Not EspritApplicationManager.TrySetSaved(saved:=True) Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 								userState:={_machineToolName, partName, My.Resources.WarningUnableToSetSavedFlag})
 						Return False
 					End If
 				End Try
 			Else
-				Main.BackgroundWorker.ReportProgress(progressPercentage:=1,
-					userState:={_machineToolName, partName, StringUtilities.SafeFormat(format:=My.Resources.WarningOperationNotRebuildable, defaultFormat:="Warning: operation flagged as not rebuildable: operation.key = {0}; operation.name = {1}", arg0:=.Key, arg1:=.Name)})
+				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+					userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.WarningOperationNotRebuildable, defaultFormat:="Warning: operation flagged as not rebuildable: operation.key = {0}; operation.name = {1}", arg0:=.Key, arg1:=.Name)})
 			End If
 			Dim operationTechnology As EspritTechnology.Technology = CType(.Technology, EspritTechnology.Technology)
 			outputOperationTechnology.Add(operationTechnology)

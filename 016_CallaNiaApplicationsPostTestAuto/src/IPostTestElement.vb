@@ -4,4 +4,5 @@
 Public Interface IPostTestElement
     Inherits IEnabled
     Property Name As String
+    Property Path As String
 End Interface

@@ -23,7 +23,7 @@ Public Class MachineTool
     Public Property Enabled As Boolean Implements IPostTestElement.Enabled
 
     <Browsable(False)>
-    Public Property Path As String
+    Public Property Path As String Implements IPostTestElement.Path
 
     <Browsable(False)>
     Public ReadOnly Property BaselineOutputFolder As String
@@ -177,7 +177,7 @@ Public Class MachineTool
     Private _PostProcessors As SortedDictionary(Of String, PostProcessor)
 
     ' do not store this on disk, it is loaded from a different file.
-    Default Public ReadOnly Property WorkbookManager(Optional resetIfNecessary As Boolean = True) As ExcelWorkBookManager
+    Public ReadOnly Property WorkbookManager(Optional resetIfNecessary As Boolean = True) As ExcelWorkBookManager
         Get
             Dim workbookWasClosed As Boolean
             ' This should never fail, but in the past we have seen a race condition causing it to fail due to use count exceeding 1.
@@ -721,7 +721,7 @@ Public Class MachineTool
         ' output to Excel worksheet.
         Dim detailSheet As Excel.Worksheet = Nothing
         If WorkbookManager IsNot Nothing Then
-            If WorkbookManager.TryGetWorksheet(My.Resources.ResultDetailsWorksheetName, detailSheet, True, ExcelWorkBookManager.NewWorksheetPosition.First) Then
+            If WorkbookManager.TryGetWorksheet(My.Resources.ResultDetailsWorksheetName, detailSheet, True, ExcelWorkBookManager.NewWorksheetPosition.InsertAtBeginning) Then
                 ' make the tab white instead of no color (no color results in the incorrect format being used on tab color).
                 If Convert.ToInt32(detailSheet.Tab.Color) < 16777215 Then detailSheet.Tab.Color = 16777215
                 ' output the data to the worksheet.
@@ -830,7 +830,7 @@ Public Class MachineTool
     Private Function TryDisplayComparisonResults(results As ITextFileComparisonResults, partNameWithoutExtension As String, mainHeader As String, outputType As OutputFileType, Optional ByRef returnWorkSheetName As String = Nothing) As TryDisplayResults
         Dim differenceColumn As Excel.Worksheet = Nothing
         Dim subHeaders As String() = PostTestUtilities.DefaultSubHeaders(outputType, Main.DisplayLineNumbers, Main.IncludeColumnForComments, ConfigurationManager.IncrementalBaseline)
-        If WorkbookManager IsNot Nothing AndAlso WorkbookManager.TryGetWorksheet(partNameWithoutExtension, differenceColumn, True, ExcelWorkBookManager.NewWorksheetPosition.Last) Then
+        If WorkbookManager IsNot Nothing AndAlso WorkbookManager.TryGetWorksheet(partNameWithoutExtension, differenceColumn, True, ExcelWorkBookManager.NewWorksheetPosition.InsertAtEnd) Then
             returnWorkSheetName = differenceColumn.Name
             ' Each new comparison starts at the first free column of row 1, so several outputs
             ' on one sheet sit side by side.
@@ -1197,7 +1197,7 @@ Public Class MachineTool
 
     Private Function GetBaselineStandardNCFiles(part As PartFile) As List(Of String)
         Dim files As New List(Of String)
-        Dim standardFilePostfix As String = part.FriendlyName & PostProcessorUtilities.OutputFileNameEndings(OutputFileType.espNCCode)
+        Dim standardFilePostfix As String = part.FriendlyName & PostProcessorUtilities.OutputFileNameEndings(OutputFileType.espNCCodeStandard)
         For Each [post] As PostProcessor In PostProcessors.Values
             If [post].Enabled Then
                 ' This path uses _BaselineOutputFolder directly, not BaselineOutputFolder. The

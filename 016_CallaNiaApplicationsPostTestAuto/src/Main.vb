@@ -172,7 +172,7 @@ Friend Module Main
 		' With no parent folder set, browsing starts in the Data folder of the ESPRIT install
 		' path.
 		Dim initialDirectory As String = If(String.IsNullOrWhiteSpace(PostTestAutomationParent), Path.Combine(EspritRegistryUtilities.GetInstallPath, "Data"), PostTestAutomationParent)
-		If DirectoryUtilities.TryGetFolder(My.Resources.SelectParentFolder, initialDirectory, Nothing) Then
+		If DirectoryUtilities.TryGetFolder(My.Resources.SelectParentFolder, initialDirectory, False) Then
 			' Going through the property setter also saves the folder to user settings.
 			PostTestAutomationParent = initialDirectory
 			Return True

@@ -34,7 +34,7 @@ Public Class PartFile
 	''' <summary>
 	''' Path is not a DataMember, so it is Nothing after deserialization until assigned.
 	''' </summary>
-	Friend Property Path As String
+	Friend Property Path As String Implements IPostTestElement.Path
 
 	<DataMember(Order:=1), DisplayNameResource("Enabled", False)> _
 	Public Property Enabled As Boolean Implements IPostTestElement.Enabled

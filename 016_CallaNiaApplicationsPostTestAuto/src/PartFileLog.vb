@@ -51,7 +51,7 @@ Public Class PartFileLog
         Try
             Items.Add(New PartFileLogItem(previousMachineName, previousPartFileName, comment))
         Catch ex As Exception
-            My.Application.Log.WriteException(ex, TraceEventType.Warning, "AddItem", "comment", comment)
+            My.Application.Log.WriteException(ex, TraceEventType.Warning, "AddItem: comment = " & comment)
         End Try
     End Sub
 

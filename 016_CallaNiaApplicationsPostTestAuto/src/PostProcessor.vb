@@ -36,7 +36,7 @@ Public Class PostProcessor
 	End Property
 	Private _FriendlyName As String
 
-	Friend Property Path As String
+	Friend Property Path As String Implements IPostTestElement.Path
 		Set(value As String)
 			_Path = value
 			' Reads the file header each time Path is set. Because Path is not serialized,

@@ -4,6 +4,19 @@ Imports CallaNia.Applications.PostTestAutomation.My.Resources
 
 Friend Class PostTestUtilities
 
+    ''' <summary>
+    ''' The progress codes that StartUpForm.BackgroundWorker1_ProgressChanged tells apart.
+    ''' </summary>
+    Friend Enum ProgressReportingLevel
+        Result = 0              ' String(5): a row of the output files log.
+        Warning = 1             ' String(3): a row of the part file log.
+        PostProcessor = 3       ' String(3): a row of the post processor log.
+        CoreTask = 4            ' String: the comment of the last output file row.
+        CoreSubtask = 6         ' String: the comment of the last post processor row.
+        PartFile = 8            ' String(2): a part file starts.
+        PartFileCompleted = 10  ' String(2): a part file is done.
+    End Enum
+
 #Region "Fields"
     Private Shared _CLComparer As CLFileComparer
     Private Shared _NcComparer As NcFileComparer

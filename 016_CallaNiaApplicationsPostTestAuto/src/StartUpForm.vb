@@ -7,7 +7,7 @@ Imports CallaNia.AnnexLibraries.UtilityAnnex
 
 Public Class StartUpForm
 
-    Private Shared ReadOnly espritAssemblyResolver As New CallaNia.AnnexLibraries.EspritAssemblyResolver(AppDomain.CurrentDomain)
+    Private Shared ReadOnly espritAssemblyResolver As New Global.CallaNia.AnnexLibraries.EspritAssemblyResolver(AppDomain.CurrentDomain)
     ''' <summary>
     ''' Values are passed to RunWorkerAsync, returned through e.Result and used as indexes into
     ''' logDescriptions, so they must stay 0 to 3 in this order.
@@ -345,7 +345,7 @@ Public Class StartUpForm
         End If
         ' lastLoggedResultDetails ends up as the result details sheet of the last machine tool
         ' that has a workbook; it is activated when the run completes.
-        Dim workBookManager As ExcelWorkBookManager = .ExcelWorkBookManager(False)
+        Dim workBookManager As ExcelWorkBookManager = .WorkbookManager(False)
         If (workBookManager IsNot Nothing) Then
           isOutputResultsLogged = True
           Dim newResultDetailsWorksheet As Microsoft.Office.Interop.Excel.Worksheet = Nothing
@@ -689,7 +689,7 @@ Public Class StartUpForm
   Private Sub RefreshLists()
     ignoreItemCheckEvent = True
     With ConfigurationManager.ActiveTestConfiguration
-      Main.RefreshList(.MachineToolsBindable, MachineToolsList)
+      Main.RefreshList(Of MachineTool, BindingList(Of MachineTool))(.MachineToolsBindable, MachineToolsList)
     End With
     SetButtonsEnabled()
     SetMachineToolSelection()

@@ -1,0 +1,77 @@
+Imports System.Collections.Concurrent
+Imports System.Runtime.ExceptionServices
+Imports System.Threading
+Imports System.Windows.Forms
+Imports PTA = CallaNia.Applications.PostTestAutomation
+
+''' <summary>
+''' The program's main form, made as My.Application makes it (its default instance, which the log
+''' viewer's Esc reaches) and shown once for all the jobs: the program keeps its host and Excel
+''' managers for the life of the process. The form lives on a thread of its own that pumps its
+''' messages; each job runs there through <see cref="Run"/>.
+''' </summary>
+Public Class ProgramFixture
+    Implements IDisposable
+
+    Private ReadOnly work As New BlockingCollection(Of Action)
+    Private ReadOnly uiThread As Thread
+    Friend Form As PTA.StartUpForm
+    ''' <summary>The test configuration named once the form was shown.</summary>
+    Friend StartSelection As String
+
+    Public Sub New()
+        uiThread = New Thread(Sub()
+                                  Do
+                                      Dim nextAction As Action = Nothing
+                                      If work.TryTake(nextAction, 20) Then nextAction() Else Application.DoEvents()
+                                  Loop Until work.IsCompleted
+                              End Sub)
+        uiThread.SetApartmentState(ApartmentState.STA)
+        uiThread.Start()
+        Run(Sub()
+                TestConfiguration.Prepare()
+                Form = PTA.My.MyProject.Forms.StartUpForm
+                Form.Show()
+                TestConfiguration.Pump()
+                StartSelection = Form.TestConfigurationSelection.Text
+            End Sub)
+    End Sub
+
+    ''' <summary>Runs the action on the form's thread and waits for it; its failure is thrown here.</summary>
+    Friend Sub Run(action As Action)
+        Dim failure As ExceptionDispatchInfo = Nothing
+        Using done As New ManualResetEventSlim()
+            work.Add(Sub()
+                         Try
+                             action()
+                         Catch ex As Exception
+                             failure = ExceptionDispatchInfo.Capture(ex)
+                         Finally
+                             done.Set()
+                         End Try
+                     End Sub)
+            done.Wait()
+        End Using
+        failure?.Throw()
+    End Sub
+
+    ''' <summary>
+    ''' Closes the form as the user would; the settings and the Last User configuration are saved
+    ''' first. Two steps of closing fail under Mono and are let pass here: the COM-only
+    ''' Marshal.FinalReleaseComObject refuses the Excel stand-in (ArgumentException), and disposing
+    ''' the difference log's grid raises its selection handler on rows being removed
+    ''' (NullReferenceException).
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Run(Sub()
+                Try
+                    Form.Close()
+                Catch ex As Exception When TypeOf ex Is ArgumentException OrElse TypeOf ex Is NullReferenceException
+                End Try
+                TestConfiguration.Pump()
+            End Sub)
+        work.CompleteAdding()
+        uiThread.Join()
+    End Sub
+
+End Class
