@@ -181,6 +181,13 @@ Public Class PostTestAutomationTests
                     Assert.Equal("Bracket", sheet.Name)
                     Assert.Contains("F350", CStr(sheet.Cells.Find("F350").Value))
                     Assert.True(differenceLog.FileComparisonsGrid.RowCount >= 2)
+
+                    ' The workbooks manager lists the machine tool's comparison workbook (its menu item
+                    ' shows only with EnableZaldaNoGroupFunctions, which is off here).
+                    form.ShowWorkbooksManagerMenuItem.PerformClick()
+                    TestConfiguration.Pump()
+                    Dim workbooks As PTA.WorkbooksManager = Application.OpenForms.OfType(Of PTA.WorkbooksManager)().Single()
+                    Assert.Equal(1, workbooks.ComparisonReportList.Items.Count)
                     End Sub)
     End Sub
 

@@ -34,7 +34,7 @@ Friend Module TestConfiguration
         For Each standIn As String In Directory.GetFiles(Path.Combine(repository.FullName, "stubs", "tools", "gpc", "bin", "Prog"))
             File.Copy(standIn, Path.Combine(prog, Path.GetFileName(standIn)))
         Next
-        File.Copy(Path.Combine(prog, "gp.exe"), Path.Combine(prog, "esprit.exe"))
+        File.Copy(Path.Combine(prog, "gp.exe"), Path.Combine(prog, "esprit.exe"), True)
         Dim keyName As String = CStr(GetType(EspritRegistryUtilities).GetField("EspritKeyName", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing))
         Using key As RegistryKey = Registry.LocalMachine.CreateSubKey(keyName)
             key.SetValue("CurrentBuild", "20.0.1.0")
