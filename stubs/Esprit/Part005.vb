@@ -24,42 +24,36 @@ Namespace Esprit
       End Get
     End Property
 
-    ''' <summary>Opens a part document file; the document becomes the active one.</summary>
+    ''' <summary>Opens a part document file as the active document (the open events are raised) and reads it.</summary>
     Public Function Open(FileName As String, Optional Password As Object = Nothing) As Document
-      Dim opened As Document = Global.Esprit.Document.Load(Me, FileName)
-      Document = opened
+      If Not File.Exists(FileName) Then Throw New COMException("File not found: " & FileName)
+      Dim opened As Document = OpenDocument(IO.Path.GetFullPath(FileName))
+      opened.Read(FileName)
       Return opened
     End Function
 
     ''' <summary>A new empty document becomes the active one.</summary>
     Public Function [New](Optional Template As Object = Nothing) As Document
-      Document = Global.Esprit.Document.Create(Me, Nothing)
-      Return Document
+      Return NewDocument(If(TypeOf Template Is String, CStr(Template), ""))
     End Function
 
     Public Sub Quit()
-      Document = Nothing
+      CloseDocument()
     End Sub
-
-    ''' <summary>What a host message would report to an automating program.</summary>
-    Friend Function RaiseError(errorCode As Integer, description As String) As Boolean
-      Dim override As Boolean = False
-      RaiseEvent OnError(errorCode, description, override)
-      Return override
-    End Function
-
-    Friend Function RaiseMessageBox(description As String) As Boolean
-      Dim override As Boolean = False
-      RaiseEvent OnMessageBox(description, override)
-      Return override
-    End Function
   End Class
 
   Partial Public Class Document
-    Public Property Parts As New Parts
+    Public Property Parts As New Parts From {New Part}
     Public Property StockAutomation As New StockAutomation
-    Public Property NCCode As NCCode
-    Public Property Tools As Object
+    Public Property Tools As Object = New Global.EspritTools.Tools
+
+    Private ncCodeValue As NCCode
+    Public ReadOnly Property NCCode As NCCode
+      Get
+        If ncCodeValue Is Nothing Then ncCodeValue = New NCCode(Me)
+        Return ncCodeValue
+      End Get
+    End Property
 
     Private redrawSuspensions As Integer
 
@@ -107,20 +101,8 @@ Namespace Esprit
       End Try
     End Function
 
-    Friend Shared Function Create(application As Application, path As String) As Document
-      Dim created As New Document(application) With {.Tools = New Global.EspritTools.Tools}
-      created.DocumentProperties.Path = path
-      created.NCCode = New NCCode(created)
-      created.Parts.Add(New Part)
-      created.Windows.Owner = created
-      created.Windows.Add(New Window)
-      Return created
-    End Function
-
-    ''' <summary>Reads a part document file (see the top of this file).</summary>
-    Friend Shared Function Load(application As Application, path As String) As Document
-      If Not File.Exists(path) Then Throw New COMException("File not found: " & path)
-      Dim loaded As Document = Create(application, IO.Path.GetFullPath(path))
+    ''' <summary>Reads the properties, tools and operations of a part document file (see the top of this file).</summary>
+    Friend Sub Read(path As String)
       For Each line As String In File.ReadAllLines(path)
         Dim equals As Integer = line.IndexOf("="c)
         If equals < 0 Then Continue For
@@ -128,22 +110,20 @@ Namespace Esprit
         Dim fields() As String = value.Split("|"c)
         Select Case name
           Case "Tool"
-            DirectCast(loaded.Tools, Global.EspritTools.Tools).Add(New Global.EspritTechnology.Tool With {.ToolID = fields(0), .ToolName = fields(1)})
+            DirectCast(Tools, Global.EspritTools.Tools).Add(New Global.EspritTechnology.Tool With {.ToolID = fields(0), .ToolName = fields(1)})
           Case "Operation"
             Dim technology As New Global.EspritTechnology.Technology
             technology.ClRecords.AddRange(fields(2).Split(";"c))
-            loaded.PartOperations.Add(New PartOperation With {.Key = fields(0), .Name = fields(1), .Technology = technology,
-                                                               .Rebuildable = True, .Document = loaded})
+            PartOperations.Add(New PartOperation With {.Key = fields(0), .Name = fields(1), .Technology = technology, .Rebuildable = True, .Document = Me})
           Case "Notes"
-            loaded.DocumentProperties.Notes = value.Replace("\n", vbCrLf)
+            DocumentProperties.Notes = value.Replace("\n", vbCrLf)
           Case Else
             Dim [property] = GetType(DocumentProperties).GetProperty(name)
-            If [property] IsNot Nothing Then [property].SetValue(loaded.DocumentProperties, Convert.ChangeType(value, [property].PropertyType))
+            If [property] IsNot Nothing Then [property].SetValue(DocumentProperties, Convert.ChangeType(value, [property].PropertyType))
         End Select
       Next
-      loaded.Saved = True
-      Return loaded
-    End Function
+      Saved = True
+    End Sub
   End Class
 
   Partial Public Class DocumentProperties
@@ -157,15 +137,8 @@ Namespace Esprit
   End Class
 
   Partial Public Class Windows
-    Inherits HostCollection
-    Friend Owner As Document
-    Public Sub Add(window As Object)
-      _items.Add(window)
-    End Sub
-    ''' <summary>Closing the last window closes the document.</summary>
     Public Sub Remove(Index As Object)
       RemoveItem(Index)
-      If Count = 0 AndAlso Owner IsNot Nothing AndAlso Owner.Application IsNot Nothing AndAlso Owner.Application.Document Is Owner Then Owner.Application.Document = Nothing
     End Sub
   End Class
 
