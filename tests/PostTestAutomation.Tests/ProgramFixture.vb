@@ -72,6 +72,7 @@ Public Class ProgramFixture
             End Sub)
         work.CompleteAdding()
         uiThread.Join()
+        IO.Directory.Delete(TestConfiguration.Root, True)
     End Sub
 
 End Class
