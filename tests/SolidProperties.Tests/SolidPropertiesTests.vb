@@ -134,4 +134,104 @@ Public Class SolidPropertiesTests
         Assert.Equal(CUInt(Drawing.ColorTranslator.ToOle(Drawing.Color.Blue)), CType(face, SolidFace).Color)
         Assert.True(box1.FaceColors)
     End Sub
+    Private Sub SelectFace(face As SolidFace)
+        document.Group.Clear()
+        document.Group.Add(face)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Pumps messages until the condition holds, for work done by a background worker.</summary>
+    Private Shared Sub WaitFor(condition As Func(Of Boolean))
+        Dim until = Date.Now.AddSeconds(10)
+        While Not condition() AndAlso Date.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
+    <Fact>
+    Public Sub AnalysisShowsTheGridAndNormalsMeasuresCurvatureAndSmashesTheGrid()
+        SelectFace(FaceOf(box1, 6))
+        SelectTab("AnalysisTabPage")
+        Member(Of CheckBox)("DisplayNormalsCheckBox").Checked = True
+        Application.DoEvents()
+        Assert.Contains(document.VisualAttributes.Cast(Of Esprit.VisualAttribute), Function(item) item.W.Enabled AndAlso Not item.U.Enabled)
+
+        Member(Of Button)("CurvatureUButton").PerformClick()
+        Dim curvature = Member(Of PropertyGrid)("CurvatureProperties")
+        WaitFor(Function() curvature.SelectedObject IsNot Nothing)
+        Assert.IsType(Of SolidFaceCurvatureU)(curvature.SelectedObject)
+
+        Dim pointsBefore = document.Points.Count
+        Member(Of Button)("SmashGridButton").PerformClick()
+        Assert.True(document.Points.Count > pointsBefore)
+    End Sub
+
+    <Fact>
+    Public Sub EvaluateGivesThePointAtUAndVPercentAndCreatesAPlaneThere()
+        Dim face = FaceOf(box1, 6)
+        SelectFace(face)
+        SelectTab("EvaluateTabPage")
+        Member(Of NumericUpDown)("UPercent").Value = 25
+        Member(Of NumericUpDown)("VPercent").Value = 50
+        Application.DoEvents()
+        Assert.NotNull(Member(Of PropertyGrid)("EvaluateDetailsGrid").SelectedObject)
+
+        ' Aligning the solid goes through a temporary plane and selection set, both removed after.
+        Dim planesBefore = document.Planes.Count
+        Click("mnuAlignParentSolidToActivePlane")
+        Assert.Equal(planesBefore, document.Planes.Count)
+
+        Click("WorkPlaneOnlyMenuItem")
+        Assert.Equal(planesBefore + 1, document.Planes.Count)
+        Dim plane As Esprit.Plane = document.Planes(document.Planes.Count)
+        Dim expected = face.SolidSurface.PointAlong(2.5, 10)
+        Assert.Equal({expected.X, expected.Y, expected.Z}, {plane.X, plane.Y, plane.Z})
+    End Sub
+
+    <Fact>
+    Public Sub FaceTabsListVisualiseAndGroupTheFacesAndTheBodiesTabListsTheBodies()
+        SelectFace(FaceOf(box1, 1))
+        SelectTab("FaceTypesTabPage")
+        Dim matching = Member(Of ListBox)("FaceTypeMatchingFaces")
+        Assert.Equal(6, matching.Items.Count)
+        ' The face picked is shown by its own highlight; the other five matching faces get one each.
+        Click("SelectAllMenuItem")
+        Assert.Equal(5, document.VisualAttributes.Count)
+        Click("GroupSelectedMenuItem")
+        Assert.All(box1.SolidBody.SolidFaces.Cast(Of SolidFace), Sub(face) Assert.True(document.Group.Contains(face)))
+
+        SelectTab("FaceColorsTabPage")
+        Assert.Equal(1, Member(Of DataGridView)("FaceColorsGrid").Rows.Count)
+
+        SelectTab("BodiesTabPage")
+        Assert.Equal(2, Member(Of DataGridView)("BodyTypesGrid").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CommandsCreateTheBoundingBoxFacingFeaturesAndSmashAndCentreTheView()
+        SelectTab("ExploreTabPage")
+        document.Group.Clear()
+        document.Group.Add(box1)
+        Application.DoEvents()
+        Dim segmentsBefore = document.Segments.Count
+        Click("CreateBoundingBoxMenuItem")
+        Assert.Equal(segmentsBefore + 12, document.Segments.Count)
+
+        Dim featureChainsBefore = document.FeatureChains.Count
+        Click("mnuCreateFacingFeaturesTopOnly")
+        Assert.Equal(featureChainsBefore + 1, document.FeatureChains.Count)
+
+        Click("CenterViewMenuItem")
+        Dim center = document.Windows.ActiveWindow.ViewCenter
+        Assert.Equal({5.0, 10.0, 2.5}, {center.X, center.Y, center.Z})
+
+        Dim edge As SolidEdge = FaceOf(box1, 6).SolidEdges()(1)
+        document.Group.Clear()
+        document.Group.Add(edge)
+        Application.DoEvents()
+        segmentsBefore = document.Segments.Count
+        Click("mnuSmash")
+        Assert.Equal(segmentsBefore + 1, document.Segments.Count)
+    End Sub
 End Class
