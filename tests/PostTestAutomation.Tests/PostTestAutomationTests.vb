@@ -182,12 +182,20 @@ Public Class PostTestAutomationTests
                     Assert.Contains("F350", CStr(sheet.Cells.Find("F350").Value))
                     Assert.True(differenceLog.FileComparisonsGrid.RowCount >= 2)
 
-                    ' The workbooks manager lists the machine tool's comparison workbook (its menu item
-                    ' shows only with EnableZaldaNoGroupFunctions, which is off here).
-                    form.ShowWorkbooksManagerMenuItem.PerformClick()
-                    TestConfiguration.Pump()
+                    ' The workbooks manager shows the machine tool's comparison workbook.
                     Dim workbooks As PTA.WorkbooksManager = Application.OpenForms.OfType(Of PTA.WorkbooksManager)().Single()
                     Assert.Equal(1, workbooks.ComparisonReportList.Items.Count)
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub H_UpdateReports_PutsTheBaselineNCCodeInTheVerificationWorkbooks()
+        program.Run(Sub()
+                    TestConfiguration.RunTask(form, form.UpdateReportsButton)
+
+                    Dim sheetPath As String = Path.Combine(TestConfiguration.MachineToolFolder, "Updated Verification Sheets", "Bracket.xlsx")
+                    Assert.True(File.Exists(sheetPath), TestConfiguration.LogText())
+                    Assert.Contains("N20 T1 M6", File.ReadAllText(sheetPath))
                     End Sub)
     End Sub
 

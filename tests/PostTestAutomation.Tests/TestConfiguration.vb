@@ -54,6 +54,8 @@ Friend Module TestConfiguration
             .OpenLogInExcel = False
             .NeedUpgrade = False
             .Save()
+            ' The application-wide switch that shows Update Reports and the workbooks manager.
+            .Item("EnableZaldaNoGroupFunctions") = True
         End With
     End Sub
 
