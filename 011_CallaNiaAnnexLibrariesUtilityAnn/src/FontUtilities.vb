@@ -1,7 +1,7 @@
 Imports System.Drawing
 
 ''' <summary>Bold and regular copies of fonts.</summary>
-Public Class FontUtilities
+Partial Public Class FontUtilities
 
     Public Shared Function Bold(font As Font) As Font
         Return New Font(font, font.Style Or FontStyle.Bold)

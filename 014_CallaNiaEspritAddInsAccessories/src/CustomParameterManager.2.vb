@@ -29,10 +29,10 @@ Partial Public Class CustomParameterManager
    Private technologyUtility As TechnologyUtility
 
    Private editedOperation As Esprit.PartOperation
-   Private coolant As Parameter
-   Private coolantOverride As Parameter
+   Private coolant As EspritTechnology.Parameter
+   Private coolantOverride As EspritTechnology.Parameter
    Private originalCoolantOverride As Boolean
-   Private customText As Parameter
+   Private customText As EspritTechnology.Parameter
    Private hasBarcode As Boolean
    Private hasCoolantAdded As Boolean
    Private hasFeedUnitAdded As Boolean
@@ -40,7 +40,7 @@ Partial Public Class CustomParameterManager
    Private kbmParameterManager As KBMParameterManager
    Private originalCoolantValue As Integer
    Private textAdded As CustomTextCLCode?
-   Private toolBarcodes As List(Of Parameter)
+   Private toolBarcodes As List(Of EspritTechnology.Parameter)
 
    ''' <summary>
    ''' Disconnecting runs the same cleanup as closing the document.
@@ -126,7 +126,7 @@ Partial Public Class CustomParameterManager
    ''' Returns Nothing when there is no General group and the technology is not manual, or when
    ''' there is no Manual group either.
    ''' </summary>
-   Private Function GetGeneralOrManualGroup(groups As Groups) As Group
+   Private Function GetGeneralOrManualGroup(groups As Groups) As ESPRIT.TechPageGUI.Group
       Dim generalOrManualGroup = groups("General")
       If generalOrManualGroup Is Nothing Then
          If TechnologyUtilities.IsManual(editedTechnology) Then
@@ -195,7 +195,7 @@ Partial Public Class CustomParameterManager
    ''' ByRef, so the caller's field itself is set to Nothing. A parameter that is already Nothing is
    ''' left alone.
    ''' </summary>
-   Private Sub ResetCaptionAndNullify(ByRef parameter As Parameter)
+   Private Sub ResetCaptionAndNullify(ByRef parameter As EspritTechnology.Parameter)
       If parameter Is Nothing Then
          Return
       End If

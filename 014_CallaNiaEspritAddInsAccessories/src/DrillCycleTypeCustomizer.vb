@@ -9,8 +9,8 @@ Imports ESPRIT.TechPageGUI
 Public Class DrillCycleTypeCustomizer
 
    Private ReadOnly customCycleTypeCLCode As Integer
-   Private cycleType As Parameter
-   Private customCycleType As Parameter
+   Private cycleType As EspritTechnology.Parameter
+   Private customCycleType As EspritTechnology.Parameter
    Private document As Esprit.Document
    Private editedTechnology As Technology
    Private technologyUtility As TechnologyUtility

@@ -1,5 +1,4 @@
 Imports System.Linq
-Imports Esprit = CallaNia.Esprit
 Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
 

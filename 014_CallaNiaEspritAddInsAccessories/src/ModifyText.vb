@@ -2,7 +2,6 @@ Option Explicit On
 Option Infer Off
 Option Strict On
 
-Imports Esprit = ESPRIT
 
 Imports CallaNia.AnnexLibraries
 Imports CallaNia.AnnexLibraries.EspritAnnex

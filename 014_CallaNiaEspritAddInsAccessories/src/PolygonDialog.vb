@@ -1,4 +1,3 @@
-Imports Esprit = ESPRIT
 Imports CallaNia.Accessories
 Imports CallaNia.AnnexLibraries
 Imports CallaNia.AnnexLibraries.EspritFieldMarshals

@@ -1,4 +1,3 @@
-Imports Esprit = ESPRIT
 Imports ESPRIT.Tools
 Imports EspritCommands
 Imports CallaNia.EspritAddIns.MarshalEx

@@ -3323,5 +3323,34 @@ Partial Public Class CLCodes
         ZStock = 268
         ZStockForFinish = 421
         ZStockForRough = 268
+        ' Names the Accessories add-in (014) uses: those ending in a number take it; the others,
+        ' whose host numbers no file gives, take numbers of their own above the host's range.
+        CL103_MACHINE_SETTINGS = 103
+        CL198_SPINDLE_MAX_RPM = 198
+        CL_180 = 180
+        CL_212 = 212
+        CL_238 = 238
+        CL_239 = 239
+        CL_397 = 397
+        DwellTime_212 = 212
+        Stop_213 = 213
+        NextCoolant_214 = 214
+        Position_4069 = 4069
+        CoolantOverride_7101 = 7101
+        MainFeedVr = 90001
+        MainFpt = 90002
+        Custom_Geometry = 90003
+        CustomToolHolderGeometry = 90004
+        ToolShankGeometry = 90005
+        DrillCycleType = 90006
+        TiltedStepOver = 90007
+        prDrillClearz = 90008
+        ToolWidth = 90009
+        K = 90010
+        CannedCycleOnOff0 = 90011
+        FeedrateMaximumLimitation = 90012
+        PrePostOption = 90013
+        ThreadInfeedSide = 90014
+        LatheTechnologyPageBehaviorMode = 90015
     End Enum
 End Class

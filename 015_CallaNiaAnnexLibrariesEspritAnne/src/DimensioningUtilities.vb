@@ -1,5 +1,5 @@
 ''' <summary>Dimensioning helpers and the options of a centre line dimension.</summary>
-Public Class DimensioningUtilities
+Partial Public Class DimensioningUtilities
 
     ''' <summary>
     ''' How a centre line dimension is drawn: the cross hair, and the inside and outside lines,

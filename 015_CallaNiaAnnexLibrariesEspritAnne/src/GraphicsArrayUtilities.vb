@@ -1,7 +1,7 @@
 Imports Esprit
 
 ''' <summary>The objects a graphics collection event hands over.</summary>
-Public Class GraphicsArrayUtilities
+Partial Public Class GraphicsArrayUtilities
 
     ''' <summary>The solids among the objects of a graphics collection event.</summary>
     Public Shared Function GetSolids(graphicsArray As Object) As IEnumerable(Of Solid)

@@ -3,7 +3,7 @@ Imports EspritConstants
 Imports EspritGeometryBase
 
 ''' <summary>The windows of the active document: their arrangement and what they show.</summary>
-Public Class WindowUtilities
+Partial Public Class WindowUtilities
 
     ''' <summary>
     ''' Centres the view on the box between two points and scales it so that the box fills the

@@ -1,5 +1,3 @@
-Imports CallaNia.AnnexLibraries
-Imports CallaNia.AnnexLibraries.UtilityAnnex
 Imports System.Windows.Forms
 
 ''' <summary>
@@ -80,22 +78,32 @@ Public Class ModelessFormAssistant
     End Select
   End Sub
 
+  Private Shared defaultOwner As IWin32Window
+
+  ''' <summary>
+  ''' The window that owns the modeless dialogs shown with no owner of their own (the host's
+  ''' main window, set when the add-in connects).
+  ''' </summary>
+  Public Shared Sub SetDefaultOwner(owner As IWin32Window)
+    defaultOwner = owner
+  End Sub
+
   ''' <summary>
   ''' A new instance is created when the helper reports the form null, disposing or disposed. ByRef
   ''' updates the caller's field.
   ''' </summary>
   Public Shared Sub GetModelessDialog(Of T As {Form, New})(ByRef form As T)
-    If UtilityAnnex.FormUtilities.IsNullOrDisposingOrDisposed(form) Then form = New T
+    If FormUtilities.IsNullOrDisposingOrDisposed(form) Then form = New T
   End Sub
 
-  Public Shared Sub ShowModelessDialog(Of T As {Form, New})(ByRef form As T)
-    If UtilityAnnex.FormUtilities.IsNullOrDisposingOrDisposed(form) Then form = New T
-    ' An open dialog is brought forward rather than shown again. Showing it with the host window
-    ' as owner keeps it above that window.
+  Public Shared Sub ShowModelessDialog(Of T As {Form, New})(ByRef form As T, owner As IWin32Window)
+    GetModelessDialog(form)
+    ' An open dialog is brought forward rather than shown again. Showing it with an owner keeps
+    ' it above that window.
     If form.Visible Then
       form.BringToFront()
     Else
-      form.Show(EspritAddIn.ApplicationWindow)
+      form.Show(If(owner, defaultOwner))
     End If
   End Sub
 
