@@ -49,10 +49,14 @@ Public Class SolidPropertiesTests
 
     ''' <summary>A control or field of the pane, which the add-in keeps Friend or Private.</summary>
     Private Function Member(Of T)(name As String) As T
+        Return Member(Of T)(pane, name)
+    End Function
+
+    Private Shared Function Member(Of T)(target As Object, name As String) As T
         Dim flags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-        Dim p = GetType(SolidPropertiesControl).GetProperty(name, flags)
-        If p IsNot Nothing Then Return CType(p.GetValue(pane), T)
-        Return CType(GetType(SolidPropertiesControl).GetField(name, flags).GetValue(pane), T)
+        Dim p = target.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return CType(p.GetValue(target), T)
+        Return CType(target.GetType().GetField(name, flags).GetValue(target), T)
     End Function
 
     Private Sub Click(menuItem As String)
@@ -81,6 +85,15 @@ Public Class SolidPropertiesTests
 
         document.Solids.Add(Box(0, 50, 0, 1, 51, 1))
         Assert.Equal(3, bodies.Items.Count)
+
+        ' A solid scaled to twice its length is shown again with its new box.
+        document.Group.Clear()
+        document.Group.Add(box1)
+        Dim scaleSet = document.SelectionSets.Add("Scale")
+        scaleSet.Add(box1)
+        scaleSet.ScaleByAxis(document.GetPoint(0, 0, 0), 2, 1, 1)
+        Dim shown = Assert.IsType(Of SolidBodyData)(Member(Of PropertyGrid)("ExploreDetailsGrid").SelectedObject)
+        Assert.Equal(20, shown.BoundingBox.SecondCorner.X)
 
         document.Group.Clear()
         document.Group.Add(box2)
@@ -233,5 +246,77 @@ Public Class SolidPropertiesTests
         segmentsBefore = document.Segments.Count
         Click("mnuSmash")
         Assert.Equal(segmentsBefore + 1, document.Segments.Count)
+    End Sub
+    Private Shared Function GridItem(grid As PropertyGrid, test As Func(Of GridItem, Boolean)) As GridItem
+        Dim root = grid.SelectedGridItem
+        While root.Parent IsNot Nothing
+            root = root.Parent
+        End While
+        Return AllItems(root).First(test)
+    End Function
+
+    <Fact>
+    Public Sub ItemBrowserBrowsesTheRelatedEntitiesWithHistory()
+        SelectTab("ExploreTabPage")
+        SelectFace(FaceOf(box1, 6))
+        Dim explore = Member(Of PropertyGrid)("ExploreDetailsGrid")
+        ' The edges on the face, picked in the grid, open the browser on them.
+        Dim edges = GridItem(explore, Function(item) item.Label IsNot Nothing AndAlso TypeOf item.Value Is SolidEntityBrowsableItems AndAlso
+                                                     CType(item.Value, SolidEntityBrowsableItems).Type = SolidEntityBrowsableItemsType.EdgesOnFace)
+        edges.Select()
+        Application.DoEvents()
+        Dim browser = Member(Of ItemBrowserDialog)("itemBrowserDialog")
+        Assert.True(browser.Visible)
+        Assert.Equal(4, Member(Of ComboBox)(browser, "ItemSelector").Items.Count)
+
+        ' Stepping to the second edge shows it; browsing on from it to its vertices adds to the history.
+        Member(Of NumericUpDown)(browser, "ItemIndex").Value = 2
+        Application.DoEvents()
+        Dim edgeData = Assert.IsType(Of SolidEdgeData)(Member(Of PropertyGrid)(browser, "ItemProperties").SelectedObject)
+        Assert.Equal(CInt(Member(Of ComboBox)(browser, "ItemSelector").SelectedItem), edgeData.Tag)
+        Dim vertices = GridItem(Member(Of PropertyGrid)(browser, "ItemProperties"), Function(item) item.Label IsNot Nothing AndAlso TypeOf item.Value Is SolidEntityBrowsableItems AndAlso
+                                                                       CType(item.Value, SolidEntityBrowsableItems).Type = SolidEntityBrowsableItemsType.VerticesOnEdge)
+        vertices.Select()
+        Application.DoEvents()
+        Assert.Equal(2, Member(Of ComboBox)(browser, "ItemSelector").Items.Count)
+        Member(Of Button)(browser, "BackButton").PerformClick()
+        Application.DoEvents()
+        Assert.Equal(4, Member(Of ComboBox)(browser, "ItemSelector").Items.Count)
+        browser.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OptionsDialogKeepsItsChangesAndIgnoresAnIncrementOutOfRange()
+        Dim provider = GetType(Connect).Assembly.GetType("CallaNia.EspritAddIns.SolidProperties.DefaultSolidPropertyOptionsProvider")
+        Dim options = CType(provider.GetProperty("DefaultSolidPropertyOptions", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Nothing), SolidPropertyOptions)
+        Dim closeDialog As EventHandler =
+            Sub(sender, e)
+                Dim dialog = Application.OpenForms.OfType(Of OptionsDialog).FirstOrDefault()
+                If dialog Is Nothing OrElse Not dialog.Visible Then Return
+                RemoveHandler Application.Idle, closeDialog
+                options.UIncrementPercent = 10
+                options.UIncrementPercent = 150
+                dialog.Close()
+            End Sub
+        AddHandler Application.Idle, closeDialog
+        Click("OptionsMenuItem")
+        Assert.Equal(10D, options.UIncrementPercent)
+        Dim settings = GetType(Connect).Assembly.GetType("My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Assert.Equal(10D, CallByName(settings, "UIncrementPercent", CallType.Get))
+    End Sub
+
+    <Fact>
+    Public Sub WithNothingSelectedTheGridIsEmptyAndCommandsDoNothing()
+        SelectTab("ExploreTabPage")
+        document.Group.Clear()
+        document.Group.Add(box1)
+        Application.DoEvents()
+        ' Picking the solid again takes it out of the group, which leaves nothing selected.
+        document.Group.Unselect(box1)
+        Application.DoEvents()
+        Assert.Null(Member(Of PropertyGrid)("ExploreDetailsGrid").SelectedObject)
+        Dim segmentsBefore = document.Segments.Count
+        Click("CreateBoundingBoxMenuItem")
+        Assert.Equal(segmentsBefore, document.Segments.Count)
     End Sub
 End Class
