@@ -163,6 +163,8 @@ Namespace Esprit
       If Not IO.File.Exists(fileName) Then Throw New IO.FileNotFoundException("File not found", fileName)
       If IO.Path.GetExtension(fileName).Equals(".stl", StringComparison.OrdinalIgnoreCase) Then
         GraphicsCollection.Add(New STL_Model() With {.Name = IO.Path.GetFileNameWithoutExtension(fileName), .FileName = fileName})
+      ElseIf IO.Path.GetExtension(fileName).Equals(".x_t", StringComparison.OrdinalIgnoreCase) Then
+        MergeSolidFile(fileName)
       End If
     End Sub
 
