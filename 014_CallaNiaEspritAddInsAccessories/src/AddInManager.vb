@@ -663,37 +663,6 @@ Partial Public Class AddInManager
         AddHelpButton(items, "ToolingAccessoriesHelp")
         AddAboutButton(items)
 
-        ' record the command ids of the commands in the added ribbon groups
-
-        addedRibbonGroups = New List(Of IRibbonGroup) From {AccessoriesGroup, AccessoriesPackHelpGroup,
-                                                            AnalysisAccessoriesGroup, DimensioningGroup,
-                                                            FeatureAccessoriesGroup, FeatureShapesGroup,
-                                                            LayersAndPlanesGroup, ToolingGroup,
-                                                            TransformationGroup, ViewAccessoriesGroup}
-
-        addedCommandIds = New Dictionary(Of Integer, String)
-
-        ' Groups that have not been created yet are Nothing and are skipped.
-        For Each addedRibbonGroup As IRibbonGroup In addedRibbonGroups
-            If addedRibbonGroup IsNot Nothing Then
-                For Each itm As IRibbonItem In addedRibbonGroup.Items
-                    ' Plain buttons map directly. Split buttons contribute each of their
-                    ' sub-buttons instead. All other item types are ignored. A duplicate
-                    ' CommandId would make Add throw.
-                    Select Case itm.ItemType
-                        Case CType(0, RibbonItemType)
-                            addedCommandIds.Add(itm.CommandId, itm.Key)
-                        Case CType(4, RibbonItemType)
-                            Dim splitbutton = DirectCast(itm, IRibbonSplitButton)
-
-                            For Each selItem As IRibbonButton In splitbutton.Items
-                                addedCommandIds.Add(selItem.CommandId, selItem.Key)
-                            Next
-                    End Select
-                Next
-            End If
-        Next
-
         If My.Settings.BetaTester Then
             tab = ribbon.FindRibbonTab("Tab.Dimensioning")
 
@@ -736,6 +705,38 @@ Partial Public Class AddInManager
 
             ViewAccessoriesGroup = RibbonUtilities.AddAccessoriesGroup("View Accessories", Nothing)
         End If
+
+        ' record the command ids of the commands in the added ribbon groups
+
+        addedRibbonGroups = New List(Of IRibbonGroup) From {AccessoriesGroup, AccessoriesPackHelpGroup,
+                                                            AnalysisAccessoriesGroup, DimensioningGroup,
+                                                            FeatureAccessoriesGroup, FeatureShapesGroup,
+                                                            LayersAndPlanesGroup, ToolingGroup,
+                                                            TransformationGroup, ViewAccessoriesGroup}
+
+        addedCommandIds = New Dictionary(Of Integer, String)
+
+        ' Groups that have not been created yet are Nothing and are skipped.
+        For Each addedRibbonGroup As IRibbonGroup In addedRibbonGroups
+            If addedRibbonGroup IsNot Nothing Then
+                For Each itm As IRibbonItem In addedRibbonGroup.Items
+                    ' Plain buttons map directly. Split buttons contribute each of their
+                    ' sub-buttons instead. All other item types are ignored. A duplicate
+                    ' CommandId would make Add throw.
+                    Select Case itm.ItemType
+                        Case CType(0, RibbonItemType)
+                            addedCommandIds.Add(itm.CommandId, itm.Key)
+                        Case CType(4, RibbonItemType)
+                            Dim splitbutton = DirectCast(itm, IRibbonSplitButton)
+
+                            For Each selItem As IRibbonButton In splitbutton.Items
+                                addedCommandIds.Add(selItem.CommandId, selItem.Key)
+                            Next
+                    End Select
+                Next
+            End If
+        Next
+
     End Sub
 
     Private Sub ribbon_OnButtonClick(sender As Object, e As ButtonClickEventArgs)

@@ -165,12 +165,12 @@ Module FaceOpeningsAndHolesUtilities
                     End If
                     ' Also saved when createFeatureSets is False; the openings and holes are kept
                     ' without sets.
-                    document.CloseUndoTransaction(saveChanges:=True)
+                    document.CloseUndoTransaction(True)
                 Else
-                    document.CloseUndoTransaction(saveChanges:=False)
+                    document.CloseUndoTransaction(False)
                 End If
             Else
-                document.CloseUndoTransaction(saveChanges:=False)
+                document.CloseUndoTransaction(False)
             End If
             document.Refresh()
             document = Nothing

@@ -191,7 +191,7 @@ Namespace ESPRIT.NetApi.Ribbon
     Public Property Caption As String Implements IRibbonButton.Caption
   End Class
 
-  Public Class RibbonSplitButton
+  Partial Public Class RibbonSplitButton
     Inherits RibbonButton
     Implements IRibbonSplitButton
 

@@ -21,7 +21,7 @@ Namespace EspritTechnology
     Function CopyTo(Optional arg1 As Object = Nothing, Optional arg2 As Object = Nothing) As Object
     Property CustomProperties As Global.EspritProperties.CustomProperties
     Function HasClCode(Optional arg1 As Object = Nothing) As Boolean
-    Default ReadOnly Property Item(index As Object) As Object
+    Default ReadOnly Property Item(index As Object) As Parameter
     Property Name As String
     Sub RemoveClCode(Optional arg1 As Object = Nothing)
     Property TechnologySubType As Object
@@ -64,7 +64,7 @@ Namespace EspritTechnology
   ''' What a technology is (a stand-in helper): the parameters it holds, found by name, by the
   ''' text of their CL code or by number from 1.
   ''' </summary>
-  Public MustInherit Class TechnologyBase
+  Partial Public MustInherit Class TechnologyBase
     Inherits Global.Esprit.HostCollection
     Implements ITechnology
 
@@ -116,9 +116,9 @@ Namespace EspritTechnology
       Return FindParameter(arg1) IsNot Nothing
     End Function
 
-    Private ReadOnly Property ITechnology_Item(index As Object) As Object Implements ITechnology.Item
+    Private ReadOnly Property ITechnology_Item(index As Object) As Parameter Implements ITechnology.Item
       Get
-        Return FindItem(index)
+        Return TryCast(FindItem(index), Parameter)
       End Get
     End Property
 
@@ -161,9 +161,9 @@ Namespace EspritTechnology
       Return FindParameter(arg1) IsNot Nothing
     End Function
 
-    Default Public ReadOnly Property Item(index As Object) As Object
+    Default Public ReadOnly Property Item(index As Object) As Parameter
       Get
-        Return FindItem(index)
+        Return TryCast(FindItem(index), Parameter)
       End Get
     End Property
 

@@ -84,14 +84,14 @@ Namespace EspritTechnology
     End Function
 
     ''' <summary>A parameter by its name, else by the text of its CL code, else by its number from 1.</summary>
-    Private ReadOnly Property ITechnology_Item(index As Object) As Object Implements ITechnology.Item
+    Private ReadOnly Property ITechnology_Item(index As Object) As Parameter Implements ITechnology.Item
       Get
         If TypeOf index Is String Then
           Dim found As Object = ItemAt(index)
           If found Is Nothing AndAlso IsNumeric(index) Then found = FindClCode(index)
-          Return found
+          Return TryCast(found, Parameter)
         End If
-        Return ItemAt(index)
+        Return TryCast(ItemAt(index), Parameter)
       End Get
     End Property
 

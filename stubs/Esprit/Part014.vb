@@ -83,9 +83,74 @@ Namespace ESPRIT.NetApi.Ribbon
   ''' <summary>An item of a ribbon group: a button or a split button.</summary>
   Partial Public Interface IRibbonItem
     ReadOnly Property Key As String
+    ''' <summary>The host's command id of the item, which OnCommand carries with cookie -1.</summary>
     ReadOnly Property CommandId As Integer
     ReadOnly Property ItemType As RibbonItemType
   End Interface
+
+  Partial Public Interface IRibbonItems
+    Inherits IEnumerable(Of IRibbonItem)
+  End Interface
+
+  Partial Public Interface IRibbonButton
+    Inherits IRibbonItem
+  End Interface
+
+  Partial Public Interface IRibbonSplitButton
+    ReadOnly Property Items As IEnumerable(Of IRibbonButton)
+  End Interface
+
+  Partial Public Class RibbonGroup
+    Public Function GetEnumerator() As IEnumerator(Of IRibbonItem) Implements IEnumerable(Of IRibbonItem).GetEnumerator
+      Return Buttons.Cast(Of IRibbonItem)().GetEnumerator()
+    End Function
+    Private Function GetItemsEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+      Return GetEnumerator()
+    End Function
+  End Class
+
+  Partial Public Class RibbonButton
+    Private Shared lastCommandId As Integer = 40000
+    Private _commandId As Integer
+
+    ''' <summary>Given when first asked for, one number for each button of the ribbon.</summary>
+    Public ReadOnly Property CommandId As Integer Implements IRibbonItem.CommandId
+      Get
+        If _commandId = 0 Then _commandId = Threading.Interlocked.Increment(lastCommandId)
+        Return _commandId
+      End Get
+    End Property
+
+    Public Overridable ReadOnly Property ItemType As RibbonItemType Implements IRibbonItem.ItemType
+      Get
+        Return RibbonItemType.Button
+      End Get
+    End Property
+
+    Private ReadOnly Property IRibbonItem_Key As String Implements IRibbonItem.Key
+      Get
+        Return Key
+      End Get
+    End Property
+  End Class
+
+  Partial Public Class RibbonSplitButton
+    Private _items As List(Of IRibbonButton)
+
+    Public Overrides ReadOnly Property ItemType As RibbonItemType
+      Get
+        Return RibbonItemType.SplitButton
+      End Get
+    End Property
+
+    ''' <summary>A button for each entry of the split button, with the entry's key and caption.</summary>
+    Public ReadOnly Property Items As IEnumerable(Of IRibbonButton) Implements IRibbonSplitButton.Items
+      Get
+        If _items Is Nothing Then _items = Buttons.Select(Function(info) CType(New RibbonButton(info.Key, info.Caption), IRibbonButton)).ToList()
+        Return _items
+      End Get
+    End Property
+  End Class
 
 End Namespace
 
@@ -122,10 +187,18 @@ Namespace EspritConstants
 
   Public Enum espLatheEntryMode1
     espLatheNoRetractEntry = 1
+    espLatheStartEndPointFirst = 2
+    espLatheStartEntryPointFirst = 3
+    espLatheClearanceStartEndPointFirst = 4
+    espLatheClearanceStartEntryPointFirst = 5
   End Enum
 
   Public Enum espLatheExitMode1
     espLatheNoRetractExit = 1
+    espLatheStartEndPointLast = 2
+    espLatheRetractEndPointLast = 3
+    espLatheClearanceStartEndPointLast = 4
+    espLatheClearanceRetractEndPointLast = 5
   End Enum
 
   Public Enum espMachiningArea
@@ -540,6 +613,511 @@ Namespace Esprit
       Dim d As Double = (x - plane.X) * plane.Wx + (y - plane.Y) * plane.Wy + (z - plane.Z) * plane.Wz
       x -= 2 * d * plane.Wx : y -= 2 * d * plane.Wy : z -= 2 * d * plane.Wz
     End Sub
+  End Class
+
+End Namespace
+
+Namespace EspritSolids
+
+  Partial Public Interface SolidLoop
+    Sub Box(matrix As Global.EspritGeometryBase.IComMatrix, ByRef minimumPoint As Global.EspritGeometryBase.IComPoint, ByRef maximumPoint As Global.EspritGeometryBase.IComPoint)
+    Function GetLength() As Double
+  End Interface
+
+  ''' <summary>The loops of a face or body.</summary>
+  Partial Public Interface SolidLoops
+    Inherits ISolidLoops
+  End Interface
+
+  Partial Public Class SolidLoopClass
+    ''' <summary>The box of the loop's vertices in the coordinates of the matrix.</summary>
+    Public Sub Box(matrix As Global.EspritGeometryBase.IComMatrix, ByRef minimumPoint As Global.EspritGeometryBase.IComPoint, ByRef maximumPoint As Global.EspritGeometryBase.IComPoint) Implements SolidLoop.Box
+      Dim points = Vertices.Items.OfType(Of ISolidVertex)().Select(Function(v) CType(v.Geometry, Global.EspritGeometryBase.IComPoint))
+      SolidBodyClass.BoxOf(points, matrix, minimumPoint, maximumPoint)
+    End Sub
+
+    ''' <summary>The length around the loop: the sum of its edges' lengths.</summary>
+    Public Function GetLength() As Double Implements SolidLoop.GetLength
+      Return Edges.Items.OfType(Of ISolidEdge)().Sum(Function(e) If(TypeOf e.EdgeGeometry Is Global.EspritGeometryBase.ComGeoBounded, CType(e.EdgeGeometry, Global.EspritGeometryBase.ComGeoBounded).Length, 0))
+    End Function
+  End Class
+
+  Partial Public Interface ISolidSelections
+    ''' <summary>The faces connected to the face that share its axis of revolution.</summary>
+    Sub PropagateByRevolved(face As Object, axis As Object, includeSeed As Boolean, tolerance As Double, angleTolerance As Double, ByRef returnFaces As SolidFaces)
+  End Interface
+
+End Namespace
+
+Namespace Esprit
+
+  Partial Public Interface IGroup
+    Inherits IEnumerable
+    ReadOnly Property Count As Integer
+    Default ReadOnly Property Item(index As Object) As Object
+  End Interface
+
+  Partial Public Class Group
+    Implements IGroup
+    Private ReadOnly Property IGroup_Count As Integer Implements IGroup.Count
+      Get
+        Return Count
+      End Get
+    End Property
+    Private ReadOnly Property IGroup_Item(index As Object) As Object Implements IGroup.Item
+      Get
+        Return ItemAt(index)
+      End Get
+    End Property
+  End Class
+
+  Partial Public Interface IOperation
+    ReadOnly Property ToolPath As IToolPath
+  End Interface
+
+  Partial Public Class GraphicsArray
+    Public Property Document As Document
+  End Class
+
+  Partial Public Class GraphicsCollection
+    Public ReadOnly Property Document As Document
+      Get
+        Return _document
+      End Get
+    End Property
+  End Class
+
+  Partial Public Class Curve
+    Public ReadOnly Property Length As Double
+      Get
+        Return CType(Me, ICurve).Length
+      End Get
+    End Property
+    Public Function PointAlong(lengthAlong As Double) As Point
+      Return CType(Me, ICurve).PointAlong(lengthAlong)
+    End Function
+    Public Function LengthAlong(point As Object) As Double
+      Return CType(Me, ICurve).LengthAlong(point)
+    End Function
+    Public Function Extremity(extremityType As espExtremityType) As Point
+      Return CType(Me, ICurve).Extremity(extremityType)
+    End Function
+  End Class
+
+  Partial Public Class Arc
+    Public ReadOnly Property Length As Double
+      Get
+        Return CType(Me, Global.EspritGeometryBase.ComGeoBounded).Length
+      End Get
+    End Property
+    Public Function PointAlong(lengthAlong As Double) As Global.EspritGeometry.ComPoint
+      Return CType(Me, Global.EspritGeometryBase.ComGeoBounded).PointAlong(lengthAlong)
+    End Function
+  End Class
+
+  Partial Public Class FeatureChain
+    ''' <summary>The length of the chain: the sum of its elements' lengths.</summary>
+    Public ReadOnly Property Length As Double
+      Get
+        Dim total As Double
+        For index As Integer = 1 To Count
+          Dim element = TryCast(Item(index), Global.EspritGeometryBase.ComGeoBounded)
+          If element IsNot Nothing Then total += element.Length
+        Next
+        Return total
+      End Get
+    End Property
+  End Class
+
+  Partial Public Interface IPoint
+    Sub GetXyz(ByRef x As Double, ByRef y As Double, ByRef z As Double)
+  End Interface
+
+  Partial Public Class Point
+    Private Sub IPoint_GetXyz(ByRef x As Double, ByRef y As Double, ByRef z As Double) Implements IPoint.GetXyz
+      x = Me.X : y = Me.Y : z = Me.Z
+    End Sub
+  End Class
+
+  Partial Public Interface INote
+    ReadOnly Property Height As Double
+  End Interface
+
+  Partial Public Class Note
+    ''' <summary>The height of the text: its font size in points as a length (1/72).</summary>
+    Public ReadOnly Property Height As Double Implements INote.Height
+      Get
+        Return CDbl(CType(Font, NoteFont).Size) / 72
+      End Get
+    End Property
+  End Class
+
+  Partial Public Class PartOperations
+    ''' <summary>Moves the operations to the position (from 1) in the order of operations.</summary>
+    Public Sub Reorder(operations As Object, position As Integer, before As Boolean)
+      Dim moving = CType(operations, IEnumerable).Cast(Of Object)().ToList()
+      For Each operation In moving
+        _items.Remove(operation)
+      Next
+      Dim index As Integer = Math.Max(0, Math.Min(position - 1, _items.Count))
+      _items.InsertRange(index, moving)
+    End Sub
+  End Class
+
+  Partial Public Class SelectionSet
+    ''' <summary>The prompt the host shows while the user picks into the set.</summary>
+    Public Property DigitizePrompt As String
+
+    Public Sub AddRange(entries As Object)
+      For Each entry In CType(entries, IEnumerable)
+        Add(entry)
+      Next
+    End Sub
+
+    ''' <summary>Puts the objects of the set on the layer; with copy, copies are made there (and join the set when asked).</summary>
+    Public Sub ChangeLayer(layer As Layer, copy As Boolean)
+      For Each original In _items.OfType(Of GraphicObject)().ToList()
+        Dim target As GraphicObject = If(copy, original.Duplicate(), original)
+        target.Layer = layer
+        If copy Then
+          Document.GraphicsCollection.Add(target)
+          target.Layer = layer
+          If AddCopiesToSelectionSet Then _items.Add(target)
+        End If
+      Next
+    End Sub
+
+    ''' <summary>The box of the set's points and segment ends, in the coordinates of the matrix.</summary>
+    Public Function Box3D(matrix As Global.EspritGeometryBase.IComMatrix) As ESPBOUNDINGBOX
+      Dim points As New List(Of Global.EspritGeometryBase.IComPoint)
+      For Each entry In _items
+        If TypeOf entry Is Point Then
+          With CType(entry, Point)
+            points.Add(New Global.EspritGeometry.ComPointClass(.X, .Y, .Z))
+          End With
+        ElseIf TypeOf entry Is Segment Then
+          With CType(entry, Segment)
+            points.Add(New Global.EspritGeometry.ComPointClass(.XStart, .YStart, .ZStart))
+            points.Add(New Global.EspritGeometry.ComPointClass(.XEnd, .YEnd, .ZEnd))
+          End With
+        End If
+      Next
+      Dim box As New ESPBOUNDINGBOX()
+      If points.Count = 0 Then Return box
+      Dim minimum As Global.EspritGeometryBase.IComPoint = Nothing, maximum As Global.EspritGeometryBase.IComPoint = Nothing
+      Global.EspritSolids.SolidBodyClass.BoxOf(points, matrix, minimum, maximum)
+      box.MinPointx = minimum.X : box.MinPointy = minimum.Y : box.MinPointz = minimum.Z
+      box.MaxPointx = maximum.X : box.MaxPointy = maximum.Y : box.MaxPointz = maximum.Z
+      Return box
+    End Function
+
+    ''' <summary>Aligns the set with copies; the stand-in has no coordinate systems to map between.</summary>
+    Public Sub AlignPlane(plane As Plane, mode As espAlignPlaneMode, copies As Integer)
+      AlignPlane(plane, mode)
+    End Sub
+  End Class
+
+  Partial Public Class FeatureRecognition
+    ''' <summary>Recognising features on faces needs the host's kernel: the stand-in finds none.</summary>
+    Public Function CreateFaceProfileFeatures(faces As Object, planes As Object) As Object()
+      Return New Object() {}
+    End Function
+    Public Function CreateTurningProfile(ParamArray args As Object()) As Object()
+      Return New Object() {}
+    End Function
+    Public Function CreateHoleFeatures2(faces As Object, parameters As Object) As Object()
+      Return New Object() {}
+    End Function
+    Public Function CreatePartProfileCrossSection(ParamArray args As Object()) As Object()
+      Return New Object() {}
+    End Function
+  End Class
+
+End Namespace
+
+Namespace EspritProperties
+
+  Partial Public Class CustomProperties
+    Public Function GetCustomBooleanValue(name As String) As Boolean
+      Return CBool(FindValue(name, False))
+    End Function
+
+    Public Function GetCustomInt32Value(name As String) As Integer
+      Return CInt(FindValue(name, 0))
+    End Function
+
+    Private Function FindValue(name As String, defaultValue As Object) As Object
+      For Each customProperty As CustomProperty In Me
+        If customProperty.Name = name Then Return customProperty.Value
+      Next
+      Return defaultValue
+    End Function
+  End Class
+
+End Namespace
+
+Namespace EspritTechnology
+
+  Partial Public Interface ITechnology
+    ''' <summary>Writes the parameters to a file.</summary>
+    Sub Save(path As String)
+    ''' <summary>Reads the parameter values a file holds.</summary>
+    Sub Open(path As String)
+    Function Parameter(index As Object) As Parameter
+    ReadOnly Property Parameters As TechnologyParameters
+  End Interface
+
+  ''' <summary>The parameters of a technology, found by CL code.</summary>
+  Public Class TechnologyParameters
+    Private ReadOnly _technology As ITechnology
+    Public Sub New(technology As ITechnology)
+      _technology = technology
+    End Sub
+    Public Function ItemByCLCode(clCode As Object) As Parameter
+      Return CType(_technology, IEnumerable).OfType(Of Parameter)().FirstOrDefault(Function(p) p.ClCode = CInt(clCode))
+    End Function
+  End Class
+
+  Partial Public MustInherit Class TechnologyBase
+    ''' <summary>One line a parameter: CL code, name and value, tab-separated.</summary>
+    Public Sub Save(path As String) Implements ITechnology.Save
+      IO.File.WriteAllLines(path, _items.OfType(Of Parameter)().Select(Function(p) p.ClCode & vbTab & p.Name & vbTab & Convert.ToString(p.Value, Globalization.CultureInfo.InvariantCulture)))
+    End Sub
+
+    ''' <summary>Gives the parameters of the same CL code the values the file holds (as text).</summary>
+    Public Sub Open(path As String) Implements ITechnology.Open
+      For Each line In IO.File.ReadAllLines(path)
+        Dim fields = line.Split(ControlChars.Tab)
+        If fields.Length < 3 Then Continue For
+        Dim parameter = FindParameter(fields(0))
+        If parameter IsNot Nothing Then parameter.Value = fields(2)
+      Next
+    End Sub
+
+    Private Function ITechnology_Parameter(index As Object) As Parameter Implements ITechnology.Parameter
+      Return TryCast(FindItem(index), Parameter)
+    End Function
+
+    Public ReadOnly Property Parameters As TechnologyParameters Implements ITechnology.Parameters
+      Get
+        Return New TechnologyParameters(CType(Me, ITechnology))
+      End Get
+    End Property
+
+    Public Function AddClCode(clCode As Object, codeType As Object, name As String) As Parameter
+      Return CType(CType(Me, ITechnology).AddClCode(clCode, codeType, name), Parameter)
+    End Function
+
+    Public Function CopyTo(target As Object, Optional arg2 As Object = Nothing) As Object
+      Return CType(Me, ITechnology).CopyTo(target, arg2)
+    End Function
+
+    Public Property CustomProperties As Global.EspritProperties.CustomProperties
+      Get
+        Return CType(Me, ITechnology).CustomProperties
+      End Get
+      Set(value As Global.EspritProperties.CustomProperties)
+        CType(Me, ITechnology).CustomProperties = value
+      End Set
+    End Property
+
+    Public Property TechnologySubType As Integer
+      Get
+        Return CInt(If(CType(Me, ITechnology).TechnologySubType, 0))
+      End Get
+      Set(value As Integer)
+        CType(Me, ITechnology).TechnologySubType = value
+      End Set
+    End Property
+  End Class
+
+End Namespace
+
+Namespace EspritSolids
+
+  Partial Public Class SolidSession
+    ''' <summary>
+    ''' The seed face with the faces of its body that share its surface's kind (the stand-in has no
+    ''' axes of revolution to compare).
+    ''' </summary>
+    Public Sub PropagateByRevolved(face As Object, axis As Object, includeSeed As Boolean, tolerance As Double, angleTolerance As Double, ByRef returnFaces As SolidFaces) Implements ISolidSelections.PropagateByRevolved
+      Dim result As New SolidCollection(Of SolidFace)()
+      Dim seed = TryCast(face, ISolidFace)
+      If seed IsNot Nothing Then
+        For Each other As ISolidFace In seed.SolidBody.SolidFaces
+          If (other IsNot seed OrElse includeSeed) AndAlso other.SolidSurface.SurfaceType = seed.SolidSurface.SurfaceType Then result.Items.Add(other)
+        Next
+      End If
+      returnFaces = result
+    End Sub
+  End Class
+
+End Namespace
+
+Namespace EspritTechnology
+
+  Partial Public Class TechLatheThread1
+    Public Property StartExtensionIn As Object
+    Public Property EndExtensionIn As Object
+    Public Property LeadInType As Object
+    Public Property LeadOutType As Object
+    Public Property ThreadDepth As Object
+    Public Property Clearance As Object
+    Public Property EntryMode As Object
+    Public Property EntryPointX As Object
+    Public Property EntryPointZ As Object
+    Public Property ExitMode As Object
+    Public Property ExitPointX As Object
+    Public Property ExitPointZ As Object
+    Public Property HeadID As Object
+    Public Property LatheToolOrientation As Object
+    Public Property LatheToolOrientationAngle As Object
+    Public Property NumberOfFinishPasses As Object
+    Public Property NumberOfRoughPasses As Object
+    Public Property ToolID As Object
+    Public Property TurretName As Object
+    Public Property TypeOfWork As Object
+  End Class
+
+  Partial Public Interface ITechLatheContour1
+    Property BackClearanceAngle As Object
+    Property ChamferAngle As Object
+    Property ChamferDistance As Object
+    Property Clearance As Object
+    Property CollisionDetection As Object
+    Property ControlEdgeShift As Object
+    Property CutterCompNC As Object
+    Property EndExtension As Object
+    Property EndOffsetPositioningType As Object
+    Property EntryMode As Object
+    Property EntryPointX As Object
+    Property EntryPointZ As Object
+    Property ExitMode As Object
+    Property ExitPointX As Object
+    Property ExitPointZ As Object
+    Property ExtensionDistance As Object
+    Property FinishLeadInType As Object
+    Property FinishLeadOutType As Object
+    Property FrontClearanceAngle As Object
+    Property HeadID As Object
+    Property LatheToolOrientation As Object
+    Property LatheToolOrientationAngle As Object
+    Property MachiningArea As Object
+    Property MachiningDirection As Object
+    Property OperationName As Object
+    Property StartExtension As Object
+    Property StartOffsetPositioningType As Object
+    Property ToolBlend As Object
+    Property ToolID As Object
+    Property TurretName As Object
+    Property TypeOfWork As Object
+    Property UndercuttingMode As Object
+    Property XStock As Object
+    Property ZStock As Object
+  End Interface
+
+  Partial Public Interface ITechLatheGroove1
+    Property AlternateCutDirection As Object
+    Property Clearance As Object
+    Property ControlEdgeShift As Object
+    Property CutterCompNC As Object
+    Property EngagementAngle As Object
+    Property EntryExitClearance As Object
+    Property EntryMode As Object
+    Property EntryPointX As Object
+    Property EntryPointZ As Object
+    Property ExitMode As Object
+    Property ExitPointX As Object
+    Property ExitPointZ As Object
+    Property ExtraPlungeDepth As Object
+    Property FinishEnableExtraPlunge As Object
+    Property FinishMode As Object
+    Property FinishPass As Object
+    Property FullRetractIdepth As Object
+    Property HeadID As Object
+    Property LatheToolOrientation As Object
+    Property LatheToolOrientationAngle As Object
+    Property OperationName As Object
+    Property RoughPass As Object
+    Property ToolBlend As Object
+    Property ToolID As Object
+    Property TurretName As Object
+    Property TypeOfWork As Object
+    Property XStockForFinish As Object
+    Property ZStockForFinish As Object
+  End Interface
+
+End Namespace
+
+Namespace EspritFeatures
+
+  Partial Public Class FeatureUtilityClass
+    Inherits FeatureUtility
+  End Class
+
+End Namespace
+
+Namespace EspritConstants
+
+  Public Enum espCommandId
+    espCmdSplitFaces = 3301
+  End Enum
+
+End Namespace
+
+Namespace Esprit
+
+  Partial Public Class FeatureChain
+    ''' <summary>Removes the last element.</summary>
+    Public Sub RemoveEnd()
+      If _elements.Count > 0 Then RemoveEnd(_elements.Count)
+    End Sub
+  End Class
+
+End Namespace
+
+Namespace EspritGeometry
+
+  Partial Public Interface ComArc
+    ''' <summary>The unit normal of the arc's plane (U cross V).</summary>
+    Function GetNormal() As ComVector
+  End Interface
+
+  Partial Public Class ComArcClass
+    Public Function GetNormal() As ComVector Implements ComArc.GetNormal
+      Return New ComVectorClass(U.Y * V.Z - U.Z * V.Y, U.Z * V.X - U.X * V.Z, U.X * V.Y - U.Y * V.X)
+    End Function
+  End Class
+
+End Namespace
+
+Namespace Esprit
+
+  Partial Public Class Arc
+    Private Function ComArc_GetNormal() As Global.EspritGeometry.ComVector Implements Global.EspritGeometry.ComArc.GetNormal
+      Return New Global.EspritGeometry.ComVectorClass(Uy * Vz - Uz * Vy, Uz * Vx - Ux * Vz, Ux * Vy - Uy * Vx)
+    End Function
+  End Class
+
+End Namespace
+
+Namespace EspritGeometryBase
+
+  Partial Public Interface IComVector
+    ''' <summary>True when the vectors point the same or opposite ways.</summary>
+    Function AreParallel(vector As IComVector) As Boolean
+  End Interface
+
+End Namespace
+
+Namespace EspritGeometry
+
+  Partial Public Class ComVectorClass
+    Public Function AreParallel(vector As Global.EspritGeometryBase.IComVector) As Boolean Implements Global.EspritGeometryBase.IComVector.AreParallel
+      Dim cx As Double = Y * vector.Z - Z * vector.Y, cy As Double = Z * vector.X - X * vector.Z, cz As Double = X * vector.Y - Y * vector.X
+      Dim lengths As Double = Math.Sqrt(X * X + Y * Y + Z * Z) * Math.Sqrt(vector.X * vector.X + vector.Y * vector.Y + vector.Z * vector.Z)
+      Return lengths > 0 AndAlso Math.Sqrt(cx * cx + cy * cy + cz * cz) <= 0.000001 * lengths
+    End Function
   End Class
 
 End Namespace

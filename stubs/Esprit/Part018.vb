@@ -919,7 +919,7 @@ Namespace EspritSolids
   End Class
 
   ''' <summary>The one loop of a face of a box body: its four edges in order.</summary>
-  Public Class SolidLoopClass
+  Partial Public Class SolidLoopClass
     Implements SolidLoop
 
     Private ReadOnly face As SolidFaceClass
