@@ -125,6 +125,10 @@ Public Class HostSession
                     document.Group.Add(Items(name))
                     activeSelectionSet?.Add(Items(name))
                 Next
+            Case "pick"
+                ' A pick in the graphics: the item goes to the group with where it was picked.
+                document.Group.Add(Items(args(0)), New Esprit.DigitizeInformation With {
+                    .DigitizedObject = Items(args(0)), .DigitizedGraphicObject = TryCast(Items(args(0)), Esprit.IGraphicObject), .DigitizedPoint = ComPoint(args, 1)})
             Case "click" : CType(Application.Ribbon, ESPRIT.NetApi.Ribbon.RibbonStandIn).ClickButton(args(0))
             Case "command" : Application.AddIn.RunCommand(CInt(args(0)), CInt(args(1)))
             Case "disconnect"
