@@ -11,7 +11,7 @@ Imports EspritConstants
 ''' Shared entry points for the bounding box, the curvature band dialogs and the analysis parameter
 ''' files.
 ''' </summary>
-Public Class AnalysisAccessories
+Partial Public Class AnalysisAccessories
 
 #Region "Bounding Box"
     Public Shared Sub BoundingBoxGroup()

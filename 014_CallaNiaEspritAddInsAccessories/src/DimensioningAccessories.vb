@@ -4,7 +4,7 @@ Imports System.EventArgs
 Imports System.Windows.Forms
 Imports CallaNia.AnnexLibraries.UtilityAnnex
 
-Public Class DimensioningAccessories
+Partial Public Class DimensioningAccessories
 
    ''' <summary>
    ''' These fields are Shared, so each command always passes the same field to ShowModelessDialog.

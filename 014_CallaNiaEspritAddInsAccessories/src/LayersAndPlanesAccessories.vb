@@ -5,7 +5,7 @@ Imports CallaNia.AnnexLibraries.UtilityAnnex
 ''' <summary>
 ''' Provides a custom set of layer and work plane accessories.
 ''' </summary>
-Public Class LayersAndPlanesAccessories
+Partial Public Class LayersAndPlanesAccessories
 
     ''' <summary>
     ''' Reference to ensure proper disposal.

@@ -9,7 +9,7 @@ Imports CallaNia.AnnexLibraries.EspritExtensions
 
 #Region " Esprit AddIn "
 
-Public Class TransformationAccessories
+Partial Public Class TransformationAccessories
 
 #Region " Member Variables "
 
