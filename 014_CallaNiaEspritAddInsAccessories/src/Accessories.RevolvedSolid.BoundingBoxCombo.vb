@@ -249,7 +249,7 @@ Partial Public Class Accessories
             ' computed, the distances decide: the matrix is reversed when the maximum end is
             ' nearer the reference. If it projects onto the segment, the normals decide, and a
             ' result of 1 leaves the matrix not reversed.
-            If FeatureRecognitionUtilities.TryGetMinimumDistanceData(axisLineVirtualLine, actualRecognitionProcessPointParameter, minimumDistanceData) Then
+            If MinimumDistanceUtilities.TryGetMinimumDistanceData(axisLineVirtualLine, actualRecognitionProcessPointParameter, minimumDistanceData) Then
                 Dim closestPoint As IComPoint = minimumDistanceData.Item1.Point
                 If Not ComGeometryUtilities.IsPointOn(AxisSegment, closestPoint) Then
                     _ProfileMatrixReversed = minimumToReferenceDistance > maximumToReferenceDistance

@@ -182,7 +182,7 @@ Public Class CoordinateDimensionOptions
         With dimensions(0)
             For i = 0 To lastIndex
                 With .Notes.Add()
-                    FontUtilities.ChangeFont(.Font, font)
+                    AnnexLibraries.UtilityAnnex.FontUtilities.ChangeFont(.Font, font)
                     .String = values(i)
                     .X = topLeftPoint.X
                     ' The last line sits at topLeftPoint.Y and each earlier line is one font

@@ -140,7 +140,7 @@ Partial Public Class CustomParameterManager
    ''' Returns the first match in group order, or Nothing if no group has a subgroup with that name.
    ''' </summary>
    Private Function TryGetSubGroup(groups As Groups, subGroupName As String) As SubGroup
-      For Each group As Group In groups
+      For Each group As ESPRIT.TechPageGUI.Group In groups
          If group.SubGroups.Contains(subGroupName) Then
             Return group.SubGroups(subGroupName)
          End If

@@ -1,7 +1,7 @@
 Imports CallaNia.AnnexLibraries.Serialization
 Imports CallaNia.AnnexLibraries.UtilityAnnex
 
-Public Class EspritDocumentLocker
+Partial Public Class EspritDocumentLocker
 
     ''' <summary>
     ''' Share modes passed to _lopen. Exclusive denies all other access, and deny-write still

@@ -79,8 +79,7 @@ Public Class ExpressionEditor
 
             If Connect.HelpManager.ShowMessage(Me,
                                                My.Resources.ExpressionEditorUnappliedChanges,
-                                               MessageBoxButtons.OKCancel,
-                                               Nothing) = DialogResult.OK Then
+                                               MessageBoxButtons.OKCancel) = DialogResult.OK Then
 
                 UpdateAllExpressions()
 

@@ -425,7 +425,7 @@ Public Class FeatureAccessories
             Dim dialogMessage = My.Resources.RemoveFromFeatureSetRemoveEmptySets + vbNewLine
 
             emptyFeatureSets.ForEach(Sub(item) dialogMessage &= vbNewLine & String.Format("{0}: {1}", item.Key, item.Name))
-            If Connect.HelpManager.ShowError(dialogMessage, My.Resources.RemoveFromFeatureSetToolTip, "RemoveFromFeatureSet", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then _
+            If Connect.HelpManager.ShowError(dialogMessage, My.Resources.RemoveFromFeatureSetToolTip, "RemoveFromFeatureSet", MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.Yes Then _
                 emptyFeatureSets.ForEach(Sub(item) EspritManager.GraphicsCollection.Remove(item.GraphicsCollectionIndex))
         End If
 

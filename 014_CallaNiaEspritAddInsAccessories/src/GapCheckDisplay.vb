@@ -212,12 +212,12 @@ Public Class GapCheckDisplay
 		settings.GapCheckDisplayIgnoreGapsUnder = CDbl(txtIgnoreUnder.Text)
 		settings.Save()
 
-		Dim unmatchedPoints = GetUnmatchedPoints(endPoints)
+		Dim unmatchedPoints = FeatureAccessories.GetUnmatchedPoints(endPoints)
 
 		' If there are unmatched points suggest new gaps.
 		If unmatchedPoints.Any AndAlso FindGaps(unmatchedPoints) Then Exit Sub
 
-		If LowerGapThreshold() = DialogResult.No Then
+		If FeatureAccessories.LowerGapThreshold() = DialogResult.No Then
 			Hide()
 			Close()
 		Else

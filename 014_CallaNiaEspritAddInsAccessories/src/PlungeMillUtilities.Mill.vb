@@ -17,11 +17,11 @@ Partial Public Class PlungeMillUtilities
     ''' </summary>
     Private Shared Function IsPlunge(technology As EspritTechnology.ITechnology, ParamArray technologyTypes As EspritConstants.espTechnologyType()) As Boolean
         With technology
-            If Not technologyTypes.Contains(.TechnologyType) Then
+            If Not technologyTypes.Contains(CType(.TechnologyType, EspritConstants.espTechnologyType)) Then
                 Return False
             End If
 
-            If .TechnologySubType = PlungeMillTechnology.PlungeMillSubType Then
+            If CInt(.TechnologySubType) = PlungeMillTechnology.PlungeMillSubType Then
                 Return True
             End If
 
@@ -64,7 +64,7 @@ Partial Public Class PlungeMillUtilities
 
         '   technology to use
         Dim technologies(1) As EspritTechnology.ITechnology
-        technologies(0) = Accessories.PlungeMillUtilities.GetTechnology(CType(7, EspritConstants.espTechnologyType),
+        technologies(0) = PlungeMillUtilities.GetTechnology(CType(7, EspritConstants.espTechnologyType),
                                                                         CType(46, EspritConstants.espTechnologyType))
 
         TechnologyParameterUtilities.CopyParameters(technology, technologies(0))
@@ -413,7 +413,7 @@ Partial Public Class PlungeMillUtilities
                     ' lastToolVectorMovePoint is updated too, so the end point item below matches
                     ' the moved segment.
                     lastToolVectorMovePoint = GetComPoint(lastToolPathSegment.EndPoint, wPlaneVector, shortenLastToolPathSegment)
-                    lastToolPathSegment.EndPoint = lastToolVectorMovePoint
+                    lastToolPathSegment.EndPoint = CType(lastToolVectorMovePoint, ComGeometry.ComPoint)
                 End If
             End If
 

@@ -154,7 +154,7 @@ Partial Public Class PlungeMillUtilities
                     If arcDistance > 0 Then
                         planeWorkPlaneStartPoint = patternCircles(0).PointAlong(arcDistance)
 
-                        plungeLine.Point = planeWorkPlaneStartPoint
+                        plungeLine.Point = CType(planeWorkPlaneStartPoint, ComGeometry.ComPoint)
 
                         Dim plungeLineIntersects As ComGeometry.ComPoint() = Nothing
 
@@ -169,8 +169,8 @@ Partial Public Class PlungeMillUtilities
                     If planeWorkPlaneEndPoint IsNot Nothing Then
                         Dim plungeLocalZValues As Double() = New Double() _
                             {
-                               LocalZ(planeWorkPlaneStartPoint, featurePlane),
-                               LocalZ(planeWorkPlaneEndPoint, featurePlane)
+                               PlaneUtilities.LocalZ(planeWorkPlaneStartPoint, featurePlane),
+                               PlaneUtilities.LocalZ(planeWorkPlaneEndPoint, featurePlane)
                             }
                         ' A location is kept only when the projected top point is above the
                         ' original point in local Z.
@@ -208,8 +208,8 @@ Partial Public Class PlungeMillUtilities
 
                 Dim plungeLocalZValues As Double() = New Double() _
                 {
-                    LocalZ(milEndPoint, featurePlane),
-                    LocalZ(planeWorkPlaneEndPoint, featurePlane)
+                    PlaneUtilities.LocalZ(milEndPoint, featurePlane),
+                    PlaneUtilities.LocalZ(planeWorkPlaneEndPoint, featurePlane)
                 }
                 Dim plungeIsValid As Boolean = plungeLocalZValues(0) > plungeLocalZValues(1)
 

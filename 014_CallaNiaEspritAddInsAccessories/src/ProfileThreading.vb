@@ -13,4 +13,9 @@ Public Enum ProfileThreadingWorkType
     ODAboveCenter = 2
     Face = 3
     BackFace = 4
+    ' The names the feature recognition uses for the same work types.
+    OutsideToothLine = ODAboveCenter
+    InsideToothLine = IDAboveCenter
+    OutsideToothLineReversed = ODBelowCenter
+    InsideToothLineReversed = IDBelowCenter
 End Enum

@@ -57,7 +57,7 @@ Public Class ProfileThreadingData
         Dim roughList As New List(Of Esprit.ToolPathItem)
         For Each seg As EspritGeometry.ComSegment In radiusSegments
             Dim pointCount As Integer = 0
-            Dim pointList As List(Of EspritGeometryBase.IComPoint) = Accessories.GetPointsAlong(seg, Me.MaximumStepOverZ, pointCount)
+            Dim pointList As List(Of EspritGeometryBase.IComPoint) = ComGeometryUtilities.GetPointsAlong(seg, Me.MaximumStepOverZ, pointCount)
             If Me.RoughingPattern = ProfileThreadingRoughingPattern.Alternating Then
                 ' halfCount is one more than half the points. For example, a pointCount of 5
                 ' gives 3, so points 0-2 are taken in reverse order and points 3-4 follow.

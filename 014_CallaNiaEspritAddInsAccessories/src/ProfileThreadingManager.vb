@@ -131,7 +131,7 @@ Public Class ProfileThreadingManager
     Friend Shared ReadOnly Property NotLicensedMessage As String
         Get
             If _NotLicensedMessage Is Nothing Then
-                _NotLicensedMessage = GetNotLicensedMessage(
+                _NotLicensedMessage = Accessories.GetNotLicensedMessage(
                     My.Resources.Resources.ProfileThreadingNotLicensedEspritEdge,
                     AnnexLibraries.EspritAnnex.LicensedAccessory.ProfileThreading,
                     "Profile Threading Accessories Option")
@@ -235,7 +235,7 @@ Public Class ProfileThreadingManager
                     AnnexLibraries.UtilityAnnex.StringUtilities.SafeFormat(My.Resources.OperationNumberAndName,
                     "Operation {0}: {1}", partOperation.Key, partOperation.Name) & vbNewLine &
                     My.Resources.ProfileThreadingNotLicensedToRebuild & vbNewLine &
-                    GetLicenseFeatureIdAndName(AnnexLibraries.EspritAnnex.LicensedAccessory.ProfileThreading,
+                    Accessories.GetLicenseFeatureIdAndName(AnnexLibraries.EspritAnnex.LicensedAccessory.ProfileThreading,
                     "Profile Threading Accessories Option"))
             End If
         End If
@@ -308,12 +308,12 @@ Public Class ProfileThreadingManager
             ' cannot be found.
             Dim numberOfFinishPassesItem As ESPRIT.TechPageGUI.GuiItem = Nothing
             AnnexLibraries.EspritAnnex.TechPageUtilities.TryGetGuiItem(
-                passesSubGroup.GuiItems, ProfileThreadingCLCodes.CL_.NumberOfFinishPasses, numberOfFinishPassesItem)
+                passesSubGroup.GuiItems, AnnexLibraries.EspritAnnex.CLCodes.CL.NumberOfFinishPasses, numberOfFinishPassesItem)
 
             Dim stockForFinishItem As ESPRIT.TechPageGUI.GuiItem = Nothing
             If editedTechIsStandardOp Then
                 AnnexLibraries.EspritAnnex.TechPageUtilities.TryGetGuiItem(
-                    passesSubGroup.GuiItems, ProfileThreadingCLCodes.CL_.StockForFinish, stockForFinishItem)
+                    passesSubGroup.GuiItems, AnnexLibraries.EspritAnnex.CLCodes.CL.StockForFinish, stockForFinishItem)
             End If
             AnnexLibraries.EspritAnnex.TechPageUtilities.RemoveGuiItems(
                 passesSubGroup.GuiItems, New String() {"DepthVariation", "NumberOfRoughPasses", "NumberOfFinishPasses",
@@ -344,9 +344,9 @@ Public Class ProfileThreadingManager
                 AnnexLibraries.EspritAnnex.TechPageUtilities.AddEnum(threadRoughPasses,
                     "RoughingDirection", ProfileThreadingCLCodes.CL_.RoughingDirection)
                 AnnexLibraries.EspritAnnex.TechPageUtilities.AddPercent(threadRoughPasses,
-                    "MaximumStepOver", ProfileThreadingCLCodes.CL_.MaximumStepOver,
+                    "MaximumStepOver", ProfileThreadingCLCodes.CL_.RoughMaximumStepOver,
                     "RoughMaximumStepPercentOfWidth",
-                    ProfileThreadingCLCodes.CL_.MaximumStepPercentOfWidth)
+                    ProfileThreadingCLCodes.CL_.RoughMaximumStepPercentOfWidth)
 
                 AnnexLibraries.EspritAnnex.TechPageUtilities.AddReal(threadRoughPasses,
                     "FullEngagePeckIncrement", ProfileThreadingCLCodes.CL_.FullEngagePeckIncrement)
@@ -354,7 +354,7 @@ Public Class ProfileThreadingManager
                     threadRoughPasses.GuiItems.Add(stockForFinishItem)
                 Else
                     AnnexLibraries.EspritAnnex.TechPageUtilities.AddReal(threadRoughPasses,
-                        "StockForFinish", ProfileThreadingCLCodes.CL_.StockForFinish)
+                        "StockForFinish", AnnexLibraries.EspritAnnex.CLCodes.CL.StockForFinish)
                 End If
             End If
 
@@ -364,7 +364,7 @@ Public Class ProfileThreadingManager
                 threadFinishPasses.GuiItems.Add(numberOfFinishPassesItem)
             Else
                 AnnexLibraries.EspritAnnex.TechPageUtilities.AddInteger(threadFinishPasses,
-                "NumberOfFinishPasses", ProfileThreadingCLCodes.CL_.NumberOfFinishPasses)
+                "NumberOfFinishPasses", AnnexLibraries.EspritAnnex.CLCodes.CL.NumberOfFinishPasses)
             End If
 
             AnnexLibraries.EspritAnnex.TechPageUtilities.AddEnum(threadFinishPasses,

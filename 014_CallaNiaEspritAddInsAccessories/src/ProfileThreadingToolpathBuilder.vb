@@ -1,6 +1,6 @@
 Imports CallaNia.AnnexLibraries.EspritAnnex
 
-Public Class ProfileThreadingToolpathBuilder
+Partial Public Class ProfileThreadingToolpathBuilder
     Private ReadOnly diameterWork As Boolean
     Private ReadOnly document As Esprit.Document
     Private ReadOnly profileFeatureData As ProfileThreadingFeatureBase

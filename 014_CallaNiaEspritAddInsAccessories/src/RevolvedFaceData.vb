@@ -229,7 +229,7 @@ Public Class RevolvedFaceData
         Dim apexPoint As IComPoint = axisMatrix.P
         ' The box is taken in axisMatrix coordinates, so Z is the distance along the axis from the
         ' apex.
-        Dim extremities() As IComPoint = GetBoundingBox(AddressOf solidFace.Box, axisMatrix)
+        Dim extremities() As IComPoint = SolidEntityUtilities.GetBoundingBox(AddressOf solidFace.Box, axisMatrix)
 
         ' localize
         Dim startPoint As IComPoint = If(extremities(0).Z < 0R, GetComPoint(apexPoint, axisMatrix.W, extremities(0).Z), apexPoint)

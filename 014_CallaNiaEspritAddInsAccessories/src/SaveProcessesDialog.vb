@@ -1,7 +1,6 @@
 Imports CallaNia.AnnexLibraries
 Imports CallaNia.AnnexLibraries.EspritAnnex
 Imports CallaNia.AnnexLibraries.UtilityAnnex
-Imports CallaNia.EspritAddIns.Connect
 
 Partial Public Class SaveProcessesDialog
 
@@ -27,7 +26,7 @@ Partial Public Class SaveProcessesDialog
     End Sub
 
     Protected Overrides Sub OnHelpRequested(hevent As HelpEventArgs)
-        HelpManager.ShowHelpAt(Me, helpBookmark, Nothing)
+        Connect.HelpManager.ShowHelpAt(Me, helpBookmark, Nothing)
         hevent.Handled = True
         MyBase.OnHelpRequested(hevent)
     End Sub
@@ -73,7 +72,7 @@ Partial Public Class SaveProcessesDialog
     End Sub
 
     Private Sub btnHelp_Click(sender As Object, e As EventArgs) Handles btnHelp.Click
-        HelpManager.ShowHelpAt(Me, helpBookmark, Nothing)
+        Connect.HelpManager.ShowHelpAt(Me, helpBookmark, Nothing)
     End Sub
 
     Private Sub chkAddSuffix_CheckedChanged(sender As Object, e As EventArgs) Handles chkAddSuffix.CheckedChanged
@@ -219,11 +218,11 @@ Partial Public Class SaveProcessesDialog
     End Sub
 
     Private Function ShowMessage(message As String) As DialogResult
-        Return HelpManager.ShowMessage(Me, message, My.Resources.SaveAllProcessesToolTip, helpBookmark)
+        Return Connect.HelpManager.ShowMessage(Me, message, My.Resources.SaveAllProcessesToolTip, helpBookmark)
     End Function
 
     Private Function ShowMessage(message As String, buttons As MessageBoxButtons) As DialogResult
-        Return HelpManager.ShowMessage(Me, message, My.Resources.SaveAllProcessesToolTip, buttons, helpBookmark)
+        Return Connect.HelpManager.ShowMessage(Me, message, My.Resources.SaveAllProcessesToolTip, buttons, helpBookmark)
     End Function
 
     ''' <summary>

@@ -48,10 +48,13 @@ Partial Public Class SelectionSetHandler
 
   End Sub
 
-  Public ReadOnly Property DigitizePrompt As String
+  Public Property DigitizePrompt As String
     Get
       Return SelectionSet.DigitizePrompt
     End Get
+    Set(value As String)
+      SelectionSet.DigitizePrompt = value
+    End Set
   End Property
 
   Public Sub ProcessGroupedItems()

@@ -136,12 +136,12 @@ Public Class SolidAnalysisUtilities
 	Public Shared Function TryGetAxis(ByVal axisArcs() As EspritGeometryBase.IComArc,
 									  ByRef returnAxisVector As EspritGeometryBase.IComVector) As Boolean
 		Dim axes() As EspritGeometryBase.IComVector = {
-			CrossProduct(axisArcs(0).U, axisArcs(2).V, True),
-			CrossProduct(axisArcs(2).U, axisArcs(0).V, True)}
+			ComGeometryUtilities.CrossProduct(axisArcs(0).U, axisArcs(2).V, True),
+			ComGeometryUtilities.CrossProduct(axisArcs(2).U, axisArcs(0).V, True)}
 		If axes(0).IsSame(axes(1)) Then
 			returnAxisVector = axes(0)
 		ElseIf axes(0).IsSameTolerance(axes(1), SystemToleranceProvider.DefaultSystemTolerance.Value) Then
-			returnAxisVector = GetBisector(axes(0), axes(1))
+			returnAxisVector = ComGeometryUtilities.GetBisector(axes(0), axes(1))
 		ElseIf axes(0).AreParallel(axes(1)) Then
 			returnAxisVector = axes(0)
 		Else

@@ -23,7 +23,7 @@ Public Class SolidEntityContainer
 		_DisplayName = GraphicSelectionUtilities.GetDisplayName(solidEntity)
 
 		Dim data As EspritSolids.MinimumDistanceData = Nothing
-		If FeatureRecognitionUtilities.TryGetMinimumDistanceData(digitizePoint, solidEntity, data) Then
+		If MinimumDistanceUtilities.TryGetMinimumDistanceData(digitizePoint, solidEntity, data) Then
 			' Set only when the distance lookup succeeds. Otherwise SortDimension stays 0, the
 			' same value as a solid touching the point.
 			_SortDimension = DirectCast(data, EspritSolids.IMinimumDistanceData).Distance

@@ -49,7 +49,7 @@ Public Class SolidsAccessories
 
         Dim multiCrossSectionData As MultiCrossSectionInputData = Nothing
         Using form As New MultiCrossSection(setBoundingBox)
-            If form.ShowDialog(EspritAddIn.ApplicationWindow) <> Windows.Forms.DialogResult.OK Then
+            If form.ShowDialog(EspritAddIn.ApplicationWindow) <> System.Windows.Forms.DialogResult.OK Then
                 ' No undo transaction is open yet, so cancelling only discards the temporary
                 ' selection set.
                 SelectionSetUtilities.RemoveSelectionSet(sset)

@@ -8,7 +8,7 @@ Imports TechPageGUI
 ''' Grid view of one technology parameter, snapshotted in the constructor. Only Expression is
 ''' editable. Edits are held here and flagged by NeedsUpdate; the parameter itself is never written.
 ''' </summary>
-Public Class TechnologyParameterData
+Partial Public Class TechnologyParameterData
 
     Private ReadOnly parameter As Parameter
 

@@ -44,7 +44,7 @@ Public Class TurningPulloutOperation
       Dim spindleOrientation As Integer
       Dim pulloutOperation As EspritTechnology.Technology = DirectCast(operation.Technology, EspritTechnology.Technology)
       pulloutTech = New TurningPulloutTechnology(pulloutOperation)
-      If pulloutTech.InsertPullout <> TurningPulloutTechnology.PulloutType.None Then
+      If pulloutTech.InsertPullout <> TurningPulloutTechnology.PulloutType.No Then
 
          If pulloutTech.IsThreading Then
             With pulloutOperation
@@ -157,7 +157,7 @@ Public Class TurningPulloutOperation
          If pulloutTech.InsertPulloutPark OrElse pulloutTech.InsertPulloutChipBreak Then
             ' Overcutting for Chip Break prevention set for Stop without Park (intended contact with next pass)
             ' Stop and Park used for measuring diameter before overcutting
-            Dim pulloutStopMode As TurningPulloutCLCodes.CLCodeChangeType = If(pulloutTech.InsertPulloutPark, TurningPulloutCLCodes.CLCodeChangeType.PulloutPark, TurningPulloutCLCodes.CLCodeChangeType.PulloutChipBreak)
+            Dim pulloutStopMode As TurningPulloutCLCodes.CLCodeChangeType = If(pulloutTech.InsertPulloutPark, TurningPulloutCLCodes.CLCodeChangeType.InsertPulloutPark, TurningPulloutCLCodes.CLCodeChangeType.InsertPulloutChipBreak)
             ' A stop code of zero emits only the position marker carrying the stop mode.
             If pulloutTech.StopCode <> 0 Then
                insertStopItems = ToolPathUtilities.CreateCLCodeChangeItems(CLCodes.CL.Stop_213, pulloutTech.StopCode, TurningPulloutCLCodes.CL_.InsertPullout, pulloutStopMode)

@@ -252,7 +252,7 @@ Friend Class VBAProjectManager
 
   Private Sub mnuDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuDelete.Click
     ' Any answer other than Cancel proceeds with the deletion.
-    If Connect.HelpManager.ShowMessage(Me, My.Resources.VbaProjectManagerConfirmDeleteMessage, My.Resources.VbaProjectManagerConfirmDeleteCaption, MessageBoxButtons.OKCancel, Nothing) <> DialogResult.Cancel Then
+    If Connect.HelpManager.ShowMessage(Me, My.Resources.VbaProjectManagerConfirmDeleteMessage, My.Resources.VbaProjectManagerConfirmDeleteCaption, MessageBoxButtons.OKCancel) <> DialogResult.Cancel Then
       If Not GetProjects() Then
         Hide()
         Exit Sub
@@ -397,11 +397,11 @@ Friend Class VBAProjectManager
   ''' </summary>
   Private Function Accessible(ByVal project As VBIDE.VBProject, caption As String) As Boolean
     If project Is Nothing Then
-      Connect.HelpManager.ShowMessage(Me, My.Resources.VbaMultipleInstancesNotSupportedEspritEdge, caption, Nothing)
+      Connect.HelpManager.ShowMessage(Me, My.Resources.VbaMultipleInstancesNotSupportedEspritEdge, caption)
       Return False
     End If
     If project.Protection = VBIDE.vbext_ProjectProtection.vbext_pp_locked Then
-      Connect.HelpManager.ShowMessage(Me, My.Resources.VbaProjectIsPasswordProtected, caption, Nothing)
+      Connect.HelpManager.ShowMessage(Me, My.Resources.VbaProjectIsPasswordProtected, caption)
       Return False
     End If
     Return True
@@ -422,12 +422,12 @@ Friend Class VBAProjectManager
         globalProject = VbeUtilities.GetGlobalProject()
         If Not Accessible(globalProject, My.Resources.VbaUnableToAccessGlobalProject) Then Return False
       Else
-        Connect.HelpManager.ShowWarning(Me, My.Resources.VbaGlobalProjectIsReadOnlyWarning, My.Resources.VbaProjectManagerToolTip, Nothing)
+        Connect.HelpManager.ShowWarning(Me, My.Resources.VbaGlobalProjectIsReadOnlyWarning, My.Resources.VbaProjectManagerToolTip)
       End If
       grpGlobalProject.Text = Path.GetFileName(VbeUtilities.GetProjectFileName(globalProject))
       If String.IsNullOrWhiteSpace(grpGlobalProject.Text) Then grpGlobalProject.Text = My.Resources.VbaProjectManagerDefaultGlobalProjectName
     Else
-      Connect.HelpManager.ShowError(Me, My.Resources.VbaGlobalProjectDoesNotExistError, My.Resources.VbaProjectManagerToolTip, Nothing)
+      Connect.HelpManager.ShowError(Me, My.Resources.VbaGlobalProjectDoesNotExistError, My.Resources.VbaProjectManagerToolTip)
       Return False
     End If
 
@@ -439,7 +439,7 @@ Friend Class VBAProjectManager
       grpLocalProject.Text = localProjectFileName
       If String.IsNullOrWhiteSpace(grpLocalProject.Text) Then grpLocalProject.Text = My.Resources.VbaProjectManagerDefaultLocalProjectNameEspritEdge
     Else
-      Connect.HelpManager.ShowError(Me, My.Resources.VbaDocumentNullErrorEspritEdge, My.Resources.VbaProjectManagerToolTip, Nothing)
+      Connect.HelpManager.ShowError(Me, My.Resources.VbaDocumentNullErrorEspritEdge, My.Resources.VbaProjectManagerToolTip)
       Return False
     End If
     Return True

@@ -7,7 +7,7 @@ Imports CallaNia.AnnexLibraries.MathAnnex
 ''' All members are Shared. The common axes, vectors, matrices and the GeoUtility are created on
 ''' first use and kept until FinalReleaseComObjects and NullifyComObjects run.
 ''' </summary>
-Public Class ComGeometryUtilities
+Partial Public Class ComGeometryUtilities
 
 #Region " private variables "
 

@@ -81,10 +81,16 @@ Namespace Esprit
     Public ReadOnly Property Solids As Solids
     Public ReadOnly Property WorkCoordinates As WorkCoordinates
 
-    Public ReadOnly Property ActiveSelectionSet As SelectionSet
+    Private _activeSelectionSet As SelectionSet
+
+    ''' <summary>The set the user's picks go to; an add-in may make its own set the active one.</summary>
+    Public Property ActiveSelectionSet As SelectionSet
       Get
-        Return SelectionSets.GetOrAdd("ActiveSelectionSet")
+        Return If(_activeSelectionSet, SelectionSets.GetOrAdd("ActiveSelectionSet"))
       End Get
+      Set(value As SelectionSet)
+        _activeSelectionSet = value
+      End Set
     End Property
 
     Friend Function NextKey() As String

@@ -299,7 +299,7 @@ Namespace EspritGeometry
   ''' Bounded geometry (a stand-in helper): points along it come from PointAt (0 at the start, 1
   ''' at the end); lengths from 64 chords unless a class knows its length.
   ''' </summary>
-  Public MustInherit Class ComBoundedGeometry
+  Partial Public MustInherit Class ComBoundedGeometry
     Inherits ComGeometry
     Implements ComGeoBounded
 

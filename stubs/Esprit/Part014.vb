@@ -1121,3 +1121,114 @@ Namespace EspritGeometry
   End Class
 
 End Namespace
+
+Namespace Esprit
+
+  Partial Public Class SelectionSet
+    Public Event OnAdd(ByRef objects As Array, digitizedInfo As Object)
+
+    ''' <summary>What the user does by picking an object while the set is the active one.</summary>
+    Public Sub Digitize(entry As Object, Optional digitizedInfo As Object = Nothing)
+      Add(entry, digitizedInfo)
+      Dim objects As Array = _items.ToArray()
+      RaiseEvent OnAdd(objects, digitizedInfo)
+    End Sub
+  End Class
+
+End Namespace
+
+Namespace Esprit
+
+  Partial Public Class Application
+    ''' <summary>Raised after a host command has run (RunHostCommand).</summary>
+    Public Event AfterCommandRun(CmdId As Integer, AuxId As Integer)
+    ''' <summary>Raised before the host shows the prompt of a command.</summary>
+    Public Event BeforePromptDisplayed(CmdId As Integer, SubCmdId As Integer, ByRef PromptStr As String)
+
+    ''' <summary>
+    ''' What the user does by starting a host command: BeforeCommandRun lets the add-ins cancel it,
+    ''' else AfterCommandRun follows. True when the command ran.
+    ''' </summary>
+    Public Function RunHostCommand(cmdId As Integer, Optional auxId As Integer = 0) As Boolean
+      Dim override As Boolean
+      RaiseEvent BeforeCommandRun(cmdId, auxId, override)
+      If override Then Return False
+      RaiseEvent AfterCommandRun(cmdId, auxId)
+      Return True
+    End Function
+  End Class
+
+End Namespace
+
+Namespace ESPRIT.TechPageGUI
+
+  Partial Public Class Groups
+    ''' <summary>The position (from 0) of the group of the name, or -1.</summary>
+    Public Overloads Function IndexOf(name As String) As Integer
+      Return Items.ToList().FindIndex(Function(item) item.Name = name)
+    End Function
+  End Class
+
+  Partial Public Class SubGroups
+    Public Overloads Function IndexOf(name As String) As Integer
+      Return Items.ToList().FindIndex(Function(item) item.Name = name)
+    End Function
+  End Class
+
+End Namespace
+
+Namespace Esprit
+
+  Partial Public Class VisualAttributes
+    Implements IEnumerable(Of VisualAttribute)
+
+    Private Function GetVisualAttributeEnumerator() As IEnumerator(Of VisualAttribute) Implements IEnumerable(Of VisualAttribute).GetEnumerator
+      Return _items.OfType(Of VisualAttribute)().GetEnumerator()
+    End Function
+  End Class
+
+End Namespace
+
+Namespace EspritGeometryBase
+
+  Partial Public Interface ComGeoBounded
+    ''' <summary>The unit tangent at the length along from the start.</summary>
+    Function TangentAlong(lengthAlong As Double) As Global.EspritGeometry.ComVector
+  End Interface
+
+End Namespace
+
+Namespace EspritGeometry
+
+  Partial Public MustInherit Class ComBoundedGeometry
+    Public Function TangentAlong(lengthAlong As Double) As ComVector Implements Global.EspritGeometryBase.ComGeoBounded.TangentAlong
+      Return TangentAt(If(Length > 0, lengthAlong / Length, 0))
+    End Function
+  End Class
+
+End Namespace
+
+Namespace Esprit
+
+  Partial Public Class Segment
+    Private Function ComGeoBounded_TangentAlong(lengthAlong As Double) As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.ComGeoBounded.TangentAlong
+      Return AsCom().TangentAlong(lengthAlong)
+    End Function
+  End Class
+
+  Partial Public Class Arc
+    Private Function ComGeoBounded_TangentAlong(lengthAlong As Double) As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.ComGeoBounded.TangentAlong
+      Return AsCom().TangentAlong(lengthAlong)
+    End Function
+  End Class
+
+End Namespace
+
+Namespace EspritFeatures
+
+  Partial Public Interface IComChainFeature
+    ''' <summary>The element of the chain at the index (from 1).</summary>
+    Default ReadOnly Property Item(index As Integer) As Object
+  End Interface
+
+End Namespace
