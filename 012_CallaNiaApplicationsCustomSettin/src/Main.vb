@@ -54,7 +54,7 @@ Public Module Main
             End If
             Dim technology As EspritTechnology.ITechnology = EspritManager.TechnologyUtility.CreateTechnology(selectedTechnologyType, unit.Value)
             ' Captions go on before the page control is built so the preview shows them.
-            CallaNia.Applications.CustomSettingCaptionManagement.ApplyCaptions(technology, activeCaptionsGroup)
+            Global.CallaNia.Applications.CustomSettingCaptionManagement.ApplyCaptions(technology, activeCaptionsGroup)
             Dim technologyPageControl As TechPage = Nothing
             If TechnologyEditorUtilities.TryGetTechnologyPageControl(technology, technologyPageControl, False, CType(0, espTechEditType)) Then
                 ShowTechnologyViewer(owner, technologyPageControl)

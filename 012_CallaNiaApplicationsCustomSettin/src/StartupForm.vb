@@ -73,7 +73,7 @@ Partial Friend Class StartupForm
     ''' the AssemblyResolve event, it doesn't actually need to be declared as a duty of the
     ''' form... it could just as well be in the entry point routine itself. 
     ''' </summary>
-    Private Shared ReadOnly espritAssemblyResolver As New CallaNia.AnnexLibraries.EspritAssemblyResolver(AppDomain.CurrentDomain)
+    Private Shared ReadOnly espritAssemblyResolver As New Global.CallaNia.AnnexLibraries.EspritAssemblyResolver(AppDomain.CurrentDomain)
 
 #End Region
 
@@ -160,6 +160,9 @@ Partial Friend Class StartupForm
     Private Sub Initialize()
 
         My.Application.Log.Clear(Nothing)
+
+        ' the open and save dialogs start in the data folder of the host's installation.
+        dataFolder = Path.Combine(If(EspritRegistryUtilities.GetInstallPath(), String.Empty), My.Resources.DataFolder)
 
         ' settings are upgraded before they are read, so the restored size and position come from
         ' the upgraded values.
@@ -894,7 +897,7 @@ Partial Friend Class StartupForm
         Dim xmlFile = FileUtilities.GetSaveFileName(".mprj", My.Resources.SaveSchemeSelectMachineProject, defaultPath, Nothing, False, False)
         ' the dialog picks a machine project (.mprj), and the captions file path is derived from
         ' it rather than being the chosen file.
-        xmlFile = CallaNia.Applications.CustomSettingCaptionManagement.GetCustomSettingCaptionsPath(xmlFile)
+        xmlFile = Global.CallaNia.Applications.CustomSettingCaptionManagement.GetCustomSettingCaptionsPath(xmlFile)
 
         ' exit the sub if the XML file is not defined or is defined poorly
         If Not String.IsNullOrWhiteSpace(xmlFile) Then Return Save(xmlFile)
@@ -1046,6 +1049,8 @@ Partial Friend Class StartupForm
             Dim selectedFormat As ICustomSettingCaptionsLocalizable = Nothing
             ' the combo box is bound to key/value pairs, so SelectedValue is the espLanguage.
             Dim language = CType(LanguageSelection.SelectedValue, espLanguage)
+            ' the preview shows the captions of this language.
+            Global.CallaNia.Applications.CustomSettingCaptionManagement.ActiveLanguage = language
             ' captions for a language are created the first time that language is shown for the
             ' group.
             If Not .LocalizedCaptions.TryGetValue(language, selectedFormat) Then

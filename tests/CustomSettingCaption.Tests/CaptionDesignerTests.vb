@@ -1,0 +1,259 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports CallaNia.AnnexLibraries.EspritFieldMarshals
+Imports CallaNia.AnnexLibraries.Serialization
+Imports EspritConstants
+Imports Xunit
+Imports Designer = CallaNia.Applications.CustomSettingCaptionDesigner
+
+''' <summary>
+''' The Custom Setting Caption Designer's main window, driven as a user drives it: its buttons and
+''' menu items are clicked and its dialogs answered.
+''' </summary>
+Public Class CaptionDesignerTests
+    Implements IDisposable
+
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "cscd-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly form As Designer.StartupForm
+
+    Public Sub New()
+        Directory.CreateDirectory(folder)
+        Designer.My.MySettings.Default.Reset()
+        Designer.Main.activeCaptionsScheme = New CustomSettingCaptionsSchemeLocalizable()
+        Designer.Main.activeCaptionsGroup = Nothing
+        form = New Designer.StartupForm()
+        form.Show()
+        Pump()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Designer.Main.unsavedChanges = False
+        If Not form.IsDisposed Then form.Close()
+        Designer.Main.technologyViewer?.Dispose()
+        Designer.Main.technologyViewer = Nothing
+        Pump()
+    End Sub
+
+    Private Shared Function Editor(dialog As Form) As Designer.TechnologyTypeGroupEditor
+        Return CType(dialog, Designer.TechnologyTypeGroupEditor)
+    End Function
+
+    Private Shared Sub SelectTypes(grid As DataGridView, ParamArray types As espTechnologyType())
+        For Each row As DataGridViewRow In grid.Rows
+            row.Selected = types.Contains(CType(row.DataBoundItem, TechnologyTypeDescriptor).TechnologyType)
+        Next
+    End Sub
+
+    Private Shared Function GridTypes(grid As DataGridView) As espTechnologyType()
+        Return grid.Rows.Cast(Of DataGridViewRow)().Select(Function(row) CType(row.DataBoundItem, TechnologyTypeDescriptor).TechnologyType).ToArray()
+    End Function
+
+    ''' <summary>New group: its name, then the editor adds the types and is closed.</summary>
+    Private Sub NewGroup(name As String, ParamArray types As espTechnologyType())
+        AnswerDialogs(Sub() form.NewGroupButton.PerformClick(), Type(name),
+                      Sub(dialog)
+                          SelectTypes(Editor(dialog).AvailableTypesGrid, types)
+                          Editor(dialog).AddButton.PerformClick()
+                          dialog.Close()
+                      End Sub)
+    End Sub
+
+    Private Function Scheme() As CustomSettingCaptionsSchemeLocalizable
+        Return Designer.Main.activeCaptionsScheme
+    End Function
+
+    <Fact>
+    Public Sub NewGroup_TakesItsNameAndTheTypesAddedInTheEditor()
+        NewGroup("Milling", espTechnologyType.espMillEndMill)
+
+        Assert.Equal({"Milling"}, Scheme().Groups.Keys.ToArray())
+        Assert.Equal({espTechnologyType.espMillEndMill}, Scheme().Groups("Milling").TechnologyTypes.ToArray())
+        Assert.Equal("Milling", form.TechnologyTypeGroupSelection.Text)
+        Assert.Equal({espTechnologyType.espMillEndMill}, GridTypes(form.TechnologyTypesGrid))
+        Assert.True(form.SaveButton.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub BlankGroupName_IsRefused()
+        AnswerDialogs(Sub() form.NewGroupButton.PerformClick(), Type("  "))
+
+        Assert.Empty(Scheme().Groups)
+        Assert.False(form.SaveButton.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub RenameAndDelete_ChangeTheChosenGroup()
+        NewGroup("Milling", espTechnologyType.espMillEndMill)
+
+        AnswerDialogs(Sub() form.RenameGroupMenuItem.PerformClick(), Type("End Mills"))
+        Assert.Equal({"End Mills"}, Scheme().Groups.Keys.ToArray())
+        Assert.Equal("End Mills", Scheme().Groups("End Mills").Name)
+
+        AnswerDialogs(Sub() form.DeleteGroupMenuItem.PerformClick(), Click("OK"))
+        Assert.Empty(Scheme().Groups)
+        Assert.Contains(espTechnologyType.espMillEndMill, Scheme().AvailableTechnologyTypes)
+        Assert.False(form.SaveButton.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ModifyGroup_RemovesTheTypesTakenOutInTheEditor()
+        NewGroup("Tools", espTechnologyType.espMillEndMill, espTechnologyType.espLatheTurning)
+
+        AnswerDialogs(Sub() form.EditGroupButton.PerformClick(),
+                      Sub(dialog)
+                          SelectTypes(Editor(dialog).IncludedTypesGrid, espTechnologyType.espLatheTurning)
+                          Editor(dialog).RemoveButton.PerformClick()
+                          dialog.Close()
+                      End Sub)
+
+        Assert.Equal({espTechnologyType.espMillEndMill}, Scheme().Groups("Tools").TechnologyTypes.ToArray())
+        Assert.Equal({espTechnologyType.espMillEndMill}, GridTypes(form.TechnologyTypesGrid))
+        Assert.True(Designer.Main.unsavedChanges)
+    End Sub
+
+    <Fact>
+    Public Sub Editor_FiltersByPresetAndText_AndSelectsAll()
+        Dim available As New List(Of espTechnologyType)
+        AnswerDialogs(Sub() form.NewGroupButton.PerformClick(), Type("Turning"),
+                      Sub(dialog)
+                          With Editor(dialog)
+                              .FilterSelection.SelectedIndex = .FilterSelection.Items.IndexOf(Designer.My.Resources.TurningTools)
+                              Raise(.FilterSelection, "OnSelectionChangeCommitted")
+                              available.AddRange(GridTypes(.AvailableTypesGrid))
+                              Assert.Contains(espTechnologyType.espLatheTurning, available)
+                              Assert.DoesNotContain(espTechnologyType.espMillEndMill, available)
+
+                              TypeInto(.FilterSelection, TechnologyTypeDescriptorUtilities.GetTypeDescriptor(espTechnologyType.espLatheTurning).MenuCommand)
+                              Raise(.FilterSelection, "OnTextUpdate")
+                              Assert.Equal({espTechnologyType.espLatheTurning}, GridTypes(.AvailableTypesGrid))
+
+                              .FilterSelection.SelectedIndex = .FilterSelection.Items.IndexOf(Designer.My.Resources.TurningTools)
+                              Raise(.FilterSelection, "OnSelectionChangeCommitted")
+                              .AvailableTypesGrid.Focus()
+                              .SelectAllMenuItem.PerformClick()
+                              Assert.Equal(.AvailableTypesGrid.Rows.Count, .AvailableTypesGrid.SelectedRows.Count)
+                              .AddButton.PerformClick()
+                              dialog.Close()
+                          End With
+                      End Sub)
+
+        Assert.Equal(available.OrderBy(Function(type) type).ToArray(), Scheme().Groups("Turning").TechnologyTypes.OrderBy(Function(type) type).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub EmptyGroup_BecomesTheDefaultGroupWhenTheUserAgrees()
+        AnswerDialogs(Sub() form.NewGroupButton.PerformClick(), Type("Everything Else"),
+                      Sub(dialog)
+                          Editor(dialog).HideSettings.Checked = True
+                          dialog.Close()
+                      End Sub,
+                      Click("Yes"))
+
+        Assert.Equal("Everything Else", Scheme().DefaultGroupName)
+        Assert.True(Scheme().Groups("Everything Else").HideCustomSettingsWithEmptyCaption)
+        Assert.Equal(Designer.My.Resources.CustomCaptionsDefaultGroup, form.CustomCaptionsGroup.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CaptionsEditedForALanguage_AreSavedBesideTheMachineProject()
+        NewGroup("Milling", espTechnologyType.espMillEndMill)
+        form.LanguageSelection.SelectedValue = espLanguage.espLangDeutsch
+        Raise(form.LanguageSelection, "OnSelectionChangeCommitted")
+        Dim captions = CType(form.CustomCaptionsGrid.SelectedObject, CustomSettingCaptionsLocalizable)
+        Assert.Equal(espLanguage.espLangDeutsch, captions.Language)
+
+        Dim items = form.CustomCaptionsGrid.SelectedGridItem.Parent.GridItems
+        form.CustomCaptionsGrid.SelectedGridItem = items(0)
+        items(0).PropertyDescriptor.SetValue(captions, "Kühlmitteldruck")
+        form.CustomCaptionsGrid.SelectedGridItem = items(1)
+        Assert.True(Designer.Main.unsavedChanges)
+
+        Dim project As String = Path.Combine(folder, "Lathe.mprj")
+        AnswerDialogs(Sub() form.SaveAsButton.PerformClick(), ChooseFile(project))
+
+        Dim saved As String = Path.Combine(folder, "Lathe_CustomCaptions.xml")
+        Dim read As CustomSettingCaptionsSchemeLocalizable = Nothing
+        Assert.True(SerializationUtilities.TryReadXml(saved, read))
+        Assert.Equal("Kühlmitteldruck", read.Groups("Milling").LocalizedCaptions(espLanguage.espLangDeutsch).CaptionDictionary("CustomSetting1"))
+        Assert.False(Designer.Main.unsavedChanges)
+        Assert.EndsWith("[Lathe_CustomCaptions.xml]", form.Text)
+
+        ' Save writes to the same file without asking.
+        File.Delete(saved)
+        form.SaveButton.PerformClick()
+        Assert.True(File.Exists(saved))
+    End Sub
+
+    <Fact>
+    Public Sub OpenAndNew_LoadASchemeAndStartAnEmptyOne()
+        Dim scheme As New CustomSettingCaptionsSchemeLocalizable()
+        Dim group As New CustomSettingCaptionsGroupLocalizable(scheme.AddGroup("Turning"), False)
+        scheme.Groups.Add(group.Name, group)
+        group.AddCaptions(espLanguage.espLangEnglish).TrySetCaption("CustomSetting2", "Bar Feeder")
+        Dim schemeFile As String = Path.Combine(folder, "Lathe_CustomCaptions.xml")
+        SerializationUtilities.SerializeDataContract(scheme, schemeFile)
+
+        AnswerDialogs(Sub() form.OpenButton.PerformClick(), ChooseFile(schemeFile))
+
+        Assert.Equal({"Turning"}, Designer.Main.activeCaptionsScheme.Groups.Keys.ToArray())
+        Assert.Equal("Bar Feeder", CType(form.CustomCaptionsGrid.SelectedObject, CustomSettingCaptionsLocalizable).CustomSetting2)
+        Assert.EndsWith("[Lathe_CustomCaptions.xml]", form.Text)
+
+        form.NewSchemeMenuItem.PerformClick()
+        Assert.Empty(Designer.Main.activeCaptionsScheme.Groups)
+        Assert.EndsWith("[" & Designer.My.Resources.NewScheme & "]", form.Text)
+    End Sub
+
+    <Fact>
+    Public Sub OpenLegacyScheme_ImportsTheSameFileOfEveryLocaleFolder()
+        For Each locale In {"en", "de"}
+            Dim legacy As New CustomSettingCaptionsScheme()
+            Dim group As New CustomSettingCaptionsGroup(legacy.AddGroup("Milling"), True)
+            legacy.Groups.Add(group.Name, group)
+            CType(group.Captions, CustomSettingCaptions).CustomSetting1 = "Caption " & locale
+            Directory.CreateDirectory(Path.Combine(folder, locale))
+            SerializationUtilities.SerializeDataContract(legacy, Path.Combine(folder, locale, "Shop.xml"))
+        Next
+
+        AnswerDialogs(Sub() form.OpenButton.PerformClick(), ChooseFile(Path.Combine(folder, "en", "Shop.xml")), Click("OK"))
+
+        Dim captions = Designer.Main.activeCaptionsScheme.Groups("Milling").LocalizedCaptions
+        Assert.Equal("Caption en", captions(espLanguage.espLangEnglish).CaptionDictionary("CustomSetting1"))
+        Assert.Equal("Caption de", captions(espLanguage.espLangDeutsch).CaptionDictionary("CustomSetting1"))
+        Assert.True(Designer.Main.activeCaptionsScheme.Groups("Milling").HideCustomSettingsWithEmptyCaption)
+    End Sub
+
+    <Fact>
+    Public Sub Preview_ShowsTheCaptionsOnTheTechnologyPageInInchAndMetric()
+        NewGroup("Milling", espTechnologyType.espMillEndMill)
+        CType(form.CustomCaptionsGrid.SelectedObject, CustomSettingCaptionsLocalizable).TrySetCaption("CustomSetting1", "Spindle Probe")
+        form.TechnologyTypesGrid.Rows(0).Selected = True
+
+        form.ViewTechnologyInch.PerformClick()
+        Pump()
+        Dim viewer = Designer.Main.technologyViewer
+        Assert.True(viewer.Visible)
+        Dim page = viewer.Panel1.Controls(0)
+        Assert.Equal("Spindle Probe", page.Controls("CustomSetting1").Text)
+        Assert.Equal("Inch", page.Controls("UnitValue").Text)
+
+        form.ViewTechnologyMetric.PerformClick()
+        Pump()
+        Assert.Equal("Metric", viewer.Panel1.Controls(0).Controls("UnitValue").Text)
+    End Sub
+
+    <Fact>
+    Public Sub WindowPlaceAndSize_AreKeptForTheNextRun()
+        form.Location = New Drawing.Point(40, 30)
+        form.Size = New Drawing.Size(700, 420)
+        form.Close()
+        Pump()
+        Designer.My.MySettings.Default.Reload()
+
+        Using nextRun As New Designer.StartupForm()
+            Assert.Equal(New Drawing.Size(700, 420), nextRun.Size)
+            Assert.Equal(New Drawing.Point(40, 30), nextRun.Location)
+        End Using
+    End Sub
+
+End Class
