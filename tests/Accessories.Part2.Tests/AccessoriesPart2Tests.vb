@@ -1,0 +1,246 @@
+Imports System.IO
+Imports System.Reflection
+Imports CallaNia.EspritAddIns.Accessories
+Imports CallaNia.StandInHost
+Imports EspritConstants
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The Accessories add-in's analysis, layers and planes, transformation and dimensioning commands,
+''' run as the host runs them: the stand-in host loads the add-in through MEF, connects it and
+''' opens a document; the script steps make the geometry, and each command runs through the
+''' add-in's own RunCommand, which a licensed click on its ribbon button reaches.
+''' </summary>
+Public Class AccessoriesPart2Tests
+    Implements IDisposable
+
+    Private Shared ReadOnly output As New StringWriter()
+    Private Shared ReadOnly host As New HostSession(output)
+    Private ReadOnly document As Esprit.Document
+
+    Public Sub New()
+        output.GetStringBuilder().Clear()
+        host.Start({GetType(Connect).Assembly})
+        document = host.Application.Document
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        host.Run("disconnect")
+    End Sub
+
+    Private Sub RunCommand(id As String)
+        Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim addIn As Connect = host.AddIns.OfType(Of Connect)().Single()
+        Dim manager As Object = GetType(Connect).GetField("addInManager", flags).GetValue(addIn)
+        Try
+            manager.GetType().GetMethod("RunCommand", flags).Invoke(manager, {"Accessories." & id})
+        Catch ex As TargetInvocationException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A plane command as RunCommand runs it: the active plane is turned by the Accessories
+    ''' function of the command's name and set active again.
+    ''' </summary>
+    Private Sub TurnActivePlane(functionName As String)
+        Dim turn As MethodInfo = GetType(Global.CallaNia.EspritAddIns.Accessories.Accessories).GetMethod(functionName, BindingFlags.Static Or BindingFlags.NonPublic)
+        document.ActivePlane = CType(turn.Invoke(Nothing, {document.ActivePlane}), Esprit.Plane)
+    End Sub
+
+    ''' <summary>A user setting of the add-in, as the user's last use left it.</summary>
+    Private Shared Sub SetSetting(name As String, value As Object)
+        Dim settingsType As Type = GetType(Connect).Assembly.GetType("CallaNia.EspritAddIns.Accessories.My.MySettings")
+        Dim settings As Object = settingsType.GetProperty("Default", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Nothing)
+        settingsType.GetProperty(name).SetValue(settings, value)
+    End Sub
+
+    ''' <summary>The segments on the line y = the value given, as "start-end" in X, in order.</summary>
+    Private Function Pieces(y As Double) As String()
+        Return document.Segments.Cast(Of Esprit.Segment)().Where(Function(segment) segment.YStart = y AndAlso segment.YEnd = y).
+            Select(Function(segment) Math.Min(segment.XStart, segment.XEnd).ToString(Globalization.CultureInfo.InvariantCulture) & "-" &
+                                     Math.Max(segment.XStart, segment.XEnd).ToString(Globalization.CultureInfo.InvariantCulture)).
+            OrderBy(Function(piece) piece, StringComparer.Ordinal).ToArray()
+    End Function
+
+    Private Function Item(Of T)(name As String) As T
+        Return CType(host.Items(name), T)
+    End Function
+
+    Private Shared Sub AssertAxes(plane As Esprit.Plane, u As Double(), v As Double(), w As Double())
+        Dim actual = {plane.Ux, plane.Uy, plane.Uz, plane.Vx, plane.Vy, plane.Vz, plane.Wx, plane.Wy, plane.Wz}
+        Dim expected = u.Concat(v).Concat(w).ToArray()
+        For index As Integer = 0 To 8
+            Assert.Equal(expected(index), actual(index), 9)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub PlaneCommandsTurnTheActivePlaneAboutItsOwnAxesAndSwapLayersShowsTheHiddenLayers()
+        host.Run("plane Front")
+        host.Run("plane Side")
+        Dim side As Esprit.Plane = Item(Of Esprit.Plane)("Side")
+        ' The side plane looks along X: U = Y, V = Z, W = X.
+        side.Ux = 0 : side.Uy = 1 : side.Uz = 0 : side.Vx = 0 : side.Vy = 0 : side.Vz = 1 : side.Wx = 1 : side.Wy = 0 : side.Wz = 0
+        side.X = 5
+
+        document.ActivePlane = Item(Of Esprit.Plane)("Front")
+        TurnActivePlane("RotatePlanePlus90")
+        AssertAxes(document.ActivePlane, {0, 1, 0}, {-1, 0, 0}, {0, 0, 1})
+        TurnActivePlane("RotatePlaneMinus90")
+        AssertAxes(document.ActivePlane, {1, 0, 0}, {0, 1, 0}, {0, 0, 1})
+        TurnActivePlane("ReverseWU")
+        AssertAxes(document.ActivePlane, {-1, 0, 0}, {0, 1, 0}, {0, 0, -1})
+
+        document.ActivePlane = side
+        TurnActivePlane("RotatePlanePlus90")
+        AssertAxes(side, {0, 0, 1}, {0, -1, 0}, {1, 0, 0})
+        TurnActivePlane("ReverseWV")
+        AssertAxes(side, {0, 0, 1}, {0, 1, 0}, {-1, 0, 0})
+        TurnActivePlane("FlipWtoVtoU")
+        AssertAxes(side, {-1, 0, 0}, {0, 0, 1}, {0, 1, 0})
+        Assert.Equal(5, side.X)
+
+        ' Two layers hidden: they are shown, the shown ones hidden, and a shown layer is active.
+        Dim firstLayer As Esprit.Layer = document.ActiveLayer
+        For Each name As String In {"Hidden1", "Hidden2"}
+            host.Run("layer " & name)
+            Item(Of Esprit.Layer)(name).Visible = False
+        Next
+        LayersAndPlanesAccessories.SwapLayers()
+        Assert.False(firstLayer.Visible)
+        Assert.True(Item(Of Esprit.Layer)("Hidden1").Visible)
+        Assert.True(Item(Of Esprit.Layer)("Hidden2").Visible)
+        Assert.Same(Item(Of Esprit.Layer)("Hidden1"), document.ActiveLayer)
+
+        ' With every layer shown there is nothing to swap to: all stay shown.
+        firstLayer.Visible = True
+        LayersAndPlanesAccessories.SwapLayers()
+        Assert.True(document.Layers.Cast(Of Esprit.Layer)().All(Function(layer) layer.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub SimpleSplitSplitsEachPickedElementAtThePickedPointAndSplitAllAtEveryGroupedPoint()
+        host.Run("segment s1 0 0 0 10 0 0")
+        host.Run("segment s2 0 5 0 10 5 0")
+        host.Run("point p1 5 0 0")
+        host.Run("point p2 2.5 5 0")
+        host.Run("point off 3 9 0")
+        ' Element and point in turn; a point off the element leaves it whole; Escape ends.
+        For Each name As String In {"s1", "p1", "s2", "p2", "s1", "off"}
+            document.PendingPicks.Enqueue(host.Items(name))
+        Next
+        TransformationAccessories.SimpleSplit()
+        Assert.Equal(4, document.Segments.Count)
+        Assert.Equal({"0-5", "5-10"}, Pieces(0))
+        Assert.Equal({"0-2.5", "2.5-10"}, Pieces(5))
+
+        host.Run("segment s3 0 20 0 8 20 0")
+        host.Run("point q1 2 20 0")
+        host.Run("point q2 4 20 0")
+        host.Run("select s3 q1 q2")
+        RunCommand("SplitAll")
+        Assert.Equal({"0-2", "2-4", "4-8"}, Pieces(20))
+
+        ' Without a point in the group there is nothing to split at.
+        host.Run("select s3")
+        AnswerDialogs(Sub() RunCommand("SplitAll"), Click("OK"))
+        Assert.Equal(7, document.Segments.Count)
+    End Sub
+
+    ''' <summary>Types the values into the curvature dialog's boxes, in the order given, and clicks OK.</summary>
+    Private Shared Function EnterCurvature(ParamArray boxesAndValues As String()) As Action(Of Windows.Forms.Form)
+        Return Sub(dialog)
+                   Dim boxes = AllControls(dialog).OfType(Of Windows.Forms.TextBox)().ToDictionary(Function(box) box.Name)
+                   For index As Integer = 0 To boxesAndValues.Length - 1 Step 2
+                       boxes(boxesAndValues(index)).Text = boxesAndValues(index + 1)
+                   Next
+                   Click("OK")(dialog)
+               End Sub
+    End Function
+
+    Private Function CurvatureMap() As Esprit.COLORVALUEPAIR()
+        Return CType(document.GroupDisplay.CurvatureParameters.Map, Esprit.COLORVALUEPAIR())
+    End Function
+
+    <Fact>
+    Public Sub AnalysisCommandsDrawTheGroupsBoundingBoxAndSetTheCurvatureAndZebraDisplays()
+        host.Run("segment s1 0 0 0 10 0 0")
+        host.Run("segment s2 0 5 2 4 8 2")
+        host.Run("select s1 s2")
+        Dim segments As Integer = document.Segments.Count
+        RunCommand("BoundingBoxGroup")
+        Assert.Equal(segments + 12, document.Segments.Count)
+        Assert.Contains(document.Points.Cast(Of Esprit.Point)(), Function(point) point.X = 5 AndAlso point.Y = 4 AndAlso point.Z = 1)
+
+        ' Nothing grouped: the command asks for a group first and draws nothing.
+        document.Group.Clear()
+        AnswerDialogs(Sub() RunCommand("BoundingBoxGroup"), Click("OK"))
+        Assert.Equal(segments + 12, document.Segments.Count)
+
+        ' Four even bands up to a radius of 8: curvatures 0 to 0.125.
+        AnswerDialogs(Sub() RunCommand("CurvatureDisplayEvenBands"), EnterCurvature("txtMaximumRadius", "8", "txtBaseSteps", "4"))
+        Assert.Equal(espGroupPlottingMethod.espCurvature, document.GroupDisplay.PlottingMethod)
+        Assert.Equal({0, 0.03125, 0.0625, 0.09375, 0.125}, CurvatureMap().Select(Function(pair) Math.Round(pair.Curvature, 9)))
+        ' Zero steps would show no bands: the last good number is kept.
+        AnswerDialogs(Sub() RunCommand("CurvatureDisplayEvenBands"), EnterCurvature("txtBaseSteps", "0"))
+        Assert.Equal(5, CurvatureMap().Length)
+
+        ' Bands doubling from a radius of 8 down to 1.
+        AnswerDialogs(Sub() RunCommand("CurvatureDisplayLogarithmic"),
+                      EnterCurvature("txtMaximumRadius", "8", "txtMinimumRadius", "1", "txtBaseSteps", "2"))
+        Assert.Equal({0, 0.125, 0.25, 0.5, 1}, CurvatureMap().Select(Function(pair) Math.Round(pair.Curvature, 9)))
+
+        ' Each zebra display draws two new, different stripe colours.
+        AnalysisAccessories.ZebraDisplayRandomized()
+        Dim zebra As Esprit.ZebraParameters = document.GroupDisplay.ZebraParameters
+        Dim firstColors = {zebra.Color1, zebra.Color2}
+        Assert.Equal(espGroupPlottingMethod.espZebra, document.GroupDisplay.PlottingMethod)
+        Assert.NotEqual(zebra.Color1, zebra.Color2)
+        AnalysisAccessories.ZebraDisplayRandomized()
+        Assert.NotEqual(firstColors, {zebra.Color1, zebra.Color2})
+    End Sub
+
+    <Fact>
+    Public Sub DimensioningParametersAreSavedToAFileAndOpenedBackAndAFileOfAnotherKindIsRefused()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "Accessories.Part2.Tests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim fileName As String = Path.Combine(folder, "Dimensioning.xml")
+        SetSetting("DimensioningParametersLastOpenSaveFileName", fileName)
+        Dim configuration As Esprit.Configuration = host.Application.Configuration
+        configuration.ConfigurationDimension.ArrowHeight = 0.25
+        configuration.ConfigurationAnnotation.HeightSpacing = 1.5
+        ' The host's annotation font (the stand-in keeps none).
+        configuration.ConfigurationAnnotation.Font = New TestFont With {.Name = "Arial", .Size = 10}
+        AnswerDialogs(Sub() RunCommand("SaveDimensioningParameters"), ChooseFile(fileName))
+        Assert.True(File.Exists(fileName))
+
+        configuration.ConfigurationDimension.ArrowHeight = 3
+        configuration.ConfigurationAnnotation.HeightSpacing = 4
+        AnswerDialogs(Sub() DimensioningAccessories.OpenDimensioningParameters(), ChooseFile(fileName))
+        Assert.Equal(0.25, configuration.ConfigurationDimension.ArrowHeight)
+        Assert.Equal(1.5, configuration.ConfigurationAnnotation.HeightSpacing)
+
+        Dim otherFile As String = Path.Combine(folder, "Other.xml")
+        File.WriteAllText(otherFile, "<Other/>")
+        configuration.ConfigurationDimension.ArrowHeight = 3
+        AnswerDialogs(Sub() DimensioningAccessories.OpenDimensioningParameters(), ChooseFile(otherFile), Click("OK"))
+        Assert.Equal(3, configuration.ConfigurationDimension.ArrowHeight)
+        Directory.Delete(folder, True)
+    End Sub
+
+End Class
+
+''' <summary>The OLE font that the host hands out for annotations: it keeps what is set.</summary>
+Public Class TestFont
+    Implements stdole.IFontDisp
+    Public Property Bold As Boolean Implements stdole.IFontDisp.Bold
+    Public Property Charset As Short Implements stdole.IFontDisp.Charset
+    Public Property Italic As Boolean Implements stdole.IFontDisp.Italic
+    Public Property Name As String = "" Implements stdole.IFontDisp.Name
+    Public Property Size As Decimal Implements stdole.IFontDisp.Size
+    Public Property Strikethrough As Boolean Implements stdole.IFontDisp.Strikethrough
+    Public Property Underline As Boolean Implements stdole.IFontDisp.Underline
+    Public Property Weight As Short Implements stdole.IFontDisp.Weight
+End Class
