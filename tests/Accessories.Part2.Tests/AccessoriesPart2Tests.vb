@@ -203,6 +203,40 @@ Public Class AccessoriesPart2Tests
     End Sub
 
     <Fact>
+    Public Sub FeatureSetsAreMadeOfTheGroupedFeaturesAndFreeFormFeaturesCloned()
+        Dim chain1 As Esprit.FeatureChain = document.FeatureChains.Add(document.GetPoint(0, 0, 0))
+        Dim chain2 As Esprit.FeatureChain = document.FeatureChains.Add(document.GetPoint(0, 10, 0))
+        document.Group.Clear()
+        document.Group.Add(chain1)
+        document.Group.Add(chain2)
+        RunCommand("CreateFeatureSet")
+        Assert.Equal(1, document.FeatureSets.Count)
+        Dim featureSet As Esprit.FeatureSet = document.FeatureSets(1)
+        Assert.Equal(2, featureSet.Count)
+
+        document.Group.Clear()
+        document.Group.Add(chain1)
+        RunCommand("RemoveFromFeatureSet")
+        Assert.Equal(1, featureSet.Count)
+        ' Taking the last feature out leaves the set empty: the user agrees to delete it.
+        document.Group.Clear()
+        document.Group.Add(chain2)
+        AnswerDialogs(Sub() RunCommand("RemoveFromFeatureSet"), Click("Yes"))
+        Assert.Equal(0, document.FeatureSets.Count)
+
+        ' Nothing grouped: the command asks for features first.
+        document.Group.Clear()
+        AnswerDialogs(Sub() RunCommand("CreateFeatureSet"), Click("OK"))
+        Assert.Equal(0, document.FeatureSets.Count)
+
+        For Each index As Integer In {1, 2}
+            document.FreeFormFeatures.Add().Grouped = True
+        Next
+        RunCommand("CloneFreeFormFeature")
+        Assert.Equal(4, document.FreeFormFeatures.Count)
+    End Sub
+
+    <Fact>
     Public Sub DimensioningParametersAreSavedToAFileAndOpenedBackAndAFileOfAnotherKindIsRefused()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "Accessories.Part2.Tests", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
