@@ -165,6 +165,36 @@ Public Class AccessoriesPart2Tests
     End Function
 
     <Fact>
+    Public Sub XYSymmetryMirrorsCopiesOfTheGroupAndResetArcsPutsTheArcsOnTheActivePlane()
+        host.Run("point p1 1 2 3")
+        host.Run("point p2 4 5 6")
+        host.Run("select p1 p2")
+        RunCommand("XYSymmetry")
+        Assert.Equal(4, document.Points.Count)
+        Assert.Equal({-6.0, -3.0, 3.0, 6.0}, document.Points.Cast(Of Esprit.Point)().Select(Function(point) point.Z).OrderBy(Function(z) z))
+
+        ' Two arcs whose U axis is the plane's Y axis: afterwards U is the plane's X axis and
+        ' the angles are a quarter turn on.
+        host.Run("arc a1 0 0 0 5 0 90")
+        host.Run("arc a2 20 0 0 3 180 270")
+        For Each name As String In {"a1", "a2"}
+            With Item(Of Esprit.Arc)(name)
+                .Ux = 0 : .Uy = 1 : .Uz = 0 : .Vx = -1 : .Vy = 0 : .Vz = 0
+            End With
+        Next
+        host.Run("select a1 a2")
+        AnswerDialogs(Sub() RunCommand("ResetArcs"), Click("OK"))
+        Assert.Equal({1.0, 0, 0}, {Item(Of Esprit.Arc)("a1").Ux, Item(Of Esprit.Arc)("a1").Uy, Item(Of Esprit.Arc)("a1").Uz})
+        Assert.Equal(Math.PI / 2, Item(Of Esprit.Arc)("a1").StartAngle, 9)
+        Assert.Equal(1.5 * Math.PI, Item(Of Esprit.Arc)("a2").StartAngle, 9)
+
+        ' No arc in the group: an error, and nothing changes.
+        host.Run("select p1")
+        AnswerDialogs(Sub() RunCommand("ResetArcs"), Click("OK"))
+        Assert.Equal(Math.PI / 2, Item(Of Esprit.Arc)("a1").StartAngle, 9)
+    End Sub
+
+    <Fact>
     Public Sub AnalysisCommandsDrawTheGroupsBoundingBoxAndSetTheCurvatureAndZebraDisplays()
         host.Run("segment s1 0 0 0 10 0 0")
         host.Run("segment s2 0 5 2 4 8 2")
@@ -261,6 +291,14 @@ Public Class AccessoriesPart2Tests
         configuration.ConfigurationDimension.ArrowHeight = 3
         AnswerDialogs(Sub() DimensioningAccessories.OpenDimensioningParameters(), ChooseFile(otherFile), Click("OK"))
         Assert.Equal(3, configuration.ConfigurationDimension.ArrowHeight)
+
+        ' The parameters scaled by two; a negative factor is refused and the user cancels.
+        configuration.ConfigurationDimension.ArrowHeight = 0.25
+        configuration.ConfigurationDimension.ArrowWidth = 0.5
+        AnswerDialogs(Sub() RunCommand("ScaleDimensioningParameters"), TypeText("2"))
+        Assert.Equal({0.5, 1.0}, {configuration.ConfigurationDimension.ArrowHeight, configuration.ConfigurationDimension.ArrowWidth})
+        AnswerDialogs(Sub() RunCommand("ScaleDimensioningParameters"), TypeText("-1"), Click("Cancel"))
+        Assert.Equal(0.5, configuration.ConfigurationDimension.ArrowHeight)
         Directory.Delete(folder, True)
     End Sub
 

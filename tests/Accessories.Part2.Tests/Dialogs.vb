@@ -59,4 +59,12 @@ Friend Module Dialogs
                End Sub
     End Function
 
+    ''' <summary>Types the text into an input box and clicks OK.</summary>
+    Friend Function TypeText(text As String) As Action(Of Form)
+        Return Sub(dialog)
+                   AllControls(dialog).OfType(Of TextBox)().First().Text = text
+                   Click("OK")(dialog)
+               End Sub
+    End Function
+
 End Module
