@@ -132,8 +132,8 @@ Partial Public Class AddInManager
 #Region "Command Dispatch"
 
     ''' <summary>
-    ''' Runs the command of a ribbon key ("Accessories." and the command's id). Keys of commands
-    ''' that have no code yet do nothing.
+    ''' Runs the command of a ribbon key ("Accessories." and the command's id): every key that
+    ''' RefreshRibbon registers. Other keys do nothing.
     ''' </summary>
     Private Sub RunCommand(key As String)
         Dim id As String = If(key.StartsWith(commandPrefix), key.Substring(commandPrefix.Length), key)
@@ -167,6 +167,7 @@ Partial Public Class AddInManager
             Case "BoundingBoxGroup" : AnalysisAccessories.BoundingBoxGroup()
             Case "CurvatureDisplayEvenBands" : AnalysisAccessories.CurvatureDisplayEvenBands()
             Case "CurvatureDisplayLogarithmic" : AnalysisAccessories.CurvatureDisplayLogarithmic()
+            Case "ZebraDisplayRandomized" : AnalysisAccessories.ZebraDisplayRandomized()
             Case "OpenAnalysisParameters" : AnalysisAccessories.OpenAnalysisParameters()
             Case "SaveAnalysisParameters" : AnalysisAccessories.SaveAnalysisParameters()
 
@@ -179,7 +180,13 @@ Partial Public Class AddInManager
 
             ' Layers & Planes group
             Case "CopyWorkPlaneToPoints" : LayersAndPlanesAccessories.CopyWorkPlaneToPoints()
-            Case "FlipPlaneUtoVtoW" : document.ActivePlane = Accessories.FlipUtoVtoW(document.ActivePlane)
+            Case "SwapLayers" : LayersAndPlanesAccessories.SwapLayers()
+            Case "FlipPlaneUtoVtoW" : Accessories.FlipUtoVtoW(document.ActivePlane)
+            Case "FlipPlaneWtoVtoU" : Accessories.FlipWtoVtoU(document.ActivePlane)
+            Case "ReverseWU" : Accessories.ReverseWU(document.ActivePlane)
+            Case "ReverseWV" : Accessories.ReverseWV(document.ActivePlane)
+            Case "RotatePlanePlus90" : Accessories.RotatePlanePlus90(document.ActivePlane)
+            Case "RotatePlaneMinus90" : Accessories.RotatePlaneMinus90(document.ActivePlane)
 
             ' Tooling group
             Case "PlotCustomToolGeometry" : ToolingAccessories.TryPlotCustomToolGeometry()
@@ -191,9 +198,11 @@ Partial Public Class AddInManager
             Case "CoordinateDimension" : DimensioningAccessories.CoordinateDimension()
             Case "ModifyText" : DimensioningAccessories.ModifyText()
             Case "MoveDimensionText" : DimensioningAccessories.MoveDimensionText()
+            Case "OpenDimensioningParameters" : DimensioningAccessories.OpenDimensioningParameters()
             Case "SaveDimensioningParameters" : DimensioningAccessories.SaveDimensioningParameters()
             Case "ScaleDimensioningParameters" : DimensioningAccessories.ScaleDimensioningParameters()
             Case "SplitAll" : TransformationAccessories.SplitAll()
+            Case "SimpleSplit" : TransformationAccessories.SimpleSplit()
             Case "ResetArcs" : TransformationAccessories.ResetArcs()
             Case "XYSymmetry" : TransformationAccessories.XYSymmetry()
         End Select

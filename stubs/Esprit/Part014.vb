@@ -1232,3 +1232,20 @@ Namespace EspritFeatures
   End Interface
 
 End Namespace
+
+Namespace ESPRIT.NetApi.Ribbon
+
+  Partial Public Class RibbonStandIn
+    ''' <summary>The host window's own tabs, by the keys the host gives them.</summary>
+    Public Shared ReadOnly HostTabKeys As String() = {"Tab.Home", "Tab.Manipulation", "Tab.Geometry", "Tab.Dimensioning",
+      "Tab.Modeling", "Tab.Feature", "Tab.Tooling", "Tab.Turning", "Tab.Milling", "Tab.FreeForm", "Tab.EDM", "Tab.Additive",
+      "Tab.Evaluate", "Tab.Simulation"}
+
+    Public Sub New()
+      For Each key In HostTabKeys
+        Tabs.Add(key, key.Substring("Tab.".Length))
+      Next
+    End Sub
+  End Class
+
+End Namespace

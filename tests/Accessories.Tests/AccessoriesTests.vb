@@ -1,0 +1,191 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports CallaNia.EspritAddIns.Accessories
+Imports CallaNia.StandInHost
+Imports ESPRIT.NetApi.Ribbon
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The Accessories add-in as the stand-in host loads it: through MEF, connected, with a document
+''' open. The host's licence check refuses the accessory, so the commands themselves are run
+''' through the add-in's RunCommand, which a licensed click reaches.
+''' </summary>
+Public Class AccessoriesTests
+    Implements IDisposable
+
+    Private Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    Private Shared ReadOnly output As New StringWriter()
+    Private Shared ReadOnly host As New HostSession(output)
+
+    Public Sub New()
+        Start()
+    End Sub
+
+    Private Shared Sub Start()
+        output.GetStringBuilder().Clear()
+        host.Start({GetType(Connect).Assembly})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        host.Run("disconnect")
+        Settings.Reset()
+        Settings.Save()
+    End Sub
+
+    Private Shared ReadOnly Property Settings As Configuration.ApplicationSettingsBase
+        Get
+            Dim settingsType As Type = GetType(Connect).Assembly.GetType("CallaNia.EspritAddIns.Accessories.My.MySettings")
+            Return CType(settingsType.GetProperty("Default", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property Manager As Object
+        Get
+            Dim addIn As Connect = host.AddIns.OfType(Of Connect)().Single()
+            Return GetType(Connect).GetField("addInManager", flags).GetValue(addIn)
+        End Get
+    End Property
+
+    Private Shared Function Field(Of T)(name As String) As T
+        Return CType(Manager.GetType().GetField(name, flags).GetValue(Manager), T)
+    End Function
+
+    Private Shared Sub RunCommand(id As String)
+        Try
+            Manager.GetType().GetMethod("RunCommand", flags).Invoke(Manager, {"Accessories." & id})
+        Catch ex As TargetInvocationException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+        End Try
+    End Sub
+
+    Private Shared ReadOnly Property Ribbon As RibbonStandIn
+        Get
+            Return CType(host.Application.Ribbon, RibbonStandIn)
+        End Get
+    End Property
+
+    Private Shared Function GroupKeys(tabKey As String) As String()
+        Return Ribbon.FindRibbonTab(tabKey).Groups.Select(Function(group) group.Key).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Runs an action that shows a modal window, hands the window to the user's part while it is
+    ''' open and closes it if the user's part left it open; the window's text comes back (for a
+    ''' message box, with the message, which Mono keeps in a field).
+    ''' </summary>
+    Private Shared Function WhileModal(action As Action, Optional user As Action(Of Form) = Nothing) As String
+        Dim shown As String = Nothing
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                Dim window As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(form) form.Modal)
+                If window Is Nothing Then Return
+                timer.Stop()
+                Dim textField = window.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                shown = window.Text & vbLf & CStr(textField?.GetValue(window))
+                user?.Invoke(window)
+                If window.Visible Then window.Close()
+            End Sub
+        timer.Start()
+        action()
+        timer.Dispose()
+        Return shown
+    End Function
+
+    <Fact>
+    Public Sub TheRibbonGroupsAreBuiltAndAClickOnTheUnlicensedHostShowsTheNotLicensedMessage()
+        Assert.Contains("Accessories.Analysis", GroupKeys("Tab.Evaluate"))
+        Assert.Contains("Accessories.Features", GroupKeys("Tab.Feature"))
+        Assert.Contains("Accessories.Tooling", GroupKeys("Tab.Tooling"))
+        Assert.Empty(GroupKeys("Tab.Dimensioning"))
+        Dim buttons = Field(Of Dictionary(Of String, IRibbonItem))("allCommandButtons")
+        Assert.Contains("Accessories.Options", buttons.Keys)
+        Assert.Contains("Accessories.About3", buttons.Keys)
+
+        Dim shown As String = WhileModal(Sub() host.Run("click Accessories.Options"))
+        Assert.Contains("82", shown)
+        Assert.Empty(Application.OpenForms.OfType(Of OptionsDialog)())
+    End Sub
+
+    <Fact>
+    Public Sub TheBetaTesterGroupsAreBuiltAndTheirCommandIdsMapped()
+        host.Run("disconnect")
+        Settings("BetaTester") = True
+        Start()
+
+        Assert.Contains("Accessories.Dimensioning", GroupKeys("Tab.Dimensioning"))
+        Dim commandIds = Field(Of Dictionary(Of Integer, String))("addedCommandIds")
+        Assert.Contains("Accessories.CenterLineDimension", commandIds.Values)
+        Assert.Contains("Accessories.XYSymmetry", commandIds.Values)
+    End Sub
+
+    <Fact>
+    Public Sub TheOptionsDialogShowsAnOptionSavesItsChangeAndResetGivesTheDefaultBack()
+        Dim shownChecked As Boolean = True
+        WhileModal(Sub() RunCommand("Options"),
+                   Sub(form)
+                       Dim dialog = CType(form, OptionsDialog)
+                       shownChecked = dialog.chkShowFeedUnit.Checked
+                       dialog.chkShowFeedUnit.Checked = True
+                       dialog.ButtonOK.PerformClick()
+                   End Sub)
+
+        Assert.False(shownChecked)
+        Settings.Reload()
+        Assert.True(CBool(Settings("ShowFeedUnit")))
+        Settings.Reset()
+        Assert.False(CBool(Settings("ShowFeedUnit")))
+    End Sub
+
+    <Fact>
+    Public Sub VersionInformationOpensItsDialogAndHelpEntriesFollowTheHelpFilesThere()
+        Dim shown As String = WhileModal(Sub() RunCommand("VersionInformation"))
+        Assert.NotNull(shown)
+
+        Dim helpButton = CType(Field(Of Dictionary(Of String, IRibbonItem))("allCommandButtons")("Accessories.AccessoriesPackHelp"), IRibbonSplitButton)
+        Dim progFolder As String = AnnexLibraries.UtilityAnnex.EspritRegistryUtilities.GetEspritProgFolder()
+        Dim expected = {"eMergeHelp", "MeasurePlusHelp", "SolidPropertiesHelp"}.
+            Where(Function(id) File.Exists(Path.Combine(progFolder, "Extensions", id.Replace("Help", ""), id.Replace("Help", "") & ".chm"))).
+            Select(Function(id) "Accessories." & id)
+        Assert.Equal(expected, helpButton.Buttons.Select(Function(info) info.Key).Where(Function(key) expected.Contains(key)))
+    End Sub
+
+    <Fact>
+    Public Sub HostCommandsByUserIdSwitchPlungeMillingAndActivateTabs()
+        Dim cookie As Integer = Field(Of Integer)("myCookie")
+        host.Run($"command {cookie} 15")
+        Assert.True(CBool(Settings("EnablePlungeMilling")))
+        host.Run($"command {cookie} 14")
+        Assert.False(CBool(Settings("EnablePlungeMilling")))
+
+        host.Run($"command {cookie} 6")
+        Assert.Equal("Tab.Tooling", CType(Ribbon.Tabs, RibbonTabs).ActiveTab.Key)
+        host.Run($"command {cookie} 12")
+        Assert.Equal("Tab.Evaluate", CType(Ribbon.Tabs, RibbonTabs).ActiveTab.Key)
+    End Sub
+
+    <Fact>
+    Public Sub ANewDocumentIsNamedAfterTheFirstCadFileMergedWhenTheOptionIsOnAndTheNextMergeCanBeIgnored()
+        Dim cadFile As String = Path.Combine(Path.GetTempPath(), "Bracket.stl")
+        File.WriteAllText(cadFile, "solid Bracket" & vbLf & "endsolid Bracket")
+        Settings("DefaultFilenameToFirstCadFileImported") = True
+        Settings("DefaultFilenameToSameFolderAsCadFile") = True
+        Manager.GetType().GetMethod("CheckStatusDefaultFilenameToFirstImportedCadFile", flags).Invoke(Manager, Nothing)
+        Dim document As Esprit.Document = host.Application.Document
+        document.FileName = ""
+
+        host.Run($"command {Field(Of Integer)("myCookie")} 16")
+        document.MergeCadFile(cadFile)
+        Assert.Equal("", document.FileName)
+
+        host.Run("new")
+        document = host.Application.Document
+        document.MergeCadFile(cadFile)
+        Assert.Equal(Path.ChangeExtension(cadFile, ".esprit"), document.FileName)
+        Assert.True(File.Exists(document.FileName))
+    End Sub
+
+End Class
