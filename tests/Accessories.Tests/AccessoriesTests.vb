@@ -145,12 +145,40 @@ Public Class AccessoriesTests
         Dim shown As String = WhileModal(Sub() RunCommand("VersionInformation"))
         Assert.NotNull(shown)
 
-        Dim helpButton = CType(Field(Of Dictionary(Of String, IRibbonItem))("allCommandButtons")("Accessories.AccessoriesPackHelp"), IRibbonSplitButton)
+        ' The eMerge help file is installed, the Measure Plus one is not.
         Dim progFolder As String = AnnexLibraries.UtilityAnnex.EspritRegistryUtilities.GetEspritProgFolder()
-        Dim expected = {"eMergeHelp", "MeasurePlusHelp", "SolidPropertiesHelp"}.
-            Where(Function(id) File.Exists(Path.Combine(progFolder, "Extensions", id.Replace("Help", ""), id.Replace("Help", "") & ".chm"))).
-            Select(Function(id) "Accessories." & id)
-        Assert.Equal(expected, helpButton.Buttons.Select(Function(info) info.Key).Where(Function(key) expected.Contains(key)))
+        Dim eMergeHelp As String = Path.Combine(progFolder, "Extensions", "eMerge", "eMerge.chm")
+        Directory.CreateDirectory(Path.GetDirectoryName(eMergeHelp))
+        File.WriteAllText(eMergeHelp, "help")
+        File.Delete(Path.Combine(progFolder, "Extensions", "MeasurePlus", "MeasurePlus.chm"))
+        host.Run("disconnect")
+        Start()
+
+        Dim helpButton = CType(Field(Of Dictionary(Of String, IRibbonItem))("allCommandButtons")("Accessories.AccessoriesPackHelp"), IRibbonSplitButton)
+        Dim keys = helpButton.Buttons.Select(Function(info) info.Key).ToList()
+        Assert.Contains("Accessories.eMergeHelp", keys)
+        Assert.DoesNotContain("Accessories.MeasurePlusHelp", keys)
+        Assert.EndsWith(Path.Combine("Extensions", "Accessories", "Accessories.chm").Replace(Path.DirectorySeparatorChar, "\"c),
+                        Field(Of String)("helpFilePath").Replace(Path.DirectorySeparatorChar, "\"c))
+    End Sub
+
+    <Fact>
+    Public Sub NotesAreSavedWithTheDocumentAndCopiedToItsProperties()
+        host.Run("disconnect")
+        Settings("ProjectManagerShowNotesEditorTab") = True
+        Settings("NotesEditorCopyTextToDocumentProperties") = True
+        ' The host's temporary folder has its USER folder, where the notes file goes.
+        Directory.CreateDirectory(Path.Combine(host.Application.TempDir, "USER"))
+        Start()
+        Dim editor = Field(Of NotesEditor)("notesEditor")
+        editor.rtbNotes.Text = "Clamp on the left face"
+        editor.rtbNotes.Modified = True
+
+        Dim document As Esprit.Document = host.Application.Document
+        document.SaveAs(Path.Combine(Path.GetTempPath(), "NotesPart.esprit"))
+
+        Assert.Equal("Clamp on the left face", document.DocumentProperties.Notes)
+        Assert.False(editor.Modified)
     End Sub
 
     <Fact>
