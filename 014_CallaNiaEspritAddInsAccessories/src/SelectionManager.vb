@@ -257,6 +257,7 @@ Friend Class SelectionManager
 
             ' Clear the group
             ignoreGroupOnChanged = True
+            group = EspritManager.Document.Group
             group.Clear()
 
             Dim success As Boolean = False

@@ -196,6 +196,27 @@ Public Class AccessoriesTests
     End Sub
 
     <Fact>
+    Public Sub TheSelectionManagerCommandsSaveAndActivateTheSelectionsTheTempFileNames()
+        Dim cookie As Integer = Field(Of Integer)("myCookie")
+        Dim namesFile As String = Path.Combine(host.Application.TempDir, "USER", "SelectionNames.txt")
+        Directory.CreateDirectory(Path.GetDirectoryName(namesFile))
+        File.WriteAllLines(namesFile, {"Fixture points"})
+        host.Run("point p1 0 0 0")
+        host.Run("point p2 5 0 0")
+        host.Run("select p1 p2")
+
+        host.Run($"command {cookie} 19")
+        Assert.True(AnnexLibraries.EspritAnnex.SelectionsManager.SavedSelectionExists("Fixture points"))
+
+        ' Activation picks the saved objects again, into the active selection set as the host has one.
+        Dim document As Esprit.Document = host.Application.Document
+        document.Group.Clear()
+        document.ActiveSelectionSet.RemoveAll()
+        host.Run($"command {cookie} 17")
+        Assert.Equal(2, document.ActiveSelectionSet.Count)
+    End Sub
+
+    <Fact>
     Public Sub ANewDocumentIsNamedAfterTheFirstCadFileMergedWhenTheOptionIsOnAndTheNextMergeCanBeIgnored()
         Dim cadFile As String = Path.Combine(Path.GetTempPath(), "Bracket.stl")
         File.WriteAllText(cadFile, "solid Bracket" & vbLf & "endsolid Bracket")
