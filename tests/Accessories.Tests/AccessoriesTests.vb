@@ -217,6 +217,15 @@ Public Class AccessoriesTests
     End Sub
 
     <Fact>
+    Public Sub TheNextHostCommandHidesATemporarilyShownUVWAxis()
+        Manager.GetType().GetMethod("ToggleTemporaryShowUVWAxis", flags).Invoke(Manager, Nothing)
+        Assert.True(host.Application.Configuration.ShowUVWAxis)
+
+        Assert.True(host.Application.RunHostCommand(3227))
+        Assert.False(host.Application.Configuration.ShowUVWAxis)
+    End Sub
+
+    <Fact>
     Public Sub ANewDocumentIsNamedAfterTheFirstCadFileMergedWhenTheOptionIsOnAndTheNextMergeCanBeIgnored()
         Dim cadFile As String = Path.Combine(Path.GetTempPath(), "Bracket.stl")
         File.WriteAllText(cadFile, "solid Bracket" & vbLf & "endsolid Bracket")
