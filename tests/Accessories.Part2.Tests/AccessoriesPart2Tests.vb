@@ -15,6 +15,9 @@ Imports EspritConstants
 Public Class AccessoriesPart2Tests
     Implements IDisposable
 
+    ' The add-in's user settings (user.config) go to a folder of this run only, where no other
+    ' test run's settings are.
+    Private Shared ReadOnly settingsFolder As String = UseOwnSettingsFolder()
     Private Shared ReadOnly output As New StringWriter()
     Private Shared ReadOnly host As New HostSession(output)
     Private ReadOnly document As Esprit.Document
@@ -28,6 +31,14 @@ Public Class AccessoriesPart2Tests
     Public Sub Dispose() Implements IDisposable.Dispose
         host.Run("disconnect")
     End Sub
+
+    Private Shared Function UseOwnSettingsFolder() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "Accessories.Part2.Tests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", folder)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", folder)
+        Return folder
+    End Function
 
     Private Sub RunCommand(id As String)
         Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
