@@ -310,6 +310,22 @@ Public Class AccessoriesPart2Tests
         Assert.Equal({0.5, 1.0}, {configuration.ConfigurationDimension.ArrowHeight, configuration.ConfigurationDimension.ArrowWidth})
         AnswerDialogs(Sub() RunCommand("ScaleDimensioningParameters"), TypeText("-1"), Click("Cancel"))
         Assert.Equal(0.5, configuration.ConfigurationDimension.ArrowHeight)
+
+        ' Dimension texts moved, pick after pick, to the picked points; a dimension without text is
+        ' passed over.
+        Dim twoLines As New Esprit.Dimension(), oneLine As New Esprit.Dimension(), noText As New Esprit.Dimension()
+        With twoLines.Notes.Add() : .X = 1 : .Y = 1 : End With
+        With twoLines.Notes.Add() : .X = 1 : .Y = 2 : End With
+        oneLine.Notes.Add()
+        host.Run("point t1 10 10 0")
+        host.Run("point t2 5 0 0")
+        For Each pick As Object In {twoLines, host.Items("t1"), noText, oneLine, host.Items("t2")}
+            document.PendingPicks.Enqueue(pick)
+        Next
+        RunCommand("MoveDimensionText")
+        Assert.Equal({10.0, 10.0, 10.0, 11.0}, {twoLines.Notes(1).X, twoLines.Notes(1).Y, twoLines.Notes(2).X, twoLines.Notes(2).Y})
+        Assert.Equal({5.0, 0.0}, {oneLine.Notes(1).X, oneLine.Notes(1).Y})
+        Assert.False(configuration.EnableGridMode)
         Directory.Delete(folder, True)
     End Sub
 
