@@ -329,6 +329,18 @@ Public Class AccessoriesPart2Tests
         Directory.Delete(folder, True)
     End Sub
 
+    <Fact>
+    Public Sub DimensioningCommandsOpenTheirDialogsBesideTheHostOnceEach()
+        For Each command As String In {"CenterLineDimension", "CoordinateDimension"}
+            RunCommand(command)
+            RunCommand(command)
+            Dim dialog As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Single(Function(form) form.GetType().Name = command)
+            Assert.True(dialog.Visible)
+            Assert.False(dialog.Modal)
+            dialog.Close()
+        Next
+    End Sub
+
 End Class
 
 ''' <summary>The OLE font that the host hands out for annotations: it keeps what is set.</summary>
