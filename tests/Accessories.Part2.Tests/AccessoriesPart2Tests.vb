@@ -275,6 +275,23 @@ Public Class AccessoriesPart2Tests
         Next
         RunCommand("CloneFreeFormFeature")
         Assert.Equal(4, document.FreeFormFeatures.Count)
+
+        ' A free-form feature on a face of a box, mirrored through the active plane: a mirrored box
+        ' and a feature on a mirrored plane.
+        host.Run("box b1 0 0 1 10 10 5")
+        Dim box As Esprit.Solid = Item(Of Esprit.Solid)("b1")
+        Dim onFace As Esprit.FreeFormFeature = document.FreeFormFeatures.Add()
+        ' The stand-in makes a box's faces when the solid session is first asked for.
+        Assert.NotNull(document.SolidSession)
+        onFace.Add(box.SolidBody.SolidFaces(1), espFreeFormElementType.espPartSurface)
+        onFace.Plane = document.ActivePlane
+        document.Group.Clear()
+        document.Group.Add(onFace)
+        Dim solids As Integer = document.Solids.Count
+        RunCommand("MirrorFreeFormFeature")
+        Assert.Equal(solids + 1, document.Solids.Count)
+        Assert.Equal(6, document.FreeFormFeatures.Count)
+        Assert.StartsWith("Mirror of", document.FreeFormFeatures(6).Plane.Name)
     End Sub
 
     <Fact>
