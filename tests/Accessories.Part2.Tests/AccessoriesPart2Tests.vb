@@ -51,15 +51,6 @@ Public Class AccessoriesPart2Tests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' A plane command as RunCommand runs it: the active plane is turned by the Accessories
-    ''' function of the command's name and set active again.
-    ''' </summary>
-    Private Sub TurnActivePlane(functionName As String)
-        Dim turn As MethodInfo = GetType(Global.CallaNia.EspritAddIns.Accessories.Accessories).GetMethod(functionName, BindingFlags.Static Or BindingFlags.NonPublic)
-        document.ActivePlane = CType(turn.Invoke(Nothing, {document.ActivePlane}), Esprit.Plane)
-    End Sub
-
     ''' <summary>A user setting of the add-in, as the user's last use left it.</summary>
     Private Shared Sub SetSetting(name As String, value As Object)
         Dim settingsType As Type = GetType(Connect).Assembly.GetType("CallaNia.EspritAddIns.Accessories.My.MySettings")
@@ -97,19 +88,19 @@ Public Class AccessoriesPart2Tests
         side.X = 5
 
         document.ActivePlane = Item(Of Esprit.Plane)("Front")
-        TurnActivePlane("RotatePlanePlus90")
+        RunCommand("RotatePlanePlus90")
         AssertAxes(document.ActivePlane, {0, 1, 0}, {-1, 0, 0}, {0, 0, 1})
-        TurnActivePlane("RotatePlaneMinus90")
+        RunCommand("RotatePlaneMinus90")
         AssertAxes(document.ActivePlane, {1, 0, 0}, {0, 1, 0}, {0, 0, 1})
-        TurnActivePlane("ReverseWU")
+        RunCommand("ReverseWU")
         AssertAxes(document.ActivePlane, {-1, 0, 0}, {0, 1, 0}, {0, 0, -1})
 
         document.ActivePlane = side
-        TurnActivePlane("RotatePlanePlus90")
+        RunCommand("RotatePlanePlus90")
         AssertAxes(side, {0, 0, 1}, {0, -1, 0}, {1, 0, 0})
-        TurnActivePlane("ReverseWV")
+        RunCommand("ReverseWV")
         AssertAxes(side, {0, 0, 1}, {0, 1, 0}, {-1, 0, 0})
-        TurnActivePlane("FlipWtoVtoU")
+        RunCommand("FlipPlaneWtoVtoU")
         AssertAxes(side, {-1, 0, 0}, {0, 0, 1}, {0, 1, 0})
         Assert.Equal(5, side.X)
 
@@ -119,7 +110,7 @@ Public Class AccessoriesPart2Tests
             host.Run("layer " & name)
             Item(Of Esprit.Layer)(name).Visible = False
         Next
-        LayersAndPlanesAccessories.SwapLayers()
+        RunCommand("SwapLayers")
         Assert.False(firstLayer.Visible)
         Assert.True(Item(Of Esprit.Layer)("Hidden1").Visible)
         Assert.True(Item(Of Esprit.Layer)("Hidden2").Visible)
@@ -127,7 +118,7 @@ Public Class AccessoriesPart2Tests
 
         ' With every layer shown there is nothing to swap to: all stay shown.
         firstLayer.Visible = True
-        LayersAndPlanesAccessories.SwapLayers()
+        RunCommand("SwapLayers")
         Assert.True(document.Layers.Cast(Of Esprit.Layer)().All(Function(layer) layer.Visible))
     End Sub
 
@@ -142,7 +133,7 @@ Public Class AccessoriesPart2Tests
         For Each name As String In {"s1", "p1", "s2", "p2", "s1", "off"}
             document.PendingPicks.Enqueue(host.Items(name))
         Next
-        TransformationAccessories.SimpleSplit()
+        RunCommand("SimpleSplit")
         Assert.Equal(4, document.Segments.Count)
         Assert.Equal({"0-5", "5-10"}, Pieces(0))
         Assert.Equal({"0-2.5", "2.5-10"}, Pieces(5))
@@ -234,12 +225,12 @@ Public Class AccessoriesPart2Tests
         Assert.Equal({0, 0.125, 0.25, 0.5, 1}, CurvatureMap().Select(Function(pair) Math.Round(pair.Curvature, 9)))
 
         ' Each zebra display draws two new, different stripe colours.
-        AnalysisAccessories.ZebraDisplayRandomized()
+        RunCommand("ZebraDisplayRandomized")
         Dim zebra As Esprit.ZebraParameters = document.GroupDisplay.ZebraParameters
         Dim firstColors = {zebra.Color1, zebra.Color2}
         Assert.Equal(espGroupPlottingMethod.espZebra, document.GroupDisplay.PlottingMethod)
         Assert.NotEqual(zebra.Color1, zebra.Color2)
-        AnalysisAccessories.ZebraDisplayRandomized()
+        RunCommand("ZebraDisplayRandomized")
         Assert.NotEqual(firstColors, {zebra.Color1, zebra.Color2})
     End Sub
 
@@ -310,14 +301,14 @@ Public Class AccessoriesPart2Tests
 
         configuration.ConfigurationDimension.ArrowHeight = 3
         configuration.ConfigurationAnnotation.HeightSpacing = 4
-        AnswerDialogs(Sub() DimensioningAccessories.OpenDimensioningParameters(), ChooseFile(fileName))
+        AnswerDialogs(Sub() RunCommand("OpenDimensioningParameters"), ChooseFile(fileName))
         Assert.Equal(0.25, configuration.ConfigurationDimension.ArrowHeight)
         Assert.Equal(1.5, configuration.ConfigurationAnnotation.HeightSpacing)
 
         Dim otherFile As String = Path.Combine(folder, "Other.xml")
         File.WriteAllText(otherFile, "<Other/>")
         configuration.ConfigurationDimension.ArrowHeight = 3
-        AnswerDialogs(Sub() DimensioningAccessories.OpenDimensioningParameters(), ChooseFile(otherFile), Click("OK"))
+        AnswerDialogs(Sub() RunCommand("OpenDimensioningParameters"), ChooseFile(otherFile), Click("OK"))
         Assert.Equal(3, configuration.ConfigurationDimension.ArrowHeight)
 
         ' The parameters scaled by two; a negative factor is refused and the user cancels.
