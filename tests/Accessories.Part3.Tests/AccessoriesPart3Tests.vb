@@ -1,0 +1,76 @@
+Imports System.IO
+Imports System.Reflection
+Imports CallaNia.EspritAddIns.Accessories
+Imports CallaNia.StandInHost
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The Accessories add-in's tooling commands and background managers, run as the host runs them:
+''' the stand-in host loads the add-in, connects it and opens a document; the test makes the
+''' tools and operations, and each command runs through the add-in's own RunCommand, which a
+''' licensed click on its ribbon button reaches.
+''' </summary>
+Public Class AccessoriesPart3Tests
+    Implements IDisposable
+
+    Private Shared ReadOnly settingsFolder As String = UseOwnSettingsFolder()
+    Private Shared ReadOnly output As New StringWriter()
+    Private Shared ReadOnly host As New HostSession(output)
+    Private ReadOnly document As Esprit.Document
+
+    Public Sub New()
+        output.GetStringBuilder().Clear()
+        host.Start({GetType(Connect).Assembly})
+        document = host.Application.Document
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        host.Run("disconnect")
+    End Sub
+
+    Private Shared Function UseOwnSettingsFolder() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "Accessories.Part3.Tests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", folder)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", folder)
+        Return folder
+    End Function
+
+    Private Sub RunCommand(id As String)
+        Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim addIn As Connect = host.AddIns.OfType(Of Connect)().Single()
+        Dim manager As Object = GetType(Connect).GetField("addInManager", flags).GetValue(addIn)
+        Try
+            manager.GetType().GetMethod("RunCommand", flags).Invoke(manager, {"Accessories." & id})
+        Catch ex As TargetInvocationException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+        End Try
+    End Sub
+
+    Private Function AddTool(id As String) As EspritTechnology.Tool
+        Dim tool As EspritTechnology.Tool = CType(document.Tools, EspritTools.Tools).Add(CType(0, EspritConstants.espToolType))
+        tool.ToolID = id
+        Return tool
+    End Function
+
+    Private Function ToolIds() As String()
+        Return CType(document.Tools, EspritTools.Tools).Cast(Of EspritTechnology.Tool)().Select(Function(tool) tool.ToolID).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub RemoveUnusedToolsKeepsOnlyTheToolsOperationsUse()
+        AddTool("T1")
+        document.PartOperations.Add(AddTool("T2"))
+        AddTool("T3")
+        document.PartOperations.Add(AddTool("T4"))
+
+        RunCommand("RemoveUnusedTools")
+        Assert.Equal({"T2", "T4"}, ToolIds())
+
+        ' Every tool left is used: the second run removes none.
+        RunCommand("RemoveUnusedTools")
+        Assert.Equal({"T2", "T4"}, ToolIds())
+    End Sub
+
+End Class
