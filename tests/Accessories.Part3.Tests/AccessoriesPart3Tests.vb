@@ -58,6 +58,57 @@ Public Class AccessoriesPart3Tests
         Return CType(document.Tools, EspritTools.Tools).Cast(Of EspritTechnology.Tool)().Select(Function(tool) tool.ToolID).ToArray()
     End Function
 
+    ''' <summary>Closes the first modal window (a message box) the action shows, and gives its caption and text.</summary>
+    Private Shared Function WhileModal(action As Action) As String
+        Dim shown As String = Nothing
+        Dim timer As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                Dim window As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().FirstOrDefault(Function(form) form.Modal)
+                If window Is Nothing Then Return
+                timer.Stop()
+                Dim textField = window.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                shown = window.Text & vbLf & CStr(textField?.GetValue(window))
+                window.Close()
+            End Sub
+        timer.Start()
+        action()
+        timer.Dispose()
+        Return shown
+    End Function
+
+    ''' <summary>An operation whose technology names the tool by its primary tool id (CL code 498).</summary>
+    Private Sub AddOperationUsing(toolId As String, name As String)
+        Dim technology As New EspritTechnology.Technology()
+        technology.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 498, .Name = "ToolID", .Value = toolId})
+        Dim operation As Esprit.PartOperation = document.PartOperations.Add(technology)
+        operation.Name = name
+    End Sub
+
+    <Fact>
+    Public Sub ShowToolUsageDialogListsEachToolWithTheOperationsUsingItOrTellsThereAreNoTools()
+        Dim shown As String = WhileModal(Sub() RunCommand("ShowToolUsageDialog"))
+        Assert.Contains("no tool", shown, StringComparison.OrdinalIgnoreCase)
+        Assert.Empty(Windows.Forms.Application.OpenForms.OfType(Of ToolUsageDialog)())
+
+        AddTool("T1").ToolNumber = 2
+        AddTool("T2").ToolNumber = 1
+        AddOperationUsing("T1", "Rough")
+        AddOperationUsing("t1", "Finish")
+        AddOperationUsing("T9", "Drill")
+        RunCommand("ShowToolUsageDialog")
+        Dim dialog As ToolUsageDialog = Windows.Forms.Application.OpenForms.OfType(Of ToolUsageDialog)().Single()
+        Try
+            Dim grid = CType(dialog.Controls.Find("dgvTools", True).Single(), Windows.Forms.DataGridView)
+            Dim rows = CType(grid.DataSource, IEnumerable(Of ToolUsageData)).ToList()
+            Assert.Equal({"T2", "T1"}, rows.Select(Function(row) row.ToolId))
+            Assert.Equal({0, 2}, rows.Select(Function(row) row.OperationCount))
+            Assert.Equal({"Rough", "Finish"}, rows(1).OperationsUsingTool.Select(Function(row) row.OperationName))
+        Finally
+            dialog.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub RemoveUnusedToolsKeepsOnlyTheToolsOperationsUse()
         AddTool("T1")
