@@ -349,6 +349,22 @@ Public Class AccessoriesPart2Tests
         Next
     End Sub
 
+    <Fact>
+    Public Sub FeatureShapeDialogsOpenBesideTheHostOnceEach()
+        Dim commands As New Dictionary(Of String, Action) From {
+            {"DDHoleDialog", AddressOf FeatureShapesManager.DDHole}, {"DHoleDialog", AddressOf FeatureShapesManager.DHole},
+            {"PolygonDialog", AddressOf FeatureShapesManager.Polygon}, {"RectangleDialog", AddressOf FeatureShapesManager.Rectangle},
+            {"SlotDialog", AddressOf FeatureShapesManager.Slot}}
+        For Each entry As KeyValuePair(Of String, Action) In commands
+            entry.Value.Invoke()
+            entry.Value.Invoke()
+            Dim dialog As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Single(Function(form) form.GetType().Name = entry.Key)
+            Assert.True(dialog.Visible, entry.Key)
+            Assert.False(dialog.Modal)
+            dialog.Close()
+        Next
+    End Sub
+
 End Class
 
 ''' <summary>The OLE font that the host hands out for annotations: it keeps what is set.</summary>
