@@ -110,6 +110,31 @@ Public Class AccessoriesPart3Tests
     End Sub
 
     <Fact>
+    Public Sub ShowSolidTransparentOutlinesEachPickedSolidAndHidesItsLayerButPassesOverOtherPicks()
+        host.Run("layer Stock")
+        host.Run("box b1 0 0 0 10 10 5")
+        host.Run("layer Part")
+        host.Run("box b2 20 0 0 30 10 5")
+        host.Run("segment s1 0 0 0 10 0 0")
+        ' The stand-in makes a box's faces when its solid session is first asked for.
+        Assert.NotNull(document.SolidSession)
+        SolidsAccessories.ShowSolidTransparent()
+
+        ' The user's picks while the command's selection set is the active one.
+        document.ActiveSelectionSet.Digitize(host.Items("s1"))
+        Assert.Empty(document.VisualAttributes)
+
+        document.ActiveSelectionSet.Digitize(host.Items("b1"))
+        document.ActiveSelectionSet.Digitize(host.Items("b2"))
+        Dim solids = {CType(host.Items("b1"), Esprit.Solid), CType(host.Items("b2"), Esprit.Solid)}
+        Dim faces As Integer = solids.Sum(Function(solid) CType(solid.SolidBody, EspritSolids.SolidBody).SolidFaces.Count)
+        Assert.Equal(12, faces)
+        Assert.Equal(faces, document.VisualAttributes.Count())
+        Assert.All(solids, Sub(solid) Assert.False(solid.Layer.Visible))
+        Assert.All(solids, Sub(solid) Assert.False(solid.Grouped))
+    End Sub
+
+    <Fact>
     Public Sub RemoveUnusedToolsKeepsOnlyTheToolsOperationsUse()
         AddTool("T1")
         document.PartOperations.Add(AddTool("T2"))
