@@ -134,6 +134,46 @@ Public Class AccessoriesPart3Tests
         Assert.All(solids, Sub(solid) Assert.False(solid.Grouped))
     End Sub
 
+    ''' <summary>A user setting of the add-in, as the user's last use left it.</summary>
+    Private Shared Sub SetSetting(name As String, value As Object)
+        Dim settingsType As Type = GetType(Connect).Assembly.GetType("CallaNia.EspritAddIns.Accessories.My.MySettings")
+        Dim settings As Object = settingsType.GetProperty("Default", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Nothing)
+        settingsType.GetProperty(name).SetValue(settings, value)
+    End Sub
+
+    ''' <summary>Answers the first message box the action shows with the button given; Nothing when none is shown.</summary>
+    Private Shared Function Answering(button As String, action As Action) As String
+        Dim shown As String = Nothing
+        Dim timer As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                Dim window As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().FirstOrDefault(Function(form) form.Modal)
+                If window Is Nothing Then Return
+                timer.Stop()
+                shown = window.Text
+                Dim buttons = window.Controls.OfType(Of Windows.Forms.Button)()
+                buttons.First(Function(candidate) candidate.Text.Replace("&", "") = button).PerformClick()
+            End Sub
+        timer.Start()
+        action()
+        timer.Dispose()
+        Return shown
+    End Function
+
+    <Fact>
+    Public Sub TheOldAutoChainCommandRunsUncheckedWhileUnlicensedAndBehindTheCheckTheUsersNoCancelsIt()
+        SetSetting("PromptForOldAutoChainConfirmation", True)
+        Dim ran As Boolean
+        Assert.Null(Answering("No", Sub() ran = host.Application.RunHostCommand(3234)))
+        Assert.True(ran)
+
+        Dim abort As Boolean
+        Assert.NotNull(Answering("No", Sub() abort = AutoChainChecker.AbortOldAutoChain()))
+        Assert.True(abort)
+        Assert.NotNull(Answering("Yes", Sub() abort = AutoChainChecker.AbortOldAutoChain()))
+        Assert.False(abort)
+    End Sub
+
     <Fact>
     Public Sub RemoveUnusedToolsKeepsOnlyTheToolsOperationsUse()
         AddTool("T1")
