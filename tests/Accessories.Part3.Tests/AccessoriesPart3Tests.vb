@@ -174,6 +174,34 @@ Public Class AccessoriesPart3Tests
         Assert.False(abort)
     End Sub
 
+    ''' <summary>The advanced properties the add-in shows for the operation, Nothing while it shows none.</summary>
+    Private Shared Function AdvancedProperties(operation As Esprit.PartOperation) As EspritProperties.CustomProperties
+        Dim properties = CType(operation.CustomProperties, EspritProperties.CustomProperties)
+        Return properties.OfType(Of EspritProperties.CustomProperties)().FirstOrDefault(Function(folder) folder.Name = "Accessories.AdvancedOperationProperties")
+    End Function
+
+    <Fact>
+    Public Sub AGroupedOperationShowsItsPostCycleCodeAmongItsAdvancedPropertiesButTwoGroupedShowNone()
+        host.Run("disconnect")
+        SetSetting("ShowAdvancedOperationProperties", True)
+        host.Start({GetType(Connect).Assembly})
+        Dim document As Esprit.Document = host.Application.Document
+        Dim operations = {7, 12}.Select(Function(postCode) document.PartOperations.Add(New EspritTechnology.Technology() With {.PostCode = postCode, .TechnologyType = EspritConstants.espTechnologyType.espTechChamfer})).ToList()
+        Try
+            document.Group.Add(operations(0))
+            document.Group.Add(operations(1))
+            Assert.Null(AdvancedProperties(operations(1)))
+
+            For Each operation As Esprit.PartOperation In operations
+                document.Group.Clear()
+                document.Group.Add(operation)
+            Next
+            Assert.Equal({7, 12}, operations.Select(Function(operation) CInt(AdvancedProperties(operation)("PostCycleCode").Value)))
+        Finally
+            SetSetting("ShowAdvancedOperationProperties", False)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub RemoveUnusedToolsKeepsOnlyTheToolsOperationsUse()
         AddTool("T1")
