@@ -141,18 +141,18 @@ Public Class AccessoriesPart3Tests
         settingsType.GetProperty(name).SetValue(settings, value)
     End Sub
 
-    ''' <summary>Answers the first message box the action shows with the button given; Nothing when none is shown.</summary>
-    Private Shared Function Answering(button As String, action As Action) As String
-        Dim shown As String = Nothing
+    ''' <summary>Answers the modal dialogs the action shows, in turn, as the user would; gives their captions.</summary>
+    Private Shared Function AnswerDialogs(action As Action, ParamArray answers As Action(Of Windows.Forms.Form)()) As List(Of String)
+        Dim shown As New List(Of String)
+        Dim answered As New HashSet(Of Windows.Forms.Form)
         Dim timer As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler timer.Tick,
             Sub()
-                Dim window As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().FirstOrDefault(Function(form) form.Modal)
-                If window Is Nothing Then Return
-                timer.Stop()
-                shown = window.Text
-                Dim buttons = window.Controls.OfType(Of Windows.Forms.Button)()
-                buttons.First(Function(candidate) candidate.Text.Replace("&", "") = button).PerformClick()
+                Dim window As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().LastOrDefault(Function(form) form.Modal AndAlso form.Visible)
+                If window Is Nothing OrElse answered.Contains(window) OrElse shown.Count >= answers.Length Then Return
+                answered.Add(window)
+                shown.Add(window.Text)
+                answers(shown.Count - 1)(window)
             End Sub
         timer.Start()
         action()
@@ -160,17 +160,34 @@ Public Class AccessoriesPart3Tests
         Return shown
     End Function
 
+    Private Shared Function AllControls(parent As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
+        Return parent.Controls.Cast(Of Windows.Forms.Control)().SelectMany(Function(child) {child}.Concat(AllControls(child)))
+    End Function
+
+    ''' <summary>Clicks the dialog's button whose text (without the access key) is the one given.</summary>
+    Private Shared Function Click(text As String) As Action(Of Windows.Forms.Form)
+        Return Sub(dialog) AllControls(dialog).OfType(Of Windows.Forms.Button)().First(Function(button) button.Text.Replace("&", "") = text).PerformClick()
+    End Function
+
+    ''' <summary>Types the text into an input box, unless Nothing, and clicks OK.</summary>
+    Private Shared Function TypeText(text As String) As Action(Of Windows.Forms.Form)
+        Return Sub(dialog)
+                   If text IsNot Nothing Then AllControls(dialog).OfType(Of Windows.Forms.TextBox)().First().Text = text
+                   Click("OK")(dialog)
+               End Sub
+    End Function
+
     <Fact>
     Public Sub TheOldAutoChainCommandRunsUncheckedWhileUnlicensedAndBehindTheCheckTheUsersNoCancelsIt()
         SetSetting("PromptForOldAutoChainConfirmation", True)
         Dim ran As Boolean
-        Assert.Null(Answering("No", Sub() ran = host.Application.RunHostCommand(3234)))
+        Assert.Empty(AnswerDialogs(Sub() ran = host.Application.RunHostCommand(3234), Click("No")))
         Assert.True(ran)
 
         Dim abort As Boolean
-        Assert.NotNull(Answering("No", Sub() abort = AutoChainChecker.AbortOldAutoChain()))
+        Assert.Single(AnswerDialogs(Sub() abort = AutoChainChecker.AbortOldAutoChain(), Click("No")))
         Assert.True(abort)
-        Assert.NotNull(Answering("Yes", Sub() abort = AutoChainChecker.AbortOldAutoChain()))
+        Assert.Single(AnswerDialogs(Sub() abort = AutoChainChecker.AbortOldAutoChain(), Click("Yes")))
         Assert.False(abort)
     End Sub
 
@@ -200,6 +217,20 @@ Public Class AccessoriesPart3Tests
         Finally
             SetSetting("ShowAdvancedOperationProperties", False)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsNewNameSavesTheDocumentBesideItUnderTheNameTypedAndAsksAgainForAnInvalidOne()
+        Dim folder As String = Path.Combine(settingsFolder, "SaveAsNewName")
+        Directory.CreateDirectory(folder)
+        document.SaveAs(Path.Combine(folder, "Part.esprit"))
+
+        Assert.Equal(2, AnswerDialogs(Sub() RunCommand("SaveAsNewName"), TypeText("Part/2"), TypeText("Part 2")).Count)
+        Assert.Equal(Path.Combine(folder, "Part 2.esprit"), document.DocumentProperties.Path)
+
+        AnswerDialogs(Sub() RunCommand("SaveAsNewName"), TypeText(Nothing))
+        Assert.Equal(Path.Combine(folder, "Part 2 - Copy.esprit"), document.DocumentProperties.Path)
+        Assert.Equal({"Part 2 - Copy.esprit", "Part 2.esprit", "Part.esprit"}, Directory.GetFiles(folder).Select(Function(file) Path.GetFileName(file)).OrderBy(Function(name) name, StringComparer.Ordinal))
     End Sub
 
     <Fact>
