@@ -2,7 +2,9 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports CallaNia.AnnexLibraries.EspritFieldMarshals
 Imports CallaNia.AnnexLibraries.Serialization
+Imports CallaNia.StandInHost
 Imports EspritConstants
+Imports Microsoft.Win32
 Imports Xunit
 Imports Designer = CallaNia.Applications.CustomSettingCaptionDesigner
 
@@ -17,7 +19,11 @@ Public Class CaptionDesignerTests
     Private ReadOnly form As Designer.StartupForm
 
     Public Sub New()
-        Directory.CreateDirectory(folder)
+        ' The host's install folder, whose Data folder the open and save dialogs start in.
+        Directory.CreateDirectory(Path.Combine(folder, "Data"))
+        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey(HostSession.EspritKeyName & "\Setup")
+            key.SetValue("InstallPath", folder)
+        End Using
         Designer.My.MySettings.Default.Reset()
         Designer.Main.activeCaptionsScheme = New CustomSettingCaptionsSchemeLocalizable()
         Designer.Main.activeCaptionsGroup = Nothing
@@ -28,6 +34,10 @@ Public Class CaptionDesignerTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Designer.Main.unsavedChanges = False
+        ' Schemes share one pool of available types (002), so the types taken are given back.
+        For Each group In Scheme().Groups.Values.ToList()
+            Scheme().RemoveGroup(group)
+        Next
         If Not form.IsDisposed Then form.Close()
         Designer.Main.technologyViewer?.Dispose()
         Designer.Main.technologyViewer = Nothing

@@ -40,7 +40,7 @@ Public Class CaptionManagerTests
 
     Public Sub New(host As HostFixture)
         document = host.Session.Application.Document
-        technology = EspritManager.TechnologyUtility.CreateTechnology(espTechnologyType.espLatheTurning, espUnitType.espMetric)
+        technology = EspritManager.TechnologyUtility.CreateTechnology(espTechnologyType.espMillFace, espUnitType.espMetric)
         document.PartOperations.Add(technology)
         outputBefore = OutputText().Length
     End Sub
@@ -53,7 +53,7 @@ Public Class CaptionManagerTests
     Private Function WriteScheme(machineFolder As String, fileName As String, caption As String) As String
         Dim scheme As New CustomSettingCaptionsSchemeLocalizable()
         Dim typeGroup As ITechnologyTypeGroup = scheme.AddGroup("Turning")
-        scheme.AddTechnologyTypes(typeGroup, {espTechnologyType.espLatheTurning}.ToList())
+        scheme.AddTechnologyTypes(typeGroup, {espTechnologyType.espMillFace}.ToList())
         Dim group As New CustomSettingCaptionsGroupLocalizable(typeGroup, True)
         scheme.Groups.Add(group.Name, group)
         group.AddCaptions(espLanguage.espLanguageEnglishUs).TrySetCaption("CustomSetting1", caption)

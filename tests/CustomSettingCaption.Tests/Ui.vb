@@ -25,8 +25,15 @@ Friend Module Ui
         Using timer As New Windows.Forms.Timer With {.Interval = 100}
             AddHandler timer.Tick, Sub()
                                        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(open) open.Modal AndAlso open.Visible)
-                                       If dialog Is Nothing OrElse answered.Contains(dialog) OrElse nextAnswer >= answers.Length Then Return
+                                       If dialog Is Nothing OrElse answered.Contains(dialog) Then Return
                                        answered.Add(dialog)
+                                       If nextAnswer >= answers.Length Then
+                                           ' A dialog nobody expected is closed, so the run goes on to fail.
+                                           Dim message = dialog.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(dialog)
+                                           If failure Is Nothing Then failure = New Exception("Unexpected dialog: " & dialog.Text & " " & CStr(message))
+                                           dialog.Close()
+                                           Return
+                                       End If
                                        nextAnswer += 1
                                        Dim answer As Action(Of Form) = answers(nextAnswer - 1)
                                        ' Answered after this tick, so dialogs that the answer opens get their turn.
@@ -68,6 +75,8 @@ Friend Module Ui
     ''' <summary>Types the path into a file dialog's name box and clicks its Open or Save button.</summary>
     Friend Function ChooseFile(path As String) As Action(Of Form)
         Return Sub(dialog)
+                   ' The dialog first lists its folder, which also resets the name box.
+                   Pump(700)
                    Dim controls = AllControls(dialog).ToList()
                    Dim label As Label = controls.OfType(Of Label)().First(Function(candidate) candidate.Text = "File name:")
                    controls.OfType(Of ComboBox)().Where(Function(box) box.GetType() Is GetType(ComboBox)).OrderBy(Function(box) Math.Abs(box.Top - label.Top)).First().Text = path
