@@ -152,7 +152,8 @@ Public Class AccessoriesPart3Tests
                 If window Is Nothing OrElse answered.Contains(window) OrElse shown.Count >= answers.Length Then Return
                 answered.Add(window)
                 shown.Add(window.Text)
-                answers(shown.Count - 1)(window)
+                Dim answer As Action(Of Windows.Forms.Form) = answers(shown.Count - 1)
+                window.BeginInvoke(New Action(Sub() answer(window)))
             End Sub
         timer.Start()
         action()
@@ -231,6 +232,24 @@ Public Class AccessoriesPart3Tests
         AnswerDialogs(Sub() RunCommand("SaveAsNewName"), TypeText(Nothing))
         Assert.Equal(Path.Combine(folder, "Part 2 - Copy.esprit"), document.DocumentProperties.Path)
         Assert.Equal({"Part 2 - Copy.esprit", "Part 2.esprit", "Part.esprit"}, Directory.GetFiles(folder).Select(Function(file) Path.GetFileName(file)).OrderBy(Function(name) name, StringComparer.Ordinal))
+    End Sub
+
+    <Fact>
+    Public Sub SaveAllProcessesSavesEachOperationsProcessInAFolderNamedAfterTheDocumentOrWarnsWithoutOperations()
+        Dim folder As String = Path.Combine(settingsFolder, "SaveAllProcesses")
+        Directory.CreateDirectory(folder)
+        document.SaveAs(Path.Combine(folder, "Part.esprit"))
+        Assert.Single(AnswerDialogs(Sub() RunCommand("SaveAllProcesses"), Click("OK")))
+        Assert.False(Directory.Exists(Path.Combine(folder, "Part")))
+
+        For Each name As String In {"Rough", "Finish"}
+            Dim technology As New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espTechChamfer}
+            document.PartOperations.Add(technology).Name = name
+        Next
+        Dim keys = document.PartOperations.Cast(Of Esprit.PartOperation)().Select(Function(operation) operation.Key).ToList()
+        AnswerDialogs(Sub() RunCommand("SaveAllProcesses"), Click("OK"), Click("OK"))
+        Assert.Equal({"1-Op" & keys(0) & "-Rough.prc", "2-Op" & keys(1) & "-Finish.prc"},
+                     Directory.GetFiles(Path.Combine(folder, "Part")).Select(Function(file) Path.GetFileName(file)).OrderBy(Function(name) name, StringComparer.Ordinal))
     End Sub
 
     <Fact>
