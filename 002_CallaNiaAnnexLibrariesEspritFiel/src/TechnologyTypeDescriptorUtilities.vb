@@ -117,6 +117,7 @@ Public Class TechnologyTypeDescriptorUtilities
                     .Add(MenuCategory.MillingTools, My.Resources.Resources.MenuMillingTools)
                     .Add(MenuCategory.TurningTools, My.Resources.Resources.MenuTurningTools)
                     .Add(MenuCategory.AdditiveTools, My.Resources.Resources.AdditiveToolsCategory)
+                    .Add(MenuCategory.Additive, My.Resources.Resources.FeatureTypeAdditive)
                     .Add(MenuCategory.SolidMillTraditional, My.Resources.Resources.MenuSolidMillTraditional)
                     .Add(MenuCategory.SolidMillProduction, My.Resources.Resources.MenuSolidMillProduction)
                     .Add(MenuCategory.SolidMillFreeForm, My.Resources.Resources.MenuSolidMillFreeForm)
