@@ -168,6 +168,13 @@ Partial Public Class AddInManager
             Case "CurvatureDisplayEvenBands" : AnalysisAccessories.CurvatureDisplayEvenBands()
             Case "CurvatureDisplayLogarithmic" : AnalysisAccessories.CurvatureDisplayLogarithmic()
             Case "ZebraDisplayRandomized" : AnalysisAccessories.ZebraDisplayRandomized()
+            ' FeatureShapes and View Accessories groups
+            Case "FeatureShapesDDHole" : FeatureShapesManager.DDHole()
+            Case "FeatureShapesDHole" : FeatureShapesManager.DHole()
+            Case "FeatureShapesPolygon" : FeatureShapesManager.Polygon()
+            Case "FeatureShapesRectangle" : FeatureShapesManager.Rectangle()
+            Case "FeatureShapesSlot" : FeatureShapesManager.Slot()
+            Case "ShowCustomIsometricViewsDialog" : LayersAndPlanesAccessories.ShowCustomIsometricViewsDialog()
             Case "OpenAnalysisParameters" : AnalysisAccessories.OpenAnalysisParameters()
             Case "SaveAnalysisParameters" : AnalysisAccessories.SaveAnalysisParameters()
 

@@ -704,6 +704,7 @@ Partial Public Class AddInManager
             AddButton(items, "XYSymmetry", My.Resources.XYSymmetryToolTip, My.Resources.XYSymmetry32)
 
             ViewAccessoriesGroup = RibbonUtilities.AddAccessoriesGroup("View Accessories", Nothing)
+            AddFeatureShapesAndViewButtons()
         End If
 
         ' record the command ids of the commands in the added ribbon groups
