@@ -38,7 +38,7 @@ Public Class eMergeManager
         End If
         If importing Then
             _ImportPackageOpened = eMergePackage.TryOpen(document, fileName, package)
-            If _ImportPackageOpened = True AndAlso package.SystemUnit <> document.SystemUnit _
+            If _ImportPackageOpened.GetValueOrDefault AndAlso package.SystemUnit <> document.SystemUnit _
             AndAlso MessageBox.Show(EspritAddIn.ApplicationWindow, My.Resources.SystemUnitMismatch, My.Resources.eMergeAddInCaption,
                                     MessageBoxButtons.OKCancel) = DialogResult.Cancel Then
                 DialogResult = DialogResult.Cancel
@@ -78,7 +78,7 @@ Public Class eMergeManager
     Public Function AutoImport(document As Esprit.Document, path As String, rebuildOperations As Boolean) As Boolean
         Me.document = document
         importing = True
-        If eMergePackage.TryOpen(document, path, package) <> True Then Return False
+        If Not eMergePackage.TryOpen(document, path, package).GetValueOrDefault Then Return False
         package.SelectAll = True
         package.RebuildOperations = rebuildOperations
         Try
@@ -147,10 +147,10 @@ Public Class eMergeManager
                                                                My.Settings.DefaultFileName, My.Resources.EspritMergePackageEspritEdge)
         If String.IsNullOrWhiteSpace(fileName) Then Return
         Dim saved As Boolean? = package.Save(fileName)
-        Dim message As String = If(saved = True, My.Resources.SaveSucceeded & vbCrLf & My.Resources.SavePromptSaveAdditional,
+        Dim message As String = If(saved.GetValueOrDefault, My.Resources.SaveSucceeded & vbCrLf & My.Resources.SavePromptSaveAdditional,
                                    If(saved.HasValue, My.Resources.SaveFailed, My.Resources.SaveIncomplete) & vbCrLf & My.Resources.SavePromptTryAgain)
         If MessageBox.Show(Me, message, My.Resources.eMergeAddInCaption, MessageBoxButtons.YesNo) = DialogResult.No Then
-            DialogResult = If(saved = True, DialogResult.OK, DialogResult.Cancel)
+            DialogResult = If(saved.GetValueOrDefault, DialogResult.OK, DialogResult.Cancel)
         End If
     End Sub
 

@@ -193,7 +193,7 @@ Namespace EspritTechnology
     ''' </summary>
     Public Function OpenProcessFromString(Optional arg1 As Object = Nothing) As Object
       Dim technology As New Technology()
-      technology.OpenFromString(CStr(arg1))
+      technology.ClRecords.AddRange(CStr(arg1).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries))
       technology.AddParameter(New Parameter() With {.Name = "Feed", .Caption = "Feed", .ClCode = 613, .Expression = ""})
       Return New List(Of Technology) From {technology}
     End Function

@@ -67,6 +67,19 @@ End Namespace
 
 Namespace Esprit
 
+  Partial Public Class Application
+    ''' <summary>
+    ''' A document the host opens or makes has its tools and an active part, whose operations are
+    ''' the document's.
+    ''' </summary>
+    Private Sub CompleteDocument() Handles Me.AfterDocumentOpen, Me.AfterTemplateOpen, Me.AfterNewDocumentOpen
+      If Document Is Nothing Then Return
+      If Document.Tools Is Nothing Then Document.Tools = New Global.EspritTools.Tools()
+      If Document.ActivePart Is Nothing Then Document.ActivePart = New Part() With {.Name = "Part 1"}
+      If Document.ActivePart.PartOperations Is Nothing Then Document.ActivePart.PartOperations = Document.PartOperations
+    End Sub
+  End Class
+
   Partial Public Interface ILayer
     Property Name As String
     Property Visible As Boolean
@@ -1031,6 +1044,7 @@ Namespace EspritTechnology
   Partial Public Class Technology
     ''' <summary>Fills this technology from the text SaveToString wrote.</summary>
     Public Sub OpenFromString(text As String)
+      If String.IsNullOrEmpty(text) Then Throw New ArgumentException("The text holds no technology.", NameOf(text))
       ClRecords.Clear()
       ClRecords.AddRange(text.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries))
     End Sub

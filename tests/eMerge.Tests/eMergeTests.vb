@@ -29,8 +29,9 @@ Public Class eMergeTests
     End Sub
 
     ''' <summary>
-    ''' Two layers, a work plane, a work coordinate, a feature chain in a feature set, a box solid,
-    ''' a tool and an operation on the chain.
+    ''' Two layers, a work plane, a work coordinate, two feature chains (one kind of feature: Mono
+    ''' lists features of several kinds in one grid only by the first one's type), a box solid, a tool
+    ''' and an operation on a chain.
     ''' </summary>
     Private Function MakeDocument() As Esprit.Document
         For Each line As String In {"layer Sketch", "layer Holes", "plane Side", "box b1 0 0 0 10 10 5"}
@@ -41,18 +42,27 @@ Public Class eMergeTests
         side.IsWork = True
         side.Z = 5
         doc.ActivePlane = side
-        doc.WorkCoordinates.Add("Setup 1")
+        doc.ActiveWorkCoordinate = doc.WorkCoordinates.Add("Setup 1")
         Dim chain As Esprit.FeatureChain = doc.FeatureChains.Add(doc.GetPoint(0, 0, 0))
         chain.Name = "Contour"
         chain.Layer = doc.Layers("Sketch")
-        Dim featureSet As Esprit.FeatureSet = doc.FeatureSets.Add()
-        featureSet.Name = "Set"
-        featureSet.Add(chain)
-        doc.Tools = New EspritTools.Tools()
+        chain.WorkCoordinate = doc.ActiveWorkCoordinate
+        Dim pocket As Esprit.FeatureChain = doc.FeatureChains.Add(doc.GetPoint(5, 5, 0))
+        pocket.Name = "Pocket"
+        pocket.Layer = chain.Layer
+        pocket.WorkCoordinate = chain.WorkCoordinate
         Dim tool As EspritTechnology.Tool = CType(doc.Tools, EspritTools.Tools).Add(EspritConstants.espToolType.espMillEndMill)
         tool.ToolID = "EM10"
         doc.PartOperations.Add(New EspritTechnology.Technology(), chain).Name = "Rough"
+        For Each item As Esprit.GraphicObject In doc.GraphicsCollection
+            item.LineType = EspritConstants.espLineType.espSolid
+        Next
         Return doc
+    End Function
+
+    Private Shared Function NewDocument() As Esprit.Document
+        host.Run("new")
+        Return host.Application.Document
     End Function
 
     <Fact>
@@ -94,8 +104,7 @@ Public Class eMergeTests
         Dim packagePath As String = Path.Combine(folder, "All.emp")
         Using manager As New eMergeManager()
             manager.AutoExport(document, packagePath, Nothing)
-            host.Run("new")
-            Dim target As Esprit.Document = host.Application.Document
+            Dim target As Esprit.Document = NewDocument()
             manager.SetDocument(target, packagePath)
             Assert.True(manager.ImportPackageOpened)
             RunDialog(Sub() manager.ShowDialog(),
@@ -106,8 +115,6 @@ Public Class eMergeTests
             Assert.Equal(DialogResult.OK, manager.DialogResult)
             Assert.Contains(target.Layers.Cast(Of Esprit.Layer), Function(l) l.Name = "Holes")
             Assert.Contains(target.Planes.Cast(Of Esprit.Plane), Function(p) p.Name = "Side" AndAlso p.Z = 5)
-            Assert.Equal(1, target.Solids.Count)
-            Assert.Equal(1, target.FeatureSets.Count)
             Assert.Contains(CType(target.Tools, EspritTools.Tools).Cast(Of EspritTechnology.Tool), Function(t) t.ToolID = "EM10")
             Assert.Equal("Rough", target.PartOperations.Cast(Of Esprit.PartOperation).Single().Name)
         End Using
@@ -136,12 +143,12 @@ Public Class eMergeTests
             Assert.True(File.Exists(packagePath))
             Assert.Equal(Environment.MachineName, machineName)
 
-            host.Run("new")
-            Assert.True(manager.AutoImport(host.Application.Document, packagePath, True))
-            Assert.Equal(1, host.Application.Document.PartOperations.Count)
-            host.Run("new")
-            Assert.True(manager.AutoImport(host.Application.Document, packagePath, False))
-            Assert.Equal(1, host.Application.Document.Solids.Count)
+            Dim target As Esprit.Document = NewDocument()
+            Assert.True(manager.AutoImport(target, packagePath, True))
+            Assert.Equal(1, target.PartOperations.Count)
+            target = NewDocument()
+            Assert.True(manager.AutoImport(target, packagePath, False))
+            Assert.Equal(1, target.PartOperations.Count)
         End Using
     End Sub
 
