@@ -20,7 +20,10 @@ Public Class HostSession
 
     ''' <summary>The collections of the document whose counts are printed after each step.</summary>
     Private Shared ReadOnly ReportedCollections As String() = {"Layers", "Planes", "Points", "Segments", "Arcs", "Circles",
-        "Lines", "Curves", "FeatureChains", "Solids", "PartOperations", "Group", "SelectionSets", "CustomProperties"}
+        "Lines", "Curves", "FeatureChains", "Solids", "Tools", "PartOperations", "Group", "SelectionSets", "CustomProperties"}
+
+    ''' <summary>The CL code under which an operation's technology holds the id of its tool.</summary>
+    Private Const ToolIdClCode As Integer = 498
 
     Private ReadOnly output As TextWriter
     Private ReadOnly mainWindow As Form
@@ -129,6 +132,18 @@ Public Class HostSession
                 ' A pick in the graphics: the item goes to the group with where it was picked.
                 document.Group.Add(Items(args(0)), New Esprit.DigitizeInformation With {
                     .DigitizedObject = Items(args(0)), .DigitizedGraphicObject = TryCast(Items(args(0)), Esprit.IGraphicObject), .DigitizedPoint = ComPoint(args, 1)})
+            Case "machine" : document.InitialMachineSetup.MachineFileName = args(0)
+            Case "tool"
+                Dim tool As EspritTechnology.Tool = document.Tools.Add(ParseEnum(Of EspritConstants.espToolType)(args(1)))
+                tool.ToolID = args(0)
+                Items(args(0)) = tool
+            Case "operation"
+                Dim technology = CType(New EspritTechnology.TechnologyUtility().CreateTechnology(ParseEnum(Of EspritConstants.espTechnologyType)(args(1)), document.SystemUnit), EspritTechnology.Technology)
+                ' The operation's technology names its tool under the tool-id CL code.
+                If args.Length > 2 Then technology.AddParameter(New EspritTechnology.Parameter With {.Name = "ToolID", .Caption = "Tool ID", .ClCode = ToolIdClCode, .Value = CType(Items(args(2)), EspritTechnology.Tool).ToolID})
+                Dim operation As Esprit.PartOperation = document.PartOperations.Add(technology, If(args.Length > 3, Items(args(3)), Nothing))
+                operation.Name = args(0)
+                Items(args(0)) = operation
             Case "click" : CType(Application.Ribbon, ESPRIT.NetApi.Ribbon.RibbonStandIn).ClickButton(args(0))
             Case "command" : Application.AddIn.RunCommand(CInt(args(0)), CInt(args(1)))
             Case "disconnect"
@@ -153,6 +168,10 @@ Public Class HostSession
         DirectCast(addIn, IDTExtensibility2).OnDisconnection(mode, Nothing)
         output.WriteLine("  disconnected " & addIn.GetType().FullName)
     End Sub
+
+    Private Shared Function ParseEnum(Of T)(name As String) As T
+        Return CType([Enum].Parse(GetType(T), name, True), T)
+    End Function
 
     Private Shared Function Number(text As String) As Double
         Return Double.Parse(text, Globalization.CultureInfo.InvariantCulture)
