@@ -267,4 +267,58 @@ Public Class AccessoriesPart3Tests
         Assert.Equal({"T2", "T4"}, ToolIds())
     End Sub
 
+    ''' <summary>The global VBA project (the host's shared project file) and the document's, as the host opens them.</summary>
+    Private Function OpenVbaProjects(folder As String) As Microsoft.Vbe.Interop.VBProject()
+        Dim globalFile As String = Path.Combine(folder, "Global.vba")
+        File.WriteAllText(globalFile, "")
+        Environment.SetEnvironmentVariable("ESPRIT_espTECH", globalFile)
+        Dim localFile As String = Path.Combine(host.Application.TempDir, "Part.vba")
+        File.WriteAllText(localFile, "")
+        Dim projects = host.Application.VBE.VBProjects
+        Return {projects.Add("Global", globalFile), projects.Add("Part", localFile)}
+    End Function
+
+    Private Shared Sub AddModule(project As Microsoft.Vbe.Interop.VBProject, name As String, code As String)
+        Dim component = project.VBComponents.Add(Microsoft.Vbe.Interop.vbext_ComponentType.vbext_ct_StdModule)
+        component.Name = name
+        component.CodeModule.AddFromString(code)
+    End Sub
+
+    <Fact>
+    Public Sub VbaProjectManagerCopiesTheModulesUniqueToTheGlobalProjectIntoTheDocumentsAndRefusesALockedProject()
+        Dim folder As String = Path.Combine(settingsFolder, "Vba")
+        Directory.CreateDirectory(folder)
+        Dim projects = OpenVbaProjects(folder)
+        AddModule(projects(0), "Shared", "Sub Hello()" & vbCrLf & "End Sub")
+        AddModule(projects(0), "Tools", "Sub Drill()" & vbCrLf & "End Sub")
+        AddModule(projects(0), "Same", "Sub Same()" & vbCrLf & "End Sub")
+        AddModule(projects(1), "Same", "Sub Same()" & vbCrLf & "End Sub")
+        AddModule(projects(1), "Local", "Sub Mine()" & vbCrLf & "End Sub")
+        SetSetting("VBAProjectManagerComponentType", 0)
+        SetSetting("VBAProjectManagerComponentFilter", 3)
+
+        RunCommand("VbaProjectManager")
+        Dim manager As VBAProjectManager = Windows.Forms.Application.OpenForms.OfType(Of VBAProjectManager)().Single()
+        Try
+            Windows.Forms.Application.DoEvents()
+            Dim names = Function(list As Windows.Forms.ListBox) list.Items.Cast(Of KeyValuePair(Of String, Microsoft.Vbe.Interop.VBComponent))().Select(Function(item) item.Key).ToArray()
+            Assert.Equal({"Shared", "Tools"}, names(manager.lstGlobalProject))
+            Assert.Equal({"Local"}, names(manager.lstLocalProject))
+
+            manager.lstGlobalProject.SetSelected(0, True)
+            manager.lstGlobalProject.SetSelected(1, True)
+            GetType(Windows.Forms.Control).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(manager.lstGlobalProject, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, 0, 0, 0)})
+            manager.mnuCopy.PerformClick()
+            Assert.Equal({"Same", "Local", "Shared", "Tools"}, projects(1).VBComponents.Cast(Of Microsoft.Vbe.Interop.VBComponent)().Select(Function(component) component.Name))
+            Assert.Equal("Sub Drill()" & vbCrLf & "End Sub", projects(1).VBComponents.Item("Tools").CodeModule.Lines(1, 2))
+            Assert.Empty(names(manager.lstGlobalProject))
+
+            projects(1).Protection = Microsoft.Vbe.Interop.vbext_ProjectProtection.vbext_pp_locked
+            Assert.Single(AnswerDialogs(Sub() manager.mnuRefresh.PerformClick(), Click("OK")))
+            Assert.False(manager.Visible)
+        Finally
+            manager.Dispose()
+        End Try
+    End Sub
+
 End Class
