@@ -27,6 +27,18 @@ Namespace Esprit
   End Class
 
   Partial Public Class Application
+    ''' <summary>
+    ''' Opens a document that was read before (the stand-in host keeps the documents closed in its
+    ''' run) with what it holds, and raises AfterDocumentOpen.
+    ''' </summary>
+    Public Function OpenDocument(fileName As String, content As Document) As Document
+      If Document IsNot Nothing Then CloseDocument()
+      Document = content
+      Document.DocumentProperties.Path = fileName
+      RaiseEvent AfterDocumentOpen(fileName)
+      Return Document
+    End Function
+
     ''' <summary>A path with its %NAME% variables expanded.</summary>
     Public Function ExpandPath(path As String) As String
       If path Is Nothing Then Return Nothing

@@ -31,6 +31,9 @@ Public Class HostSession
     Private lastCounts As New Dictionary(Of String, Integer)
     Private lastOutputLength As Integer
     Private lastEventCount As Integer
+    Private ReadOnly closedDocuments As New Dictionary(Of String, Esprit.Document)(StringComparer.OrdinalIgnoreCase)
+    ''' <summary>How each operation parameter was shown at the last step: its caption, or hidden.</summary>
+    Private ReadOnly lastCaptions As New Dictionary(Of EspritTechnology.Parameter, String)
 
     Public Sub New(output As TextWriter)
         Me.output = output
@@ -109,9 +112,14 @@ Public Class HostSession
     Private Sub RunStep(action As String, args As String())
         Dim document As Esprit.Document = Application.Document
         Select Case action
-            Case "open" : Application.OpenDocument(args(0))
+            Case "open"
+                ' A document closed in this run is opened again as it was (as if saved); else a new one.
+                Dim closedDocument As Esprit.Document = Nothing
+                If closedDocuments.TryGetValue(args(0), closedDocument) Then Application.OpenDocument(args(0), closedDocument) Else Application.OpenDocument(args(0))
             Case "new" : Application.NewDocument(If(args.Length > 0, args(0), ""))
-            Case "close" : Application.CloseDocument()
+            Case "close"
+                If document IsNot Nothing Then closedDocuments(document.DocumentProperties.Path) = document
+                Application.CloseDocument()
             Case "point" : Items(args(0)) = document.Points.Add(Number(args(1)), Number(args(2)), Number(args(3)))
             Case "segment" : Items(args(0)) = document.Segments.Add(NewPoint(args, 1), NewPoint(args, 4))
             Case "arc" : Items(args(0)) = document.Arcs.Add(NewPoint(args, 1), Number(args(4)), Radians(args(5)), Radians(args(6)))
@@ -208,6 +216,19 @@ Public Class HostSession
             If before <> after Then output.WriteLine("  " & name & ": " & before & " -> " & after)
         Next
         lastCounts = counts
+
+        ' The parameters of the operations whose caption changed, or that were hidden or shown.
+        If document IsNot Nothing Then
+            For Each operation As Esprit.PartOperation In document.PartOperations
+                If operation.Technology Is Nothing Then Continue For
+                For Each parameter As EspritTechnology.Parameter In operation.Technology.OfType(Of EspritTechnology.Parameter)()
+                    Dim shown As String = If(parameter.Hidden, "hidden", "'" & parameter.Caption & "'")
+                    Dim before As String = Nothing
+                    If lastCaptions.TryGetValue(parameter, before) AndAlso before <> shown Then output.WriteLine("  " & operation.Name & " " & parameter.Name & ": " & before & " -> " & shown)
+                    lastCaptions(parameter) = shown
+                Next
+            Next
+        End If
 
         Dim text As String = Application.OutputWindow.Contents.ToString()
         If text.Length < lastOutputLength Then lastOutputLength = 0

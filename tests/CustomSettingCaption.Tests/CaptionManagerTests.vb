@@ -34,12 +34,14 @@ Public Class CaptionManagerTests
     Implements IClassFixture(Of HostFixture)
 
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "cscm-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly session As HostSession
     Private ReadOnly document As Esprit.Document
     Private ReadOnly technology As EspritTechnology.ITechnology
     Private ReadOnly outputBefore As Integer
 
     Public Sub New(host As HostFixture)
-        document = host.Session.Application.Document
+        session = host.Session
+        document = session.Application.Document
         technology = EspritManager.TechnologyUtility.CreateTechnology(espTechnologyType.espMillFace, espUnitType.espMetric)
         document.PartOperations.Add(technology)
         outputBefore = OutputText().Length
@@ -68,10 +70,13 @@ Public Class CaptionManagerTests
     End Function
 
     <Fact>
-    Public Sub SchemeBesideTheMachineFile_RenamesCaptionedSettingsAndHidesEmptyOnes()
+    Public Sub OpeningADocument_WithASchemeBesideItsMachineFile_RenamesCaptionedSettingsAndHidesEmptyOnes()
+        Directory.CreateDirectory(Path.Combine(folder, "Lathe"))
+        session.Run("machine " & Path.Combine(folder, "Lathe", "Lathe.mprj"))
         Dim schemeFile As String = WriteScheme(Path.Combine(folder, "Lathe"), "Lathe_CustomCaptions.xml", "Coolant Pressure")
 
-        document.InitialMachineSetup.MachineFileName = Path.Combine(folder, "Lathe", "Lathe.mprj")
+        session.Run("close")
+        session.Run("open " & document.DocumentProperties.Path)
 
         Assert.Equal("Coolant Pressure", Parameter("CustomSetting1").Caption)
         Assert.False(Parameter("CustomSetting1").Hidden)
