@@ -106,6 +106,19 @@ Public Class CaptionDesignerTests
     End Sub
 
     <Fact>
+    Public Sub ChoosingAGroup_ShowsItsTypesAndCaptions()
+        NewGroup("Milling", espTechnologyType.espMillEndMill)
+        CType(form.CustomCaptionsGrid.SelectedObject, CustomSettingCaptionsLocalizable).TrySetCaption("CustomSetting1", "Spindle Probe")
+        NewGroup("Turning", espTechnologyType.espLatheTurning)
+
+        form.TechnologyTypeGroupSelection.SelectedIndex = form.TechnologyTypeGroupSelection.Items.IndexOf("Milling")
+        Raise(form.TechnologyTypeGroupSelection, "OnSelectionChangeCommitted")
+
+        Assert.Equal({espTechnologyType.espMillEndMill}, GridTypes(form.TechnologyTypesGrid))
+        Assert.Equal("Spindle Probe", CType(form.CustomCaptionsGrid.SelectedObject, CustomSettingCaptionsLocalizable).CustomSetting1)
+    End Sub
+
+    <Fact>
     Public Sub ModifyGroup_RemovesTheTypesTakenOutInTheEditor()
         NewGroup("Tools", espTechnologyType.espMillEndMill, espTechnologyType.espLatheTurning)
 
