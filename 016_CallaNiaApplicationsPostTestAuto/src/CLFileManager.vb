@@ -116,6 +116,7 @@ Partial Friend Class CLFileManager
 
 		clBasePath = GetCLBasePath()
 		returnClFile = clBasePath & ".clfile"
+		If File.Exists(path:=clBasePath & ".lookup") Then returnLookupFile = clBasePath & ".lookup"
 		filePropertiesPath = clBasePath & ".xml"
 
 		With fileProperties
@@ -551,6 +552,8 @@ Partial Friend Class CLFileManager
 
 			End If
 
+			If clFileUpdateNeeded OrElse Main.ForceCLFileUpdate OrElse machineSetupRequested Then SaveMachineSetup(machineSetupFiles, machineSetupRequested)
+
 			Dim programNCCode As NCCode = .NCCode
 
 			' Waits out any pending stock automation before NC output. The result is not used
@@ -612,6 +615,8 @@ Partial Friend Class CLFileManager
 				FileUtilities.TryOverwriteFile(source:=programNCCode.Path, destination:=returnClFile)
 				returnClFileDestinationFileExists = False
 			End If
+
+			If Not TryCacheLookupFile(programNCCode.LookupFile, returnLookupFile) Then returnClFileDestinationFileExists = False
 
 			programNCCode = Nothing
 

@@ -1,9 +1,10 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): the members that ProgramAnnex
 ' (005) and Post Test Automation (016) call and the base lacks. The host application is reached
 ' from outside by CreateObject("Esprit.Application.20"). A part document is a plain text file:
-' "Name=value" lines for its properties, then "Tool=id|name" and
-' "Operation=key|name|CL record;CL record;..." lines. NC output of a document writes the CL
-' records of its unsuppressed operations to a CL file, which the gp.exe stand-in posts.
+' "Name=value" lines for its properties and its machine setup's "MachineFileName", then
+' "Tool=id|name" and "Operation=key|name|CL record;CL record;..." lines. NC output of a document
+' writes the CL records of its unsuppressed operations to a CL file, and its tools to a lookup
+' table beside it, which the gp.exe stand-in posts.
 Imports System.IO
 Imports System.Runtime.InteropServices
 
@@ -78,7 +79,8 @@ Namespace Esprit
         .DateLastSaved = Now
         Dim lines As New List(Of String) From {"Author=" & .Author, "Company=" & .Company, "Title=" & .Title,
           "Notes=" & If(.Notes, "").Replace(vbCrLf, "\n"), "BuildCreated=" & .BuildCreated, "BuildLastSaved=" & .BuildLastSaved,
-          "DateCreated=" & .DateCreated, "DateLastSaved=" & .DateLastSaved.ToString("s"), "LicenseTypeSaved=" & .LicenseTypeSaved}
+          "DateCreated=" & .DateCreated, "DateLastSaved=" & .DateLastSaved.ToString("s"), "LicenseTypeSaved=" & .LicenseTypeSaved,
+          "MachineFileName=" & InitialMachineSetup.MachineFileName}
         For Each tool As Global.EspritTechnology.Tool In DirectCast(Tools, Global.EspritTools.Tools)
           lines.Add("Tool=" & tool.ToolID & "|" & tool.ToolName)
         Next
@@ -115,6 +117,8 @@ Namespace Esprit
             Dim technology As New Global.EspritTechnology.Technology
             technology.ClRecords.AddRange(fields(2).Split(";"c))
             PartOperations.Add(New PartOperation With {.Key = fields(0), .Name = fields(1), .Technology = technology, .Rebuildable = True, .Document = Me})
+          Case "MachineFileName"
+            InitialMachineSetup.MachineFileName = value
           Case "Notes"
             DocumentProperties.Notes = value.Replace("\n", vbCrLf)
           Case Else
@@ -152,6 +156,18 @@ Namespace Esprit
     End Sub
   End Class
 
+  Partial Public Class MachineSetup
+    ''' <summary>Writes the machine setup file: "Name=value" lines.</summary>
+    Public Sub Save(FileName As String)
+      File.WriteAllLines(FileName, {"MachineFileName=" & MachineFileName, "SpindleMaxRPM=" & MachineDefinition.SpindleMaxRPM})
+    End Sub
+
+    ''' <summary>Writes the machine setup as XML.</summary>
+    Public Sub Export(FileName As String)
+      Call New XElement("MachineSetup", New XElement("MachineFileName", MachineFileName), New XElement("SpindleMaxRPM", MachineDefinition.SpindleMaxRPM)).Save(FileName)
+    End Sub
+  End Class
+
   Partial Public Class PartOperation
     ''' <summary>Normal, or out of date once the operation was rebuilt and not yet written out.</summary>
     Public Property State As Global.EspritConstants.espOperationState = Global.EspritConstants.espOperationState.espOperationStateNormal
@@ -172,6 +188,8 @@ Namespace Esprit
     End Sub
     ''' <summary>The file the last output was written to.</summary>
     Public Property Path As String
+    ''' <summary>The lookup table written with it ("T{id}={name}" a tool), or Nothing when the document has no tools.</summary>
+    Public Property LookupFile As String
 
     ''' <summary>Writes the CL records of the unsuppressed operations, headed by the part's
     ''' name, to a new file in the temporary folder; Path names it.</summary>
@@ -185,6 +203,9 @@ Namespace Esprit
       Dim target As String = If(TypeOf Output Is String, CStr(Output), IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetFileNameWithoutExtension(If(owner.DocumentProperties.Path, "NEW")) & ".cl"))
       File.WriteAllLines(target, records)
       Path = target
+      Dim tools As Global.EspritTools.Tools = DirectCast(owner.Tools, Global.EspritTools.Tools)
+      LookupFile = If(tools.Count = 0, Nothing, IO.Path.ChangeExtension(target, ".lookup"))
+      If LookupFile IsNot Nothing Then File.WriteAllLines(LookupFile, tools.Cast(Of Global.EspritTechnology.Tool).Select(Function(tool) "T" & tool.ToolID & "=" & tool.ToolName))
     End Sub
   End Class
 

@@ -23,7 +23,7 @@ Public Class PostTestAutomationTests
         program.Run(Sub()
                         TestConfiguration.EnableMachineTool(form)
                         TestConfiguration.EnableOutputTypes(PTA.OutputFileType.espNCCodeStandard, PTA.OutputFileType.espNCCodeViewClfile,
-                                                            PTA.OutputFileType.ProcessTechnology, PTA.OutputFileType.ToolLibrary)
+                                                            PTA.OutputFileType.MachineSetup, PTA.OutputFileType.ProcessTechnology, PTA.OutputFileType.ToolLibrary)
                     End Sub)
     End Sub
 
@@ -68,7 +68,7 @@ Public Class PostTestAutomationTests
                     TestConfiguration.Pump()
 
                     Assert.Equal("Nightly", PTA.ConfigurationManager.ActiveTestConfiguration.Name)
-                    Assert.Equal({PTA.OutputFileType.espNCCodeStandard, PTA.OutputFileType.espNCCodeViewClfile, PTA.OutputFileType.ProcessTechnology, PTA.OutputFileType.ToolLibrary},
+                    Assert.Equal({PTA.OutputFileType.espNCCodeStandard, PTA.OutputFileType.espNCCodeViewClfile, PTA.OutputFileType.MachineSetup, PTA.OutputFileType.ProcessTechnology, PTA.OutputFileType.ToolLibrary},
                                  PTA.ConfigurationManager.ActiveTestConfiguration.GetEnabledOutputFileTypes().ToArray())
                     End Sub)
     End Sub
@@ -122,17 +122,21 @@ Public Class PostTestAutomationTests
     End Sub
 
     <Fact>
-    Public Sub E_GenerateOutput_PostsEachPartAndWritesListingProcessAndToolFiles()
+    Public Sub E_GenerateOutput_PostsEachPartWithItsLookupTableAndWritesListingMachineSetupProcessAndToolFiles()
         program.Run(Sub()
                     TestConfiguration.RunTask(form, form.GenerateOutputButton)
 
                     Dim bracketNc As String = Path.Combine(testOutput, "Mill", "Bracket.nc")
                     Assert.True(File.Exists(bracketNc), TestConfiguration.LogText())
-                    Assert.Contains("N20 T1 M6", File.ReadAllLines(bracketNc))
+                    ' The tool's name comes from the lookup table kept beside the cached CL file.
+                    Assert.Contains("N20 T1 M6 (Drill D6)", File.ReadAllLines(bracketNc))
+                    Assert.True(File.Exists(Path.Combine(TestConfiguration.MachineToolFolder, "Part Files", ".CL", "Bracket.lookup")))
                     Assert.Contains("T1 M6", File.ReadAllText(Path.Combine(testOutput, "Mill", "Plate.nc")))
                     Assert.Contains("LOAD/TOOL,2", File.ReadAllText(Path.Combine(testOutput, "CL File Listings", "Bracket.txt")))
                     Assert.Contains("FEDRAT/400", File.ReadAllText(Path.Combine(testOutput, "Technology", "Bracket.prc")))
                     Assert.Contains("End mill D10", File.ReadAllText(Path.Combine(testOutput, "Technology", "Bracket.etl")))
+                    Assert.Contains("MachineFileName=Mill.mprj", File.ReadAllLines(Path.Combine(testOutput, "Machine Setup", "Bracket.ems")))
+                    Assert.Contains("<MachineFileName>Mill.mprj</MachineFileName>", File.ReadAllText(Path.Combine(testOutput, "Machine Setup", "Bracket.xml")))
                     Assert.Contains(PTA.OutputFilesLog.Items, Function(item) item.PartFileName = "Plate" AndAlso item.PostFileName = "Mill")
                     End Sub)
     End Sub
@@ -146,6 +150,7 @@ Public Class PostTestAutomationTests
                     Assert.Equal(File.ReadAllText(Path.Combine(testOutput, "Mill", "Plate.nc")), File.ReadAllText(Path.Combine(baseline, "Mill", "Plate.nc")))
                     Assert.True(File.Exists(Path.Combine(baseline, "CL File Listings", "Bracket.txt")))
                     Assert.True(File.Exists(Path.Combine(baseline, "Technology", "Plate.etl")))
+                    Assert.True(File.Exists(Path.Combine(baseline, "Machine Setup", "Plate.xml")))
                     Dim incremental As String = Path.Combine(TestConfiguration.MachineToolFolder, "Baseline Output Incremental")
                     Assert.False(Directory.Exists(incremental))
 

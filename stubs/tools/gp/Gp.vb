@@ -3,7 +3,8 @@
 ' NC code, or lists the CL file, as the calls of Post Test Automation (016) expect:
 '   gp [-l | -x] "post.pst" "file.cl" ["lookup"] "out.nc"   standard, long or extended NC code
 '   gp -d "file.cl" ["lookup"] "listing.txt"                  numbered listing of the CL file
-' The post's file name heads the NC program; long output adds the CL line number to each block,
+' The post's file name heads the NC program; a tool change names the tool that the lookup table
+' ("T<id>=<name>" lines) gives for it; long output adds the CL line number to each block,
 ' extended output adds the CL record itself. Exit code 0 on success, 1 on bad arguments or input.
 Imports System.Globalization
 Imports System.IO
@@ -22,7 +23,13 @@ Module Program
                 File.WriteAllLines(files.Last(), ListClFile(File.ReadAllLines(files(0))))
             Else
                 If files.Count < 3 Then Return Usage()
-                File.WriteAllLines(files.Last(), PostClFile(Path.GetFileNameWithoutExtension(files(0)), File.ReadAllLines(files(1)), mode))
+                Dim lookup As New Dictionary(Of String, String)
+                If files.Count > 3 Then
+                    For Each entry As String In File.ReadAllLines(files(2)).Where(Function(line) line.Contains("="))
+                        lookup(entry.Substring(0, entry.IndexOf("="c))) = entry.Substring(entry.IndexOf("="c) + 1)
+                    Next
+                End If
+                File.WriteAllLines(files.Last(), PostClFile(Path.GetFileNameWithoutExtension(files(0)), File.ReadAllLines(files(1)), mode, lookup))
             End If
             Return 0
         Catch ex As Exception
@@ -44,7 +51,7 @@ Module Program
         Return listing
     End Function
 
-    Function PostClFile(postName As String, clLines As IList(Of String), mode As String) As List(Of String)
+    Function PostClFile(postName As String, clLines As IList(Of String), mode As String, lookup As Dictionary(Of String, String)) As List(Of String)
         Dim blocks As New List(Of String) From {"%", "O0001 (" & postName.ToUpperInvariant() & ")"}
         Dim sequence As Integer = 0
         Dim rapid As Boolean = False
@@ -61,6 +68,7 @@ Module Program
                     block = "(" & record.Substring(6).Trim() & ")"
                 Case "LOAD"
                     block = "T" & values.Last() & " M6"
+                    If lookup.ContainsKey("T" & values.Last()) Then block &= " (" & lookup("T" & values.Last()) & ")"
                 Case "SPINDL"
                     block = If(values.Length > 0 AndAlso values(0).ToUpperInvariant() = "OFF", "M5", "S" & values(0) & " M3")
                 Case "FEDRAT"
