@@ -321,4 +321,57 @@ Public Class AccessoriesPart3Tests
         End Try
     End Sub
 
+    ''' <summary>An operation whose technology has a feed with the expression given and a speed without one.</summary>
+    Private Function AddOperationWithFeed(name As String, feedExpression As String) As Esprit.PartOperation
+        Dim technology As New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espTechChamfer}
+        technology.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 613, .Name = "Feed", .Caption = "Feed rate", .Value = 100.0, .Expression = feedExpression})
+        technology.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 614, .Name = "Speed", .Caption = "Speed", .Value = 2000, .Expression = ""})
+        Dim operation As Esprit.PartOperation = document.PartOperations.Add(technology)
+        operation.Name = name
+        Return operation
+    End Function
+
+    Private Shared Sub Raise(control As Windows.Forms.Control, eventMethod As String, e As EventArgs)
+        control.GetType().GetMethod(eventMethod, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {e})
+    End Sub
+
+    Private Shared Function Expressions(operations As IEnumerable(Of Esprit.PartOperation)) As String()
+        Return operations.Select(Function(operation) CType(operation.Technology, EspritTechnology.Technology)("613").Expression).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ExpressionEditorSetsTheExpressionOfAParameterOfEveryOperationAtOnceAndUndoesWhatIsNotApplied()
+        Dim operations = {AddOperationWithFeed("Rough", "Tool.Dia*10"), AddOperationWithFeed("Finish", "Tool.Dia*8")}
+        RunCommand("ExpressionEditor")
+        Dim editor As ExpressionEditor = Windows.Forms.Application.OpenForms.OfType(Of ExpressionEditor)().Single()
+        Try
+            ' By parameter name: only the parameters with an expression are listed.
+            editor.cboDisplayMode.SelectedIndex = 5
+            Raise(editor.cboDisplayMode, "OnSelectionChangeCommitted", EventArgs.Empty)
+            Assert.Equal({"Feed (613)"}, editor.cboDisplayItem.Items.Cast(Of KeyValuePair(Of String, String))().Select(Function(item) item.Value))
+            Dim grid As Windows.Forms.DataGridView = editor.dgvExpressions
+            Dim expression As Integer = grid.Columns.Cast(Of Windows.Forms.DataGridViewColumn)().Single(Function(column) column.DataPropertyName = "Expression").Index
+            Assert.Equal({"Tool.Dia*10", "Tool.Dia*8"}, grid.Rows.Cast(Of Windows.Forms.DataGridViewRow)().Select(Function(row) CStr(row.Cells(expression).Value)))
+
+            ' Both expression cells selected, the first edited: the second follows, and Apply writes both.
+            grid.ClearSelection()
+            grid.Rows(0).Cells(expression).Selected = True
+            grid.Rows(1).Cells(expression).Selected = True
+            grid.Rows(0).Cells(expression).Value = "Tool.Dia*12"
+            Raise(grid, "OnCellEndEdit", New Windows.Forms.DataGridViewCellEventArgs(expression, 0))
+            Assert.Equal({"Tool.Dia*10", "Tool.Dia*8"}, Expressions(operations))
+            editor.btnApply.PerformClick()
+            Assert.Equal({"Tool.Dia*12", "Tool.Dia*12"}, Expressions(operations))
+            Assert.All(operations, Sub(operation) Assert.True(operation.NeedsRebuild))
+
+            ' An edit not applied is undone when the user cancels on closing.
+            grid.Rows(1).Cells(expression).Value = "Tool.Dia*5"
+            Raise(grid, "OnCellEndEdit", New Windows.Forms.DataGridViewCellEventArgs(expression, 1))
+            Assert.Single(AnswerDialogs(Sub() editor.Close(), Click("Cancel")))
+            Assert.Equal({"Tool.Dia*12", "Tool.Dia*12"}, Expressions(operations))
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
 End Class
