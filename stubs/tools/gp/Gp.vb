@@ -3,7 +3,8 @@
 ' NC code, or lists the CL file, as the calls of Post Test Automation (016) expect:
 '   gp [-l | -x] "post.pst" "file.cl" ["lookup"] "out.nc"   standard, long or extended NC code
 '   gp -d "file.cl" ["lookup"] "listing.txt"                  numbered listing of the CL file
-' The post's file name heads the NC program; a tool change names the tool that the lookup table
+' The NC program is numbered O0001 (the compiled post is a temporary file of each run, so its
+' name is not put in the output); a tool change names the tool that the lookup table
 ' ("T<id>=<name>" lines) gives for it; long output adds the CL line number to each block,
 ' extended output adds the CL record itself. Exit code 0 on success, 1 on bad arguments or input.
 Imports System.Globalization
@@ -29,7 +30,7 @@ Module Program
                         lookup(entry.Substring(0, entry.IndexOf("="c))) = entry.Substring(entry.IndexOf("="c) + 1)
                     Next
                 End If
-                File.WriteAllLines(files.Last(), PostClFile(Path.GetFileNameWithoutExtension(files(0)), File.ReadAllLines(files(1)), mode, lookup))
+                File.WriteAllLines(files.Last(), PostClFile(File.ReadAllLines(files(1)), mode, lookup))
             End If
             Return 0
         Catch ex As Exception
@@ -51,8 +52,8 @@ Module Program
         Return listing
     End Function
 
-    Function PostClFile(postName As String, clLines As IList(Of String), mode As String, lookup As Dictionary(Of String, String)) As List(Of String)
-        Dim blocks As New List(Of String) From {"%", "O0001 (" & postName.ToUpperInvariant() & ")"}
+    Function PostClFile(clLines As IList(Of String), mode As String, lookup As Dictionary(Of String, String)) As List(Of String)
+        Dim blocks As New List(Of String) From {"%", "O0001"}
         Dim sequence As Integer = 0
         Dim rapid As Boolean = False
         Dim feed As String = Nothing
