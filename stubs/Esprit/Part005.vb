@@ -92,11 +92,14 @@ Namespace Esprit
       Saved = True
     End Sub
 
-    ''' <summary>The build the host's registry names, as a document saved now records it.</summary>
+    ''' <summary>The build the host's registry names, or else the version of the install's host
+    ''' program file, as a document saved now records it.</summary>
     Friend Shared Function CurrentBuild() As String
       Try
         Using key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\D.P.Technology\ESPRIT\20")
-          Return CStr(key.GetValue("CurrentBuild"))
+          Dim build As String = CStr(key.GetValue("CurrentBuild"))
+          If String.IsNullOrEmpty(build) Then build = FileVersionInfo.GetVersionInfo(IO.Path.Combine(CStr(key.OpenSubKey("Setup").GetValue("InstallPath")), "Prog", "esprit.exe")).FileVersion
+          Return build
         End Using
       Catch ex As Exception
         Return "20.0.0"
