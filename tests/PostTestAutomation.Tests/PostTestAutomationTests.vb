@@ -198,9 +198,10 @@ Public Class PostTestAutomationTests
         program.Run(Sub()
                     TestConfiguration.RunTask(form, form.UpdateReportsButton)
 
+                    ' The baseline is F's output, posted from the cached CL file and its cached lookup table.
                     Dim sheetPath As String = Path.Combine(TestConfiguration.MachineToolFolder, "Updated Verification Sheets", "Bracket.xlsx")
                     Assert.True(File.Exists(sheetPath), TestConfiguration.LogText())
-                    Assert.Contains("N20 T1 M6", File.ReadAllText(sheetPath))
+                    Assert.Contains("N20 T1 M6 (Drill D6)", File.ReadAllText(sheetPath))
                     End Sub)
     End Sub
 
