@@ -79,6 +79,7 @@ Partial Public Class AddInManager
         CheckStatusAdvancedOperationProperties()
         CheckStatusSplitFaceAutomation()
         EnableFreeFormFeatureCopier()
+        diameterPropertyManager = New DiameterPropertyManager
 
         If My.Settings.EnableTurningInsertPullouts Then
             If turningPulloutManager Is Nothing Then turningPulloutManager = New TurningPulloutManager
@@ -86,6 +87,9 @@ Partial Public Class AddInManager
         End If
 
         If My.Settings.ProjectManagerShowNotesEditorTab AndAlso Not userClosedNotesEditor Then EnableNotesEditor()
+
+        ' Last: under Mono the lock itself (kernel32) fails and stops here.
+        If Not String.IsNullOrWhiteSpace(document.FileName) Then espritDocumentLockerManager = New EspritDocumentLockerManager(application)
     End Sub
 
     ''' <summary>Stops following the document that was open.</summary>
@@ -95,6 +99,10 @@ Partial Public Class AddInManager
         RemoveHandler document.AfterDocumentSave, AddressOf document_AfterDocumentSave
         RemoveHandler document.OnDocumentMerge, AddressOf document_OnDocumentMerge
         DisableFreeFormFeatureCopier()
+        diameterPropertyManager?.Disconnect()
+        diameterPropertyManager = Nothing
+        espritDocumentLockerManager?.Disconnect()
+        espritDocumentLockerManager = Nothing
         If operationPropertiesManager IsNot Nothing Then
             operationPropertiesManager.Disconnect()
             operationPropertiesManager = Nothing

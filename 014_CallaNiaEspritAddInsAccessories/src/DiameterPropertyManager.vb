@@ -1,6 +1,6 @@
 Imports CallaNia.AnnexLibraries.EspritAnnex
 
-Public Class DiameterPropertyManager
+Partial Public Class DiameterPropertyManager
 
     ''' <summary>
     ''' Needs at least two names: index 0 holds a hidden copy of the diameter, and index 1 the

@@ -246,4 +246,38 @@ Public Class AccessoriesTests
         Assert.True(File.Exists(document.FileName))
     End Sub
 
+    <Fact>
+    Public Sub CirclesArcsAndHorizontalSegmentsGetTheirDiameterAsACustomProperty()
+        host.Run("circle c1 0 0 0 12.5")
+        host.Run("segment s1 0 10 0 30 10 0")
+        host.Run("segment s2 0 0 0 10 5 0")
+
+        Dim diameter = Function(name As String) CType(host.Items(name), Esprit.GraphicObject).CustomProperties.OfType(Of EspritProperties.CustomProperty)().FirstOrDefault(Function(p) p.Name = "Accessories.Diameter")
+        Assert.Equal(25.0, CDbl(diameter("c1").Value))
+        Assert.Equal(20.0, CDbl(diameter("s1").Value))
+        Assert.Null(diameter("s2"))
+    End Sub
+
+    <Fact>
+    Public Sub AFileAnotherUserLockedOpensReadOnlyAndLockingTheOpenFileStopsAtTheWindowsCall()
+        ' A file of its own: the other tests' hosts open the shared stand-in document.
+        Dim documentPath As String = Path.Combine(Path.GetTempPath(), "AccessoriesLockedPart.esp")
+        Dim lockDataPath As String = documentPath & ".lock.xml"
+        Try
+            AnnexLibraries.Serialization.SerializationUtilities.SerializeDataContract(New EspritDocumentLockData(7), lockDataPath)
+            Dim shown As String = WhileModal(Sub() host.Run("open " & documentPath))
+            Assert.Contains(Environment.UserName, shown)
+            Assert.EndsWith("Read only title bar suffix", host.Application.Caption)
+            Assert.True(File.Exists(lockDataPath))
+
+            File.Delete(lockDataPath)
+            Settings("LockOpenEspritFile") = True
+            host.Run("open " & documentPath)
+            Assert.Contains("DllNotFoundException: kernel32", output.ToString())
+            Assert.False(File.Exists(lockDataPath))
+        Finally
+            File.Delete(lockDataPath)
+        End Try
+    End Sub
+
 End Class
