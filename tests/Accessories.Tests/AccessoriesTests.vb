@@ -280,4 +280,23 @@ Public Class AccessoriesTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ACopiedSolidGetsACopyOfTheFreeFormFeatureOnItsOriginalWhileTheCopierIsOn()
+        host.Run("disconnect")
+        Settings("EnableFreeFormFeatureCopier") = True
+        Start()
+        host.Run("box b1 0 0 0 10 10 5")
+        Dim document As Esprit.Document = host.Application.Document
+        Dim box = CType(host.Items("b1"), Esprit.Solid)
+        Assert.NotNull(document.SolidSession)
+        document.FreeFormFeatures.Add().Add(box.SolidBody.SolidFaces(1), EspritConstants.espFreeFormElementType.espPartSurface)
+
+        Dim copies As Esprit.SelectionSet = document.SelectionSets.Add("Copies")
+        copies.Add(box)
+        copies.Translate(20, 0, 0, 1)
+
+        Assert.Equal(2, document.Solids.Count)
+        Assert.Equal(2, document.FreeFormFeatures.Count)
+    End Sub
+
 End Class
