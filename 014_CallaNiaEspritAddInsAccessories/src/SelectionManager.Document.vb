@@ -10,6 +10,12 @@ Partial Class SelectionManager
         MyBase.OnHandleCreated(e)
     End Sub
 
+    ''' <summary>Shown, the window lists the document's saved selections and follows their changes.</summary>
+    Protected Overrides Sub OnShown(e As EventArgs)
+        MyBase.OnShown(e)
+        RefreshList(Nothing, False)
+    End Sub
+
     Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
         If group IsNot Nothing Then RemoveHandler group.OnAdd, AddressOf group_OnAdd
         MyBase.OnHandleDestroyed(e)

@@ -33,10 +33,10 @@ Namespace EspritSolids
     espSolidEdge = 2005
     espSolidVertex = 2010
     esoSolidLoop = 2004
-    igSolidEdge = 2011
-    igSolidFace = 2012
-    igSolidLoop = 2013
-    igSolidVertex = 2014
+    igSolidEdge = 2005
+    igSolidFace = 2002
+    igSolidLoop = 2004
+    igSolidVertex = 2010
   End Enum
 
   Public Enum SolidSurfaceType

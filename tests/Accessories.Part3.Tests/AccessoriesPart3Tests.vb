@@ -374,4 +374,68 @@ Public Class AccessoriesPart3Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SelectionManagerSavesTheGroupUnderANewNameAppendsToItAndActivatesItAskingAgainForANameInUse()
+        host.Run("point p1 0 0 0")
+        host.Run("point p2 5 0 0")
+        host.Run("point p3 9 0 0")
+        host.Run("select p1 p2")
+        RunCommand("SelectionManager")
+        Dim manager As SelectionManager = Windows.Forms.Application.OpenForms.OfType(Of SelectionManager)().Single()
+        Try
+            Windows.Forms.Application.DoEvents()
+            AnswerDialogs(Sub() manager.btnNew.PerformClick(), TypeText("Fixture"))
+            Assert.Equal(3, AnswerDialogs(Sub() manager.btnNew.PerformClick(), TypeText("Fixture"), Click("No"), TypeText("Clamp")).Count)
+            Assert.Equal({"Clamp"}, manager.lstSavedSelections.SelectedItems.Cast(Of String)())
+
+            host.Run("select p3")
+            manager.lstSavedSelections.ClearSelected()
+            manager.lstSavedSelections.SelectedItem = "Fixture"
+            manager.btnAppend.PerformClick()
+
+            document.ActiveSelectionSet.RemoveAll()
+            manager.btnActivate.PerformClick()
+            Assert.Equal({"p1", "p2", "p3"}.Select(Function(name) host.Items(name)), document.ActiveSelectionSet.Cast(Of Object)())
+            document.ActiveSelectionSet.RemoveAll()
+            manager.lstSavedSelections.SelectedItem = "Clamp"
+            manager.lstSavedSelections.SetSelected(manager.lstSavedSelections.Items.IndexOf("Fixture"), False)
+            manager.btnActivate.PerformClick()
+            Assert.Equal({"p1", "p2"}.Select(Function(name) host.Items(name)), document.ActiveSelectionSet.Cast(Of Object)())
+        Finally
+            manager.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SelectionAssistantListsTheFacesBesideThePickedFaceAndPinsTheOnesClickedButKeepsItsBaseForTwoPicks()
+        SetSetting("SelectionAssistantSearchLevel", 1)
+        host.Run("box b1 0 0 0 10 10 5")
+        Assert.NotNull(document.SolidSession)
+        Dim faces = CType(CType(host.Items("b1"), Esprit.Solid).SolidBody, EspritSolids.SolidBody).SolidFaces.Cast(Of EspritSolids.SolidFace)().ToList()
+        RunCommand("SelectionAssistant")
+        Dim assistant As SelectionAssistant = Windows.Forms.Application.OpenForms.OfType(Of SelectionAssistant)().Single()
+        Try
+            Dim results = Function() CType(assistant.dgvResults.DataSource, IEnumerable(Of SolidEntityContainer)).Select(Function(item) item.SolidEntity).ToList()
+            document.Group.Add(faces(0))
+            Dim beside = results()
+            Assert.Equal(4, beside.Count)
+            Assert.All(beside, Sub(face) Assert.Contains(CObj(face), faces.Skip(1).Cast(Of Object)()))
+
+            ' Two picks at once: the base stays.
+            document.Group.Add(faces(1))
+            Assert.Equal(beside, results())
+
+            ' Hovering previews a face in the group; a click pins it, leaving the next row takes its preview away.
+            Dim grid As Windows.Forms.DataGridView = assistant.dgvResults
+            Raise(grid, "OnCellMouseEnter", New Windows.Forms.DataGridViewCellEventArgs(0, 0))
+            Raise(grid, "OnCellClick", New Windows.Forms.DataGridViewCellEventArgs(0, 0))
+            Raise(grid, "OnCellMouseEnter", New Windows.Forms.DataGridViewCellEventArgs(0, 1))
+            Assert.Equal({beside(0), beside(1)}, document.Group.Cast(Of Object)())
+            Raise(grid, "OnCellMouseLeave", New Windows.Forms.DataGridViewCellEventArgs(0, 1))
+            Assert.Equal({beside(0)}, document.Group.Cast(Of Object)())
+        Finally
+            assistant.Dispose()
+        End Try
+    End Sub
+
 End Class
