@@ -225,14 +225,14 @@ Public Class MachiningAccessories
 		If selected.Any Then
 			' All grouped operations share one undo step.
 			EspritManager.Document.OpenUndoTransaction()
-			selected.ToList.ForEach(Sub(operation) ToolPathUtilities.SmashToolPath(operation.ToolPath))
+			selected.ToList.ForEach(Sub(operation) ToolPathUtilities.SmashToolPath(operation))
 			EspritManager.Document.CloseUndoTransaction(True)
 		Else
 			Dim op As Esprit.PartOperation = Nothing
 			' Picking repeats until selection is cancelled, and each smash is its own undo step.
 			Do While GraphicSelectionUtilities.TryGetOperation(My.Resources.SmashToolpathSelectOperation, op)
 				EspritManager.Document.OpenUndoTransaction()
-				ToolPathUtilities.SmashToolPath(op.ToolPath)
+				ToolPathUtilities.SmashToolPath(op)
 				EspritManager.Document.CloseUndoTransaction(True)
 			Loop
 		End If

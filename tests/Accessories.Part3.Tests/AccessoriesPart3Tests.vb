@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports CallaNia.AnnexLibraries.EspritAnnex
 Imports CallaNia.EspritAddIns.Accessories
 Imports CallaNia.StandInHost
 
@@ -435,6 +436,102 @@ Public Class AccessoriesPart3Tests
             Assert.Equal({beside(0)}, document.Group.Cast(Of Object)())
         Finally
             assistant.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>An operation whose tool path rapids to (x, 0, 10), feeds down to (x, 0, 0) and along to (x + 5, 0, 0).</summary>
+    Private Function AddOperationWithToolPath(name As String, x As Double) As Esprit.PartOperation
+        Dim operation As Esprit.PartOperation = document.PartOperations.Add(New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espTechChamfer})
+        operation.Name = name
+        Dim points = {New EspritGeometry.ComPointClass(x, 0, 10), New EspritGeometry.ComPointClass(x, 0, 0), New EspritGeometry.ComPointClass(x + 5, 0, 0)}
+        operation.ToolPath.Items.Add(ToolPathUtilities.CreateRapidSegmentItem(New EspritGeometry.ComPointClass(x, 0, 50), points(0)))
+        operation.ToolPath.Items.Add(ToolPathUtilities.CreateFeedSegmentItem(points(0), points(1)))
+        operation.ToolPath.Items.Add(ToolPathUtilities.CreateFeedSegmentItem(points(1), points(2)))
+        Return operation
+    End Function
+
+    <Fact>
+    Public Sub SmashToolpathAddsTheToolPathGeometryOfEachGroupedOperation()
+        Dim operations = {AddOperationWithToolPath("Rough", 0), AddOperationWithToolPath("Finish", 20), AddOperationWithToolPath("Drill", 40)}
+        document.Group.Add(operations(0))
+        document.Group.Add(operations(2))
+        MachiningAccessories.SmashToolpath()
+        Dim segments = document.Segments.Cast(Of Esprit.Segment)().ToList()
+        Assert.Equal(6, segments.Count)
+        Assert.Equal({0.0, 0, 0, 40, 40, 40}, segments.Select(Function(segment) segment.XStart))
+    End Sub
+
+    <Fact>
+    Public Sub ProjectToolpathProjectsTheFeedMovesOfTheGroupedOperationsToTheZTypedAndIgnoresAnEntryNotANumber()
+        Dim operations = {AddOperationWithToolPath("Rough", 0), AddOperationWithToolPath("Finish", 20)}
+        operations(0).Grouped = True
+        operations(1).Grouped = True
+        AnswerDialogs(Sub() MachiningAccessories.ProjectToolpath(), TypeText("deep"))
+        Assert.Equal(0, document.Segments.Count)
+
+        AnswerDialogs(Sub() MachiningAccessories.ProjectToolpath(), TypeText("-2"))
+        Dim segments = document.Segments.Cast(Of Esprit.Segment)().ToList()
+        Assert.Equal(4, segments.Count)
+        Assert.All(segments, Sub(segment) Assert.Equal(-2, segment.ZEnd, 6))
+    End Sub
+
+    <Fact>
+    Public Sub CheckTurningMaximumRPMValuesLowersOnlyTheSpeedLimitsAboveTheSpindlesAndSaysWhenNoneIs()
+        Dim operations = {4000, 2500}.Select(Function(rpm, index)
+                                                 Dim technology As New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espTechChamfer}
+                                                 technology.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 198, .Name = "MaximumRPM", .Value = rpm})
+                                                 Dim operation As Esprit.PartOperation = document.PartOperations.Add(technology)
+                                                 operation.Name = "Turn" & index
+                                                 operation.MachineSetup.MachineDefinition.SpindleMaxRPM = 3000
+                                                 Return operation
+                                             End Function).ToList()
+        MachiningAccessories.CheckTurningMaximumRPMValues()
+        Assert.Equal({3000, 2500}, operations.Select(Function(operation) CInt(operation.Technology("198").Value)))
+        Dim messages As List(Of String) = host.Application.EventWindow.Messages
+        Assert.Contains("4000 -> 3000", messages.Last())
+        Assert.DoesNotContain("2500", messages.Last())
+
+        MachiningAccessories.CheckTurningMaximumRPMValues()
+        Assert.Equal({3000, 2500}, operations.Select(Function(operation) CInt(operation.Technology("198").Value)))
+        Assert.DoesNotContain("->", messages.Last())
+        Dim count As Integer = messages.Count
+        MachiningAccessories.CheckTurningMaximumRPMValues(True)
+        Assert.Equal(count, messages.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GroupDirtyOperationsGroupsTheOperationsThatNeedARebuildOrSaysThereAreNone()
+        Dim operations = {AddOperationWithToolPath("Rough", 0), AddOperationWithToolPath("Finish", 20), AddOperationWithToolPath("Drill", 40)}
+        Assert.Single(AnswerDialogs(Sub() MachiningAccessories.GroupDirtyOperations(), Click("OK")))
+        Assert.Equal(0, document.Group.Count)
+
+        operations(0).MakeDirty()
+        operations(2).MakeDirty()
+        document.Group.Add(operations(1))
+        MachiningAccessories.GroupDirtyOperations()
+        Assert.Equal({True, False, True}, operations.Select(Function(operation) operation.Grouped))
+    End Sub
+
+    <Fact>
+    Public Sub VisualizeRapidsHidesTheVisualizationsWhileOnAndPutsThemBackAfterButNeedsAGroupedOperation()
+        Dim operation = AddOperationWithToolPath("Rough", 0)
+        host.Run("segment s1 0 0 0 10 0 0")
+        VisualAttributeUtilities.AddVisualizations({VisualAttributeUtilities.GetVisualAttribute(host.Items("s1"), Drawing.Color.Red, EspritConstants.espLineWeight.espThin4, EspritConstants.espLineType.espSolid)}.ToList())
+        Assert.Equal(1, document.VisualAttributes.Count)
+        Try
+            MachiningAccessories.VisualizeRapids()
+            Assert.Equal(1, document.VisualAttributes.Count)
+
+            ' Off, then back.
+            MachiningAccessories.VisualizeRapids()
+            operation.Grouped = True
+            document.Group.Add(operation)
+            MachiningAccessories.VisualizeRapids()
+            Assert.Equal(0, document.VisualAttributes.Count)
+            MachiningAccessories.VisualizeRapids()
+            Assert.Equal(1, document.VisualAttributes.Count)
+        Finally
+            MachiningAccessories.rapidVisualization = Nothing
         End Try
     End Sub
 
