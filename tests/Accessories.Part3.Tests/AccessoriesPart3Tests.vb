@@ -535,4 +535,44 @@ Public Class AccessoriesPart3Tests
         End Try
     End Sub
 
+    ''' <summary>A technology inserted in a tool path: a stop with its comment (CL code 7) and stop mode (CL code 213).</summary>
+    Private Shared Function InsertedStop(comment As String) As Esprit.ToolPathItem
+        Dim technology As New EspritTechnology.Technology()
+        technology.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 7, .Name = "Comment", .Value = comment})
+        technology.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 213, .Name = "StopMode", .Value = EspritConstants.espStopMode.espStopOptional})
+        Return New Esprit.ToolPathItem() With {.Type = EspritConstants.espToolPathItemType.espToolPathItemTypeTechnology, .data = technology}
+    End Function
+
+    <Fact>
+    Public Sub InsertTechnologyManagerListsTheTechnologiesInsertedInAnOperationsToolPathWhereTheyStandOrSaysThereAreNoOperations()
+        Assert.Single(AnswerDialogs(Sub() MachiningAccessories.TryShowInsertTechnologyManager(), Click("OK")))
+        Assert.Empty(Windows.Forms.Application.OpenForms.OfType(Of InsertTechnologyManager)())
+
+        Dim operations = {AddOperationWithToolPath("Rough", 0), AddOperationWithToolPath("Finish", 20), AddOperationWithToolPath("Drill", 40)}
+        For Each operation In operations
+            operation.ToolPath.Items.Insert(0, New Esprit.ToolPathItem() With {.Type = EspritConstants.espToolPathItemType.espToolPathItemTypeTechnology, .data = operation.Technology})
+        Next
+        For Each inserted In {New With {.Operation = operations(1), .Index = 3, .Comment = "Check depth"}, New With {.Operation = operations(1), .Index = 6, .Comment = "Clear chips"}, New With {.Operation = operations(2), .Index = 4, .Comment = "Measure"}}
+            Dim item = InsertedStop(inserted.Comment)
+            inserted.Operation.ToolPath.Items.Insert(inserted.Index - 1, item)
+            inserted.Operation.InsertTechnology(inserted.Operation.InsertTechnologyCount + 1, item.data)
+        Next
+
+        MachiningAccessories.TryShowInsertTechnologyManager()
+        Dim manager As InsertTechnologyManager = Windows.Forms.Application.OpenForms.OfType(Of InsertTechnologyManager)().Single()
+        Try
+            Assert.Equal({operations(1).Key, operations(2).Key}, manager.cboOperation.Items.Cast(Of KeyValuePair(Of String, String))().Select(Function(item) item.Key))
+            manager.cboOperation.SelectedIndex = 0
+            Raise(manager.cboOperation, "OnSelectionChangeCommitted", EventArgs.Empty)
+            Dim rows = CType(manager.dgvInsertions.DataSource, List(Of InsertedTechnologyData))
+            Assert.Equal({"Check depth", "Clear chips"}, rows.Select(Function(row) row.Comment))
+            Assert.Equal({3, 6}, rows.Select(Function(row) row.ToolpathIndex))
+            ' Where each stands: the end of the move before it.
+            Assert.Equal({20.0, 25.0}, rows.Select(Function(row) row.X))
+            Assert.Equal({10.0, 0.0}, rows.Select(Function(row) row.Z))
+        Finally
+            manager.Dispose()
+        End Try
+    End Sub
+
 End Class
