@@ -80,6 +80,7 @@ Partial Public Class AddInManager
         CheckStatusSplitFaceAutomation()
         EnableFreeFormFeatureCopier()
         diameterPropertyManager = New DiameterPropertyManager
+        customParameterManager = New CustomParameterManager
 
         If My.Settings.EnableTurningInsertPullouts Then
             If turningPulloutManager Is Nothing Then turningPulloutManager = New TurningPulloutManager
@@ -100,6 +101,8 @@ Partial Public Class AddInManager
         RemoveHandler document.OnDocumentMerge, AddressOf document_OnDocumentMerge
         DisableFreeFormFeatureCopier()
         diameterPropertyManager?.Disconnect()
+        customParameterManager?.Disconnnect()
+        customParameterManager = Nothing
         diameterPropertyManager = Nothing
         espritDocumentLockerManager?.Disconnect()
         espritDocumentLockerManager = Nothing

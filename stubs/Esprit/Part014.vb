@@ -261,11 +261,21 @@ Namespace Esprit
     End Function
   End Class
 
-  ''' <summary>The host's technology page dialog: the stand-in accepts the technology as it is.</summary>
+  ''' <summary>
+  ''' The host's technology page dialog: the document's technology utility tells the add-ins that
+  ''' the page opens (they may refuse it), lets them lay out the page, then the technology is
+  ''' accepted as it is; the page shown last stays readable.
+  ''' </summary>
   Partial Public Class GUI
     Implements IGUI
+    Friend Document As Document
+    Public Property LastTechPage As Global.ESPRIT.TechPageGUI.TechInfo
+
     Public Function EditTechnology(technology As Object) As espGuiReturnVal Implements IGUI.EditTechnology
-      Return espGuiReturnVal.espGUI_OK
+      Dim utility = CType(Document?.TechnologyUtility, Global.EspritTechnology.TechnologyUtility)
+      If utility Is Nothing Then Return espGuiReturnVal.espGUI_OK
+      LastTechPage = New Global.ESPRIT.TechPageGUI.TechInfo()
+      Return utility.ShowTechPage(technology, LastTechPage)
     End Function
   End Class
 
@@ -310,7 +320,13 @@ Namespace Esprit
       End Get
     End Property
 
-    Public ReadOnly Property GUI As New GUI()
+    Private _GUI As GUI
+    Public ReadOnly Property GUI As GUI
+      Get
+        If _GUI Is Nothing Then _GUI = New GUI With {.Document = Me}
+        Return _GUI
+      End Get
+    End Property
 
     Public Property MachiningType As espMachiningType = espMachiningType.espMachiningTypeMill
 
@@ -1163,6 +1179,13 @@ End Namespace
 Namespace ESPRIT.TechPageGUI
 
   Partial Public Class Groups
+    ''' <summary>The group of the name, or Nothing where the page has none (as the host answers).</summary>
+    Default Public Overloads ReadOnly Property Item(name As String) As Group
+      Get
+        Return If(Contains(name), MyBase.Item(name), Nothing)
+      End Get
+    End Property
+
     ''' <summary>The position (from 0) of the group of the name, or -1.</summary>
     Public Overloads Function IndexOf(name As String) As Integer
       Return Items.ToList().FindIndex(Function(item) item.Name = name)
@@ -1170,6 +1193,13 @@ Namespace ESPRIT.TechPageGUI
   End Class
 
   Partial Public Class SubGroups
+    ''' <summary>The sub-group of the name, or Nothing where the group has none.</summary>
+    Default Public Overloads ReadOnly Property Item(name As String) As SubGroup
+      Get
+        Return If(Contains(name), MyBase.Item(name), Nothing)
+      End Get
+    End Property
+
     Public Overloads Function IndexOf(name As String) As Integer
       Return Items.ToList().FindIndex(Function(item) item.Name = name)
     End Function
@@ -1246,6 +1276,26 @@ Namespace ESPRIT.NetApi.Ribbon
         Tabs.Add(key, key.Substring("Tab.".Length))
       Next
     End Sub
+  End Class
+
+End Namespace
+
+Namespace EspritTechnology
+
+  Partial Public Class TechnologyUtility
+    Public Event OnEdit(Technology As Object, TechEditType As espTechEditType, ByRef Override As Boolean, ByRef ResultCode As Integer)
+    Public Event OnCustomizeGui(Technology As Object, TechPageGuiInfo As Object)
+    Public Event OnShutdown(Technology As Object, ResultCode As Integer)
+
+    ''' <summary>The events of a technology page that opens, is laid out and closes; an add-in's override keeps it closed (not OK).</summary>
+    Friend Function ShowTechPage(technology As Object, page As Global.ESPRIT.TechPageGUI.TechInfo) As espGuiReturnVal
+      Dim override As Boolean, resultCode As Integer
+      RaiseEvent OnEdit(technology, espTechEditType.espTET_DEFAULT, override, resultCode)
+      If override Then Return CType(1, espGuiReturnVal)
+      RaiseEvent OnCustomizeGui(technology, page)
+      RaiseEvent OnShutdown(technology, espGuiReturnVal.espGUI_OK)
+      Return espGuiReturnVal.espGUI_OK
+    End Function
   End Class
 
 End Namespace

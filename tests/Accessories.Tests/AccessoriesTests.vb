@@ -299,4 +299,42 @@ Public Class AccessoriesTests
         Assert.Equal(2, document.FreeFormFeatures.Count)
     End Sub
 
+    <Fact>
+    Public Sub ClosingTheNotesEditorPaneTurnsItsOptionOffAndANewDocumentLeavesItClosed()
+        host.Run("disconnect")
+        Settings("ProjectManagerShowNotesEditorTab") = True
+        Directory.CreateDirectory(Path.Combine(host.Application.TempDir, "USER"))
+        Start()
+        Dim pane = Field(Of Esprit.Pane)("notesEditorPane")
+        Assert.True(pane.Visible)
+
+        pane.Hide()
+        Assert.False(CBool(Settings("ProjectManagerShowNotesEditorTab")))
+        Settings("ProjectManagerShowNotesEditorTab") = True
+        Dim editor = Field(Of NotesEditor)("notesEditor")
+        host.Run("new")
+        Assert.Same(editor, Field(Of NotesEditor)("notesEditor"))
+    End Sub
+
+    <Fact>
+    Public Sub AToolsTechnologyPageGetsItsBarcodeStringsAndEveryPageItsCustomTextWhenTheOptionsAreOn()
+        Settings("AddBarcodeParametersToAllTools") = True
+        Settings("ShowTextTab") = True
+        host.Run("tool T1 espLatheGroove")
+        host.Run("operation op1 espTechTurningInsert T1")
+        Dim document As Esprit.Document = host.Application.Document
+        Dim tool = CType(host.Items("T1"), EspritTechnology.Tool)
+
+        document.GUI.EditTechnology(tool)
+        Dim groups = document.GUI.LastTechPage.Groups
+        Assert.Equal(5, groups("Tool barcodes tab text").SubGroups(0).GuiItems.Count)
+        Assert.True(tool.HasClCode(4514))
+        Assert.True(tool.HasClCode(4517))
+
+        Dim technology = CType(host.Items("op1"), Esprit.PartOperation).Technology
+        document.GUI.EditTechnology(technology)
+        Assert.Equal({"Technology custom text"}, document.GUI.LastTechPage.Groups.Select(Function(group) group.Name))
+        Assert.True(technology.HasClCode(4515))
+    End Sub
+
 End Class
