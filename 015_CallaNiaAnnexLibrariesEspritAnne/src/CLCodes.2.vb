@@ -3323,8 +3323,9 @@ Partial Public Class CLCodes
         ZStock = 268
         ZStockForFinish = 421
         ZStockForRough = 268
-        ' Names the Accessories add-in (014) uses: those ending in a number take it; the others,
-        ' whose host numbers no file gives, take numbers of their own above the host's range.
+        ' Names the Accessories add-in (014) uses: those ending in a number take it; the custom tool
+        ' geometries take the numbers 014 reads them by (440, 441, 2546); the others, whose host
+        ' numbers no file gives, take numbers of their own above the host's range.
         CL103_MACHINE_SETTINGS = 103
         CL198_SPINDLE_MAX_RPM = 198
         CL_180 = 180
@@ -3339,9 +3340,9 @@ Partial Public Class CLCodes
         CoolantOverride_7101 = 7101
         MainFeedVr = 90001
         MainFpt = 90002
-        Custom_Geometry = 90003
-        CustomToolHolderGeometry = 90004
-        ToolShankGeometry = 90005
+        Custom_Geometry = 440
+        CustomToolHolderGeometry = 441
+        ToolShankGeometry = 2546
         DrillCycleType = 90006
         TiltedStepOver = 90007
         prDrillClearz = 90008

@@ -575,4 +575,46 @@ Public Class AccessoriesPart3Tests
         End Try
     End Sub
 
+    ''' <summary>A tool of the style given with a custom geometry under the CL code given: segments from the points.</summary>
+    Private Function AddCustomTool(id As String, style As EspritConstants.espToolType, clCode As Integer, ParamArray xs As Double()) As EspritTechnology.Tool
+        Dim tool As EspritTechnology.Tool = CType(document.Tools, EspritTools.Tools).Add(style)
+        tool.ToolID = id
+        Dim geometry As New EspritTechnology.Geometry()
+        For i As Integer = 0 To xs.Length - 2
+            geometry.Add(ComGeometryUtilities.GetComSegment(New EspritGeometry.ComPointClass(xs(i), 0, 0), New EspritGeometry.ComPointClass(xs(i + 1), 0, 0)))
+        Next
+        tool.AddParameter(New EspritTechnology.Parameter() With {.ClCode = clCode, .Name = "Geometry" & clCode, .Value = geometry})
+        Return tool
+    End Function
+
+    <Fact>
+    Public Sub PlotCustomToolGeometryDrawsTheSelectedToolsGeometryAndShanksOnLayersNamedAfterThemOrSaysThereAreNone()
+        host.Run("tool T1 espMillEndMill")
+        Assert.Single(AnswerDialogs(Sub() RunCommand("PlotCustomToolGeometry"), Click("OK")))
+        Assert.Empty(Windows.Forms.Application.OpenForms.OfType(Of CustomToolPlotter)())
+
+        Dim insert = AddCustomTool("Insert", EspritConstants.espToolType.espInsertByGeometry, 440, 0, 1, 2)
+        insert.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 441, .Name = "Holder", .Value = AddCustomTool("Unused", EspritConstants.espToolType.espMillEndMill, 1, 10, 11)("1").Value})
+        Dim mill = AddCustomTool("Mill", EspritConstants.espToolType.espMillCustom, 2546, 20, 21, 22, 23)
+        mill.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 2520, .Name = "ShankType", .Value = EspritConstants.espToolMillShankType.espCustomShank})
+        SetSetting("CustomToolPlotterCustomToolType", 0)
+        SetSetting("CustomToolPlotterPlotHolderShank", True)
+        SetSetting("CustomToolPlotterPlotToSeparateLayers", True)
+        SetSetting("CustomToolPlotterShowPreview", False)
+
+        RunCommand("PlotCustomToolGeometry")
+        Dim plotter As CustomToolPlotter = Windows.Forms.Application.OpenForms.OfType(Of CustomToolPlotter)().Single()
+        Try
+            Dim rows = CType(plotter.dgvCustomTools.DataSource, List(Of CustomToolData))
+            Assert.Equal({"Insert", "Mill"}, rows.Select(Function(row) row.ToolId))
+            plotter.dgvCustomTools.SelectAll()
+            plotter.btnApply.PerformClick()
+            Dim layerOf = Function(x As Double) document.Segments.Cast(Of Esprit.Segment)().Single(Function(segment) segment.XStart = x).Layer.Name
+            Assert.Equal(6, document.Segments.Count)
+            Assert.Equal({"Insert", "Insert", "Insert - Shank", "Mill - Shank", "Mill - Shank", "Mill - Shank"}, {0.0, 1, 10, 20, 21, 22}.Select(layerOf))
+        Finally
+            plotter.Close()
+        End Try
+    End Sub
+
 End Class
