@@ -337,4 +337,31 @@ Public Class AccessoriesTests
         Assert.True(technology.HasClCode(4515))
     End Sub
 
+    <Fact>
+    Public Sub ANewRoughTurningOperationWithDwellPulloutsGetsADwellAfterEachMaximumCutLengthOfItsFeed()
+        host.Run("disconnect")
+        Settings("EnableTurningInsertPullouts") = True
+        Start()
+        Dim document As Esprit.Document = host.Application.Document
+        Dim profile As Esprit.FeatureChain = document.FeatureChains.Add(Nothing)
+        profile.Add(document.Segments.Add(document.GetPoint(20, 0, 0), document.GetPoint(20, 0, -35)))
+
+        ' Rough turning (394) with dwell pullouts (7) every 10 of cut, turret 1, outside work.
+        Dim technology = CType(New EspritTechnology.TechnologyUtility().CreateTechnology(CType(394, EspritConstants.espTechnologyType), document.SystemUnit), EspritTechnology.Technology)
+        For Each clCodeAndValue In {({792, 1.0}), ({4069, 7.0}), ({4071, 0.0}), ({4072, 10.0}), ({212, 0.5}), ({261, 0.0}), ({172, 2.0})}
+            technology.AddParameter(New EspritTechnology.Parameter With {.Name = CStr(clCodeAndValue(0)), .ClCode = CInt(clCodeAndValue(0)), .Value = clCodeAndValue(1)})
+        Next
+        Dim operation As New Esprit.PartOperation With {.Technology = technology, .Feature = profile}
+        Dim item = Function(type As Integer, data As Object) New Esprit.ToolPathItem With {.Type = CType(type, EspritConstants.espToolPathItemType), .data = data, .ElementData = New Double(9) {}}
+        operation.ToolPath.Items.AddRange({item(24, Nothing), item(27, New EspritGeometry.ComPointClass(25, 0, 2)),
+                                           item(14, New EspritGeometry.ComSegmentClass With {.StartPoint = New EspritGeometry.ComPointClass(20, 0, 0), .EndPoint = New EspritGeometry.ComPointClass(20, 0, -35)}),
+                                           item(26, New EspritGeometry.ComPointClass(25, 0, 2)), item(25, Nothing)})
+
+        document.PartOperations.Add(operation)
+
+        Dim items = operation.ToolPath.Items
+        Assert.Equal(3, items.Where(Function(i) CInt(i.Type) = 212).Count())
+        Assert.Equal({10.0, 10.0, 10.0, 5.0}, items.Select(Function(i) TryCast(i.data, EspritGeometryBase.ComGeoBounded)).Where(Function(g) g IsNot Nothing AndAlso g.Type = EspritGeometryBase.geoElementType.geoSegment).Select(Function(g) Math.Round(g.Length, 6)))
+    End Sub
+
 End Class
