@@ -35,6 +35,9 @@ Public Class AccessoriesPart3Tests
         Directory.CreateDirectory(folder)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", folder)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", folder)
+        ' The user's desktop, where the file dialogs start.
+        Directory.CreateDirectory(Path.Combine(folder, "Desktop"))
+        File.WriteAllText(Path.Combine(folder, "user-dirs.dirs"), "XDG_DESKTOP_DIR=""" & Path.Combine(folder, "Desktop") & """" & vbLf)
         Return folder
     End Function
 
@@ -615,6 +618,34 @@ Public Class AccessoriesPart3Tests
         Finally
             plotter.Close()
         End Try
+    End Sub
+
+    ''' <summary>Types the path into a file dialog's name box, once it has listed its folder, and clicks the button.</summary>
+    Private Shared Function ChooseFile(fileName As String, button As String) As Action(Of Windows.Forms.Form)
+        Return Sub(dialog)
+                   Dim until As Date = Now.AddMilliseconds(700)
+                   Do
+                       Windows.Forms.Application.DoEvents()
+                       Threading.Thread.Sleep(10)
+                   Loop While Now < until
+                   AllControls(dialog).OfType(Of Windows.Forms.ComboBox)().First(Function(box) box.GetType() Is GetType(Windows.Forms.ComboBox) AndAlso box.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = fileName
+                   Click(button)(dialog)
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub PackAndSaveAsNewNameSavesTheDocumentUnderTheZipsNameBesideItAndPacksItOrDoesNothingWhenCancelled()
+        Dim folder As String = Path.Combine(settingsFolder, "Pack")
+        Directory.CreateDirectory(folder)
+        document.SaveAs(Path.Combine(folder, "Part.esprit"))
+        AnswerDialogs(Sub() RunCommand("PackAndSaveAsNewName"), Click("Cancel"))
+        Assert.Equal(Path.Combine(folder, "Part.esprit"), document.DocumentProperties.Path)
+
+        Dim zip As String = Path.Combine(settingsFolder, "Shipped", "Part 2.zip")
+        Directory.CreateDirectory(Path.GetDirectoryName(zip))
+        AnswerDialogs(Sub() RunCommand("PackAndSaveAsNewName"), ChooseFile(zip, "Save"))
+        Assert.True(File.Exists(Path.Combine(folder, "Part 2.esprit")))
+        Assert.Equal(zip, document.DocumentProperties.Path)
     End Sub
 
 End Class
