@@ -40,8 +40,9 @@ Partial Public Class PlaneUtilities
         Return Math.Abs(plane.Wx) <= tolerance AndAlso Math.Abs(plane.Wy) <= tolerance
     End Function
 
-    ''' <summary>Moves the plane's origin to the point; the axes stay.</summary>
+    ''' <summary>Adds a copy of the plane with its origin at the point; the axes stay.</summary>
     Public Shared Sub CopyPlaneToPoint(plane As Plane, point As IPoint)
+        plane = ClonePlane(plane)
         plane.X = point.X
         plane.Y = point.Y
         plane.Z = point.Z

@@ -337,7 +337,7 @@ Namespace Esprit
 
   Partial Public Class CurvatureParameters
     ''' <summary>The colour of each curvature value, as an array of COLORVALUEPAIR.</summary>
-    Public Property Map As Object = New COLORVALUEPAIR() {}
+    Public Property Map As Array = New COLORVALUEPAIR() {}
   End Class
 
   Partial Public Structure COLORVALUEPAIR

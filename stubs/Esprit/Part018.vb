@@ -516,22 +516,24 @@ Namespace Esprit
       SetOriginAndVectors(origin.X, origin.Y, origin.Z, u, v, w)
     End Sub
 
-    ''' <summary>Turns the axes of the plane about the global X, then Y, then Z axis (angles in radians).</summary>
+    ''' <summary>Turns the axes of the plane about its own U, then V, then W axis (angles in radians).</summary>
     Public Sub RotateUVW(angleX As Double, angleY As Double, angleZ As Double)
-      Dim axes = {New Double() {Ux, Uy, Uz}, New Double() {Vx, Vy, Vz}, New Double() {Wx, Wy, Wz}}
-      For Each a In axes
-        Dim y = a(1) * Math.Cos(angleX) - a(2) * Math.Sin(angleX), z = a(1) * Math.Sin(angleX) + a(2) * Math.Cos(angleX)
-        a(1) = y : a(2) = z
-        Dim x = a(0) * Math.Cos(angleY) + a(2) * Math.Sin(angleY)
-        z = -a(0) * Math.Sin(angleY) + a(2) * Math.Cos(angleY)
-        a(0) = x : a(2) = z
-        x = a(0) * Math.Cos(angleZ) - a(1) * Math.Sin(angleZ)
-        y = a(0) * Math.Sin(angleZ) + a(1) * Math.Cos(angleZ)
-        a(0) = x : a(1) = y
+      Dim u = {Ux, Uy, Uz}, v = {Vx, Vy, Vz}, w = {Wx, Wy, Wz}
+      Turn(v, w, angleX)
+      Turn(w, u, angleY)
+      Turn(u, v, angleZ)
+      Ux = u(0) : Uy = u(1) : Uz = u(2)
+      Vx = v(0) : Vy = v(1) : Vz = v(2)
+      Wx = w(0) : Wy = w(1) : Wz = w(2)
+    End Sub
+
+    ''' <summary>Turns two axes in their plane, from the first towards the second.</summary>
+    Private Shared Sub Turn(first As Double(), second As Double(), angle As Double)
+      For i = 0 To 2
+        Dim a = first(i), b = second(i)
+        first(i) = a * Math.Cos(angle) + b * Math.Sin(angle)
+        second(i) = b * Math.Cos(angle) - a * Math.Sin(angle)
       Next
-      Ux = axes(0)(0) : Uy = axes(0)(1) : Uz = axes(0)(2)
-      Vx = axes(1)(0) : Vy = axes(1)(1) : Vz = axes(1)(2)
-      Wx = axes(2)(0) : Wy = axes(2)(1) : Wz = axes(2)(2)
     End Sub
 
     ''' <summary>A copy of the plane added to its document's planes under a new name.</summary>

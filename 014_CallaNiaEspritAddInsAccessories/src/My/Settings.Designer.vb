@@ -178,7 +178,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Accessories\AnalysisParameters.xml")>  _
         Public Property AnalysisParametersLastOpenSaveFileName() As String
             Get
                 Return CType(Me("AnalysisParametersLastOpenSaveFileName"),String)
@@ -370,7 +370,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Accessories\DimensioningParameters.xml")>  _
         Public Property DimensioningParametersLastOpenSaveFileName() As String
             Get
                 Return CType(Me("DimensioningParametersLastOpenSaveFileName"),String)
