@@ -184,8 +184,20 @@ Namespace EspritTechnology
     Public Function IsToolValidForOperation(Optional arg1 As Object = Nothing, Optional arg2 As Object = Nothing) As Boolean
       Return Nothing
     End Function
-    Public Function OpenProcess(Optional arg1 As Object = Nothing) As Object
-      Return Nothing
+    ''' <summary>The technologies of a process file that SaveProcess wrote, their values as text.</summary>
+    Public Function OpenProcess(Optional arg1 As Object = Nothing) As IEnumerable
+      Dim technologies As New List(Of Technology)
+      For Each line In IO.File.ReadAllLines(CStr(arg1))
+        Dim fields = line.Split(ControlChars.Tab)
+        If fields(0) = "technology" Then
+          technologies.Add(New Technology() With {.TechnologyType = [Enum].Parse(GetType(Global.EspritConstants.espTechnologyType), fields(1))})
+        ElseIf fields.Length = 3 AndAlso technologies.Any() Then
+          technologies.Last().AddParameter(New Parameter() With {.ClCode = CInt(fields(0)), .Name = fields(1), .Caption = fields(1), .Value = fields(2)})
+        Else
+          Throw New IO.InvalidDataException(CStr(arg1) & " is not a process file.")
+        End If
+      Next
+      Return technologies
     End Function
     ''' <summary>
     ''' The technologies of a text that SaveToString wrote (one, a CL record a line), with the feed
@@ -200,7 +212,19 @@ Namespace EspritTechnology
     Public Function RegisterIcon(Optional arg1 As Object = Nothing, Optional arg2 As Object = Nothing, Optional arg3 As Object = Nothing, Optional arg4 As Object = Nothing) As Object
       Return Nothing
     End Function
+    ''' <summary>
+    ''' Writes the technologies to the process file: a "technology" line with the type of each,
+    ''' then a line a parameter (CL code, name and value, tab-separated).
+    ''' </summary>
     Public Function SaveProcess(Optional arg1 As Object = Nothing, Optional arg2 As Object = Nothing) As Object
+      Dim lines As New List(Of String)
+      For Each technology As ITechnology In CType(arg1, IEnumerable)
+        lines.Add("technology" & vbTab & CType(technology.TechnologyType, Global.EspritConstants.espTechnologyType).ToString())
+        For Each parameter In technology.OfType(Of Parameter)()
+          lines.Add(parameter.ClCode & vbTab & parameter.Name & vbTab & Convert.ToString(parameter.Value, Globalization.CultureInfo.InvariantCulture))
+        Next
+      Next
+      IO.File.WriteAllLines(CStr(arg2), lines)
       Return Nothing
     End Function
     Public Function SaveProcessToString(Optional arg1 As Object = Nothing) As String

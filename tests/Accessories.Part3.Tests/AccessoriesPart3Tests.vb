@@ -648,4 +648,29 @@ Public Class AccessoriesPart3Tests
         Assert.Equal(zip, document.DocumentProperties.Path)
     End Sub
 
+    <Fact>
+    Public Sub ConvertProcessFileMachiningTypeWritesTheMillTurnCounterpartsOfEachProcessBesideItAndCountsWhatItCouldNot()
+        ' The process files, on the desktop where the open dialog starts.
+        Dim folder As String = Path.Combine(settingsFolder, "Desktop")
+        Dim utility As New EspritTechnology.TechnologyUtility()
+        utility.SaveProcess({New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espMillPocket}, New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espMillContour}}, Path.Combine(folder, "Pocket.prc"))
+        utility.SaveProcess({New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espLatheMillFace}, New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espTechChamfer}}, Path.Combine(folder, "Mixed.prc"))
+        File.WriteAllText(Path.Combine(folder, "Notes.prc"), "not a process")
+
+        Dim shown As String = Nothing
+        AnswerDialogs(Sub() MachiningAccessories.ConvertProcessFileMachiningType(), ChooseFile("""Pocket.prc"" ""Mixed.prc"" ""Notes.prc""", "Open"),
+                      Sub(dialog)
+                          shown = CStr(dialog.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog))
+                          Click("OK")(dialog)
+                      End Sub)
+        Assert.Contains("1 file(s) completely converted.", shown)
+        Assert.Contains("1 file(s) partially converted.", shown)
+        Assert.Contains("1 file(s) not converted.", shown)
+
+        Dim converted = CType(utility.OpenProcess(Path.Combine(folder, "Pocket - Convert process save converted file suffix.prc")), IEnumerable(Of EspritTechnology.Technology)).ToList()
+        Assert.Equal({"espLatheMillPocket", "espLatheMillContour"}, converted.Select(Function(technology) technology.TechnologyType.ToString()))
+        Dim mixed = CType(utility.OpenProcess(Path.Combine(folder, "Mixed - Convert process save partially converted file suffix.prc")), IEnumerable(Of EspritTechnology.Technology)).ToList()
+        Assert.Equal({"espMillFace"}, mixed.Select(Function(technology) technology.TechnologyType.ToString()))
+    End Sub
+
 End Class
