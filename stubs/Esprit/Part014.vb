@@ -274,7 +274,9 @@ Namespace Esprit
     Public Function EditTechnology(technology As Object) As espGuiReturnVal Implements IGUI.EditTechnology
       Dim utility = CType(Document?.TechnologyUtility, Global.EspritTechnology.TechnologyUtility)
       If utility Is Nothing Then Return espGuiReturnVal.espGUI_OK
+      ' The host's page has its Custom tab (the technology's custom settings) before the add-ins add theirs.
       LastTechPage = New Global.ESPRIT.TechPageGUI.TechInfo()
+      LastTechPage.Groups.Add(New Global.ESPRIT.TechPageGUI.Group With {.Name = "Custom", .ResourceID = "Custom"})
       Return utility.ShowTechPage(technology, LastTechPage)
     End Function
   End Class

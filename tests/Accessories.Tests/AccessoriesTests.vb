@@ -333,7 +333,7 @@ Public Class AccessoriesTests
 
         Dim technology = CType(host.Items("op1"), Esprit.PartOperation).Technology
         document.GUI.EditTechnology(technology)
-        Assert.Equal({"Technology custom text"}, document.GUI.LastTechPage.Groups.Select(Function(group) group.Name))
+        Assert.Equal({"Custom", "Technology custom text"}, document.GUI.LastTechPage.Groups.Select(Function(group) group.Name))
         Assert.True(technology.HasClCode(4515))
     End Sub
 
@@ -362,6 +362,25 @@ Public Class AccessoriesTests
         Dim items = operation.ToolPath.Items
         Assert.Equal(3, items.Where(Function(i) CInt(i.Type) = 212).Count())
         Assert.Equal({10.0, 10.0, 10.0, 5.0}, items.Select(Function(i) TryCast(i.data, EspritGeometryBase.ComGeoBounded)).Where(Function(g) g IsNot Nothing AndAlso g.Type = EspritGeometryBase.geoElementType.geoSegment).Select(Function(g) Math.Round(g.Length, 6)))
+    End Sub
+
+    <Fact>
+    Public Sub ATurningPageShowsThePulloutFieldsAndItsOKKeepsTheirValuesAsTheNextDefaults()
+        host.Run("disconnect")
+        Settings("EnableTurningInsertPullouts") = True
+        Start()
+        Dim document As Esprit.Document = host.Application.Document
+        Dim technology = CType(New EspritTechnology.TechnologyUtility().CreateTechnology(CType(394, EspritConstants.espTechnologyType), document.SystemUnit), EspritTechnology.Technology)
+        technology.AddParameter(New EspritTechnology.Parameter With {.Name = "792", .ClCode = 792, .Value = 1})
+        technology.AddParameter(New EspritTechnology.Parameter With {.Name = "191", .ClCode = 191, .Value = 200.0})
+
+        document.GUI.EditTechnology(technology)
+        Assert.Equal({"Turning pullout tab text", "Custom"}, document.GUI.LastTechPage.Groups.Select(Function(group) group.Name))
+        Assert.True(technology.HasClCode(4069))
+
+        CType(technology, EspritTechnology.ITechnology).Item("4072").Value = 8.0
+        document.GUI.EditTechnology(technology)
+        Assert.Equal(8.0, CDbl(Settings("TurningPulloutMaximumCutLength")))
     End Sub
 
 End Class
