@@ -368,6 +368,10 @@ Public Class AccessoriesPart3Tests
             Assert.Equal({"Tool.Dia*12", "Tool.Dia*12"}, Expressions(operations))
             Assert.All(operations, Sub(operation) Assert.True(operation.NeedsRebuild))
 
+            ' An operation made while the editor is open is listed too.
+            AddOperationWithFeed("Drill", "Tool.Dia*2")
+            Assert.Equal({"Tool.Dia*12", "Tool.Dia*12", "Tool.Dia*2"}, grid.Rows.Cast(Of Windows.Forms.DataGridViewRow)().Select(Function(row) CStr(row.Cells(expression).Value)))
+
             ' An edit not applied is undone when the user cancels on closing.
             grid.Rows(1).Cells(expression).Value = "Tool.Dia*5"
             Raise(grid, "OnCellEndEdit", New Windows.Forms.DataGridViewCellEventArgs(expression, 1))
