@@ -10,8 +10,6 @@ Namespace MeasureAction
     Public Class AngleMeasurements
         Inherits Measurements
 
-        Private deltas As Double()
-
         Public Sub New(activePlane As Plane, activeWorkCoordinate As WorkCoordinate)
             MyBase.New(activePlane, activeWorkCoordinate)
         End Sub
@@ -19,12 +17,9 @@ Namespace MeasureAction
         <Category("Elements"), DisplayName("Angle Between")>
         Public Property AngleBetween As Double?
 
-        Public Overrides Sub Refresh()
-            deltas = GetDeltas(ComGeometryUtilities.ComXYZMatrix)
-        End Sub
-
         ''' <summary>The angle in degrees of the line to the plane normal to an axis (0 X, 1 Y, 2 Z).</summary>
         Private Function AngleToPlane(normalAxis As Integer) As Double?
+            Dim deltas = FrameDeltas(0)
             If deltas Is Nothing Then Return Nothing
             Dim length As Double = Math.Sqrt(deltas(0) ^ 2 + deltas(1) ^ 2 + deltas(2) ^ 2)
             If length = 0 Then Return Nothing

@@ -7,19 +7,13 @@ Namespace MeasureAction
     Public Class DistanceMeasurements
         Inherits Measurements
 
-        Private deltas As Double()() = {Nothing, Nothing, Nothing}
-
         Public Sub New(activePlane As Plane, activeWorkCoordinate As WorkCoordinate)
             MyBase.New(activePlane, activeWorkCoordinate)
         End Sub
 
-        Public Overrides Sub Refresh()
-            deltas = {GetDeltas(ComGeometryUtilities.ComXYZMatrix), GetDeltas(ActivePlaneMatrix), GetDeltas(ActiveWorkCoordinateMatrix)}
-        End Sub
-
         Private Function Delta(frame As Integer, axis As Integer) As Double?
-            If deltas(frame) Is Nothing Then Return Nothing
-            Return deltas(frame)(axis)
+            If FrameDeltas(frame) Is Nothing Then Return Nothing
+            Return FrameDeltas(frame)(axis)
         End Function
 
         <Category("Global"), DisplayName("X")>

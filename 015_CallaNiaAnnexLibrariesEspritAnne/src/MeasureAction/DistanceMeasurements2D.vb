@@ -10,27 +10,21 @@ Namespace MeasureAction
     Public Class DistanceMeasurements2D
         Inherits Measurements
 
-        Private deltas As Double()() = {Nothing, Nothing, Nothing}
-
         Public Sub New(activePlane As Plane, activeWorkCoordinate As WorkCoordinate)
             MyBase.New(activePlane, activeWorkCoordinate)
         End Sub
 
-        Public Overrides Sub Refresh()
-            deltas = {GetDeltas(ComGeometryUtilities.ComXYZMatrix), GetDeltas(ActivePlaneMatrix), GetDeltas(ActiveWorkCoordinateMatrix)}
-        End Sub
-
         ''' <summary>The distance in the plane of two axes of a frame (0 X, 1 Y, 2 Z).</summary>
         Private Function Distance(frame As Integer, axis1 As Integer, axis2 As Integer) As Double?
-            If deltas(frame) Is Nothing Then Return Nothing
-            Return Math.Sqrt(deltas(frame)(axis1) ^ 2 + deltas(frame)(axis2) ^ 2)
+            If FrameDeltas(frame) Is Nothing Then Return Nothing
+            Return Math.Sqrt(FrameDeltas(frame)(axis1) ^ 2 + FrameDeltas(frame)(axis2) ^ 2)
         End Function
 
         <Category("Global"), DisplayName("Total Distance")>
         Public ReadOnly Property TotalDistance As Double?
             Get
-                If deltas(0) Is Nothing Then Return Nothing
-                Return Math.Sqrt(deltas(0)(0) ^ 2 + deltas(0)(1) ^ 2 + deltas(0)(2) ^ 2)
+                If FrameDeltas(0) Is Nothing Then Return Nothing
+                Return Math.Sqrt(FrameDeltas(0)(0) ^ 2 + FrameDeltas(0)(1) ^ 2 + FrameDeltas(0)(2) ^ 2)
             End Get
         End Property
 

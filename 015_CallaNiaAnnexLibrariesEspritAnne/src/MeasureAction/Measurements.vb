@@ -76,8 +76,15 @@ Namespace MeasureAction
             End Get
         End Property
 
+        ''' <summary>
+        ''' The differences of the locations (see <see cref="GetDeltas"/>) in the global frame (0),
+        ''' the active plane (1) and the active work coordinate (2).
+        ''' </summary>
+        Protected FrameDeltas As Double()() = {Nothing, Nothing, Nothing}
+
         ''' <summary>Works the measured values out again from the locations and frames.</summary>
         Public Overridable Sub Refresh()
+            FrameDeltas = {GetDeltas(ComGeometryUtilities.ComXYZMatrix), GetDeltas(ActivePlaneMatrix), GetDeltas(ActiveWorkCoordinateMatrix)}
         End Sub
 
         ''' <summary>
