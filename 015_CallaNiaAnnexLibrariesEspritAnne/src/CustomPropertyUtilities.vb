@@ -159,22 +159,20 @@ Partial Public Class CustomPropertyUtilities
 
     ''' <summary>Sets the value of an existing Boolean property; False when there is none.</summary>
     Public Shared Function TrySetCustomBooleanValue(properties As CustomProperties, name As String, value As Boolean) As Boolean
-        Dim customProperty As CustomProperty = Nothing
-        If Not HasCustomBoolean(properties, name, customProperty) Then Return False
-        customProperty.Value = value
-        Return True
+        Return TrySetValue(properties, name, value)
     End Function
 
     Public Shared Function TrySetCustomDoubleValue(properties As CustomProperties, name As String, value As Double) As Boolean
-        Dim customProperty As CustomProperty = Nothing
-        If Not HasCustomDouble(properties, name, customProperty) Then Return False
-        customProperty.Value = value
-        Return True
+        Return TrySetValue(properties, name, value)
     End Function
 
     Public Shared Function TrySetCustomInt32Value(properties As CustomProperties, name As String, value As Integer) As Boolean
+        Return TrySetValue(properties, name, value)
+    End Function
+
+    Private Shared Function TrySetValue(Of T)(properties As CustomProperties, name As String, value As T) As Boolean
         Dim customProperty As CustomProperty = Nothing
-        If Not HasValue(Of Integer)(properties, name, customProperty) Then Return False
+        If Not HasValue(Of T)(properties, name, customProperty) Then Return False
         customProperty.Value = value
         Return True
     End Function
