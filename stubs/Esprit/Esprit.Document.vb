@@ -203,7 +203,7 @@ Namespace Esprit
   ''' the matching host object), gives it a key and the active layer, and raises OnCreate.
   ''' </summary>
   Partial Public Class GraphicsCollection
-    Inherits HostCollection
+    Inherits HostCollection(Of GraphicObject)
 
     Public Event OnCreate(graphicsArray As Object)
     Public Event OnDelete(graphicsArray As Object)
@@ -213,12 +213,6 @@ Namespace Esprit
     Public Sub New(document As Document)
       _document = document
     End Sub
-
-    Default Public ReadOnly Property Item(index As Object) As GraphicObject
-      Get
-        Return CType(ItemAt(index), GraphicObject)
-      End Get
-    End Property
 
     Friend Function FindKey(key As String) As GraphicObject
       Return _items.Cast(Of GraphicObject)().FirstOrDefault(Function(o) o.Key = key)
@@ -247,7 +241,7 @@ Namespace Esprit
     End Function
 
     ''' <summary>Removes an object by its index, key or itself, and raises OnDelete.</summary>
-    Public Sub Remove(index As Object)
+    Public Overrides Sub Remove(index As Object)
       Dim graphicObject As GraphicObject = If(TypeOf index Is GraphicObject, CType(index, GraphicObject), CType(ItemAt(index), GraphicObject))
       If graphicObject Is Nothing OrElse Not _items.Remove(graphicObject) Then Return
       For i = 0 To _items.Count - 1
@@ -299,17 +293,11 @@ Namespace Esprit
 
   ''' <summary>The objects a create or delete event is about, numbered from 1.</summary>
   Partial Public Class GraphicsArray
-    Inherits HostCollection
+    Inherits HostCollection(Of GraphicObject)
 
     Public Sub New(items As IEnumerable(Of Object))
       _items.AddRange(items)
     End Sub
-
-    Default Public ReadOnly Property Item(index As Object) As GraphicObject
-      Get
-        Return CType(ItemAt(index), GraphicObject)
-      End Get
-    End Property
   End Class
 
   ''' <summary>
@@ -317,7 +305,7 @@ Namespace Esprit
   ''' of one kind, and Add puts a new one into the document.
   ''' </summary>
   Public MustInherit Class DocumentCollection(Of T As GraphicObject)
-    Inherits HostCollection
+    Inherits HostCollection(Of T)
 
     Protected ReadOnly Document As Document
 
@@ -332,35 +320,23 @@ Namespace Esprit
       End Get
     End Property
 
-    Default Public ReadOnly Property Item(index As Object) As T
-      Get
-        Return CType(ItemAt(index), T)
-      End Get
-    End Property
-
     Protected Function AddNew(entry As T) As T
       If Document Is Nothing Then _items.Add(entry) Else Document.GraphicsCollection.Add(entry)
       Return entry
     End Function
 
-    Public Sub Remove(index As Object)
+    Public Overrides Sub Remove(index As Object)
       Dim graphicObject = If(TypeOf index Is T, CType(index, T), Item(index))
       If Document Is Nothing Then _items.Remove(graphicObject) Else Document.GraphicsCollection.Remove(graphicObject)
     End Sub
   End Class
 
   Partial Public Interface IPoints
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As Point
+    Inherits IHostCollection(Of Point)
   End Interface
   Partial Public Class Points
     Inherits DocumentCollection(Of Point)
     Implements IPoints
-    Private ReadOnly Property IPoints_Item(index As Object) As Point Implements IPoints.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -370,17 +346,11 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ISegments
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As Segment
+    Inherits IHostCollection(Of Segment)
   End Interface
   Partial Public Class Segments
     Inherits DocumentCollection(Of Segment)
     Implements ISegments
-    Private ReadOnly Property ISegments_Item(index As Object) As Segment Implements ISegments.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -390,17 +360,11 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IArcs
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As Arc
+    Inherits IHostCollection(Of Arc)
   End Interface
   Partial Public Class Arcs
     Inherits DocumentCollection(Of Arc)
     Implements IArcs
-    Private ReadOnly Property IArcs_Item(index As Object) As Arc Implements IArcs.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -410,17 +374,11 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ICircles
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As Circle
+    Inherits IHostCollection(Of Circle)
   End Interface
   Partial Public Class Circles
     Inherits DocumentCollection(Of Circle)
     Implements ICircles
-    Private ReadOnly Property ICircles_Item(index As Object) As Circle Implements ICircles.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -430,17 +388,11 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ILines
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As Line
+    Inherits IHostCollection(Of Line)
   End Interface
   Partial Public Class Lines
     Inherits DocumentCollection(Of Line)
     Implements ILines
-    Private ReadOnly Property ILines_Item(index As Object) As Line Implements ILines.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -450,17 +402,11 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ICurves
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As Curve
+    Inherits IHostCollection(Of Curve)
   End Interface
   Partial Public Class Curves
     Inherits DocumentCollection(Of Curve)
     Implements ICurves
-    Private ReadOnly Property ICurves_Item(index As Object) As Curve Implements ICurves.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -492,17 +438,11 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IFeatureChains
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As FeatureChain
+    Inherits IHostCollection(Of FeatureChain)
   End Interface
   Partial Public Class FeatureChains
     Inherits DocumentCollection(Of FeatureChain)
     Implements IFeatureChains
-    Private ReadOnly Property IFeatureChains_Item(index As Object) As FeatureChain Implements IFeatureChains.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -513,17 +453,11 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IFeaturePtops
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As FeaturePtop
+    Inherits IHostCollection(Of FeaturePtop)
   End Interface
   Partial Public Class FeaturePtops
     Inherits DocumentCollection(Of FeaturePtop)
     Implements IFeaturePtops
-    Private ReadOnly Property IFeaturePtops_Item(index As Object) As FeaturePtop Implements IFeaturePtops.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -535,17 +469,11 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IFeatureSets
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As FeatureSet
+    Inherits IHostCollection(Of FeatureSet)
   End Interface
   Partial Public Class FeatureSets
     Inherits DocumentCollection(Of FeatureSet)
     Implements IFeatureSets
-    Private ReadOnly Property IFeatureSets_Item(index As Object) As FeatureSet Implements IFeatureSets.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -557,51 +485,33 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IDraftConicFeatures
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As DraftConicFeature
+    Inherits IHostCollection(Of DraftConicFeature)
   End Interface
   Partial Public Class DraftConicFeatures
     Inherits DocumentCollection(Of DraftConicFeature)
     Implements IDraftConicFeatures
-    Private ReadOnly Property IDraftConicFeatures_Item(index As Object) As DraftConicFeature Implements IDraftConicFeatures.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
   End Class
 
   Partial Public Interface IRuledFeatures
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As RuledFeature
+    Inherits IHostCollection(Of RuledFeature)
   End Interface
   Partial Public Class RuledFeatures
     Inherits DocumentCollection(Of RuledFeature)
     Implements IRuledFeatures
-    Private ReadOnly Property IRuledFeatures_Item(index As Object) As RuledFeature Implements IRuledFeatures.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
   End Class
 
   Partial Public Interface IFreeFormFeatures
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As FreeFormFeature
+    Inherits IHostCollection(Of FreeFormFeature)
   End Interface
   Partial Public Class FreeFormFeatures
     Inherits DocumentCollection(Of FreeFormFeature)
     Implements IFreeFormFeatures
-    Private ReadOnly Property IFreeFormFeatures_Item(index As Object) As FreeFormFeature Implements IFreeFormFeatures.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -629,17 +539,11 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IPartOperations
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As PartOperation
+    Inherits IHostCollection(Of PartOperation)
   End Interface
   Partial Public Class PartOperations
     Inherits DocumentCollection(Of PartOperation)
     Implements IPartOperations
-    Private ReadOnly Property IPartOperations_Item(index As Object) As PartOperation Implements IPartOperations.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(Optional document As Document = Nothing)
       MyBase.New(document)
     End Sub
@@ -651,17 +555,11 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ISolids
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As Solid
+    Inherits IHostCollection(Of Solid)
   End Interface
   Partial Public Class Solids
     Inherits DocumentCollection(Of Solid)
     Implements ISolids
-    Private ReadOnly Property ISolids_Item(index As Object) As Solid Implements ISolids.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
@@ -671,73 +569,49 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IWorkCoordinates
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As WorkCoordinate
+    Inherits IHostCollection(Of WorkCoordinate)
   End Interface
   Partial Public Class WorkCoordinates
     Inherits DocumentCollection(Of WorkCoordinate)
     Implements IWorkCoordinates
-    Private ReadOnly Property IWorkCoordinates_Item(index As Object) As WorkCoordinate Implements IWorkCoordinates.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
   End Class
 
   Partial Public Interface IAnnotations
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As Annotation
+    Inherits IHostCollection(Of Annotation)
   End Interface
   Partial Public Interface IMachineOperations
-    Inherits IEnumerable
-    Default ReadOnly Property Item(index As Object) As MachineOperation
+    Inherits IHostCollection(Of MachineOperation)
   End Interface
 
   ''' <summary>The planes of a document; the first one is the XYZ plane.</summary>
   Partial Public Class Planes
-    Inherits HostCollection
+    Inherits HostCollection(Of Plane)
 
     Private ReadOnly _document As Document
 
     Public Sub New(document As Document)
       _document = document
     End Sub
-
-    Default Public ReadOnly Property Item(index As Object) As Plane
-      Get
-        Return CType(ItemAt(index), Plane)
-      End Get
-    End Property
 
     Public Function Add(name As String) As Plane
       Dim plane = New Plane() With {.Name = name, .Document = _document, .Key = name}
       _items.Add(plane)
       Return plane
     End Function
-
-    Public Sub Remove(index As Object)
-      RemoveItem(index)
-    End Sub
   End Class
 
   ''' <summary>The layers of a document; the first one added becomes the active layer.</summary>
   Partial Public Class Layers
-    Inherits HostCollection
+    Inherits HostCollection(Of Layer)
 
     Private ReadOnly _document As Document
 
     Public Sub New(document As Document)
       _document = document
     End Sub
-
-    Default Public ReadOnly Property Item(index As Object) As Layer
-      Get
-        Return CType(ItemAt(index), Layer)
-      End Get
-    End Property
 
     Public Function Add(name As String) As Layer
       Dim layer = New Layer() With {.Name = name, .Document = _document, .Number = _items.Count + 1}
@@ -745,10 +619,6 @@ Namespace Esprit
       If _document.ActiveLayer Is Nothing Then _document.ActiveLayer = layer
       Return layer
     End Function
-
-    Public Sub Remove(index As Object)
-      RemoveItem(index)
-    End Sub
   End Class
 
   ''' <summary>
@@ -756,7 +626,7 @@ Namespace Esprit
   ''' user picks objects.
   ''' </summary>
   Partial Public Class Group
-    Inherits HostCollection
+    Inherits HostCollection(Of Object)
 
     Public Event OnAdd(ByRef objects As Array, digitizedInfo As Object)
 
@@ -765,12 +635,6 @@ Namespace Esprit
     Public Sub New(document As Document)
       _document = document
     End Sub
-
-    Default Public ReadOnly Property Item(index As Object) As Object
-      Get
-        Return ItemAt(index)
-      End Get
-    End Property
 
     Public Sub Add(entry As Object, Optional digitizedInfo As Object = Nothing)
       _items.Add(entry)
@@ -785,10 +649,6 @@ Namespace Esprit
       Next
       _items.Clear()
     End Sub
-
-    Public Sub Remove(index As Object)
-      RemoveItem(index)
-    End Sub
   End Class
 
   Partial Public Interface ISelectionSet
@@ -798,7 +658,7 @@ Namespace Esprit
 
   ''' <summary>A named set of objects kept by the document.</summary>
   Partial Public Class SelectionSet
-    Inherits HostCollection
+    Inherits HostCollection(Of Object)
     Implements ISelectionSet
 
     Public Sub New(document As Document, name As String)
@@ -810,12 +670,6 @@ Namespace Esprit
     Public ReadOnly Property Name As String Implements ISelectionSet.Name
     Public Property AddCopiesToSelectionSet As Boolean
 
-    Default Public ReadOnly Property Item(index As Object) As Object
-      Get
-        Return ItemAt(index)
-      End Get
-    End Property
-
     Public Sub Add(entry As Object, Optional digitizeInfo As Object = Nothing)
       If Not _items.Contains(entry) Then _items.Add(entry)
     End Sub
@@ -825,10 +679,6 @@ Namespace Esprit
       For Each entry In Document.Group
         Add(entry)
       Next
-    End Sub
-
-    Public Sub Remove(index As Object)
-      RemoveItem(index)
     End Sub
 
     Public Sub RemoveAll()
@@ -983,22 +833,12 @@ Namespace Esprit
 
   ''' <summary>The tool assemblies mounted in the machine of a document.</summary>
   Partial Public Class ToolAssemblies
-    Inherits HostCollection
-
-    Default Public ReadOnly Property Item(index As Object) As ComToolAssembly
-      Get
-        Return CType(ItemAt(index), ComToolAssembly)
-      End Get
-    End Property
+    Inherits HostCollection(Of ComToolAssembly)
 
     Public Function Add(assembly As ComToolAssembly) As ComToolAssembly
       _items.Add(assembly)
       Return assembly
     End Function
-
-    Public Sub Remove(index As Object)
-      RemoveItem(index)
-    End Sub
 
     ''' <summary>The station the tool of that id is mounted in.</summary>
     Public Function GetStation(toolId As String) As Station

@@ -805,12 +805,7 @@ Namespace Esprit
   End Class
 
   Partial Public Class Turrets
-    Inherits HostCollection
-    Default Public ReadOnly Property Item(index As Object) As Turret
-      Get
-        Return CType(ItemAt(index), Turret)
-      End Get
-    End Property
+    Inherits HostCollection(Of Turret)
     Public Function Add(turret As Turret) As Turret
       _items.Add(turret)
       Return turret
@@ -828,12 +823,7 @@ Namespace Esprit
   End Class
 
   Partial Public Class Stations
-    Inherits HostCollection
-    Default Public ReadOnly Property Item(index As Object) As Station
-      Get
-        Return CType(ItemAt(index), Station)
-      End Get
-    End Property
+    Inherits HostCollection(Of Station)
     Public Function Add(station As Station) As Station
       _items.Add(station)
       Return station

@@ -56,4 +56,29 @@ Namespace Esprit
 
   End Class
 
+  ''' <summary>What a collection of one kind of item shows (a stand-in helper).</summary>
+  Partial Public Interface IHostCollection(Of T)
+    Inherits IEnumerable
+    Default ReadOnly Property Item(index As Object) As T
+  End Interface
+
+  ''' <summary>
+  ''' A collection of one kind of item (a stand-in helper): Item gives it typed, Remove takes it out
+  ''' by its index, key or itself.
+  ''' </summary>
+  Partial Public Class HostCollection(Of T)
+    Inherits HostCollection
+    Implements IHostCollection(Of T)
+
+    Default Public ReadOnly Property Item(index As Object) As T Implements IHostCollection(Of T).Item
+      Get
+        Return CType(ItemAt(index), T)
+      End Get
+    End Property
+
+    Public Overridable Sub Remove(index As Object)
+      RemoveItem(index)
+    End Sub
+  End Class
+
 End Namespace
