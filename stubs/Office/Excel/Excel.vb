@@ -538,6 +538,8 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
         Public Sub Move(Optional Before As Object = Nothing, Optional After As Object = Nothing)
             Dim list As List(Of Worksheet) = owner.Worksheets.items
+            ' A sheet moved before or after itself stays where it is.
+            If Before Is Me OrElse After Is Me Then Return
             list.Remove(Me)
             If TypeOf Before Is Worksheet Then
                 list.Insert(list.IndexOf(DirectCast(Before, Worksheet)), Me)
