@@ -1168,9 +1168,32 @@ Namespace Esprit
     ''' else AfterCommandRun follows. True when the command ran.
     ''' </summary>
     Public Function RunHostCommand(cmdId As Integer, Optional auxId As Integer = 0) As Boolean
+      Return RunHostCommand(cmdId, auxId, New Object() {})
+    End Function
+
+    ''' <summary>
+    ''' A command whose picks go to the active selection set while it runs. Split Faces splits each
+    ''' picked face in two: the plainest split, a second face beside it sharing its edges.
+    ''' </summary>
+    Public Function RunHostCommand(cmdId As Integer, auxId As Integer, picks As Object()) As Boolean
       Dim override As Boolean
       RaiseEvent BeforeCommandRun(cmdId, auxId, override)
       If override Then Return False
+      For Each pick In picks
+        Document.ActiveSelectionSet.Digitize(pick)
+      Next
+      If cmdId = espCommandId.espCmdSplitFaces Then
+        For Each face In picks.OfType(Of Global.EspritSolids.SolidFaceClass)()
+          Dim body = CType(face.SolidBody, Global.EspritSolids.SolidBodyClass)
+          Dim newFace As New Global.EspritSolids.SolidFaceClass(body, 0, 1, 2)
+          newFace.Loop = New Global.EspritSolids.SolidLoopClass(newFace)
+          For Each edge As Global.EspritSolids.SolidEdgeClass In face.Loop.Edges
+            newFace.Loop.Edges.Items.Add(edge)
+            edge.Faces.Items.Add(newFace)
+          Next
+          CType(body.SolidFaces, Global.EspritSolids.SolidCollection(Of Global.EspritSolids.SolidFace)).Items.Add(newFace)
+        Next
+      End If
       RaiseEvent AfterCommandRun(cmdId, auxId)
       Return True
     End Function

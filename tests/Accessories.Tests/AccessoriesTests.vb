@@ -383,4 +383,29 @@ Public Class AccessoriesTests
         Assert.Equal(8.0, CDbl(Settings("TurningPulloutMaximumCutLength")))
     End Sub
 
+    <Fact>
+    Public Sub AFaceSplitWhileTheAutomationIsOnKeepsItsFeatureElementOnBothNewFaces()
+        host.Run("disconnect")
+        Settings("SplitFaceAutomationTNG") = True
+        Start()
+        host.Run("box b1 0 0 0 10 10 5")
+        Dim document As Esprit.Document = host.Application.Document
+        Dim body = CType(host.Items("b1"), Esprit.Solid).SolidBody
+        Assert.NotNull(document.SolidSession)
+        Dim face = body.SolidFaces(1)
+        Dim feature As Esprit.FreeFormFeature = document.FreeFormFeatures.Add()
+        feature.Add(face, EspritConstants.espFreeFormElementType.espPartSurface)
+
+        Assert.True(host.Application.RunHostCommand(EspritConstants.espCommandId.espCmdSplitFaces, 0, {face}))
+
+        Assert.Equal(7, body.SolidFaces.Count)
+        Assert.Equal(2, feature.Count)
+        Dim faceTags As New List(Of Integer)
+        For index As Integer = 1 To feature.Count
+            Dim element As Object = feature(index)
+            faceTags.Add(CType(element.Object, EspritSolids.SolidFace).Tag)
+        Next
+        Assert.Equal({face.Tag, body.SolidFaces(7).Tag}.OrderBy(Function(tag) tag), faceTags.OrderBy(Function(tag) tag))
+    End Sub
+
 End Class
