@@ -289,13 +289,16 @@ Public Class eMergeTests
     ''' <summary>Types the file name into the save dialog on top and saves.</summary>
     Private Shared Sub SaveFileAs(fileName As String)
         Dim dialog As Form = Newest()
-        ' The dialog first lists its folder, which also resets the name box.
-        Dim listed As Date = Now.AddMilliseconds(700)
-        While Now < listed
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-        AllControls(dialog).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+        Dim nameBox As ComboBox = AllControls(dialog).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+        ' The dialog first lists its folder, which also resets the name box: typed until it stays.
+        Do
+            nameBox.Text = fileName
+            Dim listed As Date = Now.AddMilliseconds(500)
+            While Now < listed
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            End While
+        Loop Until nameBox.Text = fileName
         AllControls(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
     End Sub
 
