@@ -151,7 +151,16 @@ Namespace Esprit
       RaiseEvent AfterDocumentSave()
     End Sub
 
+    ''' <summary>
+    ''' Writes a plain list of the objects; a solid file (.x_b, .x_t) gets a "box" line for each
+    ''' box solid instead, which MergeSolidFile reads back.
+    ''' </summary>
     Public Sub SaveCopyAs(fileName As String)
+      If IsSolidFile(fileName) Then
+        IO.File.WriteAllLines(fileName, Solids.Cast(Of Solid)().Select(Function(s) TryCast(s.SolidBody, Global.EspritSolids.SolidBodyClass)).Where(Function(b) b IsNot Nothing).Select(
+          Function(b) String.Format(Globalization.CultureInfo.InvariantCulture, "box {0} {1} {2} {3} {4} {5}", b.MinimumCorner.X, b.MinimumCorner.Y, b.MinimumCorner.Z, b.MaximumCorner.X, b.MaximumCorner.Y, b.MaximumCorner.Z)))
+        Return
+      End If
       IO.File.WriteAllLines(fileName, GraphicsCollection.Cast(Of GraphicObject)().Select(Function(o) o.Key & vbTab & o.GraphicObjectType.ToString() & vbTab & o.Name))
     End Sub
 
@@ -169,10 +178,14 @@ Namespace Esprit
       If Not IO.File.Exists(fileName) Then Throw New IO.FileNotFoundException("File not found", fileName)
       If IO.Path.GetExtension(fileName).Equals(".stl", StringComparison.OrdinalIgnoreCase) Then
         GraphicsCollection.Add(New STL_Model() With {.Name = IO.Path.GetFileNameWithoutExtension(fileName), .FileName = fileName})
-      ElseIf IO.Path.GetExtension(fileName).Equals(".x_t", StringComparison.OrdinalIgnoreCase) Then
+      ElseIf IsSolidFile(fileName) Then
         MergeSolidFile(fileName)
       End If
     End Sub
+
+    Private Shared Function IsSolidFile(fileName As String) As Boolean
+      Return {".x_b", ".x_t"}.Contains(IO.Path.GetExtension(fileName).ToLowerInvariant())
+    End Function
 
     ''' <summary>
     ''' Exports objects to a file. The facets of STL models need the host's kernel: the stand-in

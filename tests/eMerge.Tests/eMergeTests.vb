@@ -130,6 +130,7 @@ Public Class eMergeTests
             Assert.Contains(target.Planes.Cast(Of Esprit.Plane), Function(p) p.Name = "Side" AndAlso p.Z = 5)
             Assert.Contains(CType(target.Tools, EspritTools.Tools).Cast(Of EspritTechnology.Tool), Function(t) t.ToolID = "EM10")
             Assert.Equal("Rough", target.PartOperations.Cast(Of Esprit.PartOperation).Single().Name)
+            Assert.Equal(1, target.Solids.Count)
         End Using
     End Sub
 
