@@ -6,6 +6,9 @@ Partial Class CustomIsometricViews
     Private Function GetViewPlane() As Boolean
         document = EspritManager.Document
         If document Is Nothing Then Return False
+        ' The lines of the X, Y and Z axes, which the quadrants turn the view plane about.
+        Dim origin As Esprit.Point = document.GetPoint(0, 0, 0)
+        axisLine = {document.GetLine(origin, 1, 0, 0), document.GetLine(origin, 0, 1, 0), document.GetLine(origin, 0, 0, 1)}
         viewPlane = PlaneUtilities.GetPlane(My.Resources.CustomIsometricPlaneName, False)
         viewPlane.IsView = True
         Return viewPlane IsNot Nothing

@@ -102,6 +102,8 @@ Public Class AccessoriesPart2Tests
         AssertAxes(side, {0, 0, 1}, {0, 1, 0}, {-1, 0, 0})
         RunCommand("FlipPlaneWtoVtoU")
         AssertAxes(side, {-1, 0, 0}, {0, 0, 1}, {0, 1, 0})
+        RunCommand("FlipPlaneUtoVtoW")
+        AssertAxes(side, {0, 0, 1}, {0, 1, 0}, {-1, 0, 0})
         Assert.Equal(5, side.X)
 
         ' Two layers hidden: they are shown, the shown ones hidden, and a shown layer is active.
@@ -120,6 +122,111 @@ Public Class AccessoriesPart2Tests
         firstLayer.Visible = True
         RunCommand("SwapLayers")
         Assert.True(document.Layers.Cast(Of Esprit.Layer)().All(Function(layer) layer.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub CopyWorkPlaneToPointsAddsACopyOfTheActivePlaneAtEachGroupedPoint()
+        host.Run("plane Tilted")
+        Dim tilted As Esprit.Plane = Item(Of Esprit.Plane)("Tilted")
+        tilted.Ux = 0 : tilted.Uy = 1 : tilted.Uz = 0 : tilted.Vx = -1 : tilted.Vy = 0 : tilted.Vz = 0 : tilted.Wz = 1
+        document.ActivePlane = tilted
+        host.Run("point p1 1 2 3")
+        host.Run("point p2 4 5 6")
+        host.Run("segment s1 0 0 0 10 0 0")
+        host.Run("select p1 s1 p2")
+        Dim planes As Integer = document.Planes.Count
+        RunCommand("CopyWorkPlaneToPoints")
+        Dim copies = document.Planes.Cast(Of Esprit.Plane)().Skip(planes).ToList()
+        Assert.Equal({"1 2 3", "4 5 6"}, copies.Select(Function(plane) plane.X & " " & plane.Y & " " & plane.Z))
+        For Each copy As Esprit.Plane In copies
+            AssertAxes(copy, {0, 1, 0}, {-1, 0, 0}, {0, 0, 1})
+        Next
+        Assert.Equal({0.0, 0.0, 0.0}, {tilted.X, tilted.Y, tilted.Z})
+
+        ' Nothing grouped, or no point in the group: a message, and no plane.
+        document.Group.Clear()
+        AnswerDialogs(Sub() RunCommand("CopyWorkPlaneToPoints"), Click("OK"))
+        host.Run("select s1")
+        AnswerDialogs(Sub() RunCommand("CopyWorkPlaneToPoints"), Click("OK"))
+        Assert.Equal(planes + 2, document.Planes.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CustomIsometricViewsTurnTheViewPlaneToTheChosenQuadrant()
+        RunCommand("ShowCustomIsometricViewsDialog")
+        Dim dialog As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Single(Function(form) form.Name = "CustomIsometricViews")
+        Dim radioButtons = AllControls(dialog).OfType(Of Windows.Forms.RadioButton)().ToDictionary(Function(button) button.Name)
+        Dim third As Double = Math.Sqrt(1 / 3)
+        ' The dialog starts on XY Z+ and the first quadrant; the third needs no turn.
+        radioButtons("rdoQuadrant3").PerformClick()
+        Dim view As Esprit.Plane = document.ActivePlane
+        Assert.True(view.IsView)
+        AssertAxes(view, {Math.Sqrt(0.5), -Math.Sqrt(0.5), 0}, {third / Math.Sqrt(2), third / Math.Sqrt(2), Math.Sqrt(2 / 3)}, {-third, -third, third})
+        radioButtons("rdoQuadrant1").PerformClick()
+        AssertAxes(view, {-Math.Sqrt(0.5), Math.Sqrt(0.5), 0}, {-third / Math.Sqrt(2), -third / Math.Sqrt(2), Math.Sqrt(2 / 3)}, {third, third, third})
+        ' Seen from below: the plane is turned half a turn about its own U axis.
+        radioButtons("rdoXY_ZMinus").PerformClick()
+        AssertAxes(view, {Math.Sqrt(0.5), -Math.Sqrt(0.5), 0}, {-third / Math.Sqrt(2), -third / Math.Sqrt(2), -Math.Sqrt(2 / 3)}, {third, third, -third})
+        Assert.Same(view, document.ActivePlane)
+        dialog.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ModifyTextWritesOneNoteALineAndUndoBringsBackThePickedText()
+        Dim notes As New Esprit.Notes()
+        For Each line As String In {"first", "second"}
+            notes.Add().String = line
+        Next
+        document.GraphicsCollection.Add(notes)
+        document.Group.Clear()
+        document.Group.Add(notes)
+        RunCommand("ModifyText")
+        Dim dialog As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Single(Function(form) form.Name = "ModifyText")
+        Dim noteText As Windows.Forms.TextBox = AllControls(dialog).OfType(Of Windows.Forms.TextBox)().Single(Function(box) box.Name = "txtNoteText")
+        Dim apply As Windows.Forms.Button = AllControls(dialog).OfType(Of Windows.Forms.Button)().Single(Function(button) button.Name = "btnApply")
+        Assert.Equal("first" & vbNewLine & "second", noteText.Text)
+        Assert.True(noteText.Visible)
+
+        ' A blank text is not applied.
+        noteText.Text = " "
+        Assert.False(apply.Enabled)
+        noteText.Text = "one" & vbNewLine & "two" & vbNewLine & "three"
+        apply.PerformClick()
+        Assert.Equal({"one", "two", "three"}, Enumerable.Range(1, notes.Count).Select(Function(index) notes(index).String))
+        Click("Undo")(dialog)
+        Assert.Equal({"first", "second"}, Enumerable.Range(1, notes.Count).Select(Function(index) notes(index).String))
+        dialog.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnalysisParametersAreSavedToAFileAndOpenedBackWithTheChosenParts()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "Accessories.Part2.Tests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim fileName As String = Path.Combine(folder, "Analysis.xml")
+        Dim groupDisplay As Esprit.GroupDisplay = document.GroupDisplay
+        groupDisplay.CurvatureParameters.Map = {New Esprit.COLORVALUEPAIR With {.Color = 255, .Curvature = 0.5}}
+        groupDisplay.ZebraParameters.Color1 = 1
+        AnswerDialogs(Sub() RunCommand("SaveAnalysisParameters"), ChooseFile(fileName))
+        Assert.True(File.Exists(fileName))
+
+        groupDisplay.CurvatureParameters.Map = New Esprit.COLORVALUEPAIR() {}
+        groupDisplay.ZebraParameters.Color1 = 2
+        ' Only the curvature parameters are taken from the file.
+        AnswerDialogs(Sub() RunCommand("OpenAnalysisParameters"), ChooseFile(fileName),
+                      Sub(options)
+                          AllControls(options).OfType(Of Windows.Forms.CheckBox)().Single(Function(box) box.Name = "chkImportZebraParameters").Checked = False
+                          Click("OK")(options)
+                      End Sub)
+        Assert.Equal({0.5}, CurvatureMap().Select(Function(pair) pair.Curvature))
+        Assert.Equal(2UI, groupDisplay.ZebraParameters.Color1)
+
+        ' A file of another kind is refused.
+        Dim otherFile As String = Path.Combine(folder, "Other.xml")
+        File.WriteAllText(otherFile, "<Other/>")
+        groupDisplay.CurvatureParameters.Map = New Esprit.COLORVALUEPAIR() {}
+        AnswerDialogs(Sub() RunCommand("OpenAnalysisParameters"), ChooseFile(otherFile), Click("OK"))
+        Assert.Empty(CurvatureMap())
+        Directory.Delete(folder, True)
     End Sub
 
     <Fact>
