@@ -281,6 +281,10 @@ Public Class AccessoriesPart2Tests
         RunCommand("XYSymmetry")
         Assert.Equal(4, document.Points.Count)
         Assert.Equal({-6.0, -3.0, 3.0, 6.0}, document.Points.Cast(Of Esprit.Point)().Select(Function(point) point.Z).OrderBy(Function(z) z))
+        ' Nothing grouped: the command asks for a group first.
+        document.Group.Clear()
+        AnswerDialogs(Sub() RunCommand("XYSymmetry"), Click("OK"))
+        Assert.Equal(4, document.Points.Count)
 
         ' Two arcs whose U axis is the plane's Y axis: afterwards U is the plane's X axis and
         ' the angles are a quarter turn on.
@@ -330,6 +334,9 @@ Public Class AccessoriesPart2Tests
         AnswerDialogs(Sub() RunCommand("CurvatureDisplayLogarithmic"),
                       EnterCurvature("txtMaximumRadius", "8", "txtMinimumRadius", "1", "txtBaseSteps", "2"))
         Assert.Equal({0, 0.125, 0.25, 0.5, 1}, CurvatureMap().Select(Function(pair) Math.Round(pair.Curvature, 9)))
+        ' A minimum radius above the maximum is not taken: the last good one is kept.
+        AnswerDialogs(Sub() RunCommand("CurvatureDisplayLogarithmic"), EnterCurvature("txtMinimumRadius", "20"))
+        Assert.Equal({0, 0.125, 0.25, 0.5, 1}, CurvatureMap().Select(Function(pair) Math.Round(pair.Curvature, 9)))
 
         ' Each zebra display draws two new, different stripe colours.
         RunCommand("ZebraDisplayRandomized")
@@ -373,23 +380,37 @@ Public Class AccessoriesPart2Tests
         Next
         RunCommand("CloneFreeFormFeature")
         Assert.Equal(4, document.FreeFormFeatures.Count)
+        ' None grouped: a message, and nothing cloned.
+        For Each feature As Esprit.FreeFormFeature In document.FreeFormFeatures
+            feature.Grouped = False
+        Next
+        AnswerDialogs(Sub() RunCommand("CloneFreeFormFeature"), Click("OK"))
+        Assert.Equal(4, document.FreeFormFeatures.Count)
 
-        ' A free-form feature on a face of a box, mirrored through the active plane: a mirrored box
-        ' and a feature on a mirrored plane.
+        ' Two free-form features on faces of one box, mirrored through the active plane: the box
+        ' mirrored once, and two features on one mirrored plane.
         host.Run("box b1 0 0 1 10 10 5")
         Dim box As Esprit.Solid = Item(Of Esprit.Solid)("b1")
-        Dim onFace As Esprit.FreeFormFeature = document.FreeFormFeatures.Add()
         ' The stand-in makes a box's faces when the solid session is first asked for.
         Assert.NotNull(document.SolidSession)
-        onFace.Add(box.SolidBody.SolidFaces(1), espFreeFormElementType.espPartSurface)
-        onFace.Plane = document.ActivePlane
         document.Group.Clear()
-        document.Group.Add(onFace)
+        For Each face As Integer In {1, 2}
+            Dim onFace As Esprit.FreeFormFeature = document.FreeFormFeatures.Add()
+            onFace.Add(box.SolidBody.SolidFaces(face), espFreeFormElementType.espPartSurface)
+            onFace.Plane = document.ActivePlane
+            document.Group.Add(onFace)
+        Next
         Dim solids As Integer = document.Solids.Count
         RunCommand("MirrorFreeFormFeature")
         Assert.Equal(solids + 1, document.Solids.Count)
-        Assert.Equal(6, document.FreeFormFeatures.Count)
-        Assert.StartsWith("Mirror of", document.FreeFormFeatures(6).Plane.Name)
+        Assert.Equal(8, document.FreeFormFeatures.Count)
+        Assert.StartsWith("Mirror of", document.FreeFormFeatures(7).Plane.Name)
+        Assert.Same(document.FreeFormFeatures(7).Plane, document.FreeFormFeatures(8).Plane)
+        ' No free-form feature grouped: nothing is mirrored.
+        document.Group.Clear()
+        document.Group.Add(chain1)
+        RunCommand("MirrorFreeFormFeature")
+        Assert.Equal(solids + 1, document.Solids.Count)
     End Sub
 
     <Fact>
