@@ -466,15 +466,36 @@ Public Class AccessoriesPart2Tests
     End Sub
 
     <Fact>
-    Public Sub DimensioningCommandsOpenTheirDialogsBesideTheHostOnceEach()
-        For Each command As String In {"CenterLineDimension", "CoordinateDimension"}
+    Public Sub DimensioningDialogsOpenOnceAndDimensionEachPick()
+        host.Run("arc a1 0 0 0 5 0 90")
+        host.Run("circle c1 20 0 0 4")
+        host.Run("segment s1 0 0 0 10 0 0")
+        host.Run("point p1 1 2 0")
+        host.Run("point p2 5 6 0")
+        host.Run("point p3 7 8 0")
+        host.Application.Configuration.ConfigurationAnnotation.Font = New TestFont With {.Name = "Arial", .Size = 10}
+        ' Center lines for each arc or circle picked, a segment passed over; coordinates of each
+        ' point picked, at the place picked next.
+        Dim picks As New Dictionary(Of String, String()) From {
+            {"CenterLineDimension", {"a1", "c1", "s1"}}, {"CoordinateDimension", {"p1", "s1", "p2", "p3", "p1"}}}
+        ' The first note of each new dimension: where the center lines cross, or the coordinates.
+        Dim notes As New List(Of String)
+        For Each command As String In picks.Keys
             RunCommand(command)
             RunCommand(command)
             Dim dialog As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Single(Function(form) form.GetType().Name = command)
             Assert.True(dialog.Visible)
             Assert.False(dialog.Modal)
+            For Each name As String In picks(command)
+                document.ActiveSelectionSet.Digitize(host.Items(name))
+            Next
             dialog.Close()
+            Dim dimensions = document.GraphicsCollection.OfType(Of Esprit.Dimension)().ToList()
+            notes.Add(String.Join(";", dimensions.Skip(notes.Count * 2).Select(Function(dimension) If(command = "CenterLineDimension", dimension.Notes(1).X & "," & dimension.Notes(1).Y, dimension.Notes(1).String))))
         Next
+        Assert.Equal("0,0;20,0", notes(0))
+        ' A point, then the place of its label: the segment picked between them is passed over.
+        Assert.Equal("(1, 2);(7, 8)", notes(1))
     End Sub
 
     <Fact>
