@@ -499,18 +499,23 @@ Public Class AccessoriesPart2Tests
     End Sub
 
     <Fact>
-    Public Sub FeatureShapeDialogsOpenBesideTheHostOnceEach()
-        Dim commands As New Dictionary(Of String, Action) From {
-            {"DDHoleDialog", AddressOf FeatureShapesManager.DDHole}, {"DHoleDialog", AddressOf FeatureShapesManager.DHole},
-            {"PolygonDialog", AddressOf FeatureShapesManager.Polygon}, {"RectangleDialog", AddressOf FeatureShapesManager.Rectangle},
-            {"SlotDialog", AddressOf FeatureShapesManager.Slot}}
-        For Each entry As KeyValuePair(Of String, Action) In commands
-            entry.Value.Invoke()
-            entry.Value.Invoke()
-            Dim dialog As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Single(Function(form) form.GetType().Name = entry.Key)
-            Assert.True(dialog.Visible, entry.Key)
+    Public Sub FeatureShapeDialogsOpenOnceAndMakeAFeatureAtEachPickedPoint()
+        host.Run("point p1 0 0 0")
+        host.Run("point p2 20 0 0")
+        host.Run("segment s1 0 10 0 10 10 0")
+        For Each shape As String In {"DDHole", "DHole", "Polygon", "Rectangle", "Slot"}
+            RunCommand("FeatureShapes" & shape)
+            RunCommand("FeatureShapes" & shape)
+            Dim dialog As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Single(Function(form) form.GetType().Name = shape & "Dialog")
+            Assert.True(dialog.Visible, shape)
             Assert.False(dialog.Modal)
+            ' Two points picked make two features; the segment picked between them makes none.
+            Dim chains As Integer = document.FeatureChains.Count
+            For Each name As String In {"p1", "s1", "p2"}
+                document.ActiveSelectionSet.Digitize(host.Items(name))
+            Next
             dialog.Close()
+            Assert.True(chains + 2 = document.FeatureChains.Count, shape & ": " & (document.FeatureChains.Count - chains))
         Next
     End Sub
 

@@ -1,0 +1,9 @@
+Partial Public Class SlotDialog
+
+    ''' <summary>Starts the picks once the dialog shows: each point picked gets a feature, until the dialog closes.</summary>
+    Protected Overrides Sub OnShown(e As EventArgs)
+        MyBase.OnShown(e)
+        SelectionSetHandler = New SelectionSetHandler(Me, My.Resources.FeatureShapesSlotPrompt, {EspritConstants.espDigitizeType.espDigitizePoints}, txtPrompt)
+    End Sub
+
+End Class
