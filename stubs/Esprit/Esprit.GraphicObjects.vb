@@ -408,13 +408,19 @@ Namespace Esprit
     Property Name As String
   End Interface
 
+  ''' <summary>The elements of a feature, numbered from 1 (a stand-in helper, not a host type).</summary>
+  Partial Public Interface IFeatureElements
+    ReadOnly Property Count As Integer
+    Default ReadOnly Property Item(index As Integer) As Object
+  End Interface
+
   ''' <summary>
   ''' What the features share (a stand-in helper, not a host type): the elements they are made of,
   ''' numbered from 1, their plane, work coordinate and part.
   ''' </summary>
   Public MustInherit Class FeatureBase
     Inherits GraphicObject
-    Implements IFeature, IEnumerable
+    Implements IFeature, IEnumerable, IFeatureElements
 
     Protected _elements As New List(Of Object)
 
@@ -432,13 +438,13 @@ Namespace Esprit
     Public Property WorkCoordinate As WorkCoordinate
     Public Property Part As Part
 
-    Public ReadOnly Property Count As Integer
+    Public ReadOnly Property Count As Integer Implements IFeatureElements.Count
       Get
         Return _elements.Count
       End Get
     End Property
 
-    Default Public ReadOnly Property Item(index As Integer) As Object
+    Default Public ReadOnly Property Item(index As Integer) As Object Implements IFeatureElements.Item
       Get
         Return _elements(index - 1)
       End Get
@@ -580,8 +586,7 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IFeaturePtop
-    ReadOnly Property Count As Integer
-    Default ReadOnly Property Item(index As Integer) As Object
+    Inherits IFeatureElements
   End Interface
 
   ''' <summary>A point-to-point feature (hole positions).</summary>
@@ -601,17 +606,6 @@ Namespace Esprit
     Public Property Diameter As Double
     Public Property Through As Boolean
     Public Property Type As espFeatureType
-
-    Private ReadOnly Property IFeaturePtop_Count As Integer Implements IFeaturePtop.Count
-      Get
-        Return Count
-      End Get
-    End Property
-    Private ReadOnly Property IFeaturePtop_Item(index As Integer) As Object Implements IFeaturePtop.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
   End Class
 
   Partial Public Class FeatureSet
@@ -639,10 +633,9 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IRuledFeature
+    Inherits IFeatureElements
     ReadOnly Property Area As Double
     ReadOnly Property IsClosed As Boolean
-    ReadOnly Property Count As Integer
-    Default ReadOnly Property Item(index As Integer) As Object
   End Interface
 
   Partial Public Class RuledFeature
@@ -655,17 +648,6 @@ Namespace Esprit
 
     Public ReadOnly Property Area As Double Implements IRuledFeature.Area
     Public ReadOnly Property IsClosed As Boolean Implements IRuledFeature.IsClosed
-
-    Private ReadOnly Property IRuledFeature_Count As Integer Implements IRuledFeature.Count
-      Get
-        Return Count
-      End Get
-    End Property
-    Private ReadOnly Property IRuledFeature_Item(index As Integer) As Object Implements IRuledFeature.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
   End Class
 
   Partial Public Class FreeFormFeature

@@ -490,40 +490,12 @@ Namespace Esprit
   End Class
 
   Partial Public Interface IFeatureChain
-    ReadOnly Property Count As Integer
-    Default ReadOnly Property Item(index As Integer) As Object
+    Inherits IFeatureElements
   End Interface
-
-  Partial Public Class FeatureChain
-    Private ReadOnly Property IFeatureChain_Count As Integer Implements IFeatureChain.Count
-      Get
-        Return Count
-      End Get
-    End Property
-    Private ReadOnly Property IFeatureChain_Item(index As Integer) As Object Implements IFeatureChain.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
-  End Class
 
   Partial Public Interface IDraftConicFeature
-    ReadOnly Property Count As Integer
-    Default ReadOnly Property Item(index As Integer) As Object
+    Inherits IFeatureElements
   End Interface
-
-  Partial Public Class DraftConicFeature
-    Private ReadOnly Property IDraftConicFeature_Count As Integer Implements IDraftConicFeature.Count
-      Get
-        Return Count
-      End Get
-    End Property
-    Private ReadOnly Property IDraftConicFeature_Item(index As Integer) As Object Implements IDraftConicFeature.Item
-      Get
-        Return Item(index)
-      End Get
-    End Property
-  End Class
 
   Partial Public Interface IFeaturePtop
     ReadOnly Property Key As String
