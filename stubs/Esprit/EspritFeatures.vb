@@ -4,18 +4,13 @@
 Namespace EspritFeatures
 
   Partial Public Class ComFeature
-    Inherits Global.Esprit.HostCollection
+    Inherits Global.Esprit.HostCollection(Of Object)
     Public Function Add(Optional arg1 As Object = Nothing) As Object
       _items.Add(arg1)
       Return arg1
     End Function
     Public Property CutSide As Object
     Public Property FeatureType As Object
-    Default Public ReadOnly Property Item(index As Object) As Object
-      Get
-        Return CType(ItemAt(index), Object)
-      End Get
-    End Property
     Public Property Length As Double
     Public Property MaterialRemoval As Boolean
     Public Function SnapPoint(Optional arg1 As Object = Nothing) As Object

@@ -23,12 +23,7 @@ Namespace EspritMenus
   End Class
 
   Partial Public Class Menus
-    Inherits Global.Esprit.HostCollection
-    Default Public ReadOnly Property Item(index As Object) As Global.EspritMenus.IMenu
-      Get
-        Return CType(ItemAt(index), Global.EspritMenus.IMenu)
-      End Get
-    End Property
+    Inherits Global.Esprit.HostCollection(Of Global.EspritMenus.IMenu)
   End Class
 
 End Namespace

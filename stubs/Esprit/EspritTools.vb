@@ -4,15 +4,7 @@
 Namespace EspritTools
 
   Partial Public Class Tools
-    Inherits Global.Esprit.HostCollection
-    Default Public ReadOnly Property Item(index As Object) As Global.EspritTechnology.Tool
-      Get
-        Return CType(ItemAt(index), Global.EspritTechnology.Tool)
-      End Get
-    End Property
-    Public Sub Remove(Optional arg1 As Object = Nothing)
-      RemoveItem(arg1)
-    End Sub
+    Inherits Global.Esprit.HostCollection(Of Global.EspritTechnology.Tool)
   End Class
 
 End Namespace
