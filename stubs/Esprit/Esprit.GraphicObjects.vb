@@ -81,25 +81,10 @@ Namespace Esprit
       Me.X = x : Me.Y = y : Me.Z = z
     End Sub
 
-    Public Property X As Double
-    Public Property Y As Double
-    Public Property Z As Double
+    Public Property X As Double Implements IPoint.X, Global.EspritGeometryBase.IComPoint.X
+    Public Property Y As Double Implements IPoint.Y, Global.EspritGeometryBase.IComPoint.Y
+    Public Property Z As Double Implements IPoint.Z, Global.EspritGeometryBase.IComPoint.Z
 
-    Private ReadOnly Property IPoint_X As Double Implements IPoint.X
-      Get
-        Return X
-      End Get
-    End Property
-    Private ReadOnly Property IPoint_Y As Double Implements IPoint.Y
-      Get
-        Return Y
-      End Get
-    End Property
-    Private ReadOnly Property IPoint_Z As Double Implements IPoint.Z
-      Get
-        Return Z
-      End Get
-    End Property
     Private ReadOnly Property IPoint_Document As Document Implements IPoint.Document
       Get
         Return Document

@@ -36,33 +36,6 @@ Namespace Esprit
       Return New Global.EspritGeometry.ComPointClass(X, Y, Z)
     End Function
 
-    Private Property ComX As Double Implements Global.EspritGeometryBase.IComPoint.X
-      Get
-        Return X
-      End Get
-      Set(value As Double)
-        X = value
-      End Set
-    End Property
-
-    Private Property ComY As Double Implements Global.EspritGeometryBase.IComPoint.Y
-      Get
-        Return Y
-      End Get
-      Set(value As Double)
-        Y = value
-      End Set
-    End Property
-
-    Private Property ComZ As Double Implements Global.EspritGeometryBase.IComPoint.Z
-      Get
-        Return Z
-      End Get
-      Set(value As Double)
-        Z = value
-      End Set
-    End Property
-
     Private ReadOnly Property ComType As Global.EspritGeometryBase.geoElementType Implements Global.EspritGeometryBase.ComGeoBase.Type
       Get
         Return Global.EspritGeometryBase.geoElementType.geoPoint
