@@ -28,7 +28,7 @@ Namespace Esprit
     Public Property HWND As Integer
     Public Property CommandProcessingState As Object
     Public Property Processing As Boolean
-    Public Property Configuration As New Configuration()
+    Public Property Configuration As New Configuration() Implements IDualApplication.Configuration
     Public Property Document As Document
     Public Property Ribbon As Object = New Global.ESPRIT.NetApi.Ribbon.RibbonStandIn()
     Public Property TempDir As String = IO.Path.GetTempPath()

@@ -43,10 +43,10 @@ Namespace Esprit
       PartOperations = New PartOperations(Me) : Solids = New Solids(Me) : WorkCoordinates = New WorkCoordinates(Me)
     End Sub
 
-    Public Property Application As Application
+    Public Property Application As Application Implements IDualDocument.Application
     Public ReadOnly Property GraphicsCollection As GraphicsCollection Implements IDualDocument.GraphicsCollection
     Public ReadOnly Property Group As Group Implements IDualDocument.Group
-    Public ReadOnly Property SelectionSets As SelectionSets
+    Public ReadOnly Property SelectionSets As SelectionSets Implements IDualDocument.SelectionSets
     Public ReadOnly Property Layers As Layers
     Public ReadOnly Property Planes As Planes
     Public Property ActivePlane As Plane
@@ -119,10 +119,10 @@ Namespace Esprit
       Return New Line(point, x, y, z) With {.Document = Me}
     End Function
 
-    Public Sub OpenUndoTransaction()
+    Public Sub OpenUndoTransaction() Implements IDualDocument.OpenUndoTransaction
     End Sub
 
-    Public Sub CloseUndoTransaction(Optional commit As Boolean = True)
+    Public Sub CloseUndoTransaction(Optional commit As Boolean = True) Implements IDualDocument.CloseUndoTransaction
     End Sub
 
     ''' <summary>Encodes objects into a text that <see cref="DecodeTechnologyGeometry"/> turns back into them.</summary>

@@ -31,15 +31,15 @@ Namespace Esprit
     End Sub
 
     Public ReadOnly Property GraphicObjectType As espGraphicObjectType Implements IGraphicObject.GraphicObjectType
-    Public Property Key As String = ""
+    Public Property Key As String = "" Implements IGraphicObject.Key
     Public Property Name As String = ""
-    Public Property Document As Document
+    Public Property Document As Document Implements IGraphicObject.Document
     Public Property Layer As Layer Implements IGraphicObject.Layer
     Public Property Color As UInteger Implements IGraphicObject.Color
     Public Property LineType As espLineType Implements IGraphicObject.LineType
     Public Property LineWeight As espLineWeight Implements IGraphicObject.LineWeight
     Public Property Grouped As Boolean Implements IGraphicObject.Grouped
-    Public Property GraphicsCollectionIndex As Integer
+    Public Property GraphicsCollectionIndex As Integer Implements IGraphicObject.GraphicsCollectionIndex
     Public Property ComGraphicObject As Object
     Public ReadOnly Property CustomProperties As New Global.EspritProperties.CustomProperties() Implements IGraphicObject.CustomProperties
 
@@ -51,18 +51,6 @@ Namespace Esprit
       copy.Grouped = False
       Return copy
     End Function
-
-    Private ReadOnly Property IGraphicObject_Document As Document Implements IGraphicObject.Document
-      Get
-        Return Document
-      End Get
-    End Property
-
-    Private ReadOnly Property IGraphicObject_Key As String Implements IGraphicObject.Key
-      Get
-        Return Key
-      End Get
-    End Property
   End Class
 
   Partial Public Interface IPoint
@@ -144,9 +132,9 @@ Namespace Esprit
     End Sub
 
     Public Property CenterPoint As Point
-    Public Property Radius As Double
-    Public Property StartAngle As Double
-    Public Property EndAngle As Double
+    Public Property Radius As Double Implements Global.EspritGeometryBase.IComArc.Radius
+    Public Property StartAngle As Double Implements IArc.StartAngle, Global.EspritGeometryBase.IComArc.StartAngle
+    Public Property EndAngle As Double Implements IArc.EndAngle, Global.EspritGeometryBase.IComArc.EndAngle
     Public Property Ux As Double = 1
     Public Property Uy As Double
     Public Property Uz As Double
@@ -167,17 +155,6 @@ Namespace Esprit
     Public ReadOnly Property Wz As Double Implements IArc.Wz
       Get
         Return Ux * Vy - Uy * Vx
-      End Get
-    End Property
-
-    Private ReadOnly Property IArc_StartAngle As Double Implements IArc.StartAngle
-      Get
-        Return StartAngle
-      End Get
-    End Property
-    Private ReadOnly Property IArc_EndAngle As Double Implements IArc.EndAngle
-      Get
-        Return EndAngle
       End Get
     End Property
 
@@ -677,7 +654,7 @@ Namespace Esprit
 
     Public Property Technology As Global.EspritTechnology.Technology
     Public Property Feature As IFeature
-    Public Property ToolPath As New ToolPath()
+    Public Property ToolPath As New ToolPath() Implements IPartOperation.ToolPath
     Public Property Parent As Object
     Public Property Part As Part
     Public Property Suppress As Boolean
@@ -708,11 +685,6 @@ Namespace Esprit
       End Get
     End Property
 
-    Private ReadOnly Property IPartOperation_ToolPath As ToolPath Implements IPartOperation.ToolPath
-      Get
-        Return ToolPath
-      End Get
-    End Property
 
     Public ReadOnly Property InsertTechnologyCount As Integer
       Get

@@ -15,12 +15,6 @@ Namespace Esprit
     Implements IDualApplication
 
     Public Event BeforeCommandRun(CmdId As Integer, AuxId As Integer, ByRef Override As Boolean)
-
-    Private ReadOnly Property IDualApplication_Configuration As Configuration Implements IDualApplication.Configuration
-      Get
-        Return Configuration
-      End Get
-    End Property
   End Class
 
   Partial Public Interface IDualApplication
@@ -69,26 +63,6 @@ Namespace Esprit
 
     Public Sub Refresh() Implements IDualDocument.Refresh
       RefreshCount += 1
-    End Sub
-
-    Private ReadOnly Property IDualDocument_Application As Application Implements IDualDocument.Application
-      Get
-        Return Application
-      End Get
-    End Property
-
-    Private ReadOnly Property IDualDocument_SelectionSets As SelectionSets Implements IDualDocument.SelectionSets
-      Get
-        Return SelectionSets
-      End Get
-    End Property
-
-    Private Sub IDualDocument_OpenUndoTransaction() Implements IDualDocument.OpenUndoTransaction
-      OpenUndoTransaction()
-    End Sub
-
-    Private Sub IDualDocument_CloseUndoTransaction(Optional commit As Boolean = True) Implements IDualDocument.CloseUndoTransaction
-      CloseUndoTransaction(commit)
     End Sub
   End Class
 
@@ -221,33 +195,6 @@ Namespace Esprit
       End Get
       Set(value As ComPoint)
         CenterPoint = New Point(value.X, value.Y, value.Z) With {.Document = Document}
-      End Set
-    End Property
-
-    Private Property IComArc_Radius As Double Implements IComArc.Radius
-      Get
-        Return Radius
-      End Get
-      Set(value As Double)
-        Radius = value
-      End Set
-    End Property
-
-    Private Property IComArc_StartAngle As Double Implements IComArc.StartAngle
-      Get
-        Return StartAngle
-      End Get
-      Set(value As Double)
-        StartAngle = value
-      End Set
-    End Property
-
-    Private Property IComArc_EndAngle As Double Implements IComArc.EndAngle
-      Get
-        Return EndAngle
-      End Get
-      Set(value As Double)
-        EndAngle = value
       End Set
     End Property
 
@@ -443,14 +390,6 @@ Namespace Esprit
   Partial Public Interface IGraphicObject
     ReadOnly Property GraphicsCollectionIndex As Integer
   End Interface
-
-  Partial Public Class GraphicObject
-    Private ReadOnly Property IGraphicObject_GraphicsCollectionIndex As Integer Implements IGraphicObject.GraphicsCollectionIndex
-      Get
-        Return GraphicsCollectionIndex
-      End Get
-    End Property
-  End Class
 
   ''' <summary>A curve answers from its COM curve: length, lengths and points along, extremities.</summary>
   Partial Public Interface ICurve
