@@ -16,6 +16,16 @@ Public Class PlungeMillManager
     Private technologyUtility As TechnologyUtility
 #End Region
 
+    ''' <summary>A manager of the open document: its operations, graphics, group and technology utility.</summary>
+    Public Sub New()
+        document = EspritManager.Document
+        addin = EspritManager.Application.AddIn
+        graphicsCollection = document.GraphicsCollection
+        group = document.Group
+        operations = document.PartOperations
+        technologyUtility = CType(document.TechnologyUtility, TechnologyUtility)
+    End Sub
+
 #Region "Plunge Mill-Specific Event Handlers"
     ' ReSharper disable UnusedMember.Local
     Private Sub graphicsCollection_OnCreate(GraphicsArray As Object)

@@ -625,10 +625,10 @@ Namespace EspritConstants
     espLatheMillPocketTrochoid = 1302
     espLatheFinishContour = 1303
     espLatheFinishGroove2 = 1304
-    espTechDrill = 1305
-    espTechMillAdvanced = 1306
-    espTechROBIA = 1307
-    espTechTaps = 1308
+    espTechDrill = 317
+    espTechMillAdvanced = 306
+    espTechROBIA = 279
+    espTechTaps = 173
   End Enum
 
   Public Enum espToolMillShankType
@@ -714,6 +714,7 @@ Namespace EspritConstants
     espMillCircleSegment = 31
     espMillProbe = 32
     espAdditiveToolTotalCustom = 33
+    espMillToolEndMill = 34
   End Enum
 
   Public Enum espUnitType

@@ -39,15 +39,15 @@ Namespace EspritGeometryBase
   End Enum
 
   Public Enum geoSnapType
-    geoSnapStart = 0
-    geoSnapMean = 1
+    geoSnapStart = 1
+    geoSnapMean = 0
     geoSnapEnd = 2
     geoSnapToStart = 3
     geoSnapToEnd = 4
     geoSnapCenter = 5
     geoSnapEndPoint = 2
-    geoSnapMid = 1
-    geoSnapStartPoint = 0
+    geoSnapMid = 0
+    geoSnapStartPoint = 1
     snapLeft = 9
     snapRight = 10
   End Enum

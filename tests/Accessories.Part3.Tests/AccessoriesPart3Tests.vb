@@ -677,4 +677,55 @@ Public Class AccessoriesPart3Tests
         Assert.Equal({"espMillFace"}, mixed.Select(Function(technology) technology.TechnologyType.ToString()))
     End Sub
 
+    ''' <summary>
+    ''' A finishing operation with a mill tool (CL code 103, its diameter) whose tool path feeds along
+    ''' X at Z -5 from x to x + length.
+    ''' </summary>
+    Private Function AddFinishingOperation(toolStyle As EspritConstants.espToolType, x As Double, length As Double) As Esprit.PartOperation
+        Dim tool = AddTool("Mill" & x)
+        tool.ToolStyle = toolStyle
+        tool.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 103, .Name = "ToolDiameter", .Value = 10.0})
+        Dim technology As New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espMillContour}
+        technology.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 498, .Name = "ToolID", .Value = tool.ToolID})
+        Dim operation As Esprit.PartOperation = document.PartOperations.Add(technology)
+        operation.Name = "Finish" & x
+        operation.ToolPath.Items.Add(ToolPathUtilities.CreateRapidSegmentItem(New EspritGeometry.ComPointClass(x, 0, 10), New EspritGeometry.ComPointClass(x, 0, -5)))
+        operation.ToolPath.Items.Add(ToolPathUtilities.CreateFeedSegmentItem(New EspritGeometry.ComPointClass(x, 0, -5), New EspritGeometry.ComPointClass(x + length, 0, -5)))
+        Return operation
+    End Function
+
+    <Fact>
+    Public Sub PlungeMillPlungesAlongTheGroupedFinishingOperationAtTheStepTypedOnItsPageButRefusesAnOperationWithoutAMillTool()
+        Dim finishing = AddFinishingOperation(EspritConstants.espToolType.espMillToolEndMill, 0, 20)
+        Dim turning = AddFinishingOperation(EspritConstants.espToolType.espLatheTurning, 100, 30)
+        ' The user types the step along (CL code 217) and a retract distance (CL code 353) on the plunge-mill page.
+        Dim utility = CType(document.TechnologyUtility, EspritTechnology.TechnologyUtility)
+        Dim typeStep As EspritTechnology.TechnologyUtility.OnCustomizeGuiEventHandler =
+            Sub(technology, page)
+                CType(technology, EspritTechnology.Technology)("217").Value = 10.0
+                CType(technology, EspritTechnology.Technology)("353").Value = 2.0
+            End Sub
+        AddHandler utility.OnCustomizeGui, typeStep
+        Try
+            document.Group.Add(turning)
+            Assert.Contains(CallaNia.EspritAddIns.Accessories.My.Resources.PlungeMillInvalidOperationSelected, WhileModal(Sub() MachiningAccessories.PlungeMill(Nothing)))
+            Assert.Equal(2, document.PartOperations.Count)
+
+            document.Group.Clear()
+            document.Group.Add(finishing)
+            MachiningAccessories.PlungeMill(Nothing)
+        Finally
+            RemoveHandler utility.OnCustomizeGui, typeStep
+        End Try
+        Dim operations = document.PartOperations.Cast(Of Esprit.PartOperation)().ToList()
+        Assert.Equal(3, operations.Count)
+        Dim plunge = operations(2)
+        Assert.True(PlungeMillUtilities.IsPlungeMill(plunge))
+        Assert.False(plunge.Rebuildable)
+        ' A plunge every step along the pattern, from its end back to its start, each fed down to its floor.
+        Dim feeds = plunge.ToolPath.Items.Cast(Of Esprit.ToolPathItem)().Where(Function(item) item.Type = EspritConstants.espToolPathItemType.espLINEAR).Select(Function(item) CType(item.data, EspritGeometry.ComSegment)).ToList()
+        Assert.Equal({20.0, 10, 0}, feeds.Select(Function(feed) feed.StartPoint.X))
+        Assert.All(feeds, Sub(feed) Assert.Equal({0.0, -5}, {feed.StartPoint.Z, feed.EndPoint.Z}))
+    End Sub
+
 End Class
