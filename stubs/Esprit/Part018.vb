@@ -188,7 +188,7 @@ End Namespace
 Namespace EspritConstants
 
   Public Enum espPaneNotifyChangeType
-    espPaneNotifyActivate = 1
+    espPaneNotifyActivate = 14
     espPaneNotifyHide = 2
     espPaneNotifySetControlAndVisibleFalse = 3
     espPaneAfterShow = espPaneNotifyActivate

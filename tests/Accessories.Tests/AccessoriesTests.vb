@@ -408,4 +408,16 @@ Public Class AccessoriesTests
         Assert.Equal({face.Tag, body.SolidFaces(7).Tag}.OrderBy(Function(tag) tag), faceTags.OrderBy(Function(tag) tag))
     End Sub
 
+    <Fact>
+    Public Sub ActivatedPanesAreRememberedOnceEachInTheOrderLastActivatedAndSavedOnDisconnect()
+        Dim panes = host.Application.Panes
+        For Each key In {"Project", "Properties", "Project"}
+            If panes.Contains(key) Then panes.Item(key).Activate() Else panes.Add(key).Activate()
+        Next
+        Assert.Equal({"Properties", "Project"}, Field(Of List(Of String))("lastActivatedPaneKeys"))
+        host.Run("disconnect")
+        Assert.Equal("Properties|Project|", Settings("LastActivatedPaneKeys"))
+        Start()
+    End Sub
+
 End Class
