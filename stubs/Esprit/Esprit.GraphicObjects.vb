@@ -113,28 +113,23 @@ Namespace Esprit
     End Function
   End Class
 
-  Partial Public Interface IArc
-    ReadOnly Property StartAngle As Double
-    ReadOnly Property EndAngle As Double
+  ''' <summary>The normal (W = U x V) of an arc's or a circle's plane (a stand-in helper, not a host type).</summary>
+  Partial Public Interface ICircularAxes
     ReadOnly Property Wx As Double
     ReadOnly Property Wy As Double
     ReadOnly Property Wz As Double
   End Interface
 
-  ''' <summary>An arc: centre, radius, angles (radians) and its U, V axes (W = U x V).</summary>
-  Partial Public Class Arc
+  ''' <summary>What arcs and circles share (a stand-in helper, not a host type): centre, U and V axes, W.</summary>
+  Partial Public MustInherit Class CircularObject
     Inherits GraphicObject
-    Implements IArc
+    Implements ICircularAxes
 
-    Public Sub New(centerPoint As Point, radius As Double, startAngle As Double, endAngle As Double)
-      MyBase.New(espGraphicObjectType.espArc)
-      Me.CenterPoint = centerPoint : Me.Radius = radius : Me.StartAngle = startAngle : Me.EndAngle = endAngle
+    Protected Sub New(graphicObjectType As espGraphicObjectType)
+      MyBase.New(graphicObjectType)
     End Sub
 
     Public Property CenterPoint As Point
-    Public Property Radius As Double Implements Global.EspritGeometryBase.IComArc.Radius
-    Public Property StartAngle As Double Implements IArc.StartAngle, Global.EspritGeometryBase.IComArc.StartAngle
-    Public Property EndAngle As Double Implements IArc.EndAngle, Global.EspritGeometryBase.IComArc.EndAngle
     Public Property Ux As Double = 1
     Public Property Uy As Double
     Public Property Uz As Double
@@ -142,21 +137,42 @@ Namespace Esprit
     Public Property Vy As Double = 1
     Public Property Vz As Double
 
-    Public ReadOnly Property Wx As Double Implements IArc.Wx
+    Public ReadOnly Property Wx As Double Implements ICircularAxes.Wx
       Get
         Return Uy * Vz - Uz * Vy
       End Get
     End Property
-    Public ReadOnly Property Wy As Double Implements IArc.Wy
+    Public ReadOnly Property Wy As Double Implements ICircularAxes.Wy
       Get
         Return Uz * Vx - Ux * Vz
       End Get
     End Property
-    Public ReadOnly Property Wz As Double Implements IArc.Wz
+    Public ReadOnly Property Wz As Double Implements ICircularAxes.Wz
       Get
         Return Ux * Vy - Uy * Vx
       End Get
     End Property
+  End Class
+
+  Partial Public Interface IArc
+    Inherits ICircularAxes
+    ReadOnly Property StartAngle As Double
+    ReadOnly Property EndAngle As Double
+  End Interface
+
+  ''' <summary>An arc: centre, radius, angles (radians) and its U, V axes (W = U x V).</summary>
+  Partial Public Class Arc
+    Inherits CircularObject
+    Implements IArc
+
+    Public Sub New(centerPoint As Point, radius As Double, startAngle As Double, endAngle As Double)
+      MyBase.New(espGraphicObjectType.espArc)
+      Me.CenterPoint = centerPoint : Me.Radius = radius : Me.StartAngle = startAngle : Me.EndAngle = endAngle
+    End Sub
+
+    Public Property Radius As Double Implements Global.EspritGeometryBase.IComArc.Radius
+    Public Property StartAngle As Double Implements IArc.StartAngle, Global.EspritGeometryBase.IComArc.StartAngle
+    Public Property EndAngle As Double Implements IArc.EndAngle, Global.EspritGeometryBase.IComArc.EndAngle
 
     ''' <summary>The point of the arc at an angle, in its own U, V axes.</summary>
     Public Function PointAt(angle As Double) As Point
@@ -172,14 +188,12 @@ Namespace Esprit
   End Class
 
   Partial Public Interface ICircle
+    Inherits ICircularAxes
     Property Radius As Double
-    ReadOnly Property Wx As Double
-    ReadOnly Property Wy As Double
-    ReadOnly Property Wz As Double
   End Interface
 
   Partial Public Class Circle
-    Inherits GraphicObject
+    Inherits CircularObject
     Implements ICircle
 
     Public Sub New(centerPoint As Point, radius As Double)
@@ -187,30 +201,7 @@ Namespace Esprit
       Me.CenterPoint = centerPoint : Me.Radius = radius
     End Sub
 
-    Public Property CenterPoint As Point
     Public Property Radius As Double Implements ICircle.Radius
-    Public Property Ux As Double = 1
-    Public Property Uy As Double
-    Public Property Uz As Double
-    Public Property Vx As Double
-    Public Property Vy As Double = 1
-    Public Property Vz As Double
-
-    Public ReadOnly Property Wx As Double Implements ICircle.Wx
-      Get
-        Return Uy * Vz - Uz * Vy
-      End Get
-    End Property
-    Public ReadOnly Property Wy As Double Implements ICircle.Wy
-      Get
-        Return Uz * Vx - Ux * Vz
-      End Get
-    End Property
-    Public ReadOnly Property Wz As Double Implements ICircle.Wz
-      Get
-        Return Ux * Vy - Uy * Vx
-      End Get
-    End Property
   End Class
 
   Partial Public Interface ILine
