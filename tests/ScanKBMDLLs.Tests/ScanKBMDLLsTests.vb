@@ -81,12 +81,18 @@ Public Class ScanKBMDLLsTests
         ' Mono's MONO_IOMAP maps the backslashes of file streams but not of relative folder names, so
         ' the program writes where it scans only without it.
         start.EnvironmentVariables.Remove("MONO_IOMAP")
-        Using program = Process.Start(start)
-            Dim errors = program.StandardError.ReadToEndAsync()
-            program.StandardOutput.ReadToEnd()
-            Assert.True(program.WaitForExit(120000))
-            Return (program.ExitCode, errors.Result)
-        End Using
+        ' On a loaded machine Mono at times fails to open the display: such a run is started again.
+        Dim attempt = 0
+        Do
+            attempt += 1
+            Using program = Process.Start(start)
+                Dim errors = program.StandardError.ReadToEndAsync()
+                program.StandardOutput.ReadToEnd()
+                Assert.True(program.WaitForExit(120000))
+                If attempt = 10 OrElse Not errors.Result.Contains("Could not open display") Then Return (program.ExitCode, errors.Result)
+            End Using
+            Threading.Thread.Sleep(500)
+        Loop
     End Function
 
     ' The README start: mono ScanKBMDLLs.exe with an argument.
