@@ -654,7 +654,7 @@ Public Class AccessoriesPart3Tests
 
     <Fact>
     Public Sub ConvertProcessFileMachiningTypeWritesTheMillTurnCounterpartsOfEachProcessBesideItAndCountsWhatItCouldNot()
-        ' The process files, on the desktop where the open dialog starts.
+        ' The process files, named by their whole path: the open dialog starts where it was last.
         Dim folder As String = Path.Combine(settingsFolder, "Desktop")
         Dim utility As New EspritTechnology.TechnologyUtility()
         utility.SaveProcess({New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espMillPocket}, New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espMillContour}}, Path.Combine(folder, "Pocket.prc"))
@@ -662,7 +662,7 @@ Public Class AccessoriesPart3Tests
         File.WriteAllText(Path.Combine(folder, "Notes.prc"), "not a process")
 
         Dim shown As String = Nothing
-        AnswerDialogs(Sub() MachiningAccessories.ConvertProcessFileMachiningType(), ChooseFile("""Pocket.prc"" ""Mixed.prc"" ""Notes.prc""", "Open"),
+        AnswerDialogs(Sub() MachiningAccessories.ConvertProcessFileMachiningType(), ChooseFile(String.Join(" ", {"Pocket.prc", "Mixed.prc", "Notes.prc"}.Select(Function(name) """" & Path.Combine(folder, name) & """")), "Open"),
                       Sub(dialog)
                           shown = CStr(dialog.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog))
                           Click("OK")(dialog)
