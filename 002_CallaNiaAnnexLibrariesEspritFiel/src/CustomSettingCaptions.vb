@@ -60,11 +60,8 @@ Imports System.Runtime.Serialization
        <Browsable(False)>
        Public ReadOnly Property CaptionDictionary As Generic.Dictionary(Of String, String) Implements ICustomSettingCaptions.CaptionDictionary
            Get
-               ' Built only on first read and then reused, so it holds the caption values from
-               ' that moment; later changes to the CustomSetting properties do not appear in it.
-               ' The field is not a data member, so it always starts empty after deserialization.
-               If _CaptionDictionary Is Nothing Then
-                   _CaptionDictionary = New Generic.Dictionary(Of String, String) From
+               ' Built anew on each read, so it always holds the current caption values.
+                   Return New Generic.Dictionary(Of String, String) From
                        {
                            {"CustomSetting1", Me.CustomSetting1},
                            {"CustomSetting2", Me.CustomSetting2},
@@ -77,11 +74,8 @@ Imports System.Runtime.Serialization
                            {"CustomSetting9", Me.CustomSetting9},
                            {"CustomSetting10", Me.CustomSetting10}
                        }
-               End If
-               Return _CaptionDictionary
            End Get
        End Property
-       Private _CaptionDictionary As Generic.Dictionary(Of String, String)
 
        Protected Function TrySetCaption(propertyName As String, captionText As String) As Boolean
            ' A Nothing name throws here, before the Try. Names outside this prefix are refused

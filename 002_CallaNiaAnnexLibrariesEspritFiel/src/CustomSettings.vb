@@ -178,11 +178,9 @@ Public Class CustomSettingCaptionsForCustomCycle
     Public ReadOnly Property CaptionDictionary As Generic.Dictionary(Of String, String) _
         Implements ICustomSettingCaptions.CaptionDictionary
         Get
-            ' The dictionary is a snapshot taken on first read. Captions set afterwards, through
-            ' the properties or through TrySetCaption, do not appear in it.
-            If _CaptionDictionary Is Nothing Then
+            ' Built anew on each read, so it always holds the current captions, however they were set.
                 ' the order of this matches the DisplayOrder in the Propertygrid, Property ordering is not reliable
-                _CaptionDictionary = New Dictionary(Of String, String) From {
+                Return New Dictionary(Of String, String) From {
                         {"CustomSetting1", CustomSetting1},
                         {"CustomSetting2", CustomSetting2},
                         {"CustomSetting3", CustomSetting3},
@@ -234,15 +232,8 @@ Public Class CustomSettingCaptionsForCustomCycle
                         {"CustomSettingStr9", CustomSettingStr9},
                         {"CustomSettingStr10", CustomSettingStr10}
                 }
-            End If
-            Return _CaptionDictionary
         End Get
     End Property
-    ''' <summary>
-    ''' This is not a data member, so it is never saved and is Nothing after loading. The first read
-    ''' then builds it from the loaded captions.
-    ''' </summary>
-    Private _CaptionDictionary As Dictionary(Of String, String)
 
     ''' <summary>
     ''' Attempts to set individual caption text.
