@@ -185,26 +185,38 @@ Public Class CaptionDesignerTests
         Dim captions = CType(form.CustomCaptionsGrid.SelectedObject, CustomSettingCaptionsLocalizable)
         Assert.Equal(espLanguage.espLangDeutsch, captions.Language)
 
+        Dim project As String = Path.Combine(folder, "Lathe.mprj")
+        AnswerDialogs(Sub() form.SaveAsButton.PerformClick(), ChooseFile(project))
+        Assert.False(Designer.Main.unsavedChanges)
+        Assert.EndsWith("[Lathe_CustomCaptions.xml]", form.Text)
+
+        ' A caption typed after the first save; Save writes to the same file without asking.
         Dim items = form.CustomCaptionsGrid.SelectedGridItem.Parent.GridItems
         form.CustomCaptionsGrid.SelectedGridItem = items(0)
         items(0).PropertyDescriptor.SetValue(captions, "Kühlmitteldruck")
         form.CustomCaptionsGrid.SelectedGridItem = items(1)
         Assert.True(Designer.Main.unsavedChanges)
-
-        Dim project As String = Path.Combine(folder, "Lathe.mprj")
-        AnswerDialogs(Sub() form.SaveAsButton.PerformClick(), ChooseFile(project))
+        ' The preview shows it before it is saved.
+        form.TechnologyTypesGrid.Rows(0).Selected = True
+        form.ViewTechnologyInch.PerformClick()
+        Pump()
+        Assert.Equal("Kühlmitteldruck", Designer.Main.technologyViewer.Panel1.Controls(0).Controls("CustomSetting1").Text)
 
         Dim saved As String = Path.Combine(folder, "Lathe_CustomCaptions.xml")
+        File.Delete(saved)
+        form.SaveButton.PerformClick()
+
         Dim read As CustomSettingCaptionsSchemeLocalizable = Nothing
         Assert.True(SerializationUtilities.TryReadXml(saved, read))
         Assert.Equal("Kühlmitteldruck", read.Groups("Milling").LocalizedCaptions(espLanguage.espLangDeutsch).CaptionDictionary("CustomSetting1"))
         Assert.False(Designer.Main.unsavedChanges)
-        Assert.EndsWith("[Lathe_CustomCaptions.xml]", form.Text)
 
-        ' Save writes to the same file without asking.
-        File.Delete(saved)
-        form.SaveButton.PerformClick()
-        Assert.True(File.Exists(saved))
+        ' Reopened, the preview shows the caption.
+        AnswerDialogs(Sub() form.OpenButton.PerformClick(), ChooseFile(saved))
+        form.TechnologyTypesGrid.Rows(0).Selected = True
+        form.ViewTechnologyInch.PerformClick()
+        Pump()
+        Assert.Equal("Kühlmitteldruck", Designer.Main.technologyViewer.Panel1.Controls(0).Controls("CustomSetting1").Text)
     End Sub
 
     <Fact>
