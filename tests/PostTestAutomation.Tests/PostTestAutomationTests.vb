@@ -202,6 +202,8 @@ Public Class PostTestAutomationTests
                     Dim sheetPath As String = Path.Combine(TestConfiguration.MachineToolFolder, "Updated Verification Sheets", "Bracket.xlsx")
                     Assert.True(File.Exists(sheetPath), TestConfiguration.LogText())
                     Assert.Contains("N20 T1 M6 (Drill D6)", File.ReadAllText(sheetPath))
+                    ' The header names the host's build that the installer registered.
+                    Assert.Matches(Text.RegularExpressions.Regex.Escape(PTA.My.Resources.HeaderTextBuildTested) & " .*B20\.0\.1\.0", File.ReadAllText(sheetPath))
                     End Sub)
     End Sub
 

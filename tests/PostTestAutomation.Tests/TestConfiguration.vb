@@ -1,9 +1,6 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Threading
 Imports System.Windows.Forms
-Imports Microsoft.Win32
-Imports CallaNia.AnnexLibraries.UtilityAnnex
 Imports PTA = CallaNia.Applications.PostTestAutomation
 
 ''' <summary>
@@ -35,12 +32,9 @@ Friend Module TestConfiguration
             File.Copy(standIn, Path.Combine(prog, Path.GetFileName(standIn)))
         Next
         File.Copy(Path.Combine(prog, "gp.exe"), Path.Combine(prog, "esprit.exe"), True)
-        Dim keyName As String = CStr(GetType(EspritRegistryUtilities).GetField("EspritKeyName", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing))
-        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey(keyName)
-            key.SetValue("CurrentBuild", "20.0.1.0")
-            Using setup As RegistryKey = key.CreateSubKey("Setup")
-                setup.SetValue("InstallPath", Path.Combine(Root, "install"))
-            End Using
+        ' The install path and current build, written as the README does it.
+        Using register As Process = Process.Start(New ProcessStartInfo(Path.Combine(prog, "gpc.exe"), "-register") With {.UseShellExecute = False})
+            register.WaitForExit()
         End Using
         CopyFolder(Path.Combine(here, "Data", "Mill"), MachineToolFolder)
         ' A fresh start: the settings and the Last User configuration of an earlier run are gone.

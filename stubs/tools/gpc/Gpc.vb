@@ -10,8 +10,9 @@
 '   line; a line starting with "@" opens a procedure that a line "end" closes; an #include file
 '   exists. Secured compilation (-secured) is the host's post security: this stand-in refuses it.
 ' gpc.exe -register
-'   Writes the install path (the folder above this one) to the registry key that
-'   EspritRegistryUtilities reads, as the host's installer would.
+'   Writes the install path (the folder above this one) and the current build (this program's
+'   version, the host's) to the registry keys that EspritRegistryUtilities reads, as the host's
+'   installer would.
 Imports System.IO
 Imports System.Reflection
 Imports System.Text
@@ -26,12 +27,17 @@ Module Gpc
 
     Function Main(args As String()) As Integer
         If args.Length = 1 AndAlso args(0) = "-register" Then
-            Dim keyName = CStr(GetType(EspritRegistryUtilities).GetField("EspritSetupKeyName", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing))
+            Dim keyName = Function(field As String) CStr(GetType(EspritRegistryUtilities).GetField(field, BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing))
             Dim installPath = Path.GetDirectoryName(Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location))
-            Using setupKey = Registry.LocalMachine.CreateSubKey(keyName)
+            Dim currentBuild = FileVersionInfo.GetVersionInfo(Assembly.GetExecutingAssembly.Location).FileVersion
+            Using setupKey = Registry.LocalMachine.CreateSubKey(keyName("EspritSetupKeyName"))
                 setupKey.SetValue("InstallPath", installPath)
             End Using
+            Using versionKey = Registry.LocalMachine.CreateSubKey(keyName("EspritKeyName"))
+                versionKey.SetValue("CurrentBuild", currentBuild)
+            End Using
             Console.WriteLine("InstallPath = " & installPath)
+            Console.WriteLine("CurrentBuild = " & currentBuild)
             Return 0
         End If
         Dim outputIndex = Array.IndexOf(args, "-o")
