@@ -128,8 +128,12 @@ Public Class PostTestAutomationTests
 
                     Dim bracketNc As String = Path.Combine(testOutput, "Mill", "Bracket.nc")
                     Assert.True(File.Exists(bracketNc), TestConfiguration.LogText())
-                    ' The tool's name comes from the lookup table kept beside the cached CL file.
-                    Assert.Contains("N20 T1 M6 (Drill D6)", File.ReadAllLines(bracketNc))
+                    ' The tool's name comes from the lookup table kept beside the cached CL file; the post's
+                    ' procedures go out at the start of the job and at each tool change (LOAD).
+                    Dim bracketLines As String() = File.ReadAllLines(bracketNc)
+                    Assert.Contains("N20 T1 M6 (Drill D6)", bracketLines)
+                    Assert.Equal("G21 G90 G17", bracketLines(2))
+                    Assert.Equal("G91 G28 Z0", bracketLines(Array.IndexOf(bracketLines, "N20 T1 M6 (Drill D6)") - 1))
                     Assert.True(File.Exists(Path.Combine(TestConfiguration.MachineToolFolder, "Part Files", ".CL", "Bracket.lookup")))
                     Assert.Contains("T1 M6", File.ReadAllText(Path.Combine(testOutput, "Mill", "Plate.nc")))
                     Assert.Contains("LOAD/TOOL,2", File.ReadAllText(Path.Combine(testOutput, "CL File Listings", "Bracket.txt")))

@@ -6,9 +6,14 @@
 ' The NC program is numbered O0001 (the compiled post is a temporary file of each run, so its
 ' name is not put in the output); a tool change names the tool that the lookup table
 ' ("T<id>=<name>" lines) gives for it; long output adds the CL line number to each block,
-' extended output adds the CL record itself. Exit code 0 on success, 1 on bad arguments or input.
+' extended output adds the CL record itself. The post is applied in the plainest way: the text of
+' the OUTPUT lines of its procedures (in the compiled post that gpc's stand-in writes: the bytes
+' 27 5 0 0, then "@name" ... "end" statements) goes out as it is: @start_of_job after the program
+' number, a procedure named after a CL record's word (e.g. @load) before that record's block,
+' @end_of_job before the closing "%". Exit code 0 on success, 1 on bad arguments or input.
 Imports System.Globalization
 Imports System.IO
+Imports System.Text
 
 Module Program
     Function Main(args As String()) As Integer
@@ -30,7 +35,7 @@ Module Program
                         lookup(entry.Substring(0, entry.IndexOf("="c))) = entry.Substring(entry.IndexOf("="c) + 1)
                     Next
                 End If
-                File.WriteAllLines(files.Last(), PostClFile(File.ReadAllLines(files(1)), mode, lookup))
+                File.WriteAllLines(files.Last(), PostClFile(File.ReadAllLines(files(1)), mode, lookup, ReadPost(files(0))))
             End If
             Return 0
         Catch ex As Exception
@@ -52,8 +57,35 @@ Module Program
         Return listing
     End Function
 
-    Function PostClFile(clLines As IList(Of String), mode As String, lookup As Dictionary(Of String, String)) As List(Of String)
+    ''' <summary>The text of the OUTPUT lines of each procedure of the compiled post, by procedure name.</summary>
+    Function ReadPost(postPath As String) As Dictionary(Of String, List(Of String))
+        Dim procedures As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
+        Dim procedure As List(Of String) = Nothing
+        Dim bytes() As Byte = File.ReadAllBytes(postPath)
+        Dim start As Integer = If(bytes.Length >= 4 AndAlso bytes(0) = 27, 4, 0)
+        For Each statement As String In Encoding.UTF8.GetString(bytes, start, bytes.Length - start).Split({vbCr(0), vbLf(0)}, StringSplitOptions.RemoveEmptyEntries)
+            Dim words() As String = statement.Trim().Split({" "c, vbTab(0)}, 2)
+            If words(0).StartsWith("@") Then
+                procedure = New List(Of String)
+                procedures(words(0).Substring(1)) = procedure
+            ElseIf words(0).Equals("end", StringComparison.OrdinalIgnoreCase) Then
+                procedure = Nothing
+            ElseIf procedure IsNot Nothing AndAlso words(0).Equals("OUTPUT", StringComparison.OrdinalIgnoreCase) AndAlso words.Length > 1 Then
+                ' The quoted strings of the line, joined.
+                procedure.Add(String.Concat(words(1).Split(""""c).Where(Function(part, index) index Mod 2 = 1)))
+            End If
+        Next
+        Return procedures
+    End Function
+
+    Private Function Output(procedures As Dictionary(Of String, List(Of String)), name As String) As IEnumerable(Of String)
+        Dim lines As List(Of String) = Nothing
+        Return If(procedures.TryGetValue(name, lines), lines, New List(Of String))
+    End Function
+
+    Function PostClFile(clLines As IList(Of String), mode As String, lookup As Dictionary(Of String, String), procedures As Dictionary(Of String, List(Of String))) As List(Of String)
         Dim blocks As New List(Of String) From {"%", "O0001"}
+        blocks.AddRange(Output(procedures, "start_of_job"))
         Dim sequence As Integer = 0
         Dim rapid As Boolean = False
         Dim feed As String = Nothing
@@ -63,6 +95,7 @@ Module Program
             Dim slash As Integer = record.IndexOf("/"c)
             Dim word As String = If(slash >= 0, record.Substring(0, slash), record.Split(" "c)(0)).Trim().ToUpperInvariant()
             Dim values() As String = If(slash >= 0, record.Substring(slash + 1).Split(","c).Select(Function(value) value.Trim()).ToArray(), New String() {})
+            blocks.AddRange(Output(procedures, word))
             Dim block As String
             Select Case word
                 Case "PARTNO"
@@ -99,6 +132,7 @@ Module Program
             If mode = "-x" Then block &= " (" & record & ")"
             blocks.Add(block)
         Next
+        blocks.AddRange(Output(procedures, "end_of_job"))
         blocks.Add("%")
         Return blocks
     End Function
