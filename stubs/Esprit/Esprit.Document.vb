@@ -459,9 +459,9 @@ Namespace Esprit
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
-    ''' <summary>A new chain that starts at a point; its elements are added to it.</summary>
+    ''' <summary>A new chain that starts at a point, on the active plane and work coordinate; its elements are added to it.</summary>
     Public Function Add(startPoint As Point) As FeatureChain
-      Return AddNew(New FeatureChain() With {.Plane = Document.ActivePlane})
+      Return AddNew(New FeatureChain() With {.Plane = Document.ActivePlane, .WorkCoordinate = Document.ActiveWorkCoordinate})
     End Function
   End Class
 

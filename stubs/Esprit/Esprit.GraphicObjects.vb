@@ -18,7 +18,7 @@ Namespace Esprit
     ReadOnly Property Document As Document
   End Interface
 
-  ''' <summary>What every object of a document has: key, layer, attributes and custom properties.</summary>
+  ''' <summary>What every object of a document has: key, layer, attributes (a solid line, as the host draws a new object) and custom properties.</summary>
   Partial Public Class GraphicObject
     Implements IGraphicObject
 
@@ -36,7 +36,7 @@ Namespace Esprit
     Public Property Document As Document Implements IGraphicObject.Document
     Public Property Layer As Layer Implements IGraphicObject.Layer
     Public Property Color As UInteger Implements IGraphicObject.Color
-    Public Property LineType As espLineType Implements IGraphicObject.LineType
+    Public Property LineType As espLineType = espLineType.espSolid Implements IGraphicObject.LineType
     Public Property LineWeight As espLineWeight Implements IGraphicObject.LineWeight
     Public Property Grouped As Boolean Implements IGraphicObject.Grouped
     Public Property GraphicsCollectionIndex As Integer Implements IGraphicObject.GraphicsCollectionIndex

@@ -47,17 +47,12 @@ Public Class eMergeTests
         Dim chain As Esprit.FeatureChain = doc.FeatureChains.Add(doc.GetPoint(0, 0, 0))
         chain.Name = "Contour"
         chain.Layer = doc.Layers("Sketch")
-        chain.WorkCoordinate = doc.ActiveWorkCoordinate
         Dim pocket As Esprit.FeatureChain = doc.FeatureChains.Add(doc.GetPoint(5, 5, 0))
         pocket.Name = "Pocket"
         pocket.Layer = chain.Layer
-        pocket.WorkCoordinate = chain.WorkCoordinate
         Dim tool As EspritTechnology.Tool = CType(doc.Tools, EspritTools.Tools).Add(EspritConstants.espToolType.espMillEndMill)
         tool.ToolID = "EM10"
         doc.PartOperations.Add(New EspritTechnology.Technology(), chain).Name = "Rough"
-        For Each item As Esprit.GraphicObject In doc.GraphicsCollection
-            item.LineType = EspritConstants.espLineType.espSolid
-        Next
         Return doc
     End Function
 
