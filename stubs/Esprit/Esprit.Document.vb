@@ -213,7 +213,8 @@ Namespace Esprit
 
   ''' <summary>
   ''' Every object of the document. Add takes a host object or COM geometry (which it turns into
-  ''' the matching host object), gives it a key and the active layer, and raises OnCreate.
+  ''' the matching host object), gives it a key and the active layer, and raises OnCreate. An
+  ''' object added or removed leaves the document not saved.
   ''' </summary>
   Partial Public Class GraphicsCollection
     Inherits HostCollection(Of GraphicObject)
@@ -257,6 +258,7 @@ Namespace Esprit
     Public Overrides Sub Remove(index As Object)
       Dim graphicObject As GraphicObject = If(TypeOf index Is GraphicObject, CType(index, GraphicObject), CType(ItemAt(index), GraphicObject))
       If graphicObject Is Nothing OrElse Not _items.Remove(graphicObject) Then Return
+      _document.Saved = False
       For i = 0 To _items.Count - 1
         CType(_items(i), GraphicObject).GraphicsCollectionIndex = i + 1
       Next
@@ -269,6 +271,7 @@ Namespace Esprit
       If String.IsNullOrEmpty(graphicObject.Key) Then graphicObject.Key = _document.NextKey()
       If graphicObject.Layer Is Nothing Then graphicObject.Layer = _document.ActiveLayer
       _items.Add(graphicObject)
+      _document.Saved = False
       graphicObject.GraphicsCollectionIndex = _items.Count
     End Sub
 

@@ -35,6 +35,7 @@ Namespace Esprit
       If Document IsNot Nothing Then CloseDocument()
       Document = content
       Document.DocumentProperties.Path = fileName
+      Document.Saved = True
       RaiseEvent AfterDocumentOpen(fileName)
       Return Document
     End Function

@@ -558,6 +558,7 @@ Namespace Esprit
     ''' <summary>Takes an object out without OnDelete: a delete of the group tells only the group's handlers.</summary>
     Friend Sub RemoveDeleted(graphicObject As GraphicObject)
       If Not _items.Remove(graphicObject) Then Return
+      _document.Saved = False
       For i = 0 To _items.Count - 1
         CType(_items(i), GraphicObject).GraphicsCollectionIndex = i + 1
       Next
