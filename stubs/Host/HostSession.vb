@@ -137,9 +137,11 @@ Public Class HostSession
                     activeSelectionSet?.Add(Items(name))
                 Next
             Case "pick"
-                ' A pick in the graphics: the item goes to the group with where it was picked.
-                document.Group.Add(Items(args(0)), New Esprit.DigitizeInformation With {
-                    .DigitizedObject = Items(args(0)), .DigitizedGraphicObject = TryCast(Items(args(0)), Esprit.IGraphicObject), .DigitizedPoint = ComPoint(args, 1)})
+                ' A pick in the graphics: the item goes to the group with where it was picked; a
+                ' pick on a solid gives the face nearest the point, with the solid as its owner.
+                Dim info As New Esprit.DigitizeInformation With {.DigitizedGraphicObject = TryCast(Items(args(0)), Esprit.IGraphicObject), .DigitizedPoint = ComPoint(args, 1)}
+                info.DigitizedObject = If(TypeOf Items(args(0)) Is Esprit.Solid, NearestFace(CType(Items(args(0)), Esprit.Solid), info), Items(args(0)))
+                document.Group.Add(info.DigitizedObject, info)
             Case "machine" : document.InitialMachineSetup.MachineFileName = args(0)
             Case "tool"
                 Dim tool As EspritTechnology.Tool = document.Tools.Add(ParseEnum(Of EspritConstants.espToolType)(args(1)))
@@ -176,6 +178,37 @@ Public Class HostSession
         DirectCast(addIn, IDTExtensibility2).OnDisconnection(mode, Nothing)
         output.WriteLine("  disconnected " & addIn.GetType().FullName)
     End Sub
+
+    ''' <summary>
+    ''' The face of a solid nearest the picked point; the pick's information gets where the point
+    ''' lies on it, as fractions of the face's U and V ranges.
+    ''' </summary>
+    Private Function NearestFace(solid As Esprit.Solid, info As Esprit.DigitizeInformation) As EspritSolids.SolidFace
+        Dim nearest As EspritSolids.SolidFace = Nothing, nearestDistance As Double = Double.MaxValue
+        Dim session As EspritSolids.SolidSession = Application.Document.SolidSession ' makes the body's faces
+        Dim p As EspritGeometryBase.IComPoint = info.DigitizedPoint
+        For Each face As EspritSolids.SolidFace In solid.SolidBody.SolidFaces
+            Dim uMinimum, uMaximum, vMinimum, vMaximum As Double
+            face.FaceLimits(uMinimum, uMaximum, vMinimum, vMaximum)
+            Dim surface As EspritSolids.SolidSurface = face.SolidSurface
+            Dim origin = surface.PointAlong(uMinimum, vMinimum)
+            Dim u As Double = Fraction(origin, surface.PointAlong(uMaximum, vMinimum), p), v As Double = Fraction(origin, surface.PointAlong(uMinimum, vMaximum), p)
+            Dim q = surface.PointAlong(uMinimum + u * (uMaximum - uMinimum), vMinimum + v * (vMaximum - vMinimum))
+            Dim distance As Double = Math.Sqrt((p.X - q.X) ^ 2 + (p.Y - q.Y) ^ 2 + (p.Z - q.Z) ^ 2)
+            If distance < nearestDistance Then
+                nearest = face : nearestDistance = distance
+                info.DigitizedSurfacePercentU = u : info.DigitizedSurfacePercentV = v
+            End If
+        Next
+        Return nearest
+    End Function
+
+    ''' <summary>How far along from a to b the point p lies, within 0 to 1.</summary>
+    Private Shared Function Fraction(a As EspritGeometryBase.IComPoint, b As EspritGeometryBase.IComPoint, p As EspritGeometryBase.IComPoint) As Double
+        Dim lengthSquared As Double = (b.X - a.X) ^ 2 + (b.Y - a.Y) ^ 2 + (b.Z - a.Z) ^ 2
+        If lengthSquared = 0 Then Return 0
+        Return Math.Max(0, Math.Min(1, ((p.X - a.X) * (b.X - a.X) + (p.Y - a.Y) * (b.Y - a.Y) + (p.Z - a.Z) * (b.Z - a.Z)) / lengthSquared))
+    End Function
 
     Private Shared Function ParseEnum(Of T)(name As String) As T
         Return CType([Enum].Parse(GetType(T), name, True), T)

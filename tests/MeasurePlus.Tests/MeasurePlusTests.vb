@@ -233,7 +233,7 @@ Public Class MeasurePlusTests
         Dim session As EspritSolids.SolidSession = document.SolidSession
         Dim top As EspritSolids.SolidFace = solid.SolidBody.SolidFaces.Cast(Of EspritSolids.SolidFace)().Last()
 
-        Pick(top, 2, 3, 5, solid, 0.2, 0.3)
+        host.Run("pick b1 2 3 5")
         Assert.Equal("SolidFace " & top.Tag, control.Element0.Text)
         Assert.Equal({2.0, 3.0, 5.0}, {Coordinates(0).XAbsolute, Coordinates(0).YAbsolute, Coordinates(0).ZAbsolute})
 
