@@ -348,7 +348,6 @@ Namespace Esprit
     End Sub
 
     Public Property SolidBody As Global.EspritSolids.SolidBody
-    Public Property GravityPoint As Global.EspritGeometry.ComPoint
   End Class
 
   Partial Public Class Part

@@ -432,7 +432,7 @@ Namespace Esprit
 
   ''' <summary>
   ''' Physical properties of a solid computed from its body's box, with a density of 1: area,
-  ''' volume and mass of the box, and its moments of inertia about the centre.
+  ''' volume and mass of the box, its centre (the gravity point) and its moments of inertia about it.
   ''' </summary>
   Partial Public Class Solid
     Public Property FaceColors As Boolean
@@ -481,6 +481,14 @@ Namespace Esprit
     Public ReadOnly Property Mass As Double
       Get
         Return Volume
+      End Get
+    End Property
+
+    Public ReadOnly Property GravityPoint As ComPoint
+      Get
+        Dim body = TryCast(SolidBody, Global.EspritSolids.SolidBodyClass)
+        If body Is Nothing Then Return Nothing
+        Return New ComPointClass((body.MinimumCorner.X + body.MaximumCorner.X) / 2, (body.MinimumCorner.Y + body.MaximumCorner.Y) / 2, (body.MinimumCorner.Z + body.MaximumCorner.Z) / 2)
       End Get
     End Property
 

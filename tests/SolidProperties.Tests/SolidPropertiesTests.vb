@@ -133,6 +133,8 @@ Public Class SolidPropertiesTests
         ' The physical properties are worked out when asked for: a 10 x 20 x 5 box.
         bodyData.PhysicalProperties.Expand()
         Assert.Equal(1000, bodyData.PhysicalProperties.Volume)
+        Dim gravityPoint = bodyData.PhysicalProperties.GravityPoint
+        Assert.Equal({5.0, 10.0, 2.5}, {gravityPoint.X, gravityPoint.Y, gravityPoint.Z})
     End Sub
 
     <Fact>
