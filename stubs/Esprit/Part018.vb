@@ -636,11 +636,26 @@ Namespace Esprit
       Next
     End Sub
 
-    ''' <summary>Scales the boxes of the solids about a point, by factors along X, Y and Z.</summary>
+    ''' <summary>
+    ''' Scales the boxes of the solids about a point, by factors along X, Y and Z; with copy, the
+    ''' solids stay and a scaled copy of each is added to the document and the set.
+    ''' </summary>
     Public Sub ScaleByAxis(center As Point, x As Double, y As Double, z As Double, Optional copy As Boolean = False)
       Dim f = {x, y, z}
       Dim c = {center.X, center.Y, center.Z}
-      TransformBodies(Function(p) New ComPointClass(c(0) + (p.X - c(0)) * f(0), c(1) + (p.Y - c(1)) * f(1), c(2) + (p.Z - c(2)) * f(2)))
+      Dim scale As Func(Of IComPoint, IComPoint) = Function(p) New ComPointClass(c(0) + (p.X - c(0)) * f(0), c(1) + (p.Y - c(1)) * f(1), c(2) + (p.Z - c(2)) * f(2))
+      If Not copy Then
+        TransformBodies(scale)
+        Return
+      End If
+      For Each solid In _items.OfType(Of Solid)().ToList()
+        Dim body = TryCast(solid.SolidBody, Global.EspritSolids.SolidBodyClass)
+        If body Is Nothing Then Continue For
+        Dim scaled = CType(solid.Duplicate(), Solid)
+        scaled.SolidBody = New Global.EspritSolids.SolidBodyClass(scale(body.MinimumCorner), scale(body.MaximumCorner))
+        Document.GraphicsCollection.Add(scaled)
+        _items.Add(scaled)
+      Next
     End Sub
 
     ''' <summary>Smashing a solid face to wireframe adds the segments of its edges to the document.</summary>
@@ -693,9 +708,24 @@ Namespace Esprit
       Return {chain}
     End Function
 
-    ''' <summary>Wall features need the host's kernel: none here.</summary>
+    ''' <summary>
+    ''' Wall features of box faces: each face given that stands square to the plane (a wall seen
+    ''' from it) gives a closed chain of its outline on that plane, added to the plane's document.
+    ''' </summary>
     Public Function CreateWallFeatures(faces As Object, plane As Plane) As Object()
-      Return New Object() {}
+      Dim chains As New List(Of Object)
+      For Each face In CType(faces, IEnumerable).OfType(Of Global.EspritSolids.SolidFaceClass)()
+        Dim normal = face.SolidSurface.NormalAlong(0, 0)
+        If Math.Abs(normal.X * plane.Wx + normal.Y * plane.Wy + normal.Z * plane.Wz) > 0.000001 Then Continue For
+        Dim corners = face.SolidVertices.Cast(Of Global.EspritSolids.SolidVertex)().Select(Function(v) v.Geometry).ToList()
+        Dim chain As New FeatureChain() With {.Plane = plane}
+        For i = 0 To corners.Count - 1
+          chain.Add(New ComSegmentClass() With {.StartPoint = corners(i), .EndPoint = corners((i + 1) Mod corners.Count)})
+        Next
+        plane.Document?.GraphicsCollection.Add(chain)
+        chains.Add(chain)
+      Next
+      Return chains.ToArray()
     End Function
   End Class
 

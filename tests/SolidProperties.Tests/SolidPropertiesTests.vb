@@ -224,7 +224,7 @@ Public Class SolidPropertiesTests
     End Sub
 
     <Fact>
-    Public Sub CommandsCreateTheBoundingBoxFacingFeaturesAndSmashAndCentreTheView()
+    Public Sub CommandsCreateTheBoundingBoxAndSolidFacingAndWallFeaturesAndSmashAndCentreTheView()
         SelectTab("ExploreTabPage")
         document.Group.Clear()
         document.Group.Add(box1)
@@ -248,6 +248,36 @@ Public Class SolidPropertiesTests
         segmentsBefore = document.Segments.Count
         Click("mnuSmash")
         Assert.Equal(segmentsBefore + 1, document.Segments.Count)
+
+        ' A wall feature of the front face: its outline, on a plane for which the face is a wall.
+        SelectFace(FaceOf(box1, 3))
+        featureChainsBefore = document.FeatureChains.Count
+        Click("mnuWithPlaneRotatedAboutX")
+        Assert.Equal(featureChainsBefore + 1, document.FeatureChains.Count)
+        Assert.Equal(4, document.FeatureChains(document.FeatureChains.Count).Count)
+
+        ' A bounding solid: the unit cube scaled to the box, shown in the dialog. An error message
+        ' instead is closed and fails the test; the dialog's boxes go first, as Mono validates them
+        ' when the error closes the dialog, which would raise the error again without end.
+        document.Group.Clear()
+        document.Group.Add(box1)
+        Application.DoEvents()
+        Dim errorShown As Boolean
+        Dim closeError As EventHandler =
+            Sub(sender, e)
+                Dim message = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f IsNot form AndAlso TypeOf f IsNot BoundingSolid)
+                If message Is Nothing Then Return
+                errorShown = True
+                Application.OpenForms.OfType(Of BoundingSolid).Single().Controls.Clear()
+                message.Close()
+            End Sub
+        AddHandler Application.Idle, closeError
+        Click("CreateBoundingSolidMenuItem")
+        RemoveHandler Application.Idle, closeError
+        Assert.False(errorShown)
+        Dim bounding = CType(document.Solids(document.Solids.Count).SolidBody, SolidBodyClass)
+        Assert.Equal({10.0, 20.0, 5.0}, {bounding.MaximumCorner.X - bounding.MinimumCorner.X, bounding.MaximumCorner.Y - bounding.MinimumCorner.Y, bounding.MaximumCorner.Z - bounding.MinimumCorner.Z})
+        Application.OpenForms.OfType(Of BoundingSolid).Single().Close()
     End Sub
     Private Shared Function GridItem(grid As PropertyGrid, test As Func(Of GridItem, Boolean)) As GridItem
         Dim root = grid.SelectedGridItem
