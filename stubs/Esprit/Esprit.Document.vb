@@ -213,7 +213,8 @@ Namespace Esprit
 
   ''' <summary>
   ''' Every object of the document. Add takes a host object or COM geometry (which it turns into
-  ''' the matching host object), gives it a key and the active layer, and raises OnCreate.
+  ''' the matching host object), gives it a key and the active layer, and raises OnCreate. An
+  ''' object added or removed leaves the document not saved.
   ''' </summary>
   Partial Public Class GraphicsCollection
     Inherits HostCollection(Of GraphicObject)
@@ -257,6 +258,7 @@ Namespace Esprit
     Public Overrides Sub Remove(index As Object)
       Dim graphicObject As GraphicObject = If(TypeOf index Is GraphicObject, CType(index, GraphicObject), CType(ItemAt(index), GraphicObject))
       If graphicObject Is Nothing OrElse Not _items.Remove(graphicObject) Then Return
+      _document.Saved = False
       For i = 0 To _items.Count - 1
         CType(_items(i), GraphicObject).GraphicsCollectionIndex = i + 1
       Next
@@ -269,6 +271,7 @@ Namespace Esprit
       If String.IsNullOrEmpty(graphicObject.Key) Then graphicObject.Key = _document.NextKey()
       If graphicObject.Layer Is Nothing Then graphicObject.Layer = _document.ActiveLayer
       _items.Add(graphicObject)
+      _document.Saved = False
       graphicObject.GraphicsCollectionIndex = _items.Count
     End Sub
 
@@ -459,9 +462,9 @@ Namespace Esprit
     Public Sub New(document As Document)
       MyBase.New(document)
     End Sub
-    ''' <summary>A new chain that starts at a point; its elements are added to it.</summary>
+    ''' <summary>A new chain that starts at a point, on the active plane and work coordinate; its elements are added to it.</summary>
     Public Function Add(startPoint As Point) As FeatureChain
-      Return AddNew(New FeatureChain() With {.Plane = Document.ActivePlane})
+      Return AddNew(New FeatureChain() With {.Plane = Document.ActivePlane, .WorkCoordinate = Document.ActiveWorkCoordinate})
     End Function
   End Class
 
