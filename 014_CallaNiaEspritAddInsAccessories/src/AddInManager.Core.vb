@@ -223,6 +223,8 @@ Partial Public Class AddInManager
             Case "SimpleSplit" : TransformationAccessories.SimpleSplit()
             Case "ResetArcs" : TransformationAccessories.ResetArcs()
             Case "XYSymmetry" : TransformationAccessories.XYSymmetry()
+            ' About1, About2, ... (each RefreshRibbon numbers its About buttons on)
+            Case Else : If key.StartsWith(commandPrefixAboutAccessories) Then ShowVersionInformation()
         End Select
     End Sub
 

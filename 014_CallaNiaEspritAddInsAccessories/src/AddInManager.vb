@@ -202,9 +202,14 @@ Partial Public Class AddInManager
             Dim itemKey As String = Nothing
 
             ' addedCommandIds is built in RefreshRibbon. CommandIds not found here are
-            ' ignored.
+            ' ignored. Unlicensed, a command shows the licensing message and runs nothing, as a
+            ' ribbon click does.
             If addedCommandIds.TryGetValue(UserId, itemKey) Then
-                RunCommand(itemKey)
+                If Not licensed Then
+                    ApplicationUtilities.ShowNotLicensedMessage(licenseBit, helpFileName, helpFileLicensingTopic, Nothing)
+                Else
+                    RunCommand(itemKey)
+                End If
             End If
         ElseIf Cookie = myCookie Then
             ' Values that match no Case below do nothing.

@@ -108,6 +108,11 @@ Public Class AccessoriesTests
         Dim shown As String = WhileModal(Sub() host.Run("click Accessories.Options"))
         Assert.Contains("82", shown)
         Assert.Empty(Application.OpenForms.OfType(Of OptionsDialog)())
+
+        ' The host's command of the same button (cookie -1) is refused the same way.
+        Dim commandId As Integer = Field(Of Dictionary(Of Integer, String))("addedCommandIds").Single(Function(entry) entry.Value = "Accessories.Options").Key
+        shown = WhileModal(Sub() host.Run($"command -1 {commandId}"))
+        Assert.Contains("82", shown)
     End Sub
 
     <Fact>
@@ -142,7 +147,7 @@ Public Class AccessoriesTests
 
     <Fact>
     Public Sub VersionInformationOpensItsDialogAndHelpEntriesFollowTheHelpFilesThere()
-        Dim shown As String = WhileModal(Sub() RunCommand("VersionInformation"))
+        Dim shown As String = WhileModal(Sub() RunCommand("About2"))
         Assert.NotNull(shown)
 
         ' The eMerge help file is installed, the Measure Plus one is not.
