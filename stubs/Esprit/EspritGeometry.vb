@@ -336,13 +336,22 @@ Namespace EspritGeometry
       Return NearestFraction(point) * Length
     End Function
 
-    Private Function NearestFraction(point As IComPoint) As Double
+    ''' <summary>
+    ''' The fraction of the point of the element nearest to a point: the nearest of 1025 samples,
+    ''' then the span between its neighbours narrowed down to the nearest point itself.
+    ''' </summary>
+    Protected Overridable Function NearestFraction(point As IComPoint) As Double
       Dim best As Double, bestDistance = Double.MaxValue
       For i = 0 To 1024
         Dim d = Distance(PointAt(i / 1024), point)
         If d < bestDistance Then bestDistance = d : best = i / 1024
       Next
-      Return best
+      Dim low = Math.Max(best - 1 / 1024, 0), high = Math.Min(best + 1 / 1024, 1)
+      For i = 1 To 80
+        Dim a = (2 * low + high) / 3, b = (low + 2 * high) / 3
+        If Distance(PointAt(a), point) <= Distance(PointAt(b), point) Then high = b Else low = a
+      Next
+      Return (low + high) / 2
     End Function
 
     Private Function TangentAt(fraction As Double) As ComVector
@@ -447,6 +456,14 @@ Namespace EspritGeometry
       StartPoint = EndPoint
       EndPoint = s
     End Sub
+
+    ''' <summary>The foot of the point on the segment (its projection, kept between the ends).</summary>
+    Protected Overrides Function NearestFraction(point As IComPoint) As Double
+      Dim dx = EndPoint.X - StartPoint.X, dy = EndPoint.Y - StartPoint.Y, dz = EndPoint.Z - StartPoint.Z
+      Dim squared = dx * dx + dy * dy + dz * dz
+      If squared = 0 Then Return 0
+      Return Math.Min(Math.Max(((point.X - StartPoint.X) * dx + (point.Y - StartPoint.Y) * dy + (point.Z - StartPoint.Z) * dz) / squared, 0), 1)
+    End Function
 
     Public Overrides Sub Limit(point As IComPoint, extremity As geoExtremityType)
       If extremity = geoExtremityType.geoStart Then StartPoint = NewPoint(point.X, point.Y, point.Z)

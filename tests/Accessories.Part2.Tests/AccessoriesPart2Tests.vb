@@ -234,7 +234,7 @@ Public Class AccessoriesPart2Tests
         host.Run("segment s1 0 0 0 10 0 0")
         host.Run("segment s2 0 5 0 10 5 0")
         host.Run("point p1 5 0 0")
-        host.Run("point p2 2.5 5 0")
+        host.Run("point p2 3 5 0")
         host.Run("point off 3 9 0")
         ' Element and point in turn; a point off the element leaves it whole; Escape ends.
         For Each name As String In {"s1", "p1", "s2", "p2", "s1", "off"}
@@ -243,14 +243,14 @@ Public Class AccessoriesPart2Tests
         RunCommand("SimpleSplit")
         Assert.Equal(4, document.Segments.Count)
         Assert.Equal({"0-5", "5-10"}, Pieces(0))
-        Assert.Equal({"0-2.5", "2.5-10"}, Pieces(5))
+        Assert.Equal({"0-3", "3-10"}, Pieces(5))
 
-        host.Run("segment s3 0 20 0 8 20 0")
-        host.Run("point q1 2 20 0")
-        host.Run("point q2 4 20 0")
+        host.Run("segment s3 0 20 0 12 20 0")
+        host.Run("point q1 3 20 0")
+        host.Run("point q2 9 20 0")
         host.Run("select s3 q1 q2")
         RunCommand("SplitAll")
-        Assert.Equal({"0-2", "2-4", "4-8"}, Pieces(20))
+        Assert.Equal({"0-3", "3-9", "9-12"}, Pieces(20))
 
         ' Without a point in the group there is nothing to split at.
         host.Run("select s3")
