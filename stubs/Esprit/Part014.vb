@@ -805,7 +805,10 @@ Namespace Esprit
       Next
     End Sub
 
-    ''' <summary>The box of the set's points and segment ends, in the coordinates of the matrix.</summary>
+    ''' <summary>
+    ''' The box of the set's points and segment ends, taken through the matrix (as the callers pass
+    ''' it, the inverse of a plane's frame: the box in the plane's coordinates).
+    ''' </summary>
     Public Function Box3D(matrix As Global.EspritGeometryBase.IComMatrix) As ESPBOUNDINGBOX
       Dim points As New List(Of Global.EspritGeometryBase.IComPoint)
       For Each entry In _items
@@ -823,7 +826,7 @@ Namespace Esprit
       Dim box As New ESPBOUNDINGBOX()
       If points.Count = 0 Then Return box
       Dim minimum As Global.EspritGeometryBase.IComPoint = Nothing, maximum As Global.EspritGeometryBase.IComPoint = Nothing
-      Global.EspritSolids.SolidBodyClass.BoxOf(points, matrix, minimum, maximum)
+      Global.EspritSolids.SolidBodyClass.BoxOf(points, matrix.Inverse(), minimum, maximum)
       box.MinPointx = minimum.X : box.MinPointy = minimum.Y : box.MinPointz = minimum.Z
       box.MaxPointx = maximum.X : box.MaxPointy = maximum.Y : box.MaxPointz = maximum.Z
       Return box

@@ -312,6 +312,10 @@ Public Class AccessoriesPart2Tests
         host.Run("segment s1 0 0 0 10 0 0")
         host.Run("segment s2 0 5 2 4 8 2")
         host.Run("select s1 s2")
+        ' On a work plane lifted to z = 10 the box stays where the segments are.
+        host.Run("plane lifted")
+        Item(Of Esprit.Plane)("lifted").Z = 10
+        document.ActivePlane = Item(Of Esprit.Plane)("lifted")
         Dim segments As Integer = document.Segments.Count
         RunCommand("BoundingBoxGroup")
         Assert.Equal(segments + 12, document.Segments.Count)
