@@ -164,10 +164,14 @@ Namespace Esprit
       IO.File.WriteAllLines(fileName, GraphicsCollection.Cast(Of GraphicObject)().Select(Function(o) o.Key & vbTab & o.GraphicObjectType.ToString() & vbTab & o.Name))
     End Sub
 
-    ''' <summary>True when an operation of the document uses the tool (given as a tool or its id).</summary>
+    ''' <summary>
+    ''' True when an operation of the document uses the tool (given as a tool or its id): its
+    ''' technology names the tool's id under the tool-id CL code (498).
+    ''' </summary>
     Public Function ToolInUse(tool As Object) As Boolean
       Dim toolId As String = If(TypeOf tool Is Global.EspritTechnology.Tool, CType(tool, Global.EspritTechnology.Tool).ToolID, CStr(tool))
-      Return PartOperations.Cast(Of PartOperation)().Any(Function(op) TypeOf op.Technology Is Global.EspritTechnology.Tool AndAlso CType(op.Technology, Global.EspritTechnology.Tool).ToolID = toolId)
+      Return PartOperations.Cast(Of PartOperation)().Any(Function(op) op.Technology IsNot Nothing AndAlso
+        op.Technology.OfType(Of Global.EspritTechnology.Parameter)().Any(Function(p) p.ClCode = 498 AndAlso CStr(p.Value) = toolId))
     End Function
 
     ''' <summary>

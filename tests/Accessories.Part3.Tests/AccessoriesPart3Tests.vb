@@ -258,10 +258,12 @@ Public Class AccessoriesPart3Tests
 
     <Fact>
     Public Sub RemoveUnusedToolsKeepsOnlyTheToolsOperationsUse()
-        AddTool("T1")
-        document.PartOperations.Add(AddTool("T2"))
-        AddTool("T3")
-        document.PartOperations.Add(AddTool("T4"))
+        For Each id As String In {"T1", "T2", "T3", "T4"}
+            host.Run($"tool {id} espMillEndMill")
+        Next
+        ' Operations name their tool by its id, as the host's do.
+        host.Run("operation Rough espMillPocket T2")
+        host.Run("operation Drill espMillFace T4")
 
         RunCommand("RemoveUnusedTools")
         Assert.Equal({"T2", "T4"}, ToolIds())
