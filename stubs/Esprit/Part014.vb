@@ -973,6 +973,34 @@ Namespace EspritSolids
     End Sub
   End Class
 
+  Partial Public Class SolidBodyClass
+    ''' <summary>A copy of the box: a body of its own whose faces keep the identities of this one's faces.</summary>
+    Friend Function Copy() As SolidBodyClass
+      Dim result As New SolidBodyClass(MinimumCorner, MaximumCorner)
+      Dim session As New SolidSession()
+      BuildTopology(session)
+      result.BuildTopology(session)
+      For index As Integer = 0 To SolidFaces.Count - 1
+        CType(CType(result.SolidFaces, SolidCollection(Of SolidFace)).Items(index), SolidFaceClass).CopyOf = CType(CType(SolidFaces, SolidCollection(Of SolidFace)).Items(index), SolidFaceClass)
+      Next
+      Return result
+    End Function
+  End Class
+
+End Namespace
+
+Namespace Esprit
+
+  Partial Public Class Solid
+    ''' <summary>A copy of the solid has its own body (see SolidBodyClass.Copy).</summary>
+    Friend Overrides Function Duplicate() As GraphicObject
+      Dim copy = CType(MyBase.Duplicate(), Solid)
+      Dim body = TryCast(SolidBody, Global.EspritSolids.SolidBodyClass)
+      If body IsNot Nothing Then copy.SolidBody = body.Copy()
+      Return copy
+    End Function
+  End Class
+
 End Namespace
 
 Namespace EspritTechnology

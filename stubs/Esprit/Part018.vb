@@ -1011,9 +1011,11 @@ Namespace EspritSolids
 
     Public ReadOnly Property Name As String Implements ISolidEntity.Name
     Public ReadOnly Property Tag As Integer Implements ISolidEntity.Tag
+    ''' <summary>The face of the body this face's body was copied from, whose identity it keeps.</summary>
+    Friend CopyOf As SolidFaceClass
     Public ReadOnly Property Identity As Integer Implements ISolidEntity.Identity
       Get
-        Return Tag
+        Return If(CopyOf Is Nothing, Tag, CopyOf.Identity)
       End Get
     End Property
     Public ReadOnly Property Type As SolidEntityType = SolidEntityType.seFace Implements ISolidEntity.Type

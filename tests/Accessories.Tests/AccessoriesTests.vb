@@ -298,10 +298,13 @@ Public Class AccessoriesTests
 
         Dim copies As Esprit.SelectionSet = document.SelectionSets.Add("Copies")
         copies.Add(box)
-        copies.Translate(20, 0, 0, 1)
+        copies.Translate(20, 0, 0, 2)
 
-        Assert.Equal(2, document.Solids.Count)
-        Assert.Equal(2, document.FreeFormFeatures.Count)
+        ' One feature on each solid's own body.
+        Dim bodyTag = Function(body As Object) CType(body, EspritSolids.ISolidEntity).Tag
+        Assert.Equal(document.Solids.Cast(Of Esprit.Solid)().Select(Function(solid) bodyTag(solid.SolidBody)).OrderBy(Function(tag) tag),
+                     document.FreeFormFeatures.Cast(Of Esprit.FreeFormFeature)().Select(Function(feature) bodyTag(CType(feature(1).Object, EspritSolids.ISolidFace).SolidBody)).OrderBy(Function(tag) tag))
+        Assert.Equal(3, document.Solids.Cast(Of Esprit.Solid)().Select(Function(solid) bodyTag(solid.SolidBody)).Distinct().Count())
     End Sub
 
     <Fact>
