@@ -805,7 +805,10 @@ Namespace Esprit
       Next
     End Sub
 
-    ''' <summary>The box of the set's points and segment ends, in the coordinates of the matrix.</summary>
+    ''' <summary>
+    ''' The box of the set's points and segment ends, taken through the matrix (as the callers pass
+    ''' it, the inverse of a plane's frame: the box in the plane's coordinates).
+    ''' </summary>
     Public Function Box3D(matrix As Global.EspritGeometryBase.IComMatrix) As ESPBOUNDINGBOX
       Dim points As New List(Of Global.EspritGeometryBase.IComPoint)
       For Each entry In _items
@@ -823,7 +826,7 @@ Namespace Esprit
       Dim box As New ESPBOUNDINGBOX()
       If points.Count = 0 Then Return box
       Dim minimum As Global.EspritGeometryBase.IComPoint = Nothing, maximum As Global.EspritGeometryBase.IComPoint = Nothing
-      Global.EspritSolids.SolidBodyClass.BoxOf(points, matrix, minimum, maximum)
+      Global.EspritSolids.SolidBodyClass.BoxOf(points, matrix.Inverse(), minimum, maximum)
       box.MinPointx = minimum.X : box.MinPointy = minimum.Y : box.MinPointz = minimum.Z
       box.MaxPointx = maximum.X : box.MaxPointy = maximum.Y : box.MaxPointz = maximum.Z
       Return box
@@ -968,6 +971,34 @@ Namespace EspritSolids
       End If
       returnFaces = result
     End Sub
+  End Class
+
+  Partial Public Class SolidBodyClass
+    ''' <summary>A copy of the box: a body of its own whose faces keep the identities of this one's faces.</summary>
+    Friend Function Copy() As SolidBodyClass
+      Dim result As New SolidBodyClass(MinimumCorner, MaximumCorner)
+      Dim session As New SolidSession()
+      BuildTopology(session)
+      result.BuildTopology(session)
+      For index As Integer = 0 To SolidFaces.Count - 1
+        CType(CType(result.SolidFaces, SolidCollection(Of SolidFace)).Items(index), SolidFaceClass).CopyOf = CType(CType(SolidFaces, SolidCollection(Of SolidFace)).Items(index), SolidFaceClass)
+      Next
+      Return result
+    End Function
+  End Class
+
+End Namespace
+
+Namespace Esprit
+
+  Partial Public Class Solid
+    ''' <summary>A copy of the solid has its own body (see SolidBodyClass.Copy).</summary>
+    Friend Overrides Function Duplicate() As GraphicObject
+      Dim copy = CType(MyBase.Duplicate(), Solid)
+      Dim body = TryCast(SolidBody, Global.EspritSolids.SolidBodyClass)
+      If body IsNot Nothing Then copy.SolidBody = body.Copy()
+      Return copy
+    End Function
   End Class
 
 End Namespace

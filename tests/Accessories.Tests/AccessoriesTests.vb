@@ -108,6 +108,11 @@ Public Class AccessoriesTests
         Dim shown As String = WhileModal(Sub() host.Run("click Accessories.Options"))
         Assert.Contains("82", shown)
         Assert.Empty(Application.OpenForms.OfType(Of OptionsDialog)())
+
+        ' The host's command of the same button (cookie -1) is refused the same way.
+        Dim commandId As Integer = Field(Of Dictionary(Of Integer, String))("addedCommandIds").Single(Function(entry) entry.Value = "Accessories.Options").Key
+        shown = WhileModal(Sub() host.Run($"command -1 {commandId}"))
+        Assert.Contains("82", shown)
     End Sub
 
     <Fact>
@@ -142,7 +147,7 @@ Public Class AccessoriesTests
 
     <Fact>
     Public Sub VersionInformationOpensItsDialogAndHelpEntriesFollowTheHelpFilesThere()
-        Dim shown As String = WhileModal(Sub() RunCommand("VersionInformation"))
+        Dim shown As String = WhileModal(Sub() RunCommand("About2"))
         Assert.NotNull(shown)
 
         ' The eMerge help file is installed, the Measure Plus one is not.
@@ -293,10 +298,13 @@ Public Class AccessoriesTests
 
         Dim copies As Esprit.SelectionSet = document.SelectionSets.Add("Copies")
         copies.Add(box)
-        copies.Translate(20, 0, 0, 1)
+        copies.Translate(20, 0, 0, 2)
 
-        Assert.Equal(2, document.Solids.Count)
-        Assert.Equal(2, document.FreeFormFeatures.Count)
+        ' One feature on each solid's own body.
+        Dim bodyTag = Function(body As Object) CType(body, EspritSolids.ISolidEntity).Tag
+        Assert.Equal(document.Solids.Cast(Of Esprit.Solid)().Select(Function(solid) bodyTag(solid.SolidBody)).OrderBy(Function(tag) tag),
+                     document.FreeFormFeatures.Cast(Of Esprit.FreeFormFeature)().Select(Function(feature) bodyTag(CType(feature(1).Object, EspritSolids.ISolidFace).SolidBody)).OrderBy(Function(tag) tag))
+        Assert.Equal(3, document.Solids.Cast(Of Esprit.Solid)().Select(Function(solid) bodyTag(solid.SolidBody)).Distinct().Count())
     End Sub
 
     <Fact>
