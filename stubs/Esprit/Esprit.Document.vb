@@ -619,7 +619,10 @@ Namespace Esprit
     End Function
   End Class
 
-  ''' <summary>The layers of a document; the first one added becomes the active layer.</summary>
+  ''' <summary>
+  ''' The layers of a document; the first one added becomes the active layer. A layer removed
+  ''' takes the objects on it out of the document.
+  ''' </summary>
   Partial Public Class Layers
     Inherits HostCollection(Of Layer)
 
@@ -635,6 +638,15 @@ Namespace Esprit
       If _document.ActiveLayer Is Nothing Then _document.ActiveLayer = layer
       Return layer
     End Function
+
+    Public Overrides Sub Remove(index As Object)
+      Dim layer As Layer = If(TypeOf index Is Layer, CType(index, Layer), Item(index))
+      If layer Is Nothing Then Return
+      For Each graphicObject In _document.GraphicsCollection.Cast(Of GraphicObject)().Where(Function(o) o.Layer Is layer).ToList()
+        _document.GraphicsCollection.Remove(graphicObject)
+      Next
+      MyBase.Remove(layer)
+    End Sub
   End Class
 
   ''' <summary>
