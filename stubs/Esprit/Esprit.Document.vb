@@ -714,15 +714,17 @@ Namespace Esprit
     End Sub
 
     ''' <summary>
-    ''' Moves the points and segments of the set (other objects need the geometry kernel and stay
-    ''' where they are). With copies, each object is copied that many times, each copy moved once
-    ''' more, and the copies join the set when AddCopiesToSelectionSet is on.
+    ''' Moves the points, segments, arcs, circles, lines and box solids of the set (other objects
+    ''' need the geometry kernel and stay where they are). With copies, each object is copied that
+    ''' many times, each copy moved once more (a solid's copy keeps its original's body and place),
+    ''' and the copies join the set when AddCopiesToSelectionSet is on.
     ''' </summary>
     Public Sub Translate(dx As Double, dy As Double, dz As Double, Optional copies As Integer = 0)
       If copies <= 0 Then
         For Each entry In _items
           Move(entry, dx, dy, dz)
         Next
+        TransformBodies(Function(p) New Global.EspritGeometry.ComPointClass(p.X + dx, p.Y + dy, p.Z + dz))
         Return
       End If
       For Each original In _items.OfType(Of GraphicObject)().ToList()
@@ -743,6 +745,14 @@ Namespace Esprit
       ElseIf TypeOf entry Is Segment Then
         With CType(entry, Segment)
           .XStart += dx : .YStart += dy : .ZStart += dz : .XEnd += dx : .YEnd += dy : .ZEnd += dz
+        End With
+      ElseIf TypeOf entry Is CircularObject Then
+        With CType(entry, CircularObject)
+          .CenterPoint = New Point(.CenterPoint.X + dx, .CenterPoint.Y + dy, .CenterPoint.Z + dz)
+        End With
+      ElseIf TypeOf entry Is Line Then
+        With CType(entry, Line)
+          .X += dx : .Y += dy : .Z += dz
         End With
       End If
     End Sub
