@@ -272,8 +272,8 @@ Namespace EspritSolids
   End Class
 
   ''' <summary>
-  ''' A box-shaped body between two corners. Its faces, loops and edges need the geometry kernel:
-  ''' the stand-in has none.
+  ''' A box-shaped body between two corners, made with its faces, loops, edges and vertices
+  ''' (Part018.vb).
   ''' </summary>
   Public Class SolidBodyClass
     Implements SolidBody
@@ -285,6 +285,7 @@ Namespace EspritSolids
       Me.MaximumCorner = maximumCorner
       _nextTag += 1
       Tag = _nextTag
+      BuildTopology(Nothing)
     End Sub
 
     Public ReadOnly Property MinimumCorner As IComPoint

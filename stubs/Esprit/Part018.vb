@@ -305,7 +305,7 @@ Namespace Esprit
 
     ''' <summary>
     ''' The solid session, holding by tag every entity of the document's solids. The entities of
-    ''' a box body are made the first time the session is asked for after the body was added.
+    ''' a box body are entered the first time the session is asked for after the body was added.
     ''' </summary>
     Public ReadOnly Property SolidSession As Global.EspritSolids.SolidSession
       Get
@@ -802,8 +802,8 @@ Namespace EspritSolids
     End Sub
 
     ''' <summary>
-    ''' Makes the eight vertices, twelve edges and six faces (each with one loop) once, and
-    ''' enters every entity in the session by tag.
+    ''' Makes the eight vertices, twelve edges and six faces (each with one loop) once, when the
+    ''' body is made, and enters every entity in the session by tag.
     ''' </summary>
     Friend Sub BuildTopology(session As SolidSession)
       If Not topologyBuilt Then
@@ -844,6 +844,7 @@ Namespace EspritSolids
           CType(SolidLoops, SolidCollection(Of SolidLoop)).Items.Add(faceLoop)
         Next
       End If
+      If session Is Nothing Then Return
       session.Entities(Tag) = Me
       For Each face As SolidFaceClass In SolidFaces
         session.Entities(face.Tag) = face
