@@ -570,7 +570,9 @@ Partial Public Class BoundingSolid
         txtTop.Validated, txtBottom.Validated, txtBack.Validated, txtUniformMargin.Validated, txtXYMargin.Validated, _
         txtLeftRight.Validated, txtBackFront.Validated, txtBottomTop.Validated
 
-        Me.TryUpdateBoundingSolid()
+        ' Once OK, Cancel or an error has given the dialog its result, the closing that follows
+        ' (which on Mono validates every box) leaves the solid as it is.
+        If Me.DialogResult = Windows.Forms.DialogResult.None Then Me.TryUpdateBoundingSolid()
 
     End Sub
 

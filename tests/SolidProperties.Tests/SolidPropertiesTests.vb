@@ -256,12 +256,14 @@ Public Class SolidPropertiesTests
         Assert.Equal(featureChainsBefore + 1, document.FeatureChains.Count)
         Assert.Equal(4, document.FeatureChains(document.FeatureChains.Count).Count)
 
-        ' A bounding solid: the unit cube scaled to the box, shown in the dialog. An error message
-        ' instead is closed and fails the test; the dialog's boxes go first, as Mono validates them
-        ' when the error closes the dialog, which would raise the error again without end.
+        ' A bounding solid of the box away from the origin, with a margin of 2 typed on its left:
+        ' the unit cube scaled to it and moved onto it, kept on the active layer on OK; the cube
+        ' goes with the dialog's layer. An error message instead is closed and fails the test; the
+        ' dialog's boxes go first, as Mono validates them when the error closes the dialog.
         document.Group.Clear()
-        document.Group.Add(box1)
+        document.Group.Add(box2)
         Application.DoEvents()
+        Dim solidsBefore = document.Solids.Count
         Dim errorShown As Boolean
         Dim closeError As EventHandler =
             Sub(sender, e)
@@ -275,9 +277,18 @@ Public Class SolidPropertiesTests
         Click("CreateBoundingSolidMenuItem")
         RemoveHandler Application.Idle, closeError
         Assert.False(errorShown)
+        Dim dialog = Application.OpenForms.OfType(Of BoundingSolid).Single()
+        Member(Of ComboBox)(dialog, "cboMarginsType").SelectedIndex = BoudingSolidData.MarginsType.PerSide
+        Member(Of TextBox)(dialog, "txtLeft").Focus()
+        Member(Of TextBox)(dialog, "txtLeft").Text = "2"
+        Member(Of Button)(dialog, "btnOK").Focus()
+        Application.DoEvents()
+        Member(Of Button)(dialog, "btnOK").PerformClick()
+        Application.DoEvents()
+        Assert.Equal(solidsBefore + 1, document.Solids.Count)
+        Assert.Same(document.ActiveLayer, document.Solids(document.Solids.Count).Layer)
         Dim bounding = CType(document.Solids(document.Solids.Count).SolidBody, SolidBodyClass)
-        Assert.Equal({10.0, 20.0, 5.0}, {bounding.MaximumCorner.X - bounding.MinimumCorner.X, bounding.MaximumCorner.Y - bounding.MinimumCorner.Y, bounding.MaximumCorner.Z - bounding.MinimumCorner.Z})
-        Application.OpenForms.OfType(Of BoundingSolid).Single().Close()
+        Assert.Equal({28.0, 0.0, 0.0, 40.0, 10.0, 10.0}, {bounding.MinimumCorner.X, bounding.MinimumCorner.Y, bounding.MinimumCorner.Z, bounding.MaximumCorner.X, bounding.MaximumCorner.Y, bounding.MaximumCorner.Z})
     End Sub
     Private Shared Function GridItem(grid As PropertyGrid, test As Func(Of GridItem, Boolean)) As GridItem
         Dim root = grid.SelectedGridItem
