@@ -623,7 +623,10 @@ Namespace Esprit
     End Function
   End Class
 
-  ''' <summary>The layers of a document; the first one added becomes the active layer.</summary>
+  ''' <summary>
+  ''' The layers of a document; the first one added becomes the active layer. A layer removed
+  ''' takes the objects on it out of the document.
+  ''' </summary>
   Partial Public Class Layers
     Inherits HostCollection(Of Layer)
 
@@ -639,6 +642,15 @@ Namespace Esprit
       If _document.ActiveLayer Is Nothing Then _document.ActiveLayer = layer
       Return layer
     End Function
+
+    Public Overrides Sub Remove(index As Object)
+      Dim layer As Layer = If(TypeOf index Is Layer, CType(index, Layer), Item(index))
+      If layer Is Nothing Then Return
+      For Each graphicObject In _document.GraphicsCollection.Cast(Of GraphicObject)().Where(Function(o) o.Layer Is layer).ToList()
+        _document.GraphicsCollection.Remove(graphicObject)
+      Next
+      MyBase.Remove(layer)
+    End Sub
   End Class
 
   ''' <summary>
@@ -706,15 +718,17 @@ Namespace Esprit
     End Sub
 
     ''' <summary>
-    ''' Moves the points and segments of the set (other objects need the geometry kernel and stay
-    ''' where they are). With copies, each object is copied that many times, each copy moved once
-    ''' more, and the copies join the set when AddCopiesToSelectionSet is on.
+    ''' Moves the points, segments, arcs, circles, lines and box solids of the set (other objects
+    ''' need the geometry kernel and stay where they are). With copies, each object is copied that
+    ''' many times, each copy moved once more (a solid's copy keeps its original's body and place),
+    ''' and the copies join the set when AddCopiesToSelectionSet is on.
     ''' </summary>
     Public Sub Translate(dx As Double, dy As Double, dz As Double, Optional copies As Integer = 0)
       If copies <= 0 Then
         For Each entry In _items
           Move(entry, dx, dy, dz)
         Next
+        TransformBodies(Function(p) New Global.EspritGeometry.ComPointClass(p.X + dx, p.Y + dy, p.Z + dz))
         Return
       End If
       For Each original In _items.OfType(Of GraphicObject)().ToList()
@@ -735,6 +749,14 @@ Namespace Esprit
       ElseIf TypeOf entry Is Segment Then
         With CType(entry, Segment)
           .XStart += dx : .YStart += dy : .ZStart += dz : .XEnd += dx : .YEnd += dy : .ZEnd += dz
+        End With
+      ElseIf TypeOf entry Is CircularObject Then
+        With CType(entry, CircularObject)
+          .CenterPoint = New Point(.CenterPoint.X + dx, .CenterPoint.Y + dy, .CenterPoint.Z + dz)
+        End With
+      ElseIf TypeOf entry Is Line Then
+        With CType(entry, Line)
+          .X += dx : .Y += dy : .Z += dz
         End With
       End If
     End Sub
