@@ -720,7 +720,7 @@ Namespace Esprit
     ''' <summary>
     ''' Moves the points, segments, arcs, circles, lines and box solids of the set (other objects
     ''' need the geometry kernel and stay where they are). With copies, each object is copied that
-    ''' many times, each copy moved once more (a solid's copy keeps its original's body and place),
+    ''' many times, each copy moved once more (a solid's copy stays in its original's place),
     ''' and the copies join the set when AddCopiesToSelectionSet is on.
     ''' </summary>
     Public Sub Translate(dx As Double, dy As Double, dz As Double, Optional copies As Integer = 0)
