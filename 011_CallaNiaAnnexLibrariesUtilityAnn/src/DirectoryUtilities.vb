@@ -476,7 +476,8 @@ Public Class DirectoryUtilities
                                         ByRef returnSelectedPath As String,
                                         ByVal showNewFolderButton As Boolean) As Boolean
 
-        Return TryGetFolder(description, returnSelectedPath, Environment.SpecialFolder.CommonDocuments, showNewFolderButton)
+        ' Mono has no shared documents folder: its dialog then starts at the desktop, as Windows' does.
+        Return TryGetFolder(description, returnSelectedPath, If(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) = "", Environment.SpecialFolder.Desktop, Environment.SpecialFolder.CommonDocuments), showNewFolderButton)
 
     End Function
 
