@@ -192,6 +192,11 @@ Public Class StartUpForm
     With My.Settings
       If (.NeedUpgrade) Then
         .Upgrade()
+        ' Mono's settings provider writes a setting still at its default as blank, which is read
+        ' back as blank: each setting is written with its value.
+        For Each setting As System.Configuration.SettingsProperty In .Properties
+          .Item(setting.Name) = .Item(setting.Name)
+        Next
         .NeedUpgrade = False
         .Save()
       End If
