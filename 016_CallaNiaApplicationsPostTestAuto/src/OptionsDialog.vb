@@ -16,20 +16,14 @@ Public Class OptionsDialog
     End Sub
 
     ''' <summary>
-    ''' Every close saves and applies the settings. A close started by the user is then cancelled,
-    ''' so the hidden instance is reused. Closes for other reasons, such as application exit, go
-    ''' ahead.
+    ''' Every close saves and applies the settings. A dialog shown with ShowDialog is only hidden
+    ''' when it closes, so the instance is reused, and VisibleChanged then reloads the controls.
     ''' </summary>
     Private Sub OptionsDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Hide()
         SaveSettings()
         PostTestUtilities.SetComparisonColors()
         VerificationSheetUtilities.SetHeaderColors()
-        ' Cancelling keeps the form and its controls alive for the next Show, and VisibleChanged
-        ' then reloads the controls.
-        If e.CloseReason = CloseReason.UserClosing Then
-            e.Cancel = True
-        End If
     End Sub
 
     ''' <summary>
