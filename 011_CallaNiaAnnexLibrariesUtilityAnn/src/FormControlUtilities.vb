@@ -66,7 +66,8 @@ Partial Public Module FormControlUtilities
     ''' </summary>
     Public Sub UpdateColumnWidths(ByVal columns As DataGridViewColumnCollection)
         For Each column As DataGridViewColumn In columns
-            If column.Visible Then column.Width = column.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+            ' The grid measures the cells; Mono's GetPreferredWidth answers only the minimum width.
+            If column.Visible Then column.DataGridView.AutoResizeColumn(column.Index, DataGridViewAutoSizeColumnMode.AllCells)
         Next
     End Sub
 
