@@ -143,7 +143,7 @@ Public MustInherit Class ComApplicationManager(Of T As Class)
     Public Overridable Sub Dispose()
         ' Quit is called before the COM reference is released.
         TryQuit()
-        If _ManagedApplication IsNot Nothing Then
+        If _ManagedApplication IsNot Nothing AndAlso Marshal.IsComObject(_ManagedApplication) Then
             Marshal.FinalReleaseComObject(_ManagedApplication)
         End If
     End Sub

@@ -59,7 +59,7 @@ Public Class ExcelApplicationManagerBase
         ' reference is released here.
         TryQuit()
 
-        If _ManagedApplication IsNot Nothing Then
+        If _ManagedApplication IsNot Nothing AndAlso Marshal.IsComObject(_ManagedApplication) Then
             Marshal.FinalReleaseComObject(_ManagedApplication)
         End If
     End Sub

@@ -323,7 +323,7 @@ Partial Public Class ExcelWorkBookManager
             ' Handlers are removed before the COM object is released.
             TryRemoveHandlers()
 
-            If _Workbook IsNot Nothing Then
+            If _Workbook IsNot Nothing AndAlso Marshal.IsComObject(_Workbook) Then
                 Marshal.FinalReleaseComObject(_Workbook)
             End If
         End If
