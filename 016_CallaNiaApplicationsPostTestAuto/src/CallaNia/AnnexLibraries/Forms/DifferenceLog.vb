@@ -198,7 +198,8 @@ Public Class DifferenceLog
     ''' If the row has been changed then select it.
     ''' </summary>
     Private Sub FileComparisonsGrid_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles FileComparisonsGrid.SelectionChanged
-        If Me.ignoreRowsRemoved Then
+        ' Mono's grid removes its rows when the form is disposed and raises this on the way.
+        If Me.ignoreRowsRemoved OrElse Me.Disposing Then
             Return
         End If
         With Me.FileComparisonsGrid
