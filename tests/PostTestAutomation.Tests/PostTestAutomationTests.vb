@@ -84,9 +84,8 @@ Public Class PostTestAutomationTests
                     Assert.Equal({"Mill"}, details.PostProcessorList.Items.Cast(Of PTA.PostProcessor)().Select(Function(post) post.FriendlyName))
                     details.Close()
 
-                    ' Closing the dialog keeps what was chosen. The dialog cancels its own closing to be kept for
-                    ' the next time; Mono then neither shows it again nor enables its owner again, so the main
-                    ' form is enabled here by hand.
+                    ' Closing the dialog keeps what was chosen and gives the main form back; the dialog opens
+                    ' again, and what is chosen there the second time is kept in turn.
                     TestConfiguration.AnswerDialog(Sub() form.OptionsButton.PerformClick(),
                                                    Sub(dialog)
                                                        DirectCast(dialog, PTA.OptionsDialog).OptionRebuildAlways.PerformClick()
@@ -94,9 +93,14 @@ Public Class PostTestAutomationTests
                                                    End Sub)
                     Assert.True(PTA.Main.RebuildAlways)
                     Assert.True(PTA.My.MySettings.Default.RebuildAlways)
-                    PTA.Main.RebuildAlways = False
-                    PTA.My.MySettings.Default.RebuildAlways = False
-                    form.Enabled = True
+                    Assert.True(form.Enabled)
+                    TestConfiguration.AnswerDialog(Sub() form.OptionsButton.PerformClick(),
+                                                   Sub(dialog)
+                                                       DirectCast(dialog, PTA.OptionsDialog).OptionRebuildOlderFileVersionsOnly.PerformClick()
+                                                       dialog.Close()
+                                                   End Sub)
+                    Assert.False(PTA.My.MySettings.Default.RebuildAlways)
+                    Assert.True(PTA.My.MySettings.Default.RebuildOlderFileVersions)
                     End Sub)
     End Sub
 
@@ -186,6 +190,14 @@ Public Class PostTestAutomationTests
                     Assert.Equal("Bracket", sheet.Name)
                     Assert.Contains("F350", CStr(sheet.Cells.Find("F350").Value))
                     Assert.True(differenceLog.FileComparisonsGrid.RowCount >= 2)
+                    ' The difference shows in its colour, and every column is wide enough for its texts.
+                    Assert.NotEqual(Drawing.Color.Empty, differenceLog.DifferenceGrid.Rows(0).Cells("Difference").Style.BackColor)
+                    For Each grid As DataGridView In {differenceLog.FileComparisonsGrid, differenceLog.DifferenceGrid}
+                        For Each column As DataGridViewColumn In grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(shown) shown.Visible)
+                            Dim texts As IEnumerable(Of String) = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(row) CStr(row.Cells(column.Index).FormattedValue)).Concat({column.HeaderText})
+                            Assert.True(column.Width >= texts.Max(Function(text) TextRenderer.MeasureText(text, grid.Font).Width), column.HeaderText & ": " & column.Width)
+                        Next
+                    Next
 
                     ' The workbooks manager shows the machine tool's comparison workbook.
                     Dim workbooks As PTA.WorkbooksManager = Application.OpenForms.OfType(Of PTA.WorkbooksManager)().Single()

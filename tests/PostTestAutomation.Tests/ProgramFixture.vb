@@ -30,7 +30,14 @@ Public Class ProgramFixture
         uiThread.Start()
         Run(Sub()
                 TestConfiguration.Prepare()
-                Form = PTA.My.MyProject.Forms.StartUpForm
+                ' The first start asks for the machine tools' folder. The application-wide switch that
+                ' shows Update Reports and the workbooks manager is set meanwhile, once the program has
+                ' read its settings.
+                TestConfiguration.AnswerDialog(Sub() Form = PTA.My.MyProject.Forms.StartUpForm,
+                                               Sub(dialog)
+                                                   PTA.My.MySettings.Default.Item("EnableZaldaNoGroupFunctions") = True
+                                                   TestConfiguration.ChooseFolder(dialog, TestConfiguration.Parent)
+                                               End Sub)
                 Form.Show()
                 TestConfiguration.Pump()
                 StartSelection = Form.TestConfigurationSelection.Text
@@ -57,17 +64,11 @@ Public Class ProgramFixture
 
     ''' <summary>
     ''' Closes the form as the user would; the settings and the Last User configuration are saved
-    ''' first. Two steps of closing fail under Mono and are let pass here: the COM-only
-    ''' Marshal.FinalReleaseComObject refuses the Excel stand-in (ArgumentException), and disposing
-    ''' the difference log's grid raises its selection handler on rows being removed
-    ''' (NullReferenceException).
+    ''' first, the host and Excel let go.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Run(Sub()
-                Try
-                    Form.Close()
-                Catch ex As Exception When TypeOf ex Is ArgumentException OrElse TypeOf ex Is NullReferenceException
-                End Try
+                Form.Close()
                 TestConfiguration.Pump()
             End Sub)
         work.CompleteAdding()

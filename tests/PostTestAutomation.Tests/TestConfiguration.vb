@@ -22,6 +22,8 @@ Friend Module TestConfiguration
         If prepared Then Return
         prepared = True
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Root, "registry"))
+        ' A fresh profile: the program's user settings are kept in the configuration's own folder.
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(Root, "profile"))
         Dim here As String = AppDomain.CurrentDomain.BaseDirectory
         Dim repository As New DirectoryInfo(here)
         While Not File.Exists(Path.Combine(repository.FullName, "CallaNia.sln"))
@@ -43,20 +45,25 @@ Friend Module TestConfiguration
             End Using
         End Using
         CopyFolder(Path.Combine(here, "Data", "Mill"), MachineToolFolder)
-        ' A fresh start: the settings and the Last User configuration of an earlier run are gone.
+        ' A fresh start: the Last User configuration of an earlier run is gone.
         File.Delete(Path.Combine(Application.CommonAppDataPath, "..", "LastUserConfiguration.xml"))
-        With PTA.My.MySettings.Default
-            .Reset()
-            .PostTestAutomationParentFolder = Parent
-            ' Each task's log would be a new workbook of the same name: replacing the older one
-            ' ends in the COM-only Marshal.FinalReleaseComObject, which refuses the Excel stand-in
-            ' under Mono. The comparison workbook is the one Excel job here.
-            .OpenLogInExcel = False
-            .NeedUpgrade = False
-            .Save()
-            ' The application-wide switch that shows Update Reports and the workbooks manager.
-            .Item("EnableZaldaNoGroupFunctions") = True
-        End With
+    End Sub
+
+    ''' <summary>
+    ''' Chooses the folder in the folder dialog as a user would: opens My Computer, then the folders
+    ''' of the path from the file system's root, selects the last one and clicks OK.
+    ''' </summary>
+    Friend Sub ChooseFolder(dialog As Form, folder As String)
+        Dim tree As TreeView = AllControls(dialog).OfType(Of TreeView)().Single()
+        Dim node As TreeNode = tree.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(child) child.Text = "My Computer")
+        node.Expand()
+        node = node.Nodes.Cast(Of TreeNode)().Single(Function(child) CStr(child.GetType().GetProperty("RealPath").GetValue(child)) = "/")
+        For Each name As String In folder.Split({"/"c}, StringSplitOptions.RemoveEmptyEntries)
+            node.Expand()
+            node = node.Nodes.Cast(Of TreeNode)().Single(Function(child) child.Text = name)
+        Next
+        tree.SelectedNode = node
+        ClickButton(dialog, "OK")
     End Sub
 
     Private Sub CopyFolder(source As String, target As String)
@@ -93,6 +100,7 @@ Friend Module TestConfiguration
         Pump()
         RemoveHandler Application.ThreadException, failed
         If failure IsNot Nothing Then Throw New Exception("The task failed.", failure)
+        If Not form.Visible Then Throw New TimeoutException(button.Name & ": the task never returned.")
     End Sub
 
     ''' <summary>
