@@ -190,8 +190,9 @@ Public Class PostTestAutomationTests
                     Assert.Equal("Bracket", sheet.Name)
                     Assert.Contains("F350", CStr(sheet.Cells.Find("F350").Value))
                     Assert.True(differenceLog.FileComparisonsGrid.RowCount >= 2)
-                    ' The difference shows in its colour, and every column is wide enough for its texts.
-                    Assert.NotEqual(Drawing.Color.Empty, differenceLog.DifferenceGrid.Rows(0).Cells("Difference").Style.BackColor)
+                    ' The difference shows in its kind's colour, the default of a first start, and every column
+                    ' is wide enough for its texts.
+                    Assert.Equal(CStr(PTA.My.MySettings.Default.Properties("FeedSpeedChangeColor").DefaultValue), differenceLog.DifferenceGrid.Rows(0).Cells("Difference").Style.BackColor.Name)
                     For Each grid As DataGridView In {differenceLog.FileComparisonsGrid, differenceLog.DifferenceGrid}
                         For Each column As DataGridViewColumn In grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(shown) shown.Visible)
                             Dim texts As IEnumerable(Of String) = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(row) CStr(row.Cells(column.Index).FormattedValue)).Concat({column.HeaderText})
