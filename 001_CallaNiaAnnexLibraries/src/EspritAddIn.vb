@@ -148,7 +148,7 @@ Public MustInherit Class EspritAddIn
             If removeMode = ext_DisconnectMode.ext_dm_HostShutdown Then
                 ' On host shutdown the COM object is fully released. Otherwise only this
                 ' reference is dropped.
-                System.Runtime.InteropServices.Marshal.FinalReleaseComObject(_Application)
+                If System.Runtime.InteropServices.Marshal.IsComObject(_Application) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(_Application)
             Else
                 _Application = Nothing
             End If

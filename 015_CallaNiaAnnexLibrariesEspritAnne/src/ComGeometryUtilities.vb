@@ -34,37 +34,37 @@ Partial Public Class ComGeometryUtilities
     ''' </summary>
     Friend Shared Sub FinalReleaseComObjects()
         If _ComOrigin IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_ComOrigin)
+            If Marshal.IsComObject(_ComOrigin) Then Marshal.FinalReleaseComObject(_ComOrigin)
         End If
         If _ComXAxis IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_ComXAxis)
+            If Marshal.IsComObject(_ComXAxis) Then Marshal.FinalReleaseComObject(_ComXAxis)
         End If
         If _ComYAxis IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_ComYAxis)
+            If Marshal.IsComObject(_ComYAxis) Then Marshal.FinalReleaseComObject(_ComYAxis)
         End If
         If _ComZAxis IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_ComZAxis)
+            If Marshal.IsComObject(_ComZAxis) Then Marshal.FinalReleaseComObject(_ComZAxis)
         End If
         If _ComXVector IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_ComXVector)
+            If Marshal.IsComObject(_ComXVector) Then Marshal.FinalReleaseComObject(_ComXVector)
         End If
         If _ComYVector IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_ComYVector)
+            If Marshal.IsComObject(_ComYVector) Then Marshal.FinalReleaseComObject(_ComYVector)
         End If
         If _ComZVector IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_ComZVector)
+            If Marshal.IsComObject(_ComZVector) Then Marshal.FinalReleaseComObject(_ComZVector)
         End If
         If _ComXYZMatrix IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_ComXYZMatrix)
+            If Marshal.IsComObject(_ComXYZMatrix) Then Marshal.FinalReleaseComObject(_ComXYZMatrix)
         End If
         If _ComYZXMatrix IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_ComYZXMatrix)
+            If Marshal.IsComObject(_ComYZXMatrix) Then Marshal.FinalReleaseComObject(_ComYZXMatrix)
         End If
         If _ComZXYMatrix IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_ComZXYMatrix)
+            If Marshal.IsComObject(_ComZXYMatrix) Then Marshal.FinalReleaseComObject(_ComZXYMatrix)
         End If
         If _GeoUtility IsNot Nothing Then
-            Marshal.FinalReleaseComObject(_GeoUtility)
+            If Marshal.IsComObject(_GeoUtility) Then Marshal.FinalReleaseComObject(_GeoUtility)
         End If
     End Sub
 

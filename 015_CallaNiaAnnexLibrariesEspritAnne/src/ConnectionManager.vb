@@ -35,7 +35,7 @@ Public NotInheritable Class ConnectionManager
 	Protected Sub Dispose(disposing As Boolean)
 		' FinalReleaseComObject drops all runtime references to the COM object. The field is
 		' Shared, so this release affects every instance in the process.
-		If Not disposedValue AndAlso espritApplication IsNot Nothing Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(espritApplication)
+		If Not disposedValue AndAlso espritApplication IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(espritApplication) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(espritApplication)
 		' Later calls do not release the object again.
 		disposedValue = True
 	End Sub
@@ -88,7 +88,8 @@ Public NotInheritable Class ConnectionManager
 
 	''' <summary>
 	''' Mode 0 is the host shutting down: EspritApplicationShutdown is raised, and once the last
-	''' add-in has gone the shared host objects are released.
+	''' add-in has gone the shared host objects are released. Any other mode is the user's unload:
+	''' AddInDisconnect is raised.
 	''' </summary>
 	Public Sub OnDisconnection(removeMode As Integer) Implements IConnectionManager.OnDisconnection
 		ConnectionsManager.Remove(Me, removeMode)
@@ -98,8 +99,7 @@ Public NotInheritable Class ConnectionManager
 			RemoveHandler espritApplication.AfterTemplateOpen, AddressOf espritApplication_AfterTemplateOpen
 			RemoveHandler espritApplication.BeforeQuit, AddressOf espritApplication_BeforeQuit
 		End If
-		RaiseEvent AddInDisconnect()
-		If removeMode = 0 Then RaiseEvent EspritApplicationShutdown()
+		If removeMode = 0 Then RaiseEvent EspritApplicationShutdown() Else RaiseEvent AddInDisconnect()
 		If myConnectionsManager.ShutdownFinished Then myConnectionsManager.Dispose()
 	End Sub
 	#End Region

@@ -122,7 +122,7 @@ Partial Public NotInheritable Class EspritAnnexManager
   End Sub
   Protected Friend Shared Sub FinalReleaseComObjects()
     If _OriginalKeysLastRecorded Is Nothing = False Then
-      System.Runtime.InteropServices.Marshal.FinalReleaseComObject(_OriginalKeysLastRecorded)
+      If System.Runtime.InteropServices.Marshal.IsComObject(_OriginalKeysLastRecorded) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(_OriginalKeysLastRecorded)
     End If
     EspritManager.FinalReleaseComObjects()
   End Sub

@@ -347,62 +347,62 @@ Partial Public Class EspritManager
    Protected Friend Shared Sub FinalReleaseComObjects()
 
       If _AddIn IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_AddIn)
+         If Marshal.IsComObject(_AddIn) Then Marshal.FinalReleaseComObject(_AddIn)
       End If
       If _Configuration IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_Configuration)
+         If Marshal.IsComObject(_Configuration) Then Marshal.FinalReleaseComObject(_Configuration)
       End If
       If _Menus IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_Menus)
+         If Marshal.IsComObject(_Menus) Then Marshal.FinalReleaseComObject(_Menus)
       End If
       If _OutputWindow IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_OutputWindow)
+         If Marshal.IsComObject(_OutputWindow) Then Marshal.FinalReleaseComObject(_OutputWindow)
       End If
       If _EventWindow IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_EventWindow)
+         If Marshal.IsComObject(_EventWindow) Then Marshal.FinalReleaseComObject(_EventWindow)
       End If
       If _HolesRecognition IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_HolesRecognition)
+         If Marshal.IsComObject(_HolesRecognition) Then Marshal.FinalReleaseComObject(_HolesRecognition)
       End If
       If _PartOperations IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_PartOperations)
+         If Marshal.IsComObject(_PartOperations) Then Marshal.FinalReleaseComObject(_PartOperations)
       End If
       If _DocumentCustomProperties IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_DocumentCustomProperties)
+         If Marshal.IsComObject(_DocumentCustomProperties) Then Marshal.FinalReleaseComObject(_DocumentCustomProperties)
       End If
       If _DocumentProperties IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_DocumentProperties)
+         If Marshal.IsComObject(_DocumentProperties) Then Marshal.FinalReleaseComObject(_DocumentProperties)
       End If
       If _FeatureRecognition IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_FeatureRecognition)
+         If Marshal.IsComObject(_FeatureRecognition) Then Marshal.FinalReleaseComObject(_FeatureRecognition)
       End If
       If _GraphicsCollection IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_GraphicsCollection)
+         If Marshal.IsComObject(_GraphicsCollection) Then Marshal.FinalReleaseComObject(_GraphicsCollection)
       End If
       If _Group IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_Group)
+         If Marshal.IsComObject(_Group) Then Marshal.FinalReleaseComObject(_Group)
       End If
       If _SolidSession IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_SolidSession)
+         If Marshal.IsComObject(_SolidSession) Then Marshal.FinalReleaseComObject(_SolidSession)
       End If
       ' Both slots are released separately, since either one may hold a utility.
       If _TechnologyUtility(0) IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_TechnologyUtility(0))
+         If Marshal.IsComObject(_TechnologyUtility(0)) Then Marshal.FinalReleaseComObject(_TechnologyUtility(0))
       End If
       If _TechnologyUtility(1) IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_TechnologyUtility(1))
+         If Marshal.IsComObject(_TechnologyUtility(1)) Then Marshal.FinalReleaseComObject(_TechnologyUtility(1))
       End If
       If _Tools IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_Tools)
+         If Marshal.IsComObject(_Tools) Then Marshal.FinalReleaseComObject(_Tools)
       End If
       If _Windows IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_Windows)
+         If Marshal.IsComObject(_Windows) Then Marshal.FinalReleaseComObject(_Windows)
       End If
       If _Document IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_Document)
+         If Marshal.IsComObject(_Document) Then Marshal.FinalReleaseComObject(_Document)
       End If
       If _Application IsNot Nothing Then
-         Marshal.FinalReleaseComObject(_Application)
+         If Marshal.IsComObject(_Application) Then Marshal.FinalReleaseComObject(_Application)
       End If
 
    End Sub

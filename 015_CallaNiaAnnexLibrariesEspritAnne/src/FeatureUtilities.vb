@@ -146,8 +146,8 @@ Public Class FeatureUtilities
     ''' objects.
     ''' </summary>
     Friend Shared Sub FinalReleaseComObjects()
-        If _FeatureUtility IsNot Nothing Then Runtime.InteropServices.Marshal.FinalReleaseComObject(_FeatureUtility)
-        If _RuledFeatureUtility IsNot Nothing Then Runtime.InteropServices.Marshal.FinalReleaseComObject(_RuledFeatureUtility)
+        If _FeatureUtility IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(_FeatureUtility) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(_FeatureUtility)
+        If _RuledFeatureUtility IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(_RuledFeatureUtility) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(_RuledFeatureUtility)
     End Sub
     ''' <summary>
     ''' After this, the next property access creates new utility objects.

@@ -64,8 +64,10 @@ Partial Public Class AddInStartTests
         host.Run("quit")
         Assert.Contains("FirstTestAddIn: DocumentClosed True", RecordingAddIn.Events)
         Assert.Contains("SecondTestAddIn: EspritApplicationShutdown", RecordingAddIn.Events)
-        ' The last add-in releases the host's COM object; Mono refuses that for the stand-in.
-        Assert.Contains("failed in ReleaseComObject: ArgumentException", output.ToString())
+        ' Host shutdown is the one disconnect path, and the last add-in's disconnect runs through.
+        Assert.DoesNotContain("SecondTestAddIn: AddInDisconnect", RecordingAddIn.Events)
+        Assert.DoesNotContain("failed in", output.ToString())
+        Assert.Contains("disconnected CallaNia.Tests.AddInStart.SecondTestAddIn", output.ToString())
     End Sub
 
     <Fact>

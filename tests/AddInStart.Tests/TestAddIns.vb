@@ -83,7 +83,7 @@ Public MustInherit Class RecordingAddIn
         Record("DocumentClosed " & espritIsShuttingDown)
     End Sub
 
-    Private Sub _ConnectionManager_EspritApplicationShutdown() Handles _ConnectionManager.EspritApplicationShutdown
+    Protected Overridable Sub _ConnectionManager_EspritApplicationShutdown() Handles _ConnectionManager.EspritApplicationShutdown
         Record("EspritApplicationShutdown")
     End Sub
 
@@ -106,6 +106,11 @@ Public NotInheritable Class FirstTestAddIn
 
     Protected Overrides Sub _ConnectionManager_AddInDisconnect()
         MyBase._ConnectionManager_AddInDisconnect()
+        ribbon = Nothing
+    End Sub
+
+    Protected Overrides Sub _ConnectionManager_EspritApplicationShutdown()
+        MyBase._ConnectionManager_EspritApplicationShutdown()
         ribbon = Nothing
     End Sub
 
