@@ -1,6 +1,6 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): the .NET extension
 ' contract that the host finds its add-ins by (MEF Export(GetType(IExtension))), and the COM
-' geometry types that its points, segments, arcs and lines also are.
+' geometry types that its points, segments, arcs, circles and lines also are.
 
 Namespace ESPRIT.NetApi.Extensions
 
@@ -26,6 +26,122 @@ Namespace Esprit
 
   Partial Public Class Line
     Implements Global.EspritGeometry.ComLine
+  End Class
+
+  ''' <summary>A circle of the document is also a COM circle: its answers are those of a COM copy.</summary>
+  Partial Public Class Circle
+    Implements Global.EspritGeometry.ComCircle
+
+    Private Function AsComCircle() As Global.EspritGeometry.ComCircleClass
+      Return New Global.EspritGeometry.ComCircleClass() With {.CenterPoint = New Global.EspritGeometry.ComPointClass(CenterPoint.X, CenterPoint.Y, CenterPoint.Z), .Radius = Radius,
+                                                              .U = New Global.EspritGeometry.ComVectorClass(Ux, Uy, Uz), .V = New Global.EspritGeometry.ComVectorClass(Vx, Vy, Vz)}
+    End Function
+
+    Private Sub SetFrom(com As Global.EspritGeometry.ComCircleClass)
+      CenterPoint = New Point(com.CenterPoint.X, com.CenterPoint.Y, com.CenterPoint.Z) With {.Document = Document}
+      Radius = com.Radius
+      Ux = com.U.X : Uy = com.U.Y : Uz = com.U.Z : Vx = com.V.X : Vy = com.V.Y : Vz = com.V.Z
+    End Sub
+
+    Private Property ComCenterPoint As Global.EspritGeometry.ComPoint Implements Global.EspritGeometryBase.IComCircle.CenterPoint
+      Get
+        Return AsComCircle().CenterPoint
+      End Get
+      Set(value As Global.EspritGeometry.ComPoint)
+        CenterPoint = New Point(value.X, value.Y, value.Z) With {.Document = Document}
+      End Set
+    End Property
+
+    Private Property ComRadius As Double Implements Global.EspritGeometryBase.IComCircle.Radius
+      Get
+        Return Radius
+      End Get
+      Set(value As Double)
+        Radius = value
+      End Set
+    End Property
+
+    Private Property ComU As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.IComCircle.U
+      Get
+        Return AsComCircle().U
+      End Get
+      Set(value As Global.EspritGeometry.ComVector)
+        Ux = value.X : Uy = value.Y : Uz = value.Z
+      End Set
+    End Property
+
+    Private Property ComV As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.IComCircle.V
+      Get
+        Return AsComCircle().V
+      End Get
+      Set(value As Global.EspritGeometry.ComVector)
+        Vx = value.X : Vy = value.Y : Vz = value.Z
+      End Set
+    End Property
+
+    Private ReadOnly Property ComType As Global.EspritGeometryBase.geoElementType Implements Global.EspritGeometryBase.ComGeoBase.Type
+      Get
+        Return Global.EspritGeometryBase.geoElementType.geoCircle
+      End Get
+    End Property
+
+    Private Function ComClone() As Global.EspritGeometryBase.ComGeoBase Implements Global.EspritGeometryBase.ComGeoBase.Clone
+      Return AsComCircle()
+    End Function
+
+    Private ReadOnly Property ComLength As Double Implements Global.EspritGeometryBase.ComGeoBounded.Length
+      Get
+        Return AsComCircle().Length
+      End Get
+    End Property
+
+    Private Function ComPointAlong(Optional lengthAlong As Double = 0) As Global.EspritGeometry.ComPoint Implements Global.EspritGeometryBase.ComGeoBounded.PointAlong
+      Return AsComCircle().PointAlong(lengthAlong)
+    End Function
+
+    Private Function ComLengthAlong(point As Global.EspritGeometryBase.IComPoint) As Double Implements Global.EspritGeometryBase.ComGeoBounded.LengthAlong
+      Return AsComCircle().LengthAlong(point)
+    End Function
+
+    Private Function ComTangentAlong(lengthAlong As Double) As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.ComGeoBounded.TangentAlong
+      Return AsComCircle().TangentAlong(lengthAlong)
+    End Function
+
+    Private Function ComExtremityPoint(extremity As Global.EspritGeometryBase.geoExtremityType) As Global.EspritGeometry.ComPoint Implements Global.EspritGeometryBase.ComGeoBounded.ExtremityPoint
+      Return AsComCircle().ExtremityPoint(extremity)
+    End Function
+
+    Private Function ComExtremityTangent(extremity As Global.EspritGeometryBase.geoExtremityType) As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.ComGeoBounded.ExtremityTangent
+      Return AsComCircle().ExtremityTangent(extremity)
+    End Function
+
+    Private Function ComSnapPoint(Optional snapType As Global.EspritGeometryBase.geoSnapType = Global.EspritGeometryBase.geoSnapType.geoSnapMean) As Global.EspritGeometry.ComPoint Implements Global.EspritGeometryBase.ComGeoBounded.SnapPoint
+      Return AsComCircle().SnapPoint(snapType)
+    End Function
+
+    Private Function ComSnapTangent(snapType As Global.EspritGeometryBase.geoSnapType) As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.ComGeoBounded.SnapTangent
+      Return AsComCircle().SnapTangent(snapType)
+    End Function
+
+    Private Function ComIsPointOn(point As Global.EspritGeometryBase.IComPoint, tolerance As Double, Optional lengthTolerance As Double = 0, Optional ByRef returnPointOn As Global.EspritGeometryBase.IComPoint = Nothing) As Boolean Implements Global.EspritGeometryBase.ComGeoBounded.IsPointOn
+      Return AsComCircle().IsPointOn(point, tolerance, lengthTolerance, returnPointOn)
+    End Function
+
+    Private Sub ComLimit(point As Global.EspritGeometryBase.IComPoint, extremity As Global.EspritGeometryBase.geoExtremityType) Implements Global.EspritGeometryBase.ComGeoBounded.Limit
+      Dim com = AsComCircle()
+      com.Limit(point, extremity)
+      SetFrom(com)
+    End Sub
+
+    Private Sub ComReverse() Implements Global.EspritGeometryBase.ComGeoBounded.Reverse
+      Dim com = AsComCircle()
+      com.Reverse()
+      SetFrom(com)
+    End Sub
+
+    Private Sub ComBox(ByRef minimumPoint As Global.EspritGeometryBase.IComPoint, ByRef maximumPoint As Global.EspritGeometryBase.IComPoint) Implements Global.EspritGeometryBase.ComGeoBounded.Box
+      AsComCircle().Box(minimumPoint, maximumPoint)
+    End Sub
   End Class
 
   ''' <summary>A point of the document is also a COM point: its answers are those of a COM copy.</summary>

@@ -132,9 +132,11 @@ Partial Public Class AddInStartTests
         host.Run("segment s1 1 2 3 4 6 3")
         host.Run("arc a1 0 0 0 5 0 90")
         host.Run("point p1 7 8 9")
-        host.Run("select s1 a1 p1")
+        host.Run("circle c1 20 0 0 4")
+        host.Run("select s1 a1 p1 c1")
         host.Run("click Test.ToCom")
         Dim document As Esprit.Document = host.Application.Document
+        Assert.Equal(4.0, document.Circles(2).Radius, 6)
         Assert.Equal({7.0, 8.0, 9.0}, {document.Points(2).X, document.Points(2).Y, document.Points(2).Z})
         Assert.Equal(2, document.Segments.Count)
         Assert.Equal(2, document.Arcs.Count)
