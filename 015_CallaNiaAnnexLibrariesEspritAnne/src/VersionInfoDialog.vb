@@ -126,7 +126,8 @@ Public Class VersionInfoDialog
     ' Always uses My.Settings, whatever settings object was passed to the constructor.
     Dim settings = My.Settings
 
-    Me.Size = settings.VersionInfoDialogSize
+    ' An empty size (the setting's default) keeps the designed size.
+    If Not settings.VersionInfoDialogSize.IsEmpty Then Me.Size = settings.VersionInfoDialogSize
     UtilityAnnex.FormUtilities.ValidateScreenLocation(Me, settings.VersionInfoDialogLocation)
 
   End Sub

@@ -88,7 +88,8 @@ Public Class OptionsDialog
 
     Private Sub GetSettings()
         With My.Settings
-            Me.Size = .OptionsDialogSize
+            ' An empty size (the setting's default) keeps the designed size.
+            If Not .OptionsDialogSize.IsEmpty Then Me.Size = .OptionsDialogSize
             FormUtilities.ValidateScreenLocation(Me, .OptionsDialogLocation)
         End With
     End Sub

@@ -96,6 +96,8 @@ Partial Public Class AddInStartTests
     Public Sub VersionDialogShowsTheHostsVersion()
         Using dialog As New VersionInfoDialog()
             dialog.Show()
+            Dim table As Control = dialog.Controls.Find("TableLayoutPanel1", True).Single()
+            Assert.True(dialog.ClientRectangle.Contains(table.Bounds), "opened at " & dialog.Size.ToString())
             Assert.Equal("2023.1.0.2320", dialog.Controls.Find("txtEspritVersion", True).Single().Text)
             Assert.Equal("ESPRIT EDGE 2023.1", dialog.Controls.Find("txtEspritRelease", True).Single().Text)
             Assert.Equal(host.Application.LicenseKey, dialog.Controls.Find("txtLicense", True).Single().Text)
