@@ -64,8 +64,10 @@ Partial Public Class AddInStartTests
         host.Run("quit")
         Assert.Contains("FirstTestAddIn: DocumentClosed True", RecordingAddIn.Events)
         Assert.Contains("SecondTestAddIn: EspritApplicationShutdown", RecordingAddIn.Events)
-        ' The last add-in releases the host's COM object; Mono refuses that for the stand-in.
-        Assert.Contains("failed in ReleaseComObject: ArgumentException", output.ToString())
+        ' Host shutdown is the one disconnect path, and the last add-in's disconnect runs through.
+        Assert.DoesNotContain("SecondTestAddIn: AddInDisconnect", RecordingAddIn.Events)
+        Assert.DoesNotContain("failed in", output.ToString())
+        Assert.Contains("disconnected CallaNia.Tests.AddInStart.SecondTestAddIn", output.ToString())
     End Sub
 
     <Fact>
@@ -94,6 +96,8 @@ Partial Public Class AddInStartTests
     Public Sub VersionDialogShowsTheHostsVersion()
         Using dialog As New VersionInfoDialog()
             dialog.Show()
+            Dim table As Control = dialog.Controls.Find("TableLayoutPanel1", True).Single()
+            Assert.True(dialog.ClientRectangle.Contains(table.Bounds), "opened at " & dialog.Size.ToString())
             Assert.Equal("2023.1.0.2320", dialog.Controls.Find("txtEspritVersion", True).Single().Text)
             Assert.Equal("ESPRIT EDGE 2023.1", dialog.Controls.Find("txtEspritRelease", True).Single().Text)
             Assert.Equal(host.Application.LicenseKey, dialog.Controls.Find("txtLicense", True).Single().Text)
@@ -130,9 +134,11 @@ Partial Public Class AddInStartTests
         host.Run("segment s1 1 2 3 4 6 3")
         host.Run("arc a1 0 0 0 5 0 90")
         host.Run("point p1 7 8 9")
-        host.Run("select s1 a1 p1")
+        host.Run("circle c1 20 0 0 4")
+        host.Run("select s1 a1 p1 c1")
         host.Run("click Test.ToCom")
         Dim document As Esprit.Document = host.Application.Document
+        Assert.Equal(4.0, document.Circles(2).Radius, 6)
         Assert.Equal({7.0, 8.0, 9.0}, {document.Points(2).X, document.Points(2).Y, document.Points(2).Z})
         Assert.Equal(2, document.Segments.Count)
         Assert.Equal(2, document.Arcs.Count)
