@@ -201,7 +201,7 @@ Namespace Esprit
       Me.CenterPoint = centerPoint : Me.Radius = radius
     End Sub
 
-    Public Property Radius As Double Implements ICircle.Radius
+    Public Property Radius As Double Implements ICircle.Radius, Global.EspritGeometryBase.IComCircle.Radius
   End Class
 
   Partial Public Interface ILine

@@ -1302,12 +1302,6 @@ Namespace Esprit
     End Function
   End Class
 
-  Partial Public Class Arc
-    Private Function ComGeoBounded_TangentAlong(lengthAlong As Double) As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.ComGeoBounded.TangentAlong
-      Return AsCom().TangentAlong(lengthAlong)
-    End Function
-  End Class
-
 End Namespace
 
 Namespace EspritFeatures

@@ -173,6 +173,80 @@ Namespace Esprit
     End Function
   End Class
 
+  ''' <summary>An arc or a circle is also a bounded COM geometry: each answer is that of its COM copy.</summary>
+  Partial Public MustInherit Class CircularObject
+    Implements ComGeoBounded
+
+    Protected MustOverride Function AsComGeometry() As ComBoundedGeometry
+
+    ''' <summary>Takes the centre, radius, angles and axes of a COM copy that was changed.</summary>
+    Protected MustOverride Sub SetFromComGeometry(com As ComBoundedGeometry)
+
+    Private ReadOnly Property ComGeoBase_Type As geoElementType Implements ComGeoBase.Type
+      Get
+        Return AsComGeometry().Type
+      End Get
+    End Property
+
+    Private Function ComGeoBase_Clone() As ComGeoBase Implements ComGeoBase.Clone
+      Return AsComGeometry()
+    End Function
+
+    Private ReadOnly Property ComGeoBounded_Length As Double Implements ComGeoBounded.Length
+      Get
+        Return AsComGeometry().Length
+      End Get
+    End Property
+
+    Private Function ComGeoBounded_PointAlong(Optional lengthAlong As Double = 0) As ComPoint Implements ComGeoBounded.PointAlong
+      Return AsComGeometry().PointAlong(lengthAlong)
+    End Function
+
+    Private Function ComGeoBounded_LengthAlong(point As IComPoint) As Double Implements ComGeoBounded.LengthAlong
+      Return AsComGeometry().LengthAlong(point)
+    End Function
+
+    Private Function ComGeoBounded_TangentAlong(lengthAlong As Double) As ComVector Implements ComGeoBounded.TangentAlong
+      Return AsComGeometry().TangentAlong(lengthAlong)
+    End Function
+
+    Private Function ComGeoBounded_ExtremityPoint(extremity As geoExtremityType) As ComPoint Implements ComGeoBounded.ExtremityPoint
+      Return AsComGeometry().ExtremityPoint(extremity)
+    End Function
+
+    Private Function ComGeoBounded_ExtremityTangent(extremity As geoExtremityType) As ComVector Implements ComGeoBounded.ExtremityTangent
+      Return AsComGeometry().ExtremityTangent(extremity)
+    End Function
+
+    Private Function ComGeoBounded_SnapPoint(Optional snapType As geoSnapType = geoSnapType.geoSnapMean) As ComPoint Implements ComGeoBounded.SnapPoint
+      Return AsComGeometry().SnapPoint(snapType)
+    End Function
+
+    Private Function ComGeoBounded_SnapTangent(snapType As geoSnapType) As ComVector Implements ComGeoBounded.SnapTangent
+      Return AsComGeometry().SnapTangent(snapType)
+    End Function
+
+    Private Function ComGeoBounded_IsPointOn(point As IComPoint, tolerance As Double, Optional lengthTolerance As Double = 0, Optional ByRef returnPointOn As IComPoint = Nothing) As Boolean Implements ComGeoBounded.IsPointOn
+      Return AsComGeometry().IsPointOn(point, tolerance, lengthTolerance, returnPointOn)
+    End Function
+
+    Private Sub ComGeoBounded_Limit(point As IComPoint, extremity As geoExtremityType) Implements ComGeoBounded.Limit
+      Dim com = AsComGeometry()
+      com.Limit(point, extremity)
+      SetFromComGeometry(com)
+    End Sub
+
+    Private Sub ComGeoBounded_Reverse() Implements ComGeoBounded.Reverse
+      Dim com = AsComGeometry()
+      com.Reverse()
+      SetFromComGeometry(com)
+    End Sub
+
+    Private Sub ComGeoBounded_Box(ByRef minimumPoint As IComPoint, ByRef maximumPoint As IComPoint) Implements ComGeoBounded.Box
+      AsComGeometry().Box(minimumPoint, maximumPoint)
+    End Sub
+  End Class
+
   ''' <summary>An arc is also its COM arc.</summary>
   Partial Public Class Arc
     Implements IComArc
@@ -216,64 +290,12 @@ Namespace Esprit
       End Set
     End Property
 
-    Private ReadOnly Property ComGeoBase_Type As geoElementType Implements ComGeoBase.Type
-      Get
-        Return geoElementType.geoArc
-      End Get
-    End Property
-
-    Private Function ComGeoBase_Clone() As ComGeoBase Implements ComGeoBase.Clone
+    Protected Overrides Function AsComGeometry() As ComBoundedGeometry
       Return AsCom()
     End Function
 
-    Private ReadOnly Property ComGeoBounded_Length As Double Implements ComGeoBounded.Length
-      Get
-        Return AsCom().Length
-      End Get
-    End Property
-
-    Private Function ComGeoBounded_PointAlong(Optional lengthAlong As Double = 0) As ComPoint Implements ComGeoBounded.PointAlong
-      Return AsCom().PointAlong(lengthAlong)
-    End Function
-
-    Private Function ComGeoBounded_LengthAlong(point As IComPoint) As Double Implements ComGeoBounded.LengthAlong
-      Return AsCom().LengthAlong(point)
-    End Function
-
-    Private Function ComGeoBounded_ExtremityPoint(extremity As geoExtremityType) As ComPoint Implements ComGeoBounded.ExtremityPoint
-      Return AsCom().ExtremityPoint(extremity)
-    End Function
-
-    Private Function ComGeoBounded_ExtremityTangent(extremity As geoExtremityType) As ComVector Implements ComGeoBounded.ExtremityTangent
-      Return AsCom().ExtremityTangent(extremity)
-    End Function
-
-    Private Function ComGeoBounded_SnapPoint(Optional snapType As geoSnapType = geoSnapType.geoSnapMean) As ComPoint Implements ComGeoBounded.SnapPoint
-      Return AsCom().SnapPoint(snapType)
-    End Function
-
-    Private Function ComGeoBounded_SnapTangent(snapType As geoSnapType) As ComVector Implements ComGeoBounded.SnapTangent
-      Return AsCom().SnapTangent(snapType)
-    End Function
-
-    Private Function ComGeoBounded_IsPointOn(point As IComPoint, tolerance As Double, Optional lengthTolerance As Double = 0, Optional ByRef returnPointOn As IComPoint = Nothing) As Boolean Implements ComGeoBounded.IsPointOn
-      Return AsCom().IsPointOn(point, tolerance, lengthTolerance, returnPointOn)
-    End Function
-
-    Private Sub ComGeoBounded_Limit(point As IComPoint, extremity As geoExtremityType) Implements ComGeoBounded.Limit
-      Dim com = AsCom()
-      com.Limit(point, extremity)
-      SetFrom(com)
-    End Sub
-
-    Private Sub ComGeoBounded_Reverse() Implements ComGeoBounded.Reverse
-      Dim com = AsCom()
-      com.Reverse()
-      SetFrom(com)
-    End Sub
-
-    Private Sub ComGeoBounded_Box(ByRef minimumPoint As IComPoint, ByRef maximumPoint As IComPoint) Implements ComGeoBounded.Box
-      AsCom().Box(minimumPoint, maximumPoint)
+    Protected Overrides Sub SetFromComGeometry(com As ComBoundedGeometry)
+      SetFrom(CType(com, ComArcClass))
     End Sub
 
     Private Function ComGeoBoundUnbound_Unbound() As ComGeoBase Implements ComGeoBoundUnbound.Unbound

@@ -52,15 +52,6 @@ Namespace Esprit
       End Set
     End Property
 
-    Private Property ComRadius As Double Implements Global.EspritGeometryBase.IComCircle.Radius
-      Get
-        Return Radius
-      End Get
-      Set(value As Double)
-        Radius = value
-      End Set
-    End Property
-
     Private Property ComU As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.IComCircle.U
       Get
         Return AsComCircle().U
@@ -79,68 +70,12 @@ Namespace Esprit
       End Set
     End Property
 
-    Private ReadOnly Property ComType As Global.EspritGeometryBase.geoElementType Implements Global.EspritGeometryBase.ComGeoBase.Type
-      Get
-        Return Global.EspritGeometryBase.geoElementType.geoCircle
-      End Get
-    End Property
-
-    Private Function ComClone() As Global.EspritGeometryBase.ComGeoBase Implements Global.EspritGeometryBase.ComGeoBase.Clone
+    Protected Overrides Function AsComGeometry() As Global.EspritGeometry.ComBoundedGeometry
       Return AsComCircle()
     End Function
 
-    Private ReadOnly Property ComLength As Double Implements Global.EspritGeometryBase.ComGeoBounded.Length
-      Get
-        Return AsComCircle().Length
-      End Get
-    End Property
-
-    Private Function ComPointAlong(Optional lengthAlong As Double = 0) As Global.EspritGeometry.ComPoint Implements Global.EspritGeometryBase.ComGeoBounded.PointAlong
-      Return AsComCircle().PointAlong(lengthAlong)
-    End Function
-
-    Private Function ComLengthAlong(point As Global.EspritGeometryBase.IComPoint) As Double Implements Global.EspritGeometryBase.ComGeoBounded.LengthAlong
-      Return AsComCircle().LengthAlong(point)
-    End Function
-
-    Private Function ComTangentAlong(lengthAlong As Double) As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.ComGeoBounded.TangentAlong
-      Return AsComCircle().TangentAlong(lengthAlong)
-    End Function
-
-    Private Function ComExtremityPoint(extremity As Global.EspritGeometryBase.geoExtremityType) As Global.EspritGeometry.ComPoint Implements Global.EspritGeometryBase.ComGeoBounded.ExtremityPoint
-      Return AsComCircle().ExtremityPoint(extremity)
-    End Function
-
-    Private Function ComExtremityTangent(extremity As Global.EspritGeometryBase.geoExtremityType) As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.ComGeoBounded.ExtremityTangent
-      Return AsComCircle().ExtremityTangent(extremity)
-    End Function
-
-    Private Function ComSnapPoint(Optional snapType As Global.EspritGeometryBase.geoSnapType = Global.EspritGeometryBase.geoSnapType.geoSnapMean) As Global.EspritGeometry.ComPoint Implements Global.EspritGeometryBase.ComGeoBounded.SnapPoint
-      Return AsComCircle().SnapPoint(snapType)
-    End Function
-
-    Private Function ComSnapTangent(snapType As Global.EspritGeometryBase.geoSnapType) As Global.EspritGeometry.ComVector Implements Global.EspritGeometryBase.ComGeoBounded.SnapTangent
-      Return AsComCircle().SnapTangent(snapType)
-    End Function
-
-    Private Function ComIsPointOn(point As Global.EspritGeometryBase.IComPoint, tolerance As Double, Optional lengthTolerance As Double = 0, Optional ByRef returnPointOn As Global.EspritGeometryBase.IComPoint = Nothing) As Boolean Implements Global.EspritGeometryBase.ComGeoBounded.IsPointOn
-      Return AsComCircle().IsPointOn(point, tolerance, lengthTolerance, returnPointOn)
-    End Function
-
-    Private Sub ComLimit(point As Global.EspritGeometryBase.IComPoint, extremity As Global.EspritGeometryBase.geoExtremityType) Implements Global.EspritGeometryBase.ComGeoBounded.Limit
-      Dim com = AsComCircle()
-      com.Limit(point, extremity)
-      SetFrom(com)
-    End Sub
-
-    Private Sub ComReverse() Implements Global.EspritGeometryBase.ComGeoBounded.Reverse
-      Dim com = AsComCircle()
-      com.Reverse()
-      SetFrom(com)
-    End Sub
-
-    Private Sub ComBox(ByRef minimumPoint As Global.EspritGeometryBase.IComPoint, ByRef maximumPoint As Global.EspritGeometryBase.IComPoint) Implements Global.EspritGeometryBase.ComGeoBounded.Box
-      AsComCircle().Box(minimumPoint, maximumPoint)
+    Protected Overrides Sub SetFromComGeometry(com As Global.EspritGeometry.ComBoundedGeometry)
+      SetFrom(CType(com, Global.EspritGeometry.ComCircleClass))
     End Sub
   End Class
 
