@@ -44,9 +44,9 @@ Public Class UltraPostCompilerRun
         Return Run(exePath, arguments, waitSeconds)
     End Function
 
-    Private Function Run(exePath As String, arguments As String, Optional waitSeconds As Integer = 60) As Boolean
+    Private Function Run(exePath As String, arguments As String, Optional waitSeconds As Integer = 60, Optional attempt As Integer = 1) As Boolean
         Dim startInfo As New ProcessStartInfo("mono", """" & exePath & """ " & arguments) With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Folder}
+            .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .WorkingDirectory = Folder}
         startInfo.EnvironmentVariables("HOME") = Folder
         startInfo.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Folder, "registry")
         startInfo.EnvironmentVariables("TMPDIR") = TempFolder
@@ -56,6 +56,7 @@ Public Class UltraPostCompilerRun
             AddHandler running.OutputDataReceived, Sub(sender, e) If e.Data IsNot Nothing Then SyncLock text : text.AppendLine(e.Data) : End SyncLock
             running.Start()
             running.BeginOutputReadLine()
+            Dim errors = running.StandardError.ReadToEndAsync()
             Dim ended = running.WaitForExit(waitSeconds * 1000)
             If Not ended Then
                 Process.Start("kill", "-QUIT " & running.Id).WaitForExit()
@@ -63,6 +64,8 @@ Public Class UltraPostCompilerRun
                 running.Kill()
             End If
             running.WaitForExit()
+            ' On a loaded machine Mono at times fails to open the display: such a run is started again.
+            If attempt < 10 AndAlso errors.Result.Contains("Could not open display") Then Return Run(exePath, arguments, waitSeconds, attempt + 1)
             ExitCode = running.ExitCode
             SyncLock text
                 Output = text.ToString
