@@ -977,9 +977,6 @@ Namespace EspritSolids
     ''' <summary>A copy of the box: a body of its own whose faces keep the identities of this one's faces.</summary>
     Friend Function Copy() As SolidBodyClass
       Dim result As New SolidBodyClass(MinimumCorner, MaximumCorner)
-      Dim session As New SolidSession()
-      BuildTopology(session)
-      result.BuildTopology(session)
       For index As Integer = 0 To SolidFaces.Count - 1
         CType(CType(result.SolidFaces, SolidCollection(Of SolidFace)).Items(index), SolidFaceClass).CopyOf = CType(CType(SolidFaces, SolidCollection(Of SolidFace)).Items(index), SolidFaceClass)
       Next
