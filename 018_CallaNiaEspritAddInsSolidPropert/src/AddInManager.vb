@@ -41,6 +41,8 @@ Partial Public Class AddInManager
          Me.systemUnit = .SystemUnit
          CType(DefaultSolidPropertyOptionsProvider.DefaultSolidPropertyOptions, EFM.DisplayOptionsBase).ActiveSystemUnit = .SystemUnit
       End With
+      ' The control replaced lets go of the group, so one control handles each selection.
+      Me.solidsControl?.HideSolidsTab(True)
       Me.solidsControl = New SolidPropertiesControl(_Document)
       Dim panes As Esprit.Panes = Me.espritApplication.Panes
       ' An existing pane with this key is reused rather than adding a second one.

@@ -157,7 +157,7 @@ Public Class HostSession
             Case "click" : CType(Application.Ribbon, ESPRIT.NetApi.Ribbon.RibbonStandIn).ClickButton(args(0))
             Case "command" : Application.AddIn.RunCommand(CInt(args(0)), CInt(args(1)))
             Case "disconnect"
-                For Each addIn As IExtension In AddIns.Where(Function(a) args.Length = 0 OrElse a.GetType().Name = args(0)).ToList()
+                For Each addIn As IExtension In AddIns.Where(Function(a) args.Length = 0 OrElse a.GetType().Name = args(0) OrElse a.GetType().FullName = args(0)).ToList()
                     Disconnect(addIn, ext_DisconnectMode.ext_dm_UserClosed)
                 Next
             Case "quit"

@@ -55,7 +55,7 @@ Partial Public Class AddInStartTests
 
         host.Run("disconnect FirstTestAddIn")
         Assert.Same(host.Application, EspritAddIn.Application)
-        host.Run("disconnect SecondTestAddIn")
+        host.Run("disconnect CallaNia.Tests.AddInStart.SecondTestAddIn")
         Assert.Null(EspritAddIn.Application)
     End Sub
 

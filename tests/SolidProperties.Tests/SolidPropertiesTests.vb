@@ -100,6 +100,11 @@ Public Class SolidPropertiesTests
         document.Group.Delete()
         Assert.Equal(2, bodies.Items.Count)
         Assert.DoesNotContain(box2.SolidBody.Tag, bodies.Tags)
+
+        ' Unloaded, the add-in no longer follows the selection.
+        host.Run("disconnect")
+        document.Group.Clear()
+        document.Group.Add(document.Solids.Add(Box(0, 0, 0, 1, 1, 1)))
     End Sub
 
     <Fact>
