@@ -877,12 +877,13 @@ Public Class StartUpForm
   ''' <summary>
   ''' A machine tool is a child folder with at least one .esprit file under its part file folder and
   ''' at least one .asc or .pst file under its post processor folder. The path must exist, or
-  ''' GetDirectories throws.
+  ''' GetDirectories throws. The parent folder's setter keeps the root as "" or "C:"; the separator
+  ''' added makes it name the root folder.
   ''' </summary>
   Public Function HasMachineTools(path As String) As Boolean
     'Look for a child folder containing a part file folder with at least one ESPRIT file
     'and a post processor folder with at least one ASC or PST file.
-    For Each childFolder As String In IO.Directory.GetDirectories(path)
+    For Each childFolder As String In IO.Directory.GetDirectories(path & IO.Path.DirectorySeparatorChar)
       Dim partFileFolder As String = childFolder & RelativeESPRITPartFilesFolder
       If Not (System.IO.Directory.Exists(partFileFolder)) Then
         Continue For

@@ -30,14 +30,17 @@ Public Class ProgramFixture
         uiThread.Start()
         Run(Sub()
                 TestConfiguration.Prepare()
-                ' The first start asks for the machine tools' folder. The application-wide switch that
-                ' shows Update Reports and the workbooks manager is set meanwhile, once the program has
-                ' read its settings.
+                ' The first start asks for the machine tools' folder. The configuration's root holds
+                ' none, nor do the folders above it up to the file system's root: Retry asks again. The
+                ' application-wide switch that shows Update Reports and the workbooks manager is set
+                ' meanwhile, once the program has read its settings.
                 TestConfiguration.AnswerDialog(Sub() Form = PTA.My.MyProject.Forms.StartUpForm,
                                                Sub(dialog)
                                                    PTA.My.MySettings.Default.Item("EnableZaldaNoGroupFunctions") = True
-                                                   TestConfiguration.ChooseFolder(dialog, TestConfiguration.Parent)
-                                               End Sub)
+                                                   TestConfiguration.ChooseFolder(dialog, TestConfiguration.Root)
+                                               End Sub,
+                                               Sub(message) TestConfiguration.ClickButton(message, "Retry"),
+                                               Sub(dialog) TestConfiguration.ChooseFolder(dialog, TestConfiguration.Parent))
                 Form.Show()
                 TestConfiguration.Pump()
                 StartSelection = Form.TestConfigurationSelection.Text

@@ -98,17 +98,19 @@ Friend Module TestConfiguration
     End Sub
 
     ''' <summary>
-    ''' Runs an action that shows a modal dialog, and has the dialog answered by a timer: the handler
-    ''' gets the dialog and clicks or closes it.
+    ''' Runs an action that shows modal dialogs, and has them answered by a timer: each handler in
+    ''' turn gets the next dialog shown and clicks or closes it.
     ''' </summary>
-    Friend Sub AnswerDialog(action As Action, answer As Action(Of Form))
-        Dim answered As Boolean = False
+    Friend Sub AnswerDialog(action As Action, ParamArray answers() As Action(Of Form))
+        Dim answered As Integer = 0
+        Dim last As Form = Nothing
         Using timer As New Windows.Forms.Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
                                        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(open) open.Modal)
-                                       If dialog Is Nothing OrElse answered Then Return
-                                       answered = True
-                                       answer(dialog)
+                                       If dialog Is Nothing OrElse dialog Is last OrElse answered = answers.Length Then Return
+                                       last = dialog
+                                       answered += 1
+                                       answers(answered - 1)(dialog)
                                    End Sub
             timer.Start()
             action()
