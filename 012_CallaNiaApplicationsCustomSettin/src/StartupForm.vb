@@ -200,7 +200,7 @@ Partial Friend Class StartupForm
 
         ' the editor and viewer save their own settings only when they were created.
         If technologyTypeGroupEditor IsNot Nothing Then technologyTypeGroupEditor.SaveSettings()
-        If technologyViewer IsNot Nothing Then technologyViewer.SaveSettings()
+        If Main.technologyViewer IsNot Nothing Then Main.technologyViewer.SaveSettings()
 
     End Sub
 
@@ -263,9 +263,9 @@ Partial Friend Class StartupForm
     Private Sub StartupForm_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         If WindowState = FormWindowState.Minimized Then
 
-            If technologyViewer IsNot Nothing Then
+            If Main.technologyViewer IsNot Nothing Then
 
-                With technologyViewer
+                With Main.technologyViewer
                     If .Visible Then
                         ' remembered so the viewer is shown again when the window is restored.
                         technologyViewerWasVisible = True
@@ -277,7 +277,7 @@ Partial Friend Class StartupForm
 
         Else
 
-            If technologyViewerWasVisible Then technologyViewer.Show(Me)
+            If technologyViewerWasVisible Then Main.technologyViewer.Show(Me)
 
         End If
     End Sub
@@ -755,7 +755,7 @@ Partial Friend Class StartupForm
     Private Sub TechnologyTypesGrid_SelectionChanged(sender As Object, e As EventArgs) Handles TechnologyTypesGrid.SelectionChanged
 
         ' the preview follows the selection only while the viewer is open.
-        If technologyViewer Is Nothing OrElse Not technologyViewer.Visible Then Exit Sub
+        If Main.technologyViewer Is Nothing OrElse Not Main.technologyViewer.Visible Then Exit Sub
 
         ' views the newly selected technology type
         ViewTechnology(Me, TechnologyTypesGrid, lastPreviewUnit)
@@ -1003,8 +1003,8 @@ Partial Friend Class StartupForm
         SetEditControlsEnabled(False)
         SetViewTechnologyControlsVisible(False)
         ' the viewer is hidden only when it exists and is showing.
-        If technologyViewer Is Nothing OrElse Not technologyViewer.Visible Then Exit Sub
-        technologyViewer.Hide()
+        If Main.technologyViewer Is Nothing OrElse Not Main.technologyViewer.Visible Then Exit Sub
+        Main.technologyViewer.Hide()
     End Sub
 
     ''' <summary>

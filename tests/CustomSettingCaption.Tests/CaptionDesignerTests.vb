@@ -260,7 +260,7 @@ Public Class CaptionDesignerTests
 
     <Fact>
     Public Sub Preview_ShowsTheCaptionsOnTheTechnologyPageInInchAndMetric()
-        NewGroup("Milling", espTechnologyType.espMillEndMill)
+        NewGroup("Milling", espTechnologyType.espMillEndMill, espTechnologyType.espLatheTurning)
         CType(form.CustomCaptionsGrid.SelectedObject, CustomSettingCaptionsLocalizable).TrySetCaption("CustomSetting1", "Spindle Probe")
         form.TechnologyTypesGrid.Rows(0).Selected = True
 
@@ -275,6 +275,18 @@ Public Class CaptionDesignerTests
         form.ViewTechnologyMetric.PerformClick()
         Pump()
         Assert.Equal("Metric", viewer.Panel1.Controls(0).Controls("UnitValue").Text)
+
+        ' The open preview follows the row clicked, and New Scheme hides it.
+        page = viewer.Panel1.Controls(0)
+        form.TechnologyTypesGrid.Rows(1).Selected = True
+        Pump()
+        Assert.NotSame(page, viewer.Panel1.Controls(0))
+        Dim previous = Scheme()
+        AnswerDialogs(Sub() form.NewSchemeMenuItem.PerformClick(), Click("No"))
+        For Each group In previous.Groups.Values.ToList()
+            previous.RemoveGroup(group)
+        Next
+        Assert.False(viewer.Visible)
     End Sub
 
     <Fact>
