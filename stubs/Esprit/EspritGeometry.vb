@@ -394,8 +394,8 @@ Namespace EspritGeometry
     End Function
 
     ''' <summary>
-    ''' Moves one end (start or end) to a point on the element. Only segments are cut here; other
-    ''' elements need the geometry kernel and stay whole.
+    ''' Moves one end (start or end) to a point on the element. Only segments and arcs are cut here;
+    ''' other elements need the geometry kernel and stay whole.
     ''' </summary>
     Public Overridable Sub Limit(point As IComPoint, extremity As geoExtremityType) Implements ComGeoBounded.Limit
     End Sub
@@ -533,6 +533,15 @@ Namespace EspritGeometry
       Dim s = StartAngle
       StartAngle = -EndAngle
       EndAngle = -s
+    End Sub
+
+    ''' <summary>Moves the start or end angle to the point's angle in the U, V axes (taken at or after the start).</summary>
+    Public Overrides Sub Limit(point As IComPoint, extremity As geoExtremityType)
+      Dim dx = point.X - CenterPoint.X, dy = point.Y - CenterPoint.Y, dz = point.Z - CenterPoint.Z
+      Dim a = Math.Atan2(dx * V.X + dy * V.Y + dz * V.Z, dx * U.X + dy * U.Y + dz * U.Z) - StartAngle
+      a = StartAngle + a - 2 * Math.PI * Math.Floor(a / (2 * Math.PI))
+      If extremity = geoExtremityType.geoStart Then StartAngle = a
+      If extremity = geoExtremityType.geoEnd Then EndAngle = a
     End Sub
 
     Public Function Unbound() As ComGeoBase Implements ComGeoBoundUnbound.Unbound

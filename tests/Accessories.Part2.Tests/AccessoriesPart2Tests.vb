@@ -66,6 +66,12 @@ Public Class AccessoriesPart2Tests
             OrderBy(Function(piece) piece, StringComparer.Ordinal).ToArray()
     End Function
 
+    ''' <summary>The arcs about the centre (0, y), as "start-end" in whole degrees, in order.</summary>
+    Private Function ArcPieces(y As Double) As String()
+        Return document.Arcs.Cast(Of Esprit.Arc)().Where(Function(arc) arc.CenterPoint.Y = y).OrderBy(Function(arc) arc.StartAngle).
+            Select(Function(arc) Math.Round(arc.StartAngle * 180 / Math.PI) & "-" & Math.Round(arc.EndAngle * 180 / Math.PI)).ToArray()
+    End Function
+
     Private Function Item(Of T)(name As String) As T
         Return CType(host.Items(name), T)
     End Function
@@ -236,21 +242,27 @@ Public Class AccessoriesPart2Tests
         host.Run("point p1 5 0 0")
         host.Run("point p2 3 5 0")
         host.Run("point off 3 9 0")
+        host.Run("arc a1 0 40 0 10 0 90")
+        host.Run("point r1 8.660254037844386 45 0")
         ' Element and point in turn; a point off the element leaves it whole; Escape ends.
-        For Each name As String In {"s1", "p1", "s2", "p2", "s1", "off"}
+        For Each name As String In {"s1", "p1", "s2", "p2", "a1", "r1", "s1", "off"}
             document.PendingPicks.Enqueue(host.Items(name))
         Next
         RunCommand("SimpleSplit")
         Assert.Equal(4, document.Segments.Count)
         Assert.Equal({"0-5", "5-10"}, Pieces(0))
         Assert.Equal({"0-3", "3-10"}, Pieces(5))
+        Assert.Equal({"0-30", "30-90"}, ArcPieces(40))
 
         host.Run("segment s3 0 20 0 12 20 0")
         host.Run("point q1 3 20 0")
         host.Run("point q2 9 20 0")
-        host.Run("select s3 q1 q2")
+        host.Run("arc a2 0 60 0 10 90 180")
+        host.Run("point r2 -7.0710678118654755 67.07106781186548 0")
+        host.Run("select s3 q1 q2 a2 r2")
         RunCommand("SplitAll")
         Assert.Equal({"0-3", "3-9", "9-12"}, Pieces(20))
+        Assert.Equal({"90-135", "135-180"}, ArcPieces(60))
 
         ' Without a point in the group there is nothing to split at.
         host.Run("select s3")
