@@ -186,46 +186,57 @@ Namespace EspritTechnology
     End Function
     ''' <summary>The technologies of a process file that SaveProcess wrote, their values as text.</summary>
     Public Function OpenProcess(Optional arg1 As Object = Nothing) As IEnumerable
+      Return ReadProcess(IO.File.ReadAllLines(CStr(arg1)), CStr(arg1))
+    End Function
+    ''' <summary>The technologies of the lines that ProcessLines wrote; source names them in the error.</summary>
+    Friend Shared Function ReadProcess(lines As IEnumerable(Of String), source As String) As List(Of Technology)
       Dim technologies As New List(Of Technology)
-      For Each line In IO.File.ReadAllLines(CStr(arg1))
+      For Each line In lines
         Dim fields = line.Split(ControlChars.Tab)
         If fields(0) = "technology" Then
           technologies.Add(New Technology() With {.TechnologyType = [Enum].Parse(GetType(Global.EspritConstants.espTechnologyType), fields(1))})
-        ElseIf fields.Length = 3 AndAlso technologies.Any() Then
-          technologies.Last().AddParameter(New Parameter() With {.ClCode = CInt(fields(0)), .Name = fields(1), .Caption = fields(1), .Value = fields(2)})
+        ElseIf fields.Length = 4 AndAlso technologies.Any() Then
+          technologies.Last().AddParameter(New Parameter() With {.ClCode = CInt(fields(0)), .Name = fields(1), .Caption = fields(1), .Value = fields(2),
+                                           .TechnologyCodeType = If(fields(3) = "", Nothing, [Enum].Parse(GetType(Global.EspritConstants.espTechnologyCodeType), fields(3)))})
+        ElseIf fields.Length = 1 AndAlso technologies.Any() Then
+          technologies.Last().ClRecords.Add(line)
         Else
-          Throw New IO.InvalidDataException(CStr(arg1) & " is not a process file.")
+          Throw New IO.InvalidDataException(source & " is not a process file.")
         End If
       Next
       Return technologies
     End Function
     ''' <summary>
-    ''' The technologies of a text that SaveToString wrote (one, a CL record a line), with the feed
-    ''' parameter (CL code 613) every operation's technology has.
+    ''' The technologies of a text that SaveToString wrote (one: its type, parameters and CL records),
+    ''' with the feed parameter (CL code 613) every operation's technology has.
     ''' </summary>
     Public Function OpenProcessFromString(Optional arg1 As Object = Nothing) As Object
-      Dim technology As New Technology()
-      technology.ClRecords.AddRange(CStr(arg1).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries))
-      technology.AddParameter(New Parameter() With {.Name = "Feed", .Caption = "Feed", .ClCode = 613, .Expression = ""})
-      Return New List(Of Technology) From {technology}
+      Dim technologies As List(Of Technology) = ReadProcess(CStr(arg1).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries), "The text")
+      If Not technologies(0).HasClCode(613) Then technologies(0).AddParameter(New Parameter() With {.Name = "Feed", .Caption = "Feed", .ClCode = 613, .Expression = ""})
+      Return technologies
     End Function
     Public Function RegisterIcon(Optional arg1 As Object = Nothing, Optional arg2 As Object = Nothing, Optional arg3 As Object = Nothing, Optional arg4 As Object = Nothing) As Object
       Return Nothing
     End Function
-    ''' <summary>
-    ''' Writes the technologies to the process file: a "technology" line with the type of each,
-    ''' then a line a parameter (CL code, name and value, tab-separated).
-    ''' </summary>
+    ''' <summary>Writes the technologies to the process file (see ProcessLines).</summary>
     Public Function SaveProcess(Optional arg1 As Object = Nothing, Optional arg2 As Object = Nothing) As Object
+      IO.File.WriteAllLines(CStr(arg2), ProcessLines(CType(arg1, IEnumerable)))
+      Return Nothing
+    End Function
+    ''' <summary>
+    ''' The technologies as lines: a "technology" line with the type of each, then a line a
+    ''' parameter (CL code, name, value and code type, tab-separated), then its CL records.
+    ''' </summary>
+    Friend Shared Function ProcessLines(technologies As IEnumerable) As List(Of String)
       Dim lines As New List(Of String)
-      For Each technology As ITechnology In CType(arg1, IEnumerable)
+      For Each technology As Technology In technologies
         lines.Add("technology" & vbTab & CType(technology.TechnologyType, Global.EspritConstants.espTechnologyType).ToString())
         For Each parameter In technology.OfType(Of Parameter)()
-          lines.Add(parameter.ClCode & vbTab & parameter.Name & vbTab & Convert.ToString(parameter.Value, Globalization.CultureInfo.InvariantCulture))
+          lines.Add(parameter.ClCode & vbTab & parameter.Name & vbTab & Convert.ToString(parameter.Value, Globalization.CultureInfo.InvariantCulture) & vbTab & Convert.ToString(parameter.TechnologyCodeType))
         Next
+        lines.AddRange(technology.ClRecords)
       Next
-      IO.File.WriteAllLines(CStr(arg2), lines)
-      Return Nothing
+      Return lines
     End Function
     Public Function SaveProcessToString(Optional arg1 As Object = Nothing) As String
       Return Nothing

@@ -1042,11 +1042,12 @@ End Namespace
 Namespace EspritTechnology
 
   Partial Public Class Technology
-    ''' <summary>Fills this technology from the text SaveToString wrote.</summary>
+    ''' <summary>Fills this technology's CL records from the text SaveToString wrote.</summary>
     Public Sub OpenFromString(text As String)
-      If String.IsNullOrEmpty(text) Then Throw New ArgumentException("The text holds no technology.", NameOf(text))
+      Dim records As List(Of String) = TechnologyUtility.ReadProcess(If(text, "").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries), "The text").SelectMany(Function(technology) technology.ClRecords).ToList()
+      If records.Count = 0 Then Throw New ArgumentException("The text holds no CL records.", NameOf(text))
       ClRecords.Clear()
-      ClRecords.AddRange(text.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries))
+      ClRecords.AddRange(records)
     End Sub
   End Class
 

@@ -220,9 +220,9 @@ Namespace EspritTechnology
     ''' <summary>The CL records this operation's technology produces.</summary>
     Friend ReadOnly Property ClRecords As New List(Of String)
 
-    ''' <summary>The technology as text: one CL record a line.</summary>
+    ''' <summary>The technology as text: its type, parameters and CL records, a line each, as in a process file.</summary>
     Public Function SaveToString() As String
-      Return String.Join(vbLf, ClRecords)
+      Return String.Join(vbLf, TechnologyUtility.ProcessLines({Me}))
     End Function
   End Class
 

@@ -32,7 +32,7 @@ Public Class eMergeTests
     ''' <summary>
     ''' Two layers, a work plane, a work coordinate, two feature chains (one kind of feature: Mono
     ''' lists features of several kinds in one grid only by the first one's type), a box solid, a tool
-    ''' and an operation on a chain.
+    ''' and a contour operation with that tool on a chain.
     ''' </summary>
     Private Function MakeDocument() As Esprit.Document
         For Each line As String In {"layer Sketch", "layer Holes", "plane Side", "box b1 0 0 0 10 10 5"}
@@ -52,7 +52,9 @@ Public Class eMergeTests
         pocket.Layer = chain.Layer
         Dim tool As EspritTechnology.Tool = CType(doc.Tools, EspritTools.Tools).Add(EspritConstants.espToolType.espMillEndMill)
         tool.ToolID = "EM10"
-        doc.PartOperations.Add(New EspritTechnology.Technology(), chain).Name = "Rough"
+        Dim contour As New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espMillContour}
+        contour.AddParameter(New EspritTechnology.Parameter() With {.ClCode = 498, .Name = "ToolID", .Value = "EM10"})
+        doc.PartOperations.Add(contour, chain).Name = "Rough"
         Return doc
     End Function
 
@@ -156,7 +158,9 @@ Public Class eMergeTests
             ' stream (shlwapi) that Mono cannot write or read: only the rebuild runs here.
             Dim target As Esprit.Document = NewDocument()
             Assert.True(manager.AutoImport(target, packagePath, True))
-            Assert.Equal(1, target.PartOperations.Count)
+            Dim technology As EspritTechnology.Technology = target.PartOperations.Cast(Of Esprit.PartOperation).Single().Technology
+            Assert.Equal(EspritConstants.espTechnologyType.espMillContour, technology.TechnologyType)
+            Assert.Equal("EM10", technology("498").Value)
         End Using
     End Sub
 
