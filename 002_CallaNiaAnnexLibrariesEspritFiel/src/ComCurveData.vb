@@ -141,8 +141,8 @@ Public Class ComCurveData :
             ' Radius is the reciprocal of curvature, so the smallest curvature gives the
             ' largest radius: curvature 0.25 gives radius 4. Zero or negative curvature leaves
             ' the radius unset, which also avoids dividing by zero.
-            If _MinimumCurvature > 0 Then _MaximumRadius = 1 / _MinimumCurvature
-            If _MaximumCurvature > 0 Then _MinimumRadius = 1 / _MaximumCurvature
+            If _MinimumCurvature > 0 Then _MaximumRadius = 1 / _MinimumCurvature Else _MaximumRadius = Nothing
+            If _MaximumCurvature > 0 Then _MinimumRadius = 1 / _MaximumCurvature Else _MinimumRadius = Nothing
 
         End With
 
