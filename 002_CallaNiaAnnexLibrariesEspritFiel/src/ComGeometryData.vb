@@ -26,7 +26,7 @@ End Interface
 Friend Interface IPersistStream
     Sub GetClassID(ByRef pClassID As Guid)
 
-    Function IsDirty() As Integer
+    <PreserveSig()> Function IsDirty() As Integer
 
     Sub Load(pStm As IStream)
 
