@@ -43,7 +43,7 @@ Public Class ComEllipseArcData
 
     <Browsable(False)> Public ReadOnly Property CollapsedValue As String Implements IExpandableProperty.CollapsedValue
         Get
-            Return _CollapsedValue
+            Return If(_CollapsedValue, My.Resources.EllipticalArcLabel)
         End Get
     End Property
 

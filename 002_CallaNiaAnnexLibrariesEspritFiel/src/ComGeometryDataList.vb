@@ -146,7 +146,7 @@ Public Class ComArcData
     <Browsable(False)>
     Public ReadOnly Property CollapsedValue As String Implements IExpandableProperty.CollapsedValue
         Get
-            Return _CollapsedValue
+            Return If(_CollapsedValue, My.Resources.ArcLabel)
         End Get
     End Property
 
@@ -407,7 +407,7 @@ Public Class ComCircleData
     <Browsable(False)>
     Public ReadOnly Property CollapsedValue As String Implements IExpandableProperty.CollapsedValue
         Get
-            Return _CollapsedValue
+            Return If(_CollapsedValue, My.Resources.CircleLabel)
         End Get
     End Property
 
