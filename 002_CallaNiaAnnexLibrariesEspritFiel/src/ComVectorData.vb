@@ -301,10 +301,7 @@ Public Class ComVectorAngleData
 			_AngleRounded = Math.Round(_Angle, DefaultDisplayOptionsProvider.DefaultDisplayOptions.NumberOfDecimalPlacesForAngle)
 			Dim rads = TrigonometryUtilities.D2R(_Angle)
 			X = Math.Cos(rads)
-			If Math.Abs(_Angle) > 90.0 Then
-				X = -X
-			End If
-			Y = Math.Sin(rads) * Math.Sign(_Angle)
+			Y = Math.Sin(rads)
 			' MyBase.Refresh is used instead of this class's Refresh so that the angle just
 			' entered is not recomputed from X and Y. The default display options are used,
 			' not the grid's own options.
