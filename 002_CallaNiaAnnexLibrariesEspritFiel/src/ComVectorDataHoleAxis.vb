@@ -25,6 +25,7 @@ Public Class ComVectorDataHoleAxis
 	Private _TopCenter As ComPointData
 	Private _BottomCenter As ComPointData
 	Private _Vector As ComVectorData
+	<DataMember(Name:="Length")>
 	Private _Length As Double
 	Private _LengthRounded As Double
 
@@ -198,10 +199,13 @@ Public Class ComVectorDataHoleAxis
 	<DataMember()>
 	<DisplayNameResource("Length", False)>
 	<[ReadOnly](True)>
-	Public ReadOnly Property LengthRounded As Double
+	Public Property LengthRounded As Double
 		Get
 			Return _LengthRounded
 		End Get
+		Private Set(value As Double)
+			_LengthRounded = value
+		End Set
 	End Property
 #End Region
 End Class
