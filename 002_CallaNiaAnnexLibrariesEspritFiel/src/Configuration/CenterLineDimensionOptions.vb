@@ -15,7 +15,7 @@ Namespace Configuration
 		''' setters. For example, setting -15 stores 15 and makes InsideRadius 25 when the gap is
 		''' 10.
 		''' </summary>
-		Public Property CrossHairRadius() As Double Implements DimensioningUtilities.ICenterLineDimensionOptions.CrossHairRadius
+		<DataMember()> Public Property CrossHairRadius() As Double Implements DimensioningUtilities.ICenterLineDimensionOptions.CrossHairRadius
 			Get
 				Return _CrossHairRadius
 			End Get
@@ -30,7 +30,7 @@ Namespace Configuration
 		End Property
 		Private _CrossHairRadius As Double = 10
 
-		Public Property InsideRadius() As Double Implements DimensioningUtilities.ICenterLineDimensionOptions.InsideRadius
+		<DataMember()> Public Property InsideRadius() As Double Implements DimensioningUtilities.ICenterLineDimensionOptions.InsideRadius
 			Get
 				Return _InsideRadius
 			End Get
@@ -49,9 +49,9 @@ Namespace Configuration
 		''' </summary>
 		Private _InsideRadius As Double = 20
 
-		Public Property InsideDimensionsPercent As Boolean = True Implements DimensioningUtilities.ICenterLineDimensionOptions.InsideDimensionsPercent
+		<DataMember()> Public Property InsideDimensionsPercent As Boolean = True Implements DimensioningUtilities.ICenterLineDimensionOptions.InsideDimensionsPercent
 
-		Public Property InsideGapDistance() As Double Implements DimensioningUtilities.ICenterLineDimensionOptions.InsideGapDistance
+		<DataMember()> Public Property InsideGapDistance() As Double Implements DimensioningUtilities.ICenterLineDimensionOptions.InsideGapDistance
 			Get
 				Return _InsideGapDistance
 			End Get
@@ -70,8 +70,8 @@ Namespace Configuration
 		''' <summary>
 		''' There is no sign or range check, unlike the radius and gap setters.
 		''' </summary>
-		Public Property OutsideExtensionDistance As Double = 10 Implements DimensioningUtilities.ICenterLineDimensionOptions.OutsideExtensionDistance
+		<DataMember()> Public Property OutsideExtensionDistance As Double = 10 Implements DimensioningUtilities.ICenterLineDimensionOptions.OutsideExtensionDistance
 
-		Public Property OutsideDimensionsPercent As Boolean = True Implements DimensioningUtilities.ICenterLineDimensionOptions.OutsideDimensionsPercent
+		<DataMember()> Public Property OutsideDimensionsPercent As Boolean = True Implements DimensioningUtilities.ICenterLineDimensionOptions.OutsideDimensionsPercent
 	End Class
 End Namespace
