@@ -10,7 +10,7 @@ Imports CallaNia.AnnexLibraries.Serialization
 #Region " class CustomPropertyListItemData "
 
 ''' <summary>
-''' Snapshot of the display attributes of one list item: colors, font style and caption.
+''' Snapshot of the display attributes of one list item: colors, font style, caption and value.
 ''' </summary>
 <DataContract(Namespace:="http://www.callania.com/xmlns")>
 Public Class CustomPropertyListItemData
@@ -79,6 +79,8 @@ Public Class CustomPropertyListItemData
 
             Me.Italic = .Italic
 
+            Me.Value = .Value
+
         End With
 
     End Sub
@@ -120,6 +122,8 @@ Public Class CustomPropertyListItemData
             .ForeColor = Me.ForeColor
 
             .Italic = Me.Italic
+
+            .Value = Me.Value
 
         End With
 

@@ -731,6 +731,7 @@ Namespace EspritProperties
     Public Property Caption As String = ""
     Public Property ForeColor As Integer
     Public Property Italic As Boolean
+    Public Property Value As Object
   End Class
 
   Partial Public Class CustomPropertyListItemClass
