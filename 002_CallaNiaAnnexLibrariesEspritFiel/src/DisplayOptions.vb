@@ -36,7 +36,7 @@ Public Class DisplayOptions
 
 	<CategoryResource("FaceSelection", False)>
 	<DisplayNameResource("PercentIncrementU", False)>
-	<DefaultValue(20)>
+	<DefaultValue(GetType(Decimal), "20")>
 	<RefreshProperties(System.ComponentModel.RefreshProperties.[All])>
 	Public Property UIncrementPercent As Decimal
 		Get
@@ -55,7 +55,7 @@ Public Class DisplayOptions
 
 	<CategoryResource("FaceSelection", False)>
 	<DisplayNameResource("PercentIncrementV", False)>
-	<DefaultValue(20)>
+	<DefaultValue(GetType(Decimal), "20")>
 	<RefreshProperties(System.ComponentModel.RefreshProperties.[All])>
 	Public Property VIncrementPercent As Decimal
 		Get
