@@ -88,7 +88,7 @@ Friend Class EnumResourceConverter
         Catch ex As Exception
         End Try
 
-        If (field IsNot Nothing) Then
+        If (field IsNot Nothing AndAlso stringType.Equals(destinationType)) Then
             Dim foundResourceAttribute As DescriptionResourceAttribute = TryCast(Attribute.GetCustomAttribute(field, descriptionResourceAttributeType), DescriptionResourceAttribute)
             ' The localized description takes priority over a plain DescriptionAttribute.
             If (foundResourceAttribute IsNot Nothing) Then Return foundResourceAttribute.Description

@@ -82,12 +82,11 @@ Namespace TypeConverters
             Dim fieldInfo As FieldInfo = _enumType.GetField([Enum].GetName(_enumType, value))
 
             Dim attribute1 As DescriptionResourceAttribute = TryCast(Attribute.GetCustomAttribute(fieldInfo, descriptionResourceAttributeType), DescriptionResourceAttribute)
-            ' A found description is returned whatever destinationType asks for.
-            If attribute1 IsNot Nothing Then
+            If attribute1 IsNot Nothing AndAlso destinationType.Equals(TypeContants.StringType) Then
                 Return attribute1.Description
             Else
                 Dim attribute2 As DescriptionAttribute = TryCast(Attribute.GetCustomAttribute(fieldInfo, descriptionAttributeType), DescriptionAttribute)
-                If attribute2 IsNot Nothing Then
+                If attribute2 IsNot Nothing AndAlso destinationType.Equals(TypeContants.StringType) Then
                     Return attribute2.Description
                 End If
             End If
