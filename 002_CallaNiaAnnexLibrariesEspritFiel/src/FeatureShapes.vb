@@ -153,8 +153,8 @@ Partial Public Class FeatureShapes
 
         ''' <summary>
         ''' Adds the profile to the document as a feature, first turning it to match Direction.
-        ''' A rectangle with CW and no fillet is reversed outright without measuring, and so is
-        ''' a polygon with CCW and no fillet. Every other case is reversed only when the
+        ''' A rectangle with CW and no fillet is reversed outright without measuring.
+        ''' Every other case is reversed only when the
         ''' measured direction differs from Direction. Any exception while reversing is
         ''' swallowed, and the unreversed profile is added. Returns True only when both the add
         ''' and the attribute check complete.
@@ -169,7 +169,7 @@ Partial Public Class FeatureShapes
                             End If
 
                         ElseIf Me.Direction = ShapeFeatureDirection.CCW AndAlso TypeOf Me Is PolygonData Then
-                            If CType(Me, PolygonData).FilletRadius = 0.0R Then
+                            If CType(Me, PolygonData).FilletRadius = 0.0R AndAlso .Direction(fromComFeature) <> Me.Direction Then
                                 fromComFeature = .Reverse(fromComFeature)
                             End If
 
@@ -408,6 +408,7 @@ Partial Public Class FeatureShapes
 
 #Region " RectangleSlotData "
 
+    <System.Runtime.Serialization.DataContract(Namespace:="http://www.callania.com/xmlns")> _
     Public MustInherit Class RectangleSlotDataBase
         Inherits FeatureShapeDataBase
         Implements IRectangleSlotDataBase
@@ -557,6 +558,8 @@ Partial Public Class FeatureShapes
 
         Private _StartPointType As PolygonStartPointType = PolygonStartPointType.Vertex
 
+        Private _Deserializing As Boolean
+
 #End Region ' Fields
 
         Public Sub New()
@@ -578,6 +581,16 @@ Partial Public Class FeatureShapes
         Public Shared Function CopyFrom(ByVal source As PolygonData) As PolygonData
             Return New PolygonData(source)
         End Function ' CopyFrom
+
+        <System.Runtime.Serialization.OnDeserializing()> _
+        Private Sub OnDeserializing(ByVal context As System.Runtime.Serialization.StreamingContext)
+            Me._Deserializing = True
+        End Sub ' OnDeserializing
+
+        <System.Runtime.Serialization.OnDeserialized()> _
+        Private Sub OnDeserialized(ByVal context As System.Runtime.Serialization.StreamingContext)
+            Me._Deserializing = False
+        End Sub ' OnDeserialized
 
         ''' <summary>Number of sides.</summary>
         <System.Runtime.Serialization.DataMember(Name:="NumberOfSides"), DefaultValue(3), DisplayNameResource("NumberOfSides")> _
@@ -617,7 +630,7 @@ Partial Public Class FeatureShapes
                 value = Math.Abs(value)
                 ' Must be below half a side, so the fillets at both ends of a side cannot
                 ' overlap. With a negative SideLength every value is rejected.
-                If value < Me.SideLength / 2.0R Then
+                If Me._Deserializing OrElse value < Me.SideLength / 2.0R Then
                     Me._FilletRadius = value
                 End If
             End Set
@@ -1040,6 +1053,7 @@ Partial Public Class FeatureShapes
 
 #Region " RectangleSlot "
 
+    <System.Runtime.Serialization.DataContract(Namespace:="http://www.callania.com/xmlns")> _
     Public MustInherit Class RectangleSlotBase
         Inherits FeatureShapeBase
 
