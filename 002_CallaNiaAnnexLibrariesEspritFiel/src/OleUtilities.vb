@@ -175,7 +175,11 @@ Public Class OleUtilities
         '   be retrieved out of sequence. This allows a way to retrieve the isCommonFeature
         '   boolean from the file before the file is being converted. This is necessary
         '   when converting MasterFeatures and NameFeatures.
-        TryWriteInt32(toStream, feature.Key)
+        If Not TryWriteInt32(toStream, feature.Key) Then
+
+          Return False
+
+        End If
 
         'The Esprit.IGraphicObject returns a Com object derived from IPersistStream.
         DirectCast(feature.ComGraphicObject, IPersistStream).Save(toStream, True)
@@ -253,13 +257,13 @@ Public Class OleUtilities
     ByVal byteSize As Integer, _
     ByRef returnBytes As Byte()) As Boolean
 
-    'The value from an IStream is returned as a byte array.
-    returnBytes = New Byte(byteSize - 1) {}
-
     'Alocate a pointer to the field that will will hold the bytes read. 
     Dim ptrBytesRead As IntPtr = Marshal.AllocHGlobal(sizeOfInt32)
 
     Try
+
+      'The value from an IStream is returned as a byte array.
+      returnBytes = New Byte(byteSize - 1) {}
 
       ' A failed Read surfaces as an exception, which the Catch below turns into False.
       fromStream.Read(returnBytes, byteSize, ptrBytesRead)
