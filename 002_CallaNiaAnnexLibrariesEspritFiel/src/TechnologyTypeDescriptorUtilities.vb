@@ -177,7 +177,7 @@ Public Class TechnologyTypeDescriptorUtilities
                         ' True is passed only on the collision-check entries: this one, the
                         ' first entry of the turn group, and the first entry of each wire-EDM
                         ' brand block. All other entries omit the flag or pass False. The
-                        ' CommonMachiningSolidMill category has 5 entries and is picked only
+                        ' CommonMachiningSolidMill category has 4 entries and is picked only
                         ' by the CommonMachiningSolidMill filter, apart from All and
                         ' AllOperations.
                         .Add(New TechnologyTypeDescriptor(espTechnologyType.espCollisionCheckTechnologyScan, MenuCategory.CommonMachiningSolidMill, My.Resources.Resources.TechMillCustom, True))
@@ -185,13 +185,13 @@ Public Class TechnologyTypeDescriptorUtilities
                         .Add(New TechnologyTypeDescriptor(espTechnologyType.espInsertTechnologyScan, MenuCategory.CommonMachiningSolidMill, My.Resources.Resources.TechMillInsert))
                         .Add(New TechnologyTypeDescriptor(espTechnologyType.espParkTechnology, MenuCategory.CommonMachiningSolidMill, My.Resources.Resources.TechMillPark))
 
-                        ' CommonMachiningSolidTurn has 4 entries, counting the lathe park
+                        ' CommonMachiningSolidTurn has 5 entries, counting the lathe park
                         ' entry below; the CommonMachiningSolidTurn filter selects them.
                         .Add(New TechnologyTypeDescriptor(espTechnologyType.espCollisionCheckTechnologyTurn, MenuCategory.CommonMachiningSolidTurn, My.Resources.Resources.TechLatheCustom, True))
                         .Add(New TechnologyTypeDescriptor(espTechnologyType.espMillDrillInsert, MenuCategory.CommonMachiningSolidTurn, My.Resources.Resources.TechLatheMillDrillInsert))
                         .Add(New TechnologyTypeDescriptor(espTechnologyType.espMillInsert, MenuCategory.CommonMachiningSolidTurn, My.Resources.Resources.TechLatheMillInsert))
 
-                        .Add(New TechnologyTypeDescriptor(espTechnologyType.espDepositionTechnology, MenuCategory.CommonMachiningSolidMill, My.Resources.Resources.TechLatheInsert))
+                        .Add(New TechnologyTypeDescriptor(espTechnologyType.espDepositionTechnology, MenuCategory.CommonMachiningSolidTurn, My.Resources.Resources.TechLatheInsert))
                         .Add(New TechnologyTypeDescriptor(espTechnologyType.espLatheParkTechnology, MenuCategory.CommonMachiningSolidTurn, My.Resources.Resources.TechLathePark))
 
                         ' AdditiveTools is neither selected by AllTools nor excluded by
