@@ -51,7 +51,7 @@ Public Class TechnologyTypeGroupManager(Of T As ITechnologyTypeGroup)
             _Groups = value
             ' Deserialization does not run the constructor, so the pool can still be unset
             ' here.
-            If _AvailableTechnologyTypesPool Is Nothing Then AvailableTechnologyTypesPool = TechnologyTypeUtilities.TechnologyTypes
+            If _AvailableTechnologyTypesPool Is Nothing Then AvailableTechnologyTypesPool = TechnologyTypeUtilities.TechnologyTypesCreatable
             _AssignedTechnologyTypes = New Dictionary(Of EspritConstants.espTechnologyType, ITechnologyTypeGroup)
             ' The BindingList wraps the pool list itself rather than copying it, so the
             ' removals below also change that list.
