@@ -47,7 +47,6 @@ Public Class TreeNodeData
             Nodes.ForEach(Sub(n) theTreeNode.Nodes.Add(n.ToTreeNode(returnAllNodeData)))
         End If
         If IsExpanded Then theTreeNode.Expand()
-        If IsSelected Then theTreeNode.Tag = True
         _TreeNode = theTreeNode
         Return theTreeNode
     End Function
@@ -114,6 +113,8 @@ Public Class TreeViewData
                 Try
                     .BeginUpdate()
                     Nodes.ForEach(Sub(n) .Nodes.Add(n.ToTreeNode(theNodes)))
+                    Dim selectedData As TreeNodeData = theNodes.FirstOrDefault(Function(d) d.IsSelected)
+                    If selectedData IsNot Nothing Then .SelectedNode = selectedData.TreeNode
                     Return True
                 Catch ex As Exception
                     Return False
