@@ -52,26 +52,30 @@ Public Class WindowsDataUtilities
             ' Remove all docked windows but 1, because you can't remove
             ' the last window. 
             .Document.SuspendRedraw()
-            ' Counting down keeps the lower indices valid while windows are removed. Index 1
-            ' is never removed.
-            For i = .Count To 2 Step -1
-                If Not FindWindowData(windowsData, .Item(i)) Then
-                    .Remove(i)
+            Try
+                ' Counting down keeps the lower indices valid while windows are removed. Index 1
+                ' is never removed.
+                For i = .Count To 2 Step -1
+                    If Not FindWindowData(windowsData, .Item(i)) Then
+                        .Remove(i)
+                    End If
+                Next i
+
+                ' If the first window has no saved match, it takes the first entry still
+                ' unassigned.
+                If Not FindWindowData(windowsData, w1) Then
+                    Dim firstFree = windowsData.Find(Function(item) Not item.Assigned)
+                    If firstFree IsNot Nothing Then firstFree.CopyTo(w1)
                 End If
-            Next i
 
-            ' If the first window has no saved match, it takes the first entry still
-            ' unassigned.
-            If Not FindWindowData(windowsData, w1) Then
-                windowsData.Find(Function(item) Not item.Assigned).CopyTo(w1)
-            End If
-
-            ' Every entry left unassigned gets a new window, opened with its saved caption.
-            windowsData.FindAll(Function(item) Not item.Assigned).
-                        ForEach(Sub(item)
-                                    item.CopyTo(.Add(item.Caption))
-                                End Sub)
-            .Document.ResumeRedraw()
+                ' Every entry left unassigned gets a new window, opened with its saved caption.
+                windowsData.FindAll(Function(item) Not item.Assigned).
+                            ForEach(Sub(item)
+                                        item.CopyTo(.Add(item.Caption))
+                                    End Sub)
+            Finally
+                .Document.ResumeRedraw()
+            End Try
 
             If activeWindowHandle.HasValue Then
                 ' Handles are compared after the layout is rebuilt. If no window has the
