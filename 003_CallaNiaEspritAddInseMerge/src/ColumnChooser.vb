@@ -32,10 +32,10 @@ Public Class ColumnChooser
 
     End Sub
 
-    Private Sub ColumnChooser_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub ColumnChooser_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
 
         ' Only toggles made since the dialog was last shown end up in ChangedColumns.
-        _ChangedColumns.Clear()
+        If Me.Visible Then _ChangedColumns.Clear()
 
     End Sub
 
