@@ -86,9 +86,11 @@ Public Class ToolData
          With tool
             .Comment = Comment
             ToolUtilities.TrySetLegacyCoolant(tool, Coolant)
-            ' The fallback writes both the legacy coolant and parameter "7254", so either
-            ' coolant source ends up on the tool.
-            DirectCast(tool, EspritTechnology.Technology)("7254").Value = CoolantValue
+            ' The fallback writes the legacy coolant, and parameter "7254" only when a nonzero
+            ' value was captured, so either coolant source ends up on the tool.
+            If CoolantValue <> 0 Then
+               DirectCast(tool, EspritTechnology.Technology)("7254").Value = CoolantValue
+            End If
             .CustomSetting1 = CustomSetting1
             .CustomSetting10 = CustomSetting10
             .CustomSetting2 = CustomSetting2
@@ -322,11 +324,14 @@ Public Class ToolData
    <DisplayNameResource(NameOf(My.Resources.ToolId), False)>
    Public Overloads ReadOnly Property Key As String Implements IMergeSelectable.Key
       Get
-         ' When ToolId is Nothing, every read returns a fresh GUID, so two reads of Key never
-         ' match and the tool cannot be found again by key.
-         Return If(ToolId, Guid.NewGuid.ToString)
+         ' When ToolId is Nothing, a GUID is created once and returned on every later read.
+         If ToolId Is Nothing AndAlso _FallbackKey Is Nothing Then
+            _FallbackKey = Guid.NewGuid.ToString
+         End If
+         Return If(ToolId, _FallbackKey)
       End Get
    End Property
+   Private _FallbackKey As String
 
    ''' <summary>
    ''' ReferenceCount is persisted, while Selected below is not and starts False after every
