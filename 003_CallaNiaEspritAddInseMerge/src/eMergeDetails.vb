@@ -307,7 +307,7 @@ Public Class eMergeDetails
       ' Remove the grid and the tab
       dataGridView.DataSource = Nothing
       With dataGridView.Parent
-        .Parent.Controls.Remove(.Parent)
+        .Parent.Controls.Remove(dataGridView.Parent)
       End With
     End If
   End Sub
