@@ -323,10 +323,10 @@ Partial Public Class eMergePackage
                     'Use the unique WCS name for the new work coordinate
                     workCoordinateData.Name = name_e
                 End If
+                Dim newWorkCoordinate As Esprit.WorkCoordinate = document.WorkCoordinates.Add(workCoordinateData.Name)
+                workCoordinateData.CopyTo(newWorkCoordinate)
+                generatedRefs.Add(newWorkCoordinate)
             End If
-            Dim newWorkCoordinate As Esprit.WorkCoordinate = document.WorkCoordinates.Add(workCoordinateData.Name)
-            workCoordinateData.CopyTo(newWorkCoordinate)
-            generatedRefs.Add(newWorkCoordinate)
         Next
 
         'Features
@@ -341,9 +341,10 @@ Partial Public Class eMergePackage
         TryReadFeatures(Of Esprit.IRuledFeature, RuledFeatureData)(fileName, AllRuledFeatures, generatedRefs)
 
         'holes features
-        For Each holesFeatureItem In AllHolesFeatures
+        For Each holesFeatureItem In SelectedHolesFeatures
             Dim holesFeature As Esprit.IHolesFeature = CType(document.HolesFeatures.Add(), Esprit.IHolesFeature)
-            holesFeatureItem.Value.CopyTo(holesFeature)
+            holesFeatureItem.CopyTo(holesFeature)
+            generatedRefs.Add(holesFeature)
         Next
 
         fileName = Path.Combine(importFolder, TurningFeatureChainsFileName)
@@ -837,35 +838,44 @@ Partial Public Class eMergePackage
 
         Dim backingStream As IStream = Nothing
         If Not OleUtilities.TryOpenRead(filePath, backingStream) Then Return False
+        Try
+            Dim coordinateCount As Integer? = OleUtilities.TryReadInt32(backingStream)
+            If Not coordinateCount.HasValue OrElse coordinateCount = 0 Then Return False
 
-        Dim coordinateCount As Integer? = OleUtilities.TryReadInt32(backingStream)
-        If Not coordinateCount.HasValue OrElse coordinateCount = 0 Then Return False
-
-        With document
-            For k As Integer = 1 To coordinateCount
-                Dim key As String = OleUtilities.TryReadInt32(backingStream).Value.ToString
-                Dim pointCount As Integer = OleUtilities.TryReadInt32(backingStream).Value
-                Dim x As Double = OleUtilities.TryReadDouble(backingStream)
-                Dim y As Double = OleUtilities.TryReadDouble(backingStream)
-                Dim z As Double = OleUtilities.TryReadDouble(backingStream)
-                Dim featurePtopData As FeaturePtopData = Nothing
-                If dataDictionary.TryGetValue(key, featurePtopData) _
-                AndAlso (_SelectAll OrElse featurePtopData.Selected) Then
-                    Dim featurePtop As Esprit.IFeaturePtop = CType(.FeaturePtops, Esprit.IFeaturePtops).Add(.GetPoint(x, y, z))
-                    For i As Integer = 2 To pointCount
-                        x = OleUtilities.TryReadDouble(backingStream)
-                        y = OleUtilities.TryReadDouble(backingStream)
-                        z = OleUtilities.TryReadDouble(backingStream)
-                        featurePtop.Add(.GetPoint(x, y, z))
-                    Next
-                    featurePtopData.CopyTo(featurePtop)
-                    returnMergedItems.Add(featurePtop)
-                    'Set the plane and WCS of the feature
-                    TrySetPlane(Of Esprit.IFeaturePtop, FeaturePtopData)(featurePtopData)
-                    TrySetWorkCoordinate(Of Esprit.IFeaturePtop, FeaturePtopData)(featurePtopData)
-                End If
-            Next
-        End With
+            With document
+                For k As Integer = 1 To coordinateCount
+                    Dim key As String = OleUtilities.TryReadInt32(backingStream).Value.ToString
+                    Dim pointCount As Integer = OleUtilities.TryReadInt32(backingStream).Value
+                    Dim x As Double = OleUtilities.TryReadDouble(backingStream)
+                    Dim y As Double = OleUtilities.TryReadDouble(backingStream)
+                    Dim z As Double = OleUtilities.TryReadDouble(backingStream)
+                    Dim featurePtopData As FeaturePtopData = Nothing
+                    If dataDictionary.TryGetValue(key, featurePtopData) _
+                    AndAlso (_SelectAll OrElse featurePtopData.Selected) Then
+                        Dim featurePtop As Esprit.IFeaturePtop = CType(.FeaturePtops, Esprit.IFeaturePtops).Add(.GetPoint(x, y, z))
+                        For i As Integer = 2 To pointCount
+                            x = OleUtilities.TryReadDouble(backingStream)
+                            y = OleUtilities.TryReadDouble(backingStream)
+                            z = OleUtilities.TryReadDouble(backingStream)
+                            featurePtop.Add(.GetPoint(x, y, z))
+                        Next
+                        featurePtopData.CopyTo(featurePtop)
+                        returnMergedItems.Add(featurePtop)
+                        'Set the plane and WCS of the feature
+                        TrySetPlane(Of Esprit.IFeaturePtop, FeaturePtopData)(featurePtopData)
+                        TrySetWorkCoordinate(Of Esprit.IFeaturePtop, FeaturePtopData)(featurePtopData)
+                    Else
+                        For i As Integer = 2 To pointCount
+                            OleUtilities.TryReadDouble(backingStream)
+                            OleUtilities.TryReadDouble(backingStream)
+                            OleUtilities.TryReadDouble(backingStream)
+                        Next
+                    End If
+                Next
+            End With
+        Finally
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(backingStream)
+        End Try
 
     End Function
 
@@ -876,45 +886,48 @@ Partial Public Class eMergePackage
 
         Dim backingStream As IStream = Nothing
         If Not OleUtilities.TryOpenRead(filePath, backingStream) Then Return False
+        Try
+            Dim opCount As Integer? = OleUtilities.TryReadInt32(backingStream)
+            If Not opCount.HasValue OrElse opCount = 0 Then Return False
 
-        Dim opCount As Integer? = OleUtilities.TryReadInt32(backingStream)
-        If Not opCount.HasValue OrElse opCount = 0 Then Return False
+            'Each tool path item is stored as two Int32 values followed by 15 doubles
+            Dim toolPathItemLength As Long = 2 * 4 + 15 * 8
+            Dim fileLength As Long = New FileInfo(filePath).Length
 
-        'Each tool path item is stored as two Int32 values followed by 15 doubles
-        Dim toolPathItemLength As Long = 2 * 4 + 15 * 8
-        Dim fileLength As Long = New FileInfo(filePath).Length
+            For i As Integer = 1 To opCount
 
-        For i As Integer = 1 To opCount
+                Dim opKey As String = OleUtilities.TryReadInt32(backingStream).Value.ToString
+                Dim opTechList As List(Of EspritTechnology.ITechnology) = opTechnology(opKey)
+                Dim techIndex As Integer = 0
 
-            Dim opKey As String = OleUtilities.TryReadInt32(backingStream).Value.ToString
-            Dim opTechList As List(Of EspritTechnology.ITechnology) = opTechnology(opKey)
-            Dim techIndex As Integer = 0
+                Dim planCount As Integer = OleUtilities.TryReadInt32(backingStream)
+                If planCount < 0 OrElse CLng(planCount) * toolPathItemLength > fileLength Then Return False
+                Dim templateToolPath(planCount - 1) As Esprit.ToolPathItem
 
-            Dim planCount As Integer = OleUtilities.TryReadInt32(backingStream)
-            If planCount < 0 OrElse CLng(planCount) * toolPathItemLength > fileLength Then Return False
-            Dim templateToolPath(planCount - 1) As Esprit.ToolPathItem
+                For p As Integer = 0 To planCount - 1
+                    With templateToolPath(p)
+                        .AuxCode = OleUtilities.TryReadInt32(backingStream)
+                        .Type = OleUtilities.TryReadInt32(backingStream)
+                        'element data
+                        If .Type = EspritConstants.espToolPathItemType.espPath_Operation AndAlso techIndex < opTechList.Count Then
+                            .data = opTechList.Item(techIndex)
+                            techIndex += 1
+                        End If
+                        .ElementData = DirectCast(InitializedElementData.Clone, Double()) 'Because the "data" element aligns with the [1] index, that index hole seems to want to be filled in with a 0 value.
+                        For e As Integer = 0 To 14
+                            .ElementData(e) = OleUtilities.TryReadDouble(backingStream)
+                        Next
+                    End With
+                Next
 
-            For p As Integer = 0 To planCount - 1
-                With templateToolPath(p)
-                    .AuxCode = OleUtilities.TryReadInt32(backingStream)
-                    .Type = OleUtilities.TryReadInt32(backingStream)
-                    'element data
-                    If .Type = EspritConstants.espToolPathItemType.espPath_Operation AndAlso techIndex < opTechList.Count Then
-                        .data = opTechList.Item(techIndex)
-                        techIndex += 1
-                    End If
-                    .ElementData = DirectCast(InitializedElementData.Clone, Double()) 'Because the "data" element aligns with the [1] index, that index hole seems to want to be filled in with a 0 value.
-                    For e As Integer = 0 To 14
-                        .ElementData(e) = OleUtilities.TryReadDouble(backingStream)
-                    Next
-                End With
+                'setting the value when opKey is added to the dictionary
+                returnToolPathItems.Add(opKey, templateToolPath)
             Next
 
-            'setting the value when opKey is added to the dictionary
-            returnToolPathItems.Add(opKey, templateToolPath)
-        Next
-
-        Return returnToolPathItems.Any
+            Return returnToolPathItems.Any
+        Finally
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(backingStream)
+        End Try
     End Function
 
     Private Sub TrySetPlane(Of T As Esprit.IFeature, TData As {IFeatureData(Of T, TData), New})(featureData As TData)
@@ -944,6 +957,7 @@ Partial Public Class eMergePackage
         selectedItems.ForEach(Sub(item) OleUtilities.TryWriteFeatureWithKey(backingStream, item.Feature))
 
         backingStream.Commit(0)
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(backingStream)
         Return File.Exists(returnFileName) AndAlso New FileInfo(returnFileName).Length > 0
     End Function
 
@@ -959,6 +973,7 @@ Partial Public Class eMergePackage
         selectedItems.ForEach(Sub(item) WriteFeaturePtop(backingStream, item.GraphicObject))
 
         backingStream.Commit(0)
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(backingStream)
         Return File.Exists(returnFileName) AndAlso New FileInfo(returnFileName).Length > 0
     End Function
 
@@ -978,6 +993,7 @@ Partial Public Class eMergePackage
             WriteOperationToolPath(opkbs, op.GraphicObject)
         Next
         opkbs.Commit(0)
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(opkbs)
 
         Return File.Exists(returnFileName) AndAlso New FileInfo(returnFileName).Length > 0
     End Function
@@ -1037,6 +1053,10 @@ Partial Public Class eMergePackage
                 UpdateReferenceCount(Of DraftConicFeatureData)(selected, AllDraftConicFeatures, featureKey)
             Case EspritConstants.espGraphicObjectType.espRuledFeature
                 UpdateReferenceCount(Of RuledFeatureData)(selected, AllRuledFeatures, featureKey)
+            Case EspritConstants.espGraphicObjectType.espHolesFeature
+                UpdateReferenceCount(Of HolesFeatureData)(selected, AllHolesFeatures, featureKey)
+            Case EspritConstants.espGraphicObjectType.espTurningFeatureChain
+                UpdateReferenceCount(Of TurningFeatureChainData)(selected, AllTurningFeatureChains, featureKey)
         End Select
     End Sub
 
