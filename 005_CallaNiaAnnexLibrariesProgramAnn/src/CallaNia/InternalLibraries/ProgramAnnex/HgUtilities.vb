@@ -18,6 +18,7 @@ Public Class HgUtilities
          ' The lookup runs only while _HgPath is Nothing; once a path is stored it is reused for
          ' the rest of the process without checking it again.
          If _HgPath Is Nothing AndAlso Not HgUtilities.TryGetHgPath(_HgPath) Then
+            _HgPath = Nothing
             Throw New FileNotFoundException("Cannot locate hg.exe; check TortoiseHg installaion.")
          End If
          Return _HgPath
@@ -45,8 +46,13 @@ Public Class HgUtilities
    Public Shared Function RunHgProcess(arguments As String, ByRef returnStandardOutput As StreamReader) As Integer
       Using newProcess As Process = Process.Start(AnnexLibraries.UtilityAnnex.ProcessUtilities.GetRedirectedStartInfo(HgPath, arguments, False, ProcessWindowStyle.Hidden, Nothing))
          With newProcess
+            Dim outputBuffer As New MemoryStream()
+            Dim errorCopy As System.Threading.Tasks.Task = .StandardError.BaseStream.CopyToAsync(Stream.Null)
+            .StandardOutput.BaseStream.CopyTo(outputBuffer)
+            errorCopy.Wait()
             .WaitForExit()
-            returnStandardOutput = .StandardOutput
+            outputBuffer.Position = 0
+            returnStandardOutput = New StreamReader(outputBuffer, .StandardOutput.CurrentEncoding)
             Return .ExitCode
          End With
       End Using
@@ -60,8 +66,13 @@ Public Class HgUtilities
                                        ByRef returnStandardOutput As StreamReader) As Integer
       Using newProcess As Process = Process.Start(AnnexLibraries.UtilityAnnex.ProcessUtilities.GetRedirectedStartInfo(HgPath, arguments, False, ProcessWindowStyle.Hidden, workingDirectory))
          With newProcess
+            Dim outputBuffer As New MemoryStream()
+            Dim errorCopy As System.Threading.Tasks.Task = .StandardError.BaseStream.CopyToAsync(Stream.Null)
+            .StandardOutput.BaseStream.CopyTo(outputBuffer)
+            errorCopy.Wait()
             .WaitForExit()
-            returnStandardOutput = .StandardOutput
+            outputBuffer.Position = 0
+            returnStandardOutput = New StreamReader(outputBuffer, .StandardOutput.CurrentEncoding)
             Return .ExitCode
          End With
       End Using
@@ -74,9 +85,16 @@ Public Class HgUtilities
                                        ByRef returnStandardOutput As StreamReader, ByRef returnStandardError As StreamReader) As Integer
       Using newProcess As Process = Process.Start(AnnexLibraries.UtilityAnnex.ProcessUtilities.GetRedirectedStartInfo(HgPath, arguments, False, ProcessWindowStyle.Hidden, Nothing))
          With newProcess
+            Dim outputBuffer As New MemoryStream()
+            Dim errorBuffer As New MemoryStream()
+            Dim errorCopy As System.Threading.Tasks.Task = .StandardError.BaseStream.CopyToAsync(errorBuffer)
+            .StandardOutput.BaseStream.CopyTo(outputBuffer)
+            errorCopy.Wait()
             .WaitForExit()
-            returnStandardOutput = .StandardOutput
-            returnStandardError = .StandardError
+            outputBuffer.Position = 0
+            errorBuffer.Position = 0
+            returnStandardOutput = New StreamReader(outputBuffer, .StandardOutput.CurrentEncoding)
+            returnStandardError = New StreamReader(errorBuffer, .StandardError.CurrentEncoding)
             Return .ExitCode
          End With
       End Using
@@ -90,9 +108,16 @@ Public Class HgUtilities
                                        ByRef returnStandardOutput As StreamReader, ByRef returnStandardError As StreamReader) As Integer
       Using newProcess As Process = Process.Start(AnnexLibraries.UtilityAnnex.ProcessUtilities.GetRedirectedStartInfo(HgPath, arguments, False, ProcessWindowStyle.Hidden, workingDirectory))
          With newProcess
+            Dim outputBuffer As New MemoryStream()
+            Dim errorBuffer As New MemoryStream()
+            Dim errorCopy As System.Threading.Tasks.Task = .StandardError.BaseStream.CopyToAsync(errorBuffer)
+            .StandardOutput.BaseStream.CopyTo(outputBuffer)
+            errorCopy.Wait()
             .WaitForExit()
-            returnStandardOutput = .StandardOutput
-            returnStandardError = .StandardError
+            outputBuffer.Position = 0
+            errorBuffer.Position = 0
+            returnStandardOutput = New StreamReader(outputBuffer, .StandardOutput.CurrentEncoding)
+            returnStandardError = New StreamReader(errorBuffer, .StandardError.CurrentEncoding)
             Return .ExitCode
          End With
       End Using
