@@ -76,7 +76,7 @@ Public MustInherit Class ComApplicationManager
                 Return False
             Else
                 Try
-                    SetForegroundWindow(.Item(index).Handle.ToInt32)
+                    SetForegroundWindow(.Item(index).MainWindowHandle.ToInt32)
                     Return True
                 Catch ex As Exception
                     Return False
@@ -92,7 +92,7 @@ Public MustInherit Class ComApplicationManager
             Return False
         Else
             Try
-                BringWindowToTop(runningProcesses(0).Handle.ToInt32)
+                BringWindowToTop(runningProcesses(0).MainWindowHandle.ToInt32)
                 Return True
             Catch ex As Exception
                 Return False
@@ -178,7 +178,7 @@ Public MustInherit Class ComApplicationManager(Of T As Class)
             MakeVisible(_ManagedApplication)
             Dim newProcesses() As Process = GetProcesses()
             For Each process In newProcesses
-                If Not previousProcesses.Contains(process) Then
+                If Not previousProcesses.Any(Function(p) p.Id = process.Id) Then
                     _ManagedProcesses.Add(process)
                 End If
             Next
@@ -214,7 +214,7 @@ Public Class ComApplicationUtilities
         returnObject = Nothing
         Try
             returnObject = CreateObject(progId)
-        Catch ex As COMException
+        Catch ex As Exception
             Return False
         End Try
         Return returnObject IsNot Nothing
