@@ -11,9 +11,10 @@ Public Class EspritApplicationAndAddInManager
     Public Overloads Shared Sub Dispose()
         ' The registered command is deleted before the base manager is disposed; a failed delete
         ' is ignored.
+        Dim addInToRelease As EspritCommands.AddIn = _AddIn
         DisableAddIn()
-        If _AddIn IsNot Nothing Then
-            Runtime.InteropServices.Marshal.FinalReleaseComObject(_AddIn)
+        If addInToRelease IsNot Nothing Then
+            Runtime.InteropServices.Marshal.FinalReleaseComObject(addInToRelease)
         End If
         EspritApplicationManager.Dispose()
     End Sub
@@ -21,6 +22,7 @@ Public Class EspritApplicationAndAddInManager
     Private Shared Sub DisableAddIn()
         If _AddIn IsNot Nothing Then
             ListenForOnCommandUI = False
+            RemoveHandler _AddIn.OnCommandUI, AddressOf _AddIn_OnCommandUI
             Try
                 _AddIn.DeleteCommand(myCommand)
             Catch ex As Exception
@@ -39,6 +41,7 @@ Public Class EspritApplicationAndAddInManager
             myCookie = .GetCookie()
             ' The command id is kept so DisableAddIn deletes the same command.
             myCommand = .AddCommand(myCookie, 1, "EspritApplicationManager")
+            AddHandler .OnCommandUI, AddressOf _AddIn_OnCommandUI
         End With
     End Sub
 #End Region
