@@ -65,7 +65,7 @@ Partial Public Class EspritApplicationManager
     ''' here.
     ''' </summary>
     Public Shared Sub Dispose()
-        myEspritProcesses = Nothing
+        myEspritProcesses = New List(Of System.Diagnostics.Process)
         myLoggerAddItem = Nothing
 
         If _EspritApplication IsNot Nothing Then
@@ -163,7 +163,7 @@ Partial Public Class EspritApplicationManager
         Dim activeProcessesAfterNewInstance() As System.Diagnostics.Process = GetEspritProcesses()
 
         For Each postProcess In activeProcessesAfterNewInstance
-            If preexistingEspritProcesses.Contains(postProcess) = False Then
+            If preexistingEspritProcesses.Any(Function(preProcess) preProcess.Id = postProcess.Id) = False Then
                 myEspritProcesses.Add(postProcess)
             End If
         Next
