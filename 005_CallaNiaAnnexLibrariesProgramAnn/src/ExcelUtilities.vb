@@ -101,7 +101,7 @@ Public Class ExcelUtilities
 
                 Dim column As excel.Range = DirectCast(.Item(index), excel.Range)
 
-                If column.End(excel.XlDirection.xlUp).Row <> 1 Then
+                If CType(column.Cells(column.Rows.Count, 1), excel.Range).End(excel.XlDirection.xlUp).Row <> 1 Then
                     Return .Item(index + 1)
                 End If
             Next
@@ -486,6 +486,10 @@ Public Class ExcelUtilities
                 End If
                 .Application.DisplayAlerts = displayAlerts
             Catch ex As Exception
+                Try
+                    If Not .Application.DisplayAlerts Then .Application.DisplayAlerts = displayAlerts
+                Catch
+                End Try
                 Return False
             End Try
         End With
@@ -561,7 +565,7 @@ Public Class ExcelUtilities
             End If
             ' Every row must have no more than maxColumns items, or the copy below goes out of
             ' bounds.
-            Dim items(.Count, maxColumns - 1) As String
+            Dim items(.Count - 1, maxColumns - 1) As String
             For index1 As Integer = 0 To .Count - 1
                 Dim row As String() = .Item(index1).ToArray()
                 For index2 As Integer = 0 To row.Count - 1
@@ -587,7 +591,7 @@ Public Class ExcelUtilities
             End If
             ' Every row must have no more than maxColumns items, or the copy below goes out of
             ' bounds.
-            Dim items(.Count, maxColumns - 1) As String
+            Dim items(.Count - 1, maxColumns - 1) As String
             For index1 As Integer = 0 To .Count - 1
                 Dim row As String() = .Item(index1)
                 For index2 As Integer = 0 To row.Count - 1
@@ -649,7 +653,14 @@ Public Class ExcelUtilities
         ' Create a rectangular range that covers all of the rows and columns containing the relevant data. 
         ' The rectangular range may contain some empty cells.
         ' However, every column in the range will contain at least one cell with data.
-        returnRowColumnArray = ExcelUtilities.GetRectangularRange(worksheet, firstRow, firstColumn, rowCount, columnCount).Value
+        Dim rangeValue As Object = ExcelUtilities.GetRectangularRange(worksheet, firstRow, firstColumn, rowCount, columnCount).Value
+        If TypeOf rangeValue Is Object(,) OrElse rangeValue Is Nothing Then
+            returnRowColumnArray = DirectCast(rangeValue, Object(,))
+        Else
+            ' A single cell gives a scalar, so it is wrapped in a 1-based 1-by-1 array.
+            returnRowColumnArray = DirectCast(Array.CreateInstance(GetType(Object), New Integer() {1, 1}, New Integer() {1, 1}), Object(,))
+            returnRowColumnArray(1, 1) = rangeValue
+        End If
 
         Return Not returnRowColumnArray Is Nothing
     End Function
@@ -821,7 +832,7 @@ Public Class ExcelUtilities
             ' row and the grid's frozen columns visible.
             FreezeSheet(worksheet, 2, frozenColumnCount + 1)
             If boldTotalsRowCount > 0 Then
-                Dim topRowIndex As Integer = source.GetUpperBound(0)
+                Dim topRowIndex As Integer = source.GetLength(0) - boldTotalsRowCount + 2
                 Dim columnCount As Integer = source.GetUpperBound(1) + 1
                 CType(worksheet.Cells(topRowIndex, 1), excel.Range).Resize(boldTotalsRowCount, columnCount).Font.Bold = True
             End If
