@@ -78,12 +78,14 @@ Public Class ExcelWorkbooksManager
 
         If ExcelApplicationManagerProvider.ExcelApplicationManager.TryGetNewWorkbook(returnWorkbook) Then
             ' The workbook is registered only after SaveAs, so its key is the saved path. If
-            ' SaveAs fails, the new workbook stays open and unregistered.
+            ' SaveAs fails, the new workbook is closed without saving and left unregistered.
             If ExcelUtilities.SaveAs(returnWorkbook, fullName) Then
 
                 returnWorkbookManager = Add(returnWorkbook)
 
                 Return returnWorkbookManager IsNot Nothing
+            Else
+                returnWorkbook.Close(False)
             End If
         End If
 
