@@ -138,6 +138,7 @@ Public Class FileComparisonUtilities
         End If
 
         ExcelApplicationManager.SuspendScreenUpdating()
+        Try
 
         Dim lines = comparisonResults.Lines
         Dim sectionIndex = -1
@@ -219,14 +220,18 @@ Public Class FileComparisonUtilities
         ' The values are written after the coloring, as one assignment of the whole array
         ' instead of one COM call per cell. lines must not be empty, because Excel rejects a
         ' Resize to zero rows.
-        range.Value = values
-        ' The format applies to every column of the range, the text columns included.
+        ' The number format applies to the line number columns; the text columns keep their text.
         range.NumberFormat = "0"
+        CType(range.Columns(2), Excel.Range).NumberFormat = "@"
+        CType(range.Columns(4), Excel.Range).NumberFormat = "@"
+        range.Value = values
         range.EntireColumn.AutoFit()
 
         lines = Nothing
 
+        Finally
         ExcelApplicationManager.ResumeScreenUpdating(False)
+        End Try
 
         ' The whole Sections list is returned. Only colored sections have had a range set by
         ' this method.
@@ -334,6 +339,7 @@ Public Class FileComparisonUtilities
                                                     Optional startColumn As Integer = 1) As List(Of TextFileDifferenceSection)
 
         ExcelApplicationManager.SuspendScreenUpdating()
+        Try
 
         Dim lines = comparisonResults.Lines
         Dim sectionIndex = -1
@@ -401,7 +407,9 @@ Public Class FileComparisonUtilities
 
         lines = Nothing
 
+        Finally
         ExcelApplicationManager.ResumeScreenUpdating(False)
+        End Try
 
         Return comparisonResults.Sections
     End Function
