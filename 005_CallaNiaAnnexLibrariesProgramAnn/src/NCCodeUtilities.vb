@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports System.IO
 Imports System.Text.RegularExpressions
 
@@ -84,9 +85,9 @@ Public Class NCCodeUtilities
     End Function
 
     Private Shared Function GetCommentRegex() As Regex
-        ' '.*' is greedy. In 'G1(A)X1(B)' one match runs from the first '(' to the last ')',
-        ' and StripComment leaves 'G1'.
-        Dim pattern As String = EscapeIfNecessary(_CommentStart) + ".*" + EscapeIfNecessary(_CommentEnd)
+        ' '.*?' is lazy. In 'G1(A)X1(B)' each comment is matched on its own,
+        ' and StripComment leaves 'G1X1'.
+        Dim pattern As String = EscapeIfNecessary(_CommentStart) + ".*?" + EscapeIfNecessary(_CommentEnd)
         Return New Regex(pattern)
     End Function
 
@@ -344,10 +345,9 @@ Public Class NCCodeUtilities
             Return text
         End If
 
-        ' Only the first match is parsed. CDbl reads '.' and ',' according to the current
-        ' culture. Text such as 'F..' matches the pattern but makes CDbl throw
-        ' InvalidCastException.
-        returnFeedrateValue = CDbl(returnFeedrate.Substring(feedrateCodeLength))
+        ' Only the first match is parsed. Text such as 'F..' matches the pattern but makes
+        ' ToDecimalValue throw InvalidCastException.
+        returnFeedrateValue = ToDecimalValue(returnFeedrate.Substring(feedrateCodeLength))
 
         Return feedrateRegex.Replace(text, String.Empty)
     End Function
@@ -411,6 +411,18 @@ Public Class NCCodeUtilities
         Return True
     End Function
 
+    ''' <summary>
+    ''' Reads a value with the invariant culture, whatever the current one: '.' is the decimal
+    ''' point and ',' the group separator. Text that is no number throws InvalidCastException.
+    ''' </summary>
+    Private Shared Function ToDecimalValue(text As String) As Double
+        Dim value As Double
+        If Not Double.TryParse(text, NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.InvariantCulture, value) Then
+            Throw New InvalidCastException()
+        End If
+        Return value
+    End Function
+
     Private Shared Function TryGetMatch(regex As Regex, text As String, ByRef returnText As String) As Boolean
         Dim match As Match = regex.Match(text)
 
@@ -436,8 +448,8 @@ Public Class NCCodeUtilities
         If Not TryGetTextMatchingPattern(text, code + decimalValuePattern, returnValueString, Nothing) Then Return False
 
         ' code.Length characters are skipped, so code 'R' and the match 'R-2.5' give -2.5.
-        ' Parsing follows the same CDbl rules as StripFeedrate.
-        returnValue = CDbl(returnValueString.Substring(code.Length))
+        ' Parsing follows the same rules as StripFeedrate.
+        returnValue = ToDecimalValue(returnValueString.Substring(code.Length))
 
         Return True
     End Function
@@ -450,7 +462,7 @@ Public Class NCCodeUtilities
                                           Optional ByRef returnFeedrate As String = Nothing) As Boolean
         If TryGetMatch(feedrateRegex, text, returnFeedrate) = False Then Return False
 
-        returnFeedrateValue = CDbl(returnFeedrate.Substring(feedrateCodeLength))
+        returnFeedrateValue = ToDecimalValue(returnFeedrate.Substring(feedrateCodeLength))
 
         Return True
     End Function
