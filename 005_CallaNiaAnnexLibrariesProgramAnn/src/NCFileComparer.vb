@@ -63,7 +63,7 @@ Public Class NcFileComparer
         If returnMatchLineIndex >= 0 Then Return True
         returnMatchLineIndex = referenceData(fileIndex).IndexOf(searchFor, startLineIndex)
         If returnMatchLineIndex >= 0 Then Return True
-        returnMatchLineIndex = rawData(fileIndex).IndexOf(searchFor, startLineIndex)
+        returnMatchLineIndex = rawData(fileIndex).FindIndex(startLineIndex, Function(rawLine) String.Equals(rawLine.Trim, searchFor))
         If returnMatchLineIndex >= 0 Then Return True
         Return False
     End Function
@@ -74,7 +74,7 @@ Public Class NcFileComparer
             If returnMatchLineIndex >= 0 Then Return True
             returnMatchLineIndex = referenceData(fileIndex).IndexOf(searchFor, startLineIndex, maxSearchCount)
             If returnMatchLineIndex >= 0 Then Return True
-            returnMatchLineIndex = rawData(fileIndex).IndexOf(searchFor, startLineIndex, maxSearchCount)
+            returnMatchLineIndex = rawData(fileIndex).FindIndex(startLineIndex, maxSearchCount, Function(rawLine) String.Equals(rawLine.Trim, searchFor))
             If returnMatchLineIndex >= 0 Then Return True
             Return False
         Else
