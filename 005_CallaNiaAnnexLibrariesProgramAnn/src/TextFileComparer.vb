@@ -243,6 +243,7 @@ Public Class TextFileComparer
             Return True
         ElseIf atLastLine(0) Then
             AddTestLine(TextFileLineComparisonResult.SingleLineChanged)
+            lineIndex(1) += 1
             AddRestOfFile(1, TextFileLineComparisonResult.LineAdded)
             Return True
         ElseIf atLastLine(1) Then
@@ -292,7 +293,7 @@ Public Class TextFileComparer
                         End If
                         ' Single-line hits stay in matches; only a second matching line makes an
                         ' anchor.
-                        If LinesEqualAndNotEmpty(i, searchStart(i) + 1, otherFile(i), otherLineOf_i_Index + 1) Then
+                        If searchStart(i) < lastLineIndex(i) AndAlso LinesEqualAndNotEmpty(i, searchStart(i) + 1, otherFile(i), otherLineOf_i_Index + 1) Then
                             matchFileIndex = i
                             otherFileIndex = otherFile(i)
                             ' Line just before the anchor in the other file; the second search
