@@ -50,9 +50,9 @@ Public Module DocumentExtensions
 
             For Each textLine As String In textLines
 
-                ' Every line is prefixed with CrLf whatever the notes already hold. An empty
+                ' Every line is appended as the single-line overload does. An empty
                 ' sequence leaves the notes unchanged.
-                .Notes += ControlChars.CrLf + textLine
+                document.AppendNotes(textLine)
 
             Next
 
