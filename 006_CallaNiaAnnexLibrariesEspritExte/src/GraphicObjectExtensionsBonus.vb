@@ -35,9 +35,9 @@ Public Module GraphicObjectExtensionsBonus
     <Extension()>
     Public Function SweepAngle(arc As IArc) As Double
         With arc
-            ' Start minus end, so the sign follows the order of the angles: start 1.5 and end 0.5
+            ' End minus start, so the sign follows the order of the angles: start 0.5 and end 1.5
             ' give 1.0, and the swapped values give -1.0.
-            Return .StartAngle - .EndAngle
+            Return .EndAngle - .StartAngle
         End With
     End Function
 
