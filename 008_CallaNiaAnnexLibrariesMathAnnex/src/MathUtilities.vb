@@ -24,7 +24,7 @@ Public Class MathUtilities
 		' rounds midpoints to even, so a mean of 2.5 at zero places gives 2.
 		Select Case numberOfDecimalPlaces
 			Case 0 To 17
-				Return Math.Round(values.Average, numberOfDecimalPlaces)
+				Return Math.Round(values.Average, Math.Min(numberOfDecimalPlaces, 15))
 			Case Else
 				Return values.Average
 		End Select
@@ -457,6 +457,8 @@ Public Class MathUtilities
 			' divide directly, so 50 gives 0.5.
 			Case Is > 100.0
 				Return 1.0
+			Case 0.0
+				Return 0.0
 			' In this range the value is read as a decrease from the whole: -25 becomes 75, giving
 			' 0.75, and -100 gives 0.
 			Case -100.0 To 0.0
@@ -475,9 +477,8 @@ Public Class MathUtilities
 		' A negative digit count is treated as positive, so -2 acts like 2.
 		numberOfDigits = Math.Abs(numberOfDigits)
 		If numberOfDigits > 0 Then
-			' This builds 10 to the power numberOfDigits as an Integer. More than 9 digits exceeds
-			' Integer range, and Integer.Parse throws OverflowException.
-			Dim factor As Integer = Integer.Parse("1" & New String("0"c, numberOfDigits))
+			' This builds 10 to the power numberOfDigits as a Double.
+			Dim factor As Double = Math.Pow(10.0, numberOfDigits)
 			' Fix drops the fraction toward zero: 3.14159 with 2 digits becomes 314.159, then 314,
 			' then 3.14. Likewise -2.567 becomes -2.56.
 			Return Fix(factor * value) / factor
