@@ -88,6 +88,7 @@ Public Class CabinetUtilities
 		End If
 
 		Dim tempCab As String = System.IO.Path.GetTempFileName()
+		Call FileUtilities.TryDeleteFile(tempCab)
 		' This assumes a drive-rooted path. With "C:\Jobs\Part1", -P strips "Jobs\Part1\" from
 		' the stored names, and "\Jobs\Part1\*" is the recursive source.
 		Dim arguments As String = String.Format("-r -p -P {0}\ N {1} {2}\*", StringUtilities.QuoteMe(folderPath.Substring(3)), StringUtilities.QuoteMe(tempCab), StringUtilities.QuoteMe(folderPath.Substring(2)))
@@ -133,14 +134,14 @@ Public Class CabinetUtilities
 			' without an added backslash.
 			Dim str As String = destination
 
-			If PathNameUtilities.ContainsSpaces(str) Then
-				str = StringUtilities.QuoteMe(str)
-			End If
-
 			' The archive tool treats the last argument as a folder only when it ends in a
 			' backslash.
 			If Not str.EndsWith("\") Then
 				str &= "\"
+			End If
+
+			If PathNameUtilities.ContainsSpaces(str) Then
+				str = StringUtilities.QuoteMe(str & "\")
 			End If
 
 			Dim args As String = String.Format("{0} {1} {2}", "-p X", archivePath, str)
