@@ -60,7 +60,7 @@ Public Class EspritAddInUtilities
 			Else
 				'...then a local folder in the calling assembly path. Used when debugging. (Also allows opportunity to copy files
 				'      into the local c:\Clients\... folder for debuging purposes (without installing into the logical ESPRIT folder.
-				candidatePath = IO.Path.Combine(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetCallingAssembly.Location), subFolderName)
+				candidatePath = IO.Path.Combine(System.IO.Path.GetDirectoryName(GetExternalCallerAssembly.Location), subFolderName)
 				If IO.Directory.Exists(candidatePath) Then
 					returnSubFolder = candidatePath
 					Return True
@@ -70,6 +70,20 @@ Public Class EspritAddInUtilities
 			End If
 		End If
 
+	End Function
+
+	''' <summary>
+	''' Returns the first assembly on the call stack outside this library, or this library if none is found.
+	''' </summary>
+	Private Shared Function GetExternalCallerAssembly() As System.Reflection.Assembly
+		Dim thisAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
+		For Each frame As System.Diagnostics.StackFrame In New System.Diagnostics.StackTrace().GetFrames()
+			Dim method As System.Reflection.MethodBase = frame.GetMethod()
+			If method IsNot Nothing AndAlso method.DeclaringType IsNot Nothing AndAlso method.DeclaringType.Assembly IsNot thisAssembly Then
+				Return method.DeclaringType.Assembly
+			End If
+		Next
+		Return thisAssembly
 	End Function
 
 #End Region
