@@ -26,10 +26,9 @@ Public Class FileUtilities
 
     Private Shared _LastOpenFileNames As Dictionary(Of String, String)
     ''' <summary>
-    ''' This starts with the default, case-sensitive comparer. The case-insensitive dictionary in
-    ''' the getter is built only after this is set to Nothing.
+    ''' This starts as Nothing, so the getter builds the case-insensitive dictionary on first use.
     ''' </summary>
-    Private Shared _LastSaveFileNames As New Dictionary(Of String, String)
+    Private Shared _LastSaveFileNames As Dictionary(Of String, String)
 
     Private Shared _IsBackupFileRegex As Regex
 
@@ -106,11 +105,10 @@ Public Class FileUtilities
             File.WriteAllLines(fileName, output.ToArray)
 
         Catch ex As Exception
-            ' do nothing
+            Return False
         End Try
 
-        ' Success is judged only by existence, so True is also returned when an older file of that
-        ' name is left after a failed write.
+        ' After a write that did not throw, success is judged by existence.
         Return File.Exists(fileName)
 
     End Function
@@ -461,7 +459,7 @@ Public Class FileUtilities
         If String.IsNullOrWhiteSpace(title) Then title = My.Resources.DefaultOpenFileDialogTitleMultipleFilesDifferentExtensionsAllowed
 
         ' Only the first extension's remembered file is used as the start location.
-        If String.IsNullOrWhiteSpace(defaultFileOrFolderPath) Then defaultFileOrFolderPath = GetLastOpenFileName(extensions(0))
+        If String.IsNullOrWhiteSpace(defaultFileOrFolderPath) Then defaultFileOrFolderPath = GetLastOpenFileName(If(extensions(0).StartsWith("."), extensions(0), $".{extensions(0)}"))
 
         If includeAllFilesFilter Then AddAllFilesFilter(filterText)
 
@@ -1047,14 +1045,14 @@ Public Class FileUtilities
     ''' <returns>True if the file is a CL file listing; False, otherwise.</returns>
     Public Shared Function IsEspritCLFileListing(path As String) As Boolean
 
-        ' A file with fewer than two lines makes the second ReadLine return Nothing, and Contains
-        ' then throws. Every exception reaches the caller.
+        ' A file with fewer than two lines makes the second ReadLine return Nothing, which counts
+        ' as not a listing. Every exception reaches the caller.
         Try
             Using reader As New StreamReader(path)
                 ' skip the first line... might be a header.
                 Call reader.ReadLine()
                 ' On the second line, look for the "--->" prefix.
-                Return reader.ReadLine.Contains("--->")
+                Return If(reader.ReadLine(), String.Empty).Contains("--->")
             End Using
         Catch ex As Exception
             Throw
@@ -1391,21 +1389,22 @@ Public Class FileUtilities
             '/// Return True if destination has been successfully created (returns True here
             '/// if the destination file existed before and there is still a valid file).
             '/// Return False if not.
-            Dim destinationDidNotExist As Boolean = Not File.Exists(destination) OrElse TryDeleteFile(destination)
-            ' destinationDidNotExist is also True when an existing destination was deleted. The
-            ' old write time is kept only when that delete failed and the file is still there.
+            Dim destinationDidNotExist As Boolean = Not File.Exists(destination)
+            ' An existing destination is kept until the copy replaces it, and its write time is
+            ' kept to compare with.
             Dim lastWriteTime As DateTime? = Nothing
             If Not destinationDidNotExist Then
                 lastWriteTime = File.GetLastWriteTime(destination)
             End If
-            ' This overwrites in place, which can succeed where the delete failed.
+            ' This overwrites in place.
             File.Copy(source, destination, True)
 
             If destinationDidNotExist Then Return File.Exists(destination)
 
             ' File.Copy gives the destination the source's write time, so an unchanged time is
-            ' read as a failed copy.
-            Return File.Exists(destination) AndAlso Not lastWriteTime.Equals(File.GetLastWriteTime(destination))
+            ' read as a failed copy unless the source has that time too.
+            Return File.Exists(destination) AndAlso (Not lastWriteTime.Equals(File.GetLastWriteTime(destination)) OrElse
+                File.GetLastWriteTime(destination).Equals(File.GetLastWriteTime(source)))
 
         Catch ex As Exception
             Return False
@@ -1471,7 +1470,8 @@ Public Class FileUtilities
             Try
                 ' Process.Start with a file path opens it with the program associated with its
                 ' type. returnProcessId is left unchanged on failure.
-                returnProcessId = Process.Start(filePath).Id
+                Dim previewProcess As Process = Process.Start(filePath)
+                If previewProcess IsNot Nothing Then returnProcessId = previewProcess.Id
                 Return True
             Catch ex As Exception
                 '/// No application to open this file type exists on this machine.
