@@ -54,6 +54,10 @@ Public Class TechnologyViewer
     ''' argument.
     ''' </summary>
     Friend Sub SetTechnologyPageControl(technologyPageControl As TechPage)
+        TryRemoveHandler()
+        If Me.technologyPageControl IsNot Nothing AndAlso Me.technologyPageControl IsNot technologyPageControl Then
+            Me.technologyPageControl.Dispose()
+        End If
         With Panel1
             With .Controls
                 .Clear()
