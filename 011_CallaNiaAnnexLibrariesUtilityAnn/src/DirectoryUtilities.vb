@@ -139,12 +139,16 @@ Public Class DirectoryUtilities
     ''' </summary>
     Public Shared Function GetSurvivingParent(ByVal path As String) As String
 
-        ' The search starts at the parent, so an existing path itself is never returned. It climbs
-        ' until a folder exists or no separator remains.
-        Dim parent As String = IO.Directory.GetParent(path).FullName
+        ' The search starts at the parent, so an existing path itself is returned only when it has
+        ' no parent. It climbs until a folder exists, no separator remains or a root is reached.
+        Dim parentInfo As DirectoryInfo = IO.Directory.GetParent(path)
+        If (parentInfo Is Nothing) Then Return path
+        Dim parent As String = parentInfo.FullName
         While (IO.Directory.Exists(parent) = False AndAlso
                parent.Contains(IO.Path.DirectorySeparatorChar))
-            parent = IO.Directory.GetParent(parent).FullName
+            parentInfo = IO.Directory.GetParent(parent)
+            If (parentInfo Is Nothing) Then Exit While
+            parent = parentInfo.FullName
         End While
         Return parent
 
@@ -208,7 +212,10 @@ Public Class DirectoryUtilities
             Try
                 Dim dirs As String() = IO.Directory.GetDirectories(path)
                 For Each dir As String In dirs
-                    TryGetDirectories(dir, searchPattern, returnDirectoryList, backgroundWorker)
+                    Try
+                        TryGetDirectories(dir, searchPattern, returnDirectoryList, backgroundWorker)
+                    Catch ex As Exception
+                    End Try
                     .ReportProgress(0, returnDirectoryList.Count)
                     ' Exit Sub leaves only this level, but each caller level checks
                     ' CancellationPending again after returning, so a cancel unwinds the whole
@@ -231,7 +238,10 @@ Public Class DirectoryUtilities
         Try
             Dim dirs As String() = IO.Directory.GetDirectories(path)
             For Each dir As String In dirs
-                TryGetDirectories(dir, searchPattern, returnDirectoryList)
+                Try
+                    TryGetDirectories(dir, searchPattern, returnDirectoryList)
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
         End Try
@@ -342,7 +352,10 @@ Public Class DirectoryUtilities
             Try
                 Dim dirs As String() = IO.Directory.GetDirectories(path)
                 For Each dir As String In dirs
-                    TryGetFiles(dir, searchPattern, returnFileList, backgroundWorker)
+                    Try
+                        TryGetFiles(dir, searchPattern, returnFileList, backgroundWorker)
+                    Catch ex As Exception
+                    End Try
                     .ReportProgress(0, returnFileList.Count)
                     If (.CancellationPending) Then Exit Sub
                 Next
@@ -362,7 +375,10 @@ Public Class DirectoryUtilities
         Try
             Dim dirs As String() = IO.Directory.GetDirectories(path)
             For Each dir As String In dirs
-                TryGetFiles(dir, searchPattern, returnFileList)
+                Try
+                    TryGetFiles(dir, searchPattern, returnFileList)
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
         End Try
@@ -540,7 +556,12 @@ Public Class DirectoryUtilities
     Public Shared Function TryGetParentDirectory(fileName As String,
                                         ByRef returnDirectoryInfo As DirectoryInfo) As Boolean
 
-        Dim returnParentPath As String = IO.Directory.GetParent(fileName).FullName
+        Dim parentInfo As DirectoryInfo = IO.Directory.GetParent(fileName)
+        If (parentInfo Is Nothing) Then
+            returnDirectoryInfo = Nothing
+            Return False
+        End If
+        Dim returnParentPath As String = parentInfo.FullName
         Return TryGetDirectory(returnParentPath, returnDirectoryInfo)
 
     End Function
