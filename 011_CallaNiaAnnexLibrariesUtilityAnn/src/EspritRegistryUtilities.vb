@@ -35,7 +35,9 @@ Public Class EspritRegistryUtilities
   Public Shared Function GetCurrentBuild() As String
     Try
       ' A missing key or value throws here, and the catch turns that into Nothing.
-      Return Registry.LocalMachine.OpenSubKey(EspritKeyName).GetValue("CurrentBuild").ToString()
+      Using espritKey As RegistryKey = Registry.LocalMachine.OpenSubKey(EspritKeyName)
+        Return espritKey.GetValue("CurrentBuild").ToString()
+      End Using
     Catch ex As Exception
       Return Nothing
     End Try
@@ -54,10 +56,11 @@ Public Class EspritRegistryUtilities
   ''' <returns>A string or Nothing if the value could not be read</returns>
   Public Shared Function GetInstallPath() As String
     Try
-      Dim setupKey As RegistryKey = Registry.LocalMachine.OpenSubKey(EspritSetupKeyName)
-      ' If the Setup key is missing, ?. yields Nothing without throwing. A missing InstallPath
-      ' value makes ToString throw, and the catch turns that into Nothing too.
-      Return setupKey?.GetValue("InstallPath").ToString()
+      Using setupKey As RegistryKey = Registry.LocalMachine.OpenSubKey(EspritSetupKeyName)
+        ' If the Setup key is missing, ?. yields Nothing without throwing. A missing InstallPath
+        ' value makes ToString throw, and the catch turns that into Nothing too.
+        Return setupKey?.GetValue("InstallPath").ToString()
+      End Using
     Catch ex As Exception
       Return Nothing
     End Try
