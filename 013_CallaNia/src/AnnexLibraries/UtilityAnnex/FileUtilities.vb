@@ -75,11 +75,10 @@ Namespace AnnexLibraries.UtilityAnnex
 		''' </summary>
 		Friend Shared Function CreateFile(ByVal fileName As String, ByVal output As IEnumerable(Of String)) As Boolean
 			Try
-				' Write errors are swallowed. True means a file exists at the path afterwards,
-				' which includes a file that was already there.
+				' After a write that did not throw, True means a file exists at the path.
 				File.WriteAllLines(fileName, output.ToArray())
 			Catch e As Exception
-				'' Do nothing
+				Return False
 			End Try
 
 			Return File.Exists(fileName)
@@ -223,7 +222,7 @@ Namespace AnnexLibraries.UtilityAnnex
 				_LastSaveFileNames = value
 			End Set
 		End Property
-		Private Shared _LastSaveFileNames As New Dictionary(Of String, String)
+		Private Shared _LastSaveFileNames As Dictionary(Of String, String)
 
 		''' <summary>
 		''' Sets both the Open and Save File operation initial directory reference to the Last Folder used.
@@ -400,7 +399,7 @@ Namespace AnnexLibraries.UtilityAnnex
 			filterText = filterText.Remove(filterText.Count - 1)
 
 			If String.IsNullOrWhiteSpace(title) Then title = My.Resources.Resources.DefaultOpenFileDialogTitleMultipleFilesDifferentExtensionsAllowed
-			If String.IsNullOrWhiteSpace(defaultFileOrFolderPath) Then defaultFileOrFolderPath = GetLastOpenFileName(extensions(0))
+			If String.IsNullOrWhiteSpace(defaultFileOrFolderPath) Then defaultFileOrFolderPath = GetLastOpenFileName(If(extensions(0).StartsWith("."), extensions(0), "." & extensions(0)))
 
 			If includeAllFilesFilter Then AddAllFilesFilter(filterText)
 		End Sub
@@ -1161,10 +1160,9 @@ Namespace AnnexLibraries.UtilityAnnex
 		''' </summary>
 		Public Shared Function TryOverwriteFile(ByVal source As String, ByVal destination As String) As Boolean
 			Try
-				' This is True when the destination is absent or could be deleted first. When the
-				' delete fails, the copy still tries to overwrite, and success is then judged by a
-				' change in write time.
-				Dim destinationFileDoesNotExist As Boolean = (Not File.Exists(destination) OrElse TryDeleteFile(destination))
+				' This is True when the destination is absent. Otherwise the copy overwrites it in
+				' place, and success is then judged by its write time.
+				Dim destinationFileDoesNotExist As Boolean = Not File.Exists(destination)
 
 				Dim destinationFileLastModifiedUtc As Nullable(Of Date) = Nothing
 
@@ -1180,9 +1178,11 @@ Namespace AnnexLibraries.UtilityAnnex
 					Return File.Exists(destination)
 				Else
 					' When the file was present beforehand, the copy counts only if the
-					' destination's write time differs from the one captured before it.
+					' destination's write time differs from the one captured before it or
+					' matches the source's.
 					Return (File.Exists(destination) AndAlso
-					Not destinationFileLastModifiedUtc.Equals(File.GetLastWriteTime(destination)))
+					(Not destinationFileLastModifiedUtc.Equals(File.GetLastWriteTime(destination)) OrElse
+					File.GetLastWriteTime(destination).Equals(File.GetLastWriteTime(source))))
 				End If
 			Catch e As Exception
 				Return False
@@ -1244,10 +1244,11 @@ Namespace AnnexLibraries.UtilityAnnex
 			'' Ensure the File exists.
 			If (File.Exists(filePath)) Then
 				' The file opens with the application associated with its extension, and the new
-				' process Id is returned.
+				' process Id is returned when a new process is started.
 				Try
 					'' Open the File with its associated application.
-					returnProcessId = Process.Start(filePath).Id
+					Dim startedProcess As Process = Process.Start(filePath)
+					If startedProcess IsNot Nothing Then returnProcessId = startedProcess.Id
 					Return True
 				Catch e As Exception
 					'' Do nothing.
