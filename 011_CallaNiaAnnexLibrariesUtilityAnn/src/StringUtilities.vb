@@ -424,10 +424,10 @@ Public Class StringUtilities
         ' The Array flag is combined with the element type, so any array has a VarType at or above
         ' it. Each element is then listed recursively.
         Case >= VariantType.Array
-          Dim arr As Object() = CType(item, Object())
+          Dim arr As Array = CType(item, Array)
           For J As Integer = 0 To UBound(arr)
             part.Append(separator)
-            part.Append(SeparateList(separator, arr(J)))
+            part.Append(SeparateList(separator, arr.GetValue(J)))
           Next J
         Case VariantType.String
           part.Append(separator)
@@ -441,7 +441,7 @@ Public Class StringUtilities
     Next
     ' Every appended item is preceded by the separator, so removing the first separator.Length
     ' characters drops the leading one.
-    part.Remove(0, separator.Length)
+    If part.Length >= separator.Length Then part.Remove(0, separator.Length)
     Return part.ToString
   End Function
 
@@ -451,21 +451,24 @@ Public Class StringUtilities
     For Each item In data
       Select Case VarType(item)
         Case >= VariantType.Array
-          Dim arr As Object() = CType(item, Object())
+          Dim arr As Array = CType(item, Array)
           For J As Integer = 0 To UBound(arr)
             part.Append(separator)
-            part.Append(SeparateListRounded(separator, roundDigits, arr(J)))
+            part.Append(SeparateListRounded(separator, roundDigits, arr.GetValue(J)))
           Next J
         Case VariantType.String
           part.Append(separator)
           part.Append(QuoteMe(item.ToString))
-        Case VariantType.Integer, VariantType.Double, VariantType.Single, VariantType.Decimal, VariantType.Long, VariantType.Byte, VariantType.Boolean, VariantType.Currency, VariantType.Date
+        Case VariantType.Double, VariantType.Single
+          part.Append(separator)
+          part.Append(Math.Round(CDbl(item), roundDigits))
+        Case VariantType.Integer, VariantType.Decimal, VariantType.Long, VariantType.Byte, VariantType.Boolean, VariantType.Currency, VariantType.Date
           part.Append(separator)
           part.Append(item)
         Case Else
       End Select
     Next
-    part.Remove(0, separator.Length)
+    If part.Length >= separator.Length Then part.Remove(0, separator.Length)
     Return part.ToString
   End Function
 
@@ -487,7 +490,7 @@ Public Class StringUtilities
     Dim initialLength As Integer = sb.Length
     ' Walks backward so that removing a character does not shift the indexes still to be visited.
     For I As Integer = sb.Length - 1 To 0 Step -1
-      If Asc(sb.Chars(I)) > 127 Then
+      If AscW(sb.Chars(I)) > 127 Then
         sb.Remove(I, 1)
       End If
     Next
