@@ -188,12 +188,11 @@ Friend Class EncryptionUtilities
         'Use the default algorithm if none is given.
         If (rijndael Is Nothing) Then rijndael = MyRijndaelManaged
         Try
-            Using fs As IO.FileStream = IO.File.Open(fileName, IO.FileMode.Append)
+            Using fs As IO.FileStream = IO.File.Open(fileName, IO.FileMode.Create)
                 With rijndael
                     Using encryptor As New CryptoStream(fs, .CreateEncryptor(.Key, .IV), CryptoStreamMode.Write)
                         Try
                             encryptor.Write(data, 0, data.Length)
-                        Catch ex As Exception
                         Finally
                             encryptor.Close()
                             fs.Close()
@@ -202,6 +201,8 @@ Friend Class EncryptionUtilities
                 End With
             End Using
         Catch ex As Exception
+            My.Application.Log.WriteException(ex, TraceEventType.Error, fileName)
+            Throw
         End Try
     End Sub
 
