@@ -92,8 +92,9 @@ Public Class PostCompilerUtilities
         Dim args As String = GetArguments(postPath, returnCompilerOutput, returnCompiledPostPath)
         Dim processInfo As New ProcessStartInfo(GetGpcPath(), args) _
             With {.WorkingDirectory = EspritRegistryUtilities.GetInstallPath()}
-        Dim compilerProcess As Process = Process.Start(processInfo)
-        compilerProcess.WaitForExit()
+        Using compilerProcess As Process = Process.Start(processInfo)
+            compilerProcess.WaitForExit()
+        End Using
         Return CheckPostCompilerOutput(returnCompilerOutput)
     End Function
 
@@ -109,8 +110,9 @@ Public Class PostCompilerUtilities
         End If
         Dim processInfo As New ProcessStartInfo(GetGpcPath(), args) _
             With {.WorkingDirectory = EspritRegistryUtilities.GetInstallPath()}
-        Dim compilerProcess As Process = Process.Start(processInfo)
-        compilerProcess.WaitForExit()
+        Using compilerProcess As Process = Process.Start(processInfo)
+            compilerProcess.WaitForExit()
+        End Using
         Return CheckPostCompilerOutput(returnCompilerOutput)
     End Function
 
@@ -118,11 +120,11 @@ Public Class PostCompilerUtilities
         Using sr As New IO.StreamReader(outputPath)
             With sr
                 Dim compilerOutput As String = .ReadToEnd()
-                If compilerOutput.LastIndexOf(CompilationSuccesful, StringComparison.OrdinalIgnoreCase) > 0 Then
+                If compilerOutput.LastIndexOf(CompilationSuccesful, StringComparison.OrdinalIgnoreCase) >= 0 Then
                     Return PostCompilationResult.Succeeded
-                ElseIf compilerOutput.LastIndexOf(CompilationFailed, StringComparison.OrdinalIgnoreCase) > 0 Then
+                ElseIf compilerOutput.LastIndexOf(CompilationFailed, StringComparison.OrdinalIgnoreCase) >= 0 Then
                     Return PostCompilationResult.FailedWithError
-                ElseIf compilerOutput.LastIndexOf(CompilationError, StringComparison.OrdinalIgnoreCase) > 0 Then
+                ElseIf compilerOutput.LastIndexOf(CompilationError, StringComparison.OrdinalIgnoreCase) >= 0 Then
                     Return PostCompilationResult.FailedWithError
                 Else
                     Return PostCompilationResult.FailedReasonsUnknown
@@ -214,7 +216,7 @@ Public Class PostCompilerUtilities
             If includeFileIndex >= 0 AndAlso (commentIndex < 0 OrElse includeFileIndex < commentIndex) Then
                 Dim parsedStrings() As String = fileLine.Split(New Char() {""""c}, StringSplitOptions.RemoveEmptyEntries)
                 Dim listStrings As List(Of String) = parsedStrings.ToList()
-                Dim includeFileNameIndex As Integer = listStrings.FindIndex(Function(item As String) item.StartsWith("#include", StringComparison.OrdinalIgnoreCase)) + 1
+                Dim includeFileNameIndex As Integer = listStrings.FindIndex(Function(item As String) item.TrimStart().StartsWith("#include", StringComparison.OrdinalIgnoreCase)) + 1
                 If parsedStrings.Length > includeFileNameIndex Then
                     Dim includedFileName As String = IO.Path.Combine(directoryName, parsedStrings(includeFileNameIndex))
                     If IsVersioned(includedFileName) Then
@@ -251,7 +253,7 @@ Public Class PostCompilerUtilities
         Using fs As New IO.FileStream(postPath, IO.FileMode.Open, IO.FileAccess.Read)
             Using br As New IO.BinaryReader(fs)
                 Dim byteMark() As Byte = br.ReadBytes(CompiledPostByteMarkLength)
-                Return byteMark.SequenceEqual(CompiledPostByteMark)
+                Return byteMark.Skip(1).SequenceEqual(CompiledPostByteMark.Skip(1))
             End Using
         End Using
     End Function
