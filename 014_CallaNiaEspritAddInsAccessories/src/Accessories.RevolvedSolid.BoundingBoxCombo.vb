@@ -157,6 +157,13 @@ Partial Public Class Accessories
         End Sub
 
         Public Sub Add(ByVal faceBoundingBox As ESPBOUNDINGBOX, ByVal data As FaceRevolvedData)
+            'check maximum and minimum u
+            If faceBoundingBox.MaxPointx > _BoundingBox.MaxPointx Then
+                _MaximumUFace = data.SolidFace
+            End If
+            If faceBoundingBox.MinPointx < _BoundingBox.MinPointx Then
+                _MinimumUFace = data.SolidFace
+            End If
             ' Add the boundingbox
             _BoundingBox = BoundingBoxUtilities.Combine(_BoundingBox, faceBoundingBox)
             ' Add the FeatureFace into the list
