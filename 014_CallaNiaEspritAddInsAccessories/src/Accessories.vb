@@ -18,8 +18,8 @@ Partial Public Class Accessories
 #Region "Visualize Features"
 
     ''' <summary>
-    ''' Visualizations are cached by chain Key and reused, so a chain is only built the first time
-    ''' its Key is seen here.
+    ''' Visualizations are cached by chain Key. The cache is cleared on each call to VisualizeChains,
+    ''' so every chain is built from its current geometry.
     ''' </summary>
     Private Shared ReadOnly visualizedFeatureChains As New Dictionary(Of String, List(Of Esprit.VisualAttribute))
 
@@ -30,6 +30,7 @@ Partial Public Class Accessories
     Public Shared Sub VisualizeChains(ByVal document As Esprit.Document)
         ' Remove all visual attributes
         document.VisualAttributes.RemoveAll()
+        visualizedFeatureChains.Clear()
         Dim visualization As List(Of Esprit.VisualAttribute)
         ' Loop through all the defined feature chains
         For Each featureChain As Esprit.FeatureChain In document.FeatureChains
@@ -235,8 +236,8 @@ Partial Public Class Accessories
     ''' <returns>A Boolean value indicating whether the save-as-new-name operation was successful.</returns>
     Public Shared Function SaveAsNewName(Optional ByVal saveAsName As String = Nothing) As Boolean
         ' When the document has a path whose directory exists, the copy is saved next to it under
-        ' the new name. Otherwise, or if SaveAs throws, the code falls through to the plain Save
-        ' below.
+        ' the new name. Otherwise the code falls through to the plain Save below. If SaveAs throws,
+        ' the error is shown and False is returned.
         Dim fullDocumentName As String = EspritAddIn.Document.DocumentProperties.Path
         If Not String.IsNullOrWhiteSpace(fullDocumentName) Then
             Dim saveAsDirectory As String = Path.GetDirectoryName(fullDocumentName)
@@ -270,10 +271,12 @@ Partial Public Class Accessories
                     ' Success is judged by the file existing afterwards.
                     Return File.Exists(saveAsFullName)
                 Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation, My.Resources.SaveAsNewNameToolTip)
+                    Return False
                 End Try
             End If
         End If
-        ' Reached when the document has no saved path, its folder is gone, or SaveAs threw.
+        ' Reached when the document has no saved path or its folder is gone.
         If Not String.IsNullOrWhiteSpace(saveAsName) Then
             EspritAddIn.Document.FileName = Path.GetFileNameWithoutExtension(saveAsName) & ".esprit"
         End If
