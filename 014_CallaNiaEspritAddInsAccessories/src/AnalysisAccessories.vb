@@ -232,9 +232,9 @@ Partial Public Class AnalysisAccessories
     Private Shared Function GetAnalysisParametersDefaultFileName() As String
         Dim analysisParametersLocation As String = My.Settings.AnalysisParametersLastOpenSaveFileName
         ' If the stored path's folder is missing, the path is joined under the parent of the
-        ' general files directory. Path.Combine returns a rooted stored path unchanged.
+        ' general files directory; of a rooted path only the file name is kept.
         If Not Directory.Exists(Directory.GetParent(analysisParametersLocation).FullName) Then
-            analysisParametersLocation = Path.Combine(Directory.GetParent(ApplicationUtilities.GetFileDirectory(espFileType.espGeneral)).FullName, analysisParametersLocation)
+            analysisParametersLocation = Path.Combine(Directory.GetParent(ApplicationUtilities.GetFileDirectory(espFileType.espGeneral)).FullName, If(Path.IsPathRooted(analysisParametersLocation), Path.GetFileName(analysisParametersLocation), analysisParametersLocation))
         End If
         Return analysisParametersLocation
     End Function
