@@ -63,6 +63,7 @@ Public Class AutoChainChecker
                             ' A second successful split means both ends were trimmed, so the
                             ' search stops.
                             If chainSplit Then
+                                .Reverse()
                                 Return True
                             End If
                             chainSplit = True
