@@ -4,6 +4,8 @@ Imports System.Windows.Forms
 Public Class VersionInfoDialog
   Friend Property updateURL As String = "https://ew.callania.com/Machine/Search?tabId=26"
 
+  Private Declare Function DestroyIcon Lib "user32.dll" (hIcon As IntPtr) As Boolean
+
   Protected Overrides Sub OnHelpRequested(hevent As HelpEventArgs)
     ' Marked handled only when help was shown. Otherwise the base call passes the request on as
     ' usual.
@@ -24,7 +26,11 @@ Public Class VersionInfoDialog
     MyBase.OnLoad(e)
     btnCheckForUpdates.Text = My.Resources.VersionInformationCheckForUpdates
     grpEspritVersion.Text = My.Resources.VersionInformationESPRITVersion
-    Icon = Icon.FromHandle(My.Resources.VersionInformation16.GetHicon)
+    Dim hIcon As IntPtr = My.Resources.VersionInformation16.GetHicon
+    Using handleIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+      Icon = CType(handleIcon.Clone(), System.Drawing.Icon)
+    End Using
+    If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
     KeyPreview = True
     Text = My.Resources.VersionInformation
 
@@ -85,7 +91,7 @@ Public Class VersionInfoDialog
     Try
       Process.Start(updateURL)
     Catch exception As Exception
-
+      MessageBox.Show(Me, exception.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End Try
   End Sub
 
