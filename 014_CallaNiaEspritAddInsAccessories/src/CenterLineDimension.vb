@@ -23,6 +23,8 @@ Public Class CenterLineDimension
 
     Private WithEvents SelectionSetHandler As SelectionSetHandler
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Protected Overrides Sub OnFormClosing(e As System.Windows.Forms.FormClosingEventArgs)
         'Save document specific options
         OptionsManager.Save(Of CenterLineDimensionOptions)(Me.options, Me.optionsPath)
@@ -53,7 +55,11 @@ Public Class CenterLineDimension
         chkInsidePercent = CreatePercentCheckBox(grpInsideDimensions)
         chkOutsidePercent = CreatePercentCheckBox(grpOutsideDimensions)
 
-        Me.Icon = System.Drawing.Icon.FromHandle((My.Resources.CenterLineDimension16).GetHicon())
+        Dim iconHandle = (My.Resources.CenterLineDimension16).GetHicon()
+        Using handleIcon = System.Drawing.Icon.FromHandle(iconHandle)
+            Me.Icon = DirectCast(handleIcon.Clone(), System.Drawing.Icon)
+        End Using
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
         PictureBox1.Image = My.Resources.CenterLineDimension0
 
         formManager = New FormWithPictureManager(Me, True)
