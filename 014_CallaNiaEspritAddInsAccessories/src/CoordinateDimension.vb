@@ -13,6 +13,8 @@ Public Class CoordinateDimension
 
     Private dimensionLocation As Esprit.Point = Nothing
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (hIcon As IntPtr) As Boolean
+
     Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
 
         ' Options are saved on every close, including unchanged ones.
@@ -38,7 +40,9 @@ Public Class CoordinateDimension
 
         MyBase.OnLoad(e)
 
-        Icon = Icon.FromHandle(My.Resources.CoordinateDimension16.GetHicon())
+        Dim iconHandle As IntPtr = My.Resources.CoordinateDimension16.GetHicon()
+        Icon = DirectCast(Icon.FromHandle(iconHandle).Clone(), Icon)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
 
         formManager = New FormWithPictureManager(Me, True)
 
@@ -72,6 +76,7 @@ Public Class CoordinateDimension
 
         ' The bound property depends on IncludeZ, because with and without Z the custom formats
         ' are kept separately.
+        txtCustomFormatInput.DataBindings.Clear()
         txtCustomFormatInput.DataBindings.Add("Text", options, If(options.IncludeZ, "CustomFormat", "CustomFormatNoZ"))
         txtCustomFormatInput.DataBindings.Add("Enabled", rdoFormatCustom, "Checked")
 
