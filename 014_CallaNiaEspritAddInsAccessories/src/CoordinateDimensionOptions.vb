@@ -50,8 +50,8 @@ Public Class CoordinateDimensionOptions
             ' previous format is kept.
             Dim tmpFormat As String = Nothing
 
-            'Convert user input to format string that handles 2 values
-            If IsValidCustomFormat(Value, tmpFormat) Then
+            'Convert user input to format string that handles 3 values
+            If IsValidCustomFormat(Value, True, tmpFormat) Then
                 _CustomFormat = Value
                 validatedCustomFormat = tmpFormat
             End If
@@ -70,7 +70,7 @@ Public Class CoordinateDimensionOptions
             Dim tmpFormat As String = Nothing
 
             'Convert user input to format string that handles 2 values
-            If IsValidCustomFormat(Value, tmpFormat) Then
+            If IsValidCustomFormat(Value, False, tmpFormat) Then
                 _CustomFormatNoZ = Value
                 validatedCustomFormatNoZ = tmpFormat
             End If
@@ -89,30 +89,30 @@ Public Class CoordinateDimensionOptions
         Return BuiltInFormats(Me.Format)
     End Function
 
-    Private Function IsValidCustomFormat(value As String, ByRef returnCustomFormat As String) As Boolean
+    Private Function IsValidCustomFormat(value As String, includeZValues As Boolean, ByRef returnCustomFormat As String) As Boolean
         If String.IsNullOrWhiteSpace(value) Then
             Return False
         End If
 
         Dim splitValues As String() = value.Split(New String() {"#"}, StringSplitOptions.None)
 
-        ' Validation reads IncludeZ as it is now, so set IncludeZ before assigning a custom
-        ' format. With "#" placeholders, two values split into three parts: "X# Y#" gives "X", "
+        ' Validation expects three values when includeZValues is True and two otherwise. With "#"
+        ' placeholders, two values split into three parts: "X# Y#" gives "X", "
         ' Y", "" and becomes "X{0} Y{1}".
-        If splitValues.Count = If(IncludeZ, 4, 3) Then
+        If splitValues.Count = If(includeZValues, 4, 3) Then
             returnCustomFormat = splitValues(0)
 
             For i = 0 To splitValues.GetUpperBound(0) - 1
                 returnCustomFormat &= "{" & i & "}" & splitValues(i + 1)
             Next
-        ElseIf IsValidCustomStringFormat(value) Then
+        ElseIf IsValidCustomStringFormat(value, includeZValues) Then
             returnCustomFormat = value
         End If
 
         Return returnCustomFormat IsNot Nothing
     End Function
 
-    Private Function IsValidCustomStringFormat(value As String) As Boolean
+    Private Function IsValidCustomStringFormat(value As String, includeZValues As Boolean) As Boolean
         Dim stringFormat As String = value
 
         ' Accepts a plain placeholder or one with a format or alignment, such as "{0:F2}" or
@@ -125,7 +125,7 @@ Public Class CoordinateDimensionOptions
             Return False
         End If
 
-        If IncludeZ AndAlso Not (stringFormat.Contains("{2}") OrElse stringFormat.Contains("{2:") OrElse stringFormat.Contains("{2,")) Then
+        If includeZValues AndAlso Not (stringFormat.Contains("{2}") OrElse stringFormat.Contains("{2:") OrElse stringFormat.Contains("{2,")) Then
             Return False
         End If
 
