@@ -198,7 +198,7 @@ Partial Class CustomIsometricViews
         resources.ApplyResources(Me.TableLayoutPanel3, "TableLayoutPanel3")
         Me.TableLayoutPanel3.Controls.Add(Me.rdoQuadrant3, 0, 1)
         Me.TableLayoutPanel3.Controls.Add(Me.rdoQuadrant2, 0, 0)
-        Me.TableLayoutPanel3.Controls.Add(Me.rdoQuadrant4, 0, 1)
+        Me.TableLayoutPanel3.Controls.Add(Me.rdoQuadrant4, 1, 1)
         Me.TableLayoutPanel3.Controls.Add(Me.rdoQuadrant1, 1, 0)
         Me.TableLayoutPanel3.Name = "TableLayoutPanel3"
         '
