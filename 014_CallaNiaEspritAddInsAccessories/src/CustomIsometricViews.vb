@@ -88,10 +88,18 @@ Public Class CustomIsometricViews
     MyBase.OnHelpRequested(hevent)
   End Sub
 
+  <System.Runtime.InteropServices.DllImport("user32.dll")>
+  Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+  End Function
+
   Protected Overrides Sub OnLoad(ByVal e As EventArgs)
     MyBase.OnLoad(e)
 
-    Icon = Icon.FromHandle(My.Resources.ShowCustomIsometricViewsDialog16.GetHicon)
+    Dim iconHandle As IntPtr = My.Resources.ShowCustomIsometricViewsDialog16.GetHicon
+    Using handleIcon As Icon = Icon.FromHandle(iconHandle)
+      Icon = CType(handleIcon.Clone(), Icon)
+    End Using
+    If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
     formManager = New FormManager(Me, My.Settings, True)
 
     orientationButtons = New Dictionary(Of IsometricOrientation, RadioButton) From {
