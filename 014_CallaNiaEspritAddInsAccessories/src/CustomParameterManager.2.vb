@@ -75,12 +75,12 @@ Partial Public Class CustomParameterManager
       ' The Feeds and Speeds subgroup is searched for in this order: under General or Manual, then
       ' under any group, then as whichever subgroup holds CL code 416.
       If hasFeedUnitAdded Then
-         Dim feedAndSpeedGroup = generalOrManualGroup.SubGroups("Feeds and Speeds")
+         Dim feedAndSpeedGroup = generalOrManualGroup?.SubGroups("Feeds and Speeds")
          If feedAndSpeedGroup Is Nothing Then
             feedAndSpeedGroup = TryGetSubGroup(groups, "Feeds and Speeds")
          End If
          If feedAndSpeedGroup Is Nothing Then
-            If Not TechPageUtilities.HasCLCode(generalOrManualGroup, 416, Nothing, feedAndSpeedGroup) Then
+            If generalOrManualGroup Is Nothing OrElse Not TechPageUtilities.HasCLCode(generalOrManualGroup, 416, Nothing, feedAndSpeedGroup) Then
                TechPageUtilities.HasCLCode(groups, 416, Nothing, feedAndSpeedGroup, Nothing)
             End If
          End If
