@@ -14,6 +14,8 @@ Public Class CustomToolPlotter
     ''' </summary>
     Private ReadOnly customGeoToolsData(3) As List(Of CustomToolData)
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Protected Overrides Sub OnFormClosing(ByVal e As System.Windows.Forms.FormClosingEventArgs)
         MyBase.OnFormClosing(e)
 
@@ -41,7 +43,11 @@ Public Class CustomToolPlotter
         MyBase.OnLoad(e)
         document = EspritAddIn.Document
         dataGridManager = New AnnexLibraries.UtilityAnnex.DataGridViewManager(dgvCustomTools, "F6")
-        Me.Icon = System.Drawing.Icon.FromHandle(My.Resources.PlotCustomToolGeometry16.GetHicon)
+        Dim iconHandle = My.Resources.PlotCustomToolGeometry16.GetHicon
+        Using ownedIcon = System.Drawing.Icon.FromHandle(iconHandle)
+            Me.Icon = CType(ownedIcon.Clone(), System.Drawing.Icon)
+        End Using
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
         formManager = New AnnexLibraries.UtilityAnnex.FormManager(Me, My.Settings, True)
         ' The order of these entries must match the Select Case indexes and the saved
         ' CustomToolPlotterCustomToolType value.
@@ -156,6 +162,9 @@ Public Class CustomToolPlotter
         ' Old previews are cleared first, so changing the selection replaces the previews instead
         ' of adding to them.
         RemoveVisualizations()
+        If document Is Nothing Then
+            Return
+        End If
         For Each row In dgvCustomTools.SelectedRows.Cast(Of DataGridViewRow)()
             Dim rowData = CType(row.DataBoundItem, CustomToolData)
             If rowData.HasCustomGeometry Then
