@@ -10,6 +10,8 @@ Public Class DDHoleDialog
     Dim formManager As FormWithPictureManager
     WithEvents SelectionSetHandler As SelectionSetHandler
 
+    Private Declare Function DestroyIcon Lib "user32" (hIcon As IntPtr) As Boolean
+
     Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
         OptionsManager.Save(data, dataPath)
         With My.Settings
@@ -30,7 +32,11 @@ Public Class DDHoleDialog
 
     Protected Overrides Sub OnLoad(e As EventArgs)
         MyBase.OnLoad(e)
-        Me.Icon = Icon.FromHandle(My.Resources.FeatureShapesDDHole16.GetHicon)
+        Dim hIcon As IntPtr = My.Resources.FeatureShapesDDHole16.GetHicon
+        Using tempIcon = Icon.FromHandle(hIcon)
+            Me.Icon = DirectCast(tempIcon.Clone(), Icon)
+        End Using
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
         formManager = New FormWithPictureManager(Me, True)
         If Not My.Settings.DDHoleDialogShowPicture Then
             FormWithPictureManager.HideShowDialogPicture(TableLayoutPanel1, PictureBox1, mnuHideShowDialogPicture)
