@@ -12,6 +12,8 @@ Public Class DHoleDialog
 
   Private formManager As FormWithPictureManager
 
+  Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
   Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
     OptionsManager.Save(data, dataPath)
     With My.Settings
@@ -35,7 +37,9 @@ Public Class DHoleDialog
     ' OnFormClosing saves data back to the path returned here.
     dataPath = OptionsManager.GetOptions("DHole", data, True, Nothing)
 
-    Icon = Icon.FromHandle(My.Resources.FeatureShapesDHole16.GetHicon)
+    Dim hIcon As IntPtr = My.Resources.FeatureShapesDHole16.GetHicon
+    Icon = DirectCast(Icon.FromHandle(hIcon).Clone(), Icon)
+    If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
     formManager = New FormWithPictureManager(Me, True)
 
     ' The picture starts visible, so the same toggle the menu uses is applied once when the
