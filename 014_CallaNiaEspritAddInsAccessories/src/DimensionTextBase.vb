@@ -151,9 +151,9 @@ Public MustInherit Class DimensionTextBase
 						d_ = temp
 					Else
 						d_ = New DimensionTextPlusMinus(d, noteText) With {
-									.DimensionIndex = 1,
-									.PlusMinusToleranceIndex = 2,
-									.SuffixIndex = 3
+									.DimensionIndex = 0,
+									.PlusMinusToleranceIndex = 1,
+									.SuffixIndex = 2
 						}
 					End If
 				Else
