@@ -98,9 +98,9 @@ Partial Public Class DimensioningAccessories
          If String.IsNullOrWhiteSpace(scaleFactorText) Then
             Return
          End If
-         ' Zero is accepted but negative or unparsable input is not. Parsing follows the current
+         ' Zero, negative or unparsable input is not accepted. Parsing follows the current
          ' culture, so "1,5" and "1.5" are read differently depending on locale.
-         If Double.TryParse(scaleFactorText, scaleFactor) AndAlso scaleFactor >= 0 Then
+         If Double.TryParse(scaleFactorText, scaleFactor) AndAlso scaleFactor > 0 Then
             DimensioningUtilities.ScaleDimensioningParameters(scaleFactor)
             With My.Settings
                ' Settings are written only when the factor changed, so re-applying the same factor
@@ -118,12 +118,12 @@ Partial Public Class DimensioningAccessories
 
    ''' <summary>
    ''' If the folder of the remembered path no longer exists, the path is combined with the parent
-   ''' of the configuration directory. Path.Combine returns a rooted second argument unchanged.
+   ''' of the configuration directory; of a rooted path only the file name is kept.
    ''' </summary>
    Private Shared Function GetDimensioningParametersDefaultFileName() As String
       Dim fileName = My.Settings.DimensioningParametersLastOpenSaveFileName
       If Not IO.Directory.Exists(IO.Directory.GetParent(fileName).FullName) Then
-            fileName = IO.Path.Combine(IO.Directory.GetParent(ApplicationUtilities.GetFileDirectory(EspritConstants.espFileType.espFileTypeConfiguration)).FullName, fileName)
+            fileName = IO.Path.Combine(IO.Directory.GetParent(ApplicationUtilities.GetFileDirectory(EspritConstants.espFileType.espFileTypeConfiguration)).FullName, If(IO.Path.IsPathRooted(fileName), IO.Path.GetFileName(fileName), fileName))
       End If
       Return fileName
    End Function   'GetDimensioningParametersDefaultFileName
