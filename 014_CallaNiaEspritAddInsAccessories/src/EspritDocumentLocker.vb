@@ -110,7 +110,7 @@ Partial Public Class EspritDocumentLocker
             ' The data file is held open deny-write only after it is written. Its attributes
             ' are set last so they cannot block the write.
             handle = LockFile(_LockDataPath, OF_SHARE_DENY_WRITE)
-            dataFileHandle = If(handle >= 0, handle, 0)
+            dataFileHandle = If(handle >= 0, handle, New Integer?())
             IO.File.SetAttributes(_LockDataPath, dataFileAttributes)
         Else
             ' The document could not be opened, so no handle is kept and any lock data file at
@@ -157,6 +157,7 @@ Partial Public Class EspritDocumentLocker
                     _Locked = TryUnlock(_FileHandle.Value)
                 Loop While _Locked
             End If
+            _FileHandle = Nothing
             ' A read-only flag the user set stays in place. Otherwise the flag set by
             ' LockDocument is cleared.
             If leaveReadOnlySet Then
