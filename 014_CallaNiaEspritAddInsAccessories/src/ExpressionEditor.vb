@@ -61,6 +61,8 @@ Public Class ExpressionEditor
 
     Private ingnore_graphicsCollection_OnModify As Boolean
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     ''' <summary>
     ''' Merged into every hidden-column set by SetHiddenColumns.
     ''' </summary>
@@ -151,7 +153,9 @@ Public Class ExpressionEditor
 
         End With
 
-        Me.Icon = Icon.FromHandle(My.Resources.ExpressionEditor16.GetHicon)
+        Dim iconHandle As IntPtr = My.Resources.ExpressionEditor16.GetHicon
+        Me.Icon = CType(Icon.FromHandle(iconHandle).Clone(), Icon)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
 
         btnEditExpression.Visible = False
         mnuEditExpression.Available = False
@@ -340,6 +344,13 @@ Public Class ExpressionEditor
 
         pgDetails.SelectedObject = Nothing
         SetEditCommandsEnabled(False, False)
+
+        If activeDisplayItemValue Is Nothing Then
+
+            SetDataViewGridDataSource(New List(Of TechnologyParameterData))
+            Return
+
+        End If
 
         ' This compares the combo index with DisplayMode values, so it holds only while
         ' displayModeDescriptions lists the modes in enum order and starting at ByOperation.
@@ -563,17 +574,13 @@ Public Class ExpressionEditor
 
             ' On a programmatic refresh, the previously shown item and cell selection are put
             ' back. Any exception while restoring is swallowed so the refresh still completes.
-            If Not userTriggered AndAlso activeDisplayItemValue IsNot Nothing Then
+            Dim restoreSelection As Boolean = Not userTriggered AndAlso activeDisplayItemValue IsNot Nothing
+
+            If restoreSelection Then
 
                 Try
 
                     cboDisplayItem.SelectedValue = activeDisplayItemValue
-
-                    If selectedCells IsNot Nothing Then
-
-                        RestoreSelectedCells()
-
-                    End If
 
                 Catch ex As Exception
 
@@ -582,6 +589,18 @@ Public Class ExpressionEditor
             End If
 
             DisplayItemChanged()
+
+            If restoreSelection AndAlso selectedCells IsNot Nothing Then
+
+                Try
+
+                    RestoreSelectedCells()
+
+                Catch ex As Exception
+
+                End Try
+
+            End If
 
         Else
 
@@ -601,14 +620,20 @@ Public Class ExpressionEditor
             AddressOf dgvExpressions_SelectionChanged
 
 
-        For Each kvp In selectedCells
+        Try
 
-            dgvExpressions.Rows(kvp.Key).Cells(kvp.Value).Selected = True
+            For Each kvp In selectedCells
 
-        Next
+                dgvExpressions.Rows(kvp.Key).Cells(kvp.Value).Selected = True
 
-        AddHandler dgvExpressions.SelectionChanged,
-            AddressOf dgvExpressions_SelectionChanged
+            Next
+
+        Finally
+
+            AddHandler dgvExpressions.SelectionChanged,
+                AddressOf dgvExpressions_SelectionChanged
+
+        End Try
 
         ExpressionsGridSelectionChanged()
 
@@ -1444,17 +1469,17 @@ Public Class ExpressionEditor
 
         If updatedOperations.Any Then
 
-            ' Set before MakeDirty so the OnModify notification caused by this apply does not
-            ' throw away the cached parameter data that was just written. The flag is one-shot:
-            ' the next OnModify clears it and returns.
-            ingnore_graphicsCollection_OnModify = True
-
             For Each operationKey In updatedOperations
 
                 Dim operation = operations(operationKey)
 
                 ' Operations already flagged for rebuild are left alone.
                 If Not operation.NeedsRebuild Then
+
+                    ' Set before MakeDirty so the OnModify notification caused by this apply does not
+                    ' throw away the cached parameter data that was just written. The flag is one-shot:
+                    ' the next OnModify clears it and returns.
+                    ingnore_graphicsCollection_OnModify = True
 
                     operation.MakeDirty()
 
