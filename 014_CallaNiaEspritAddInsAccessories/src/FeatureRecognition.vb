@@ -228,7 +228,7 @@ Public Class FeatureRecognition
                     End With
                     ' Example: feature A takes face F in one pass, then feature B reaches F. F is
                     ' taken out of A, is not added to B, and from now on maps to Nothing.
-                    .Item(faceTag) = Nothing
+                    If adjacentToAndBelongingToAnotherFeature.Key <> toFreeFormFeature.Key Then .Item(faceTag) = Nothing
                 End If
             End With
         Next
