@@ -19,12 +19,17 @@ Public Class FormLocationSizeManager
     sizePropertyName = managedForm.Name & "Size"
     AddHandler managedForm.FormClosing, AddressOf Parent_FormClosing
     AddHandler managedForm.VisibleChanged, AddressOf Parent_VisibleChanged
+    AddHandler managedForm.FormClosed, AddressOf Parent_FormClosed
   End Sub
 
   Private Sub Parent_FormClosing(sender As Object, e As FormClosingEventArgs)
     SaveSettings()
+  End Sub
+
+  Private Sub Parent_FormClosed(sender As Object, e As FormClosedEventArgs)
     RemoveHandler managedForm.FormClosing, AddressOf Parent_FormClosing
     RemoveHandler managedForm.VisibleChanged, AddressOf Parent_VisibleChanged
+    RemoveHandler managedForm.FormClosed, AddressOf Parent_FormClosed
   End Sub
 
   Private Sub Parent_VisibleChanged(sender As Object, e As EventArgs)
