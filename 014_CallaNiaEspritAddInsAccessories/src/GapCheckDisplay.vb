@@ -24,6 +24,8 @@ Public Class GapCheckDisplay
 	Private ReadOnly visualAttributes As New List(Of VisualAttribute)
 	Private visualizationIndex As Integer?
 
+	Private Declare Function DestroyIcon Lib "user32.dll" (hIcon As IntPtr) As Boolean
+
 #End Region
 
 #Region " Properties "
@@ -46,7 +48,11 @@ Public Class GapCheckDisplay
 		dataGridManager = New DataGridViewManager(dgvGaps, "F6")
 		dataGridManager.Alignment.Add("DisplayDistance", DataGridViewContentAlignment.MiddleRight)
 
-		Icon = Icon.FromHandle(My.Resources.GapCheck16.GetHicon)
+		Dim iconHandle = My.Resources.GapCheck16.GetHicon
+		Using handleIcon = Icon.FromHandle(iconHandle)
+			Icon = DirectCast(handleIcon.Clone(), Icon)
+		End Using
+		If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
 		formManager = New FormManager(Me, My.Settings, True)
 
 		' Init tolerance.
@@ -208,8 +214,11 @@ Public Class GapCheckDisplay
 	Private Sub txtIgnoreUnder_Validated(sender As Object, e As EventArgs) _
 	 Handles txtIgnoreUnder.Validated
 
+		Dim ignoreUnder As Double
+		If Not Double.TryParse(txtIgnoreUnder.Text, ignoreUnder) Then Exit Sub
+
 		Dim settings = My.Settings
-		settings.GapCheckDisplayIgnoreGapsUnder = CDbl(txtIgnoreUnder.Text)
+		settings.GapCheckDisplayIgnoreGapsUnder = ignoreUnder
 		settings.Save()
 
 		Dim unmatchedPoints = FeatureAccessories.GetUnmatchedPoints(endPoints)
@@ -252,15 +261,16 @@ Public Class GapCheckDisplay
 		gapsList = gapsList.OrderBy(Function(item) item.Distance).ToList()
 
 		' Remove cross-referenced points and try to get enough gaps.
-		For index = gapsList.Count - 1 To 1 Step -1
-			Dim indices = gapsList(index).Indices
+		Dim gapIndex = 1
+		Do While gapIndex < gapsList.Count
+			Dim indices = gapsList(gapIndex).Indices
 			' A gap is dropped when a shorter gap already uses either of its end points, so each
 			' point ends up in one gap at most. For example, with AB = 0.1, BC = 0.2 and AC = 0.5,
-			' only AB remains. Walking down from the longest gap means only shorter gaps are
-			' compared, and a removal never shifts an index still to be visited.
-			Dim anyShaddowed As Boolean = gapsList.Take(index).Any(Function(item) item.Indices.Contains(indices(0)) OrElse item.Indices.Contains(indices(1)))
-			If anyShaddowed Then gapsList.RemoveAt(index)
-		Next
+			' only AB remains. Walking up from the shortest gap means only shorter gaps that were
+			' kept are compared, and the index advances only when its gap is kept.
+			Dim anyShaddowed As Boolean = gapsList.Take(gapIndex).Any(Function(item) item.Indices.Contains(indices(0)) OrElse item.Indices.Contains(indices(1)))
+			If anyShaddowed Then gapsList.RemoveAt(gapIndex) Else gapIndex += 1
+		Loop
 
 		' If gaps exist add them to the form.
 		If gapsList.Any Then
