@@ -219,6 +219,11 @@ Public Class GapCheckGapData
   End Function
 
   Private Function TryRebound(ByVal intersections As EspritGeometry.ComPoint()) As Boolean
+    ' This check keeps a failed rebound from rolling back an earlier change through UndoIfModified.
+    If Me.Data(0).WasModified OrElse Me.Data(1).WasModified Then
+      Return False
+    End If
+
     Dim rebound = New Boolean() {Me.Data(0).ReboundTo(intersections), Me.Data(1).ReboundTo(intersections)}
     Dim result = rebound(0) AndAlso rebound(1)
 
