@@ -307,12 +307,29 @@ Public Class InsertTechnologyManager
             For Each deletedOperation As PartOperation In operationsDeleted
 
                 ' Dictionary.Remove returns False for a missing key rather than throwing.
-                Me.operationSelector(CInt(InsertionType.InsertedTechnology)).Remove(deletedOperation.Key)
-                Me.operationSelector(CInt(InsertionType.FeedsAndSpeeds)).Remove(deletedOperation.Key)
-                Me.opsWithFeedsAndSpeedsChanges.Remove(deletedOperation.Key)
-                Me.opsWithInsertedTech.Remove(deletedOperation.Key)
+                If Me.operationSelector(CInt(InsertionType.InsertedTechnology)) IsNot Nothing Then
+                    Me.operationSelector(CInt(InsertionType.InsertedTechnology)).Remove(deletedOperation.Key)
+                    Me.opsWithInsertedTech.Remove(deletedOperation.Key)
+                End If
+                If Me.operationSelector(CInt(InsertionType.FeedsAndSpeeds)) IsNot Nothing Then
+                    Me.operationSelector(CInt(InsertionType.FeedsAndSpeeds)).Remove(deletedOperation.Key)
+                    Me.opsWithFeedsAndSpeedsChanges.Remove(deletedOperation.Key)
+                End If
+                If Me.operationSelector(CInt(InsertionType.CLCodeChanges)) IsNot Nothing Then
+                    Me.operationSelector(CInt(InsertionType.CLCodeChanges)).Remove(deletedOperation.Key)
+                    Me.opsWithCLCodeChanges.Remove(deletedOperation.Key)
+                End If
 
             Next
+
+            If Me.operationSelector(CInt(Me.selectedInsertionType)) IsNot Nothing Then
+                Me.cboOperation.DataSource = Nothing
+                Me.dgvInsertions.DataSource = Nothing
+                Me.pgProperties.SelectedObject = Nothing
+                If Me.operationSelector(CInt(Me.selectedInsertionType)).Any Then
+                    Me.cboOperation.DataSource = Me.operationSelector(CInt(Me.selectedInsertionType)).ToList
+                End If
+            End If
 
         End If
 
@@ -338,16 +355,16 @@ Public Class InsertTechnologyManager
                     Me.operationSelector(CInt(InsertionType.InsertedTechnology))(modifiedOperation.Key) = displayValue
                 End If
 
-                If Me.operationSelector(CInt(InsertionType.FeedsAndSpeeds)).ContainsKey(modifiedOperation.Key) Then
+                If Me.operationSelector(CInt(InsertionType.FeedsAndSpeeds))?.ContainsKey(modifiedOperation.Key) Then
                     Me.operationSelector(CInt(InsertionType.FeedsAndSpeeds))(modifiedOperation.Key) = displayValue
                 End If
 
-                If Me.opsWithFeedsAndSpeedsChanges.ContainsKey(modifiedOperation.Key) Then
-                    Me.opsWithFeedsAndSpeedsChanges(modifiedOperation.Key) = Nothing
+                If Me.opsWithFeedsAndSpeedsChanges?.ContainsKey(modifiedOperation.Key) Then
+                    Me.opsWithFeedsAndSpeedsChanges(modifiedOperation.Key) = modifiedOperation
                 End If
 
                 If Me.opsWithInsertedTech.ContainsKey(modifiedOperation.Key) Then
-                    Me.opsWithInsertedTech(modifiedOperation.Key) = Nothing
+                    Me.opsWithInsertedTech(modifiedOperation.Key) = modifiedOperation
                 End If
 
             Next
@@ -421,7 +438,8 @@ Public Class InsertTechnologyManager
             CType(Me.document.GUI, IGUI).EditTechnology(technology)
 
         Catch ex As Exception
-
+            SetControlsEnabled(True)
+            System.Windows.Forms.MessageBox.Show(Me, ex.Message)
         End Try
 
         ' Exceptions from EditTechnology are caught above, so this flag is cleared on every path.
@@ -458,7 +476,7 @@ Public Class InsertTechnologyManager
         For i As Integer = GetStartIndex(toolPathItems) To toolPathItems.Count - 1
             Dim itm As ToolPathItem = toolPathItems(i)
 
-            If insertActive Then
+            If insertActive AndAlso Not ToolPathUtilities.IsEndInsert(itm) Then
                 changeIndex += 1
                 ' i + 1 turns the zero-based list position into a one-based toolpath index, so the
                 ' item at position 4 shows as 5. Each record carries the last geometry seen before
@@ -690,6 +708,7 @@ Public Class InsertTechnologyManager
     Private Sub SetDataSourceCLCodeChanges(ByVal operationKey As String)
 
         If Me.insertedCLCodeChanges.TryGetValue(operationKey, Me.opInsertedCLCodeChanges) = False Then
+            If Not Me.opsWithCLCodeChanges.ContainsKey(operationKey) Then Exit Sub
             Me.opInsertedCLCodeChanges = GetInsertedCLCodeChanges(operationKey)
 
             If Me.opInsertedCLCodeChanges.Any Then
