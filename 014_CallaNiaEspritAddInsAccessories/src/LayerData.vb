@@ -75,9 +75,10 @@ Public Class LayerData
 
     Friend Function TryAppendName(suffix As String) As Boolean
         Try
+            Dim nameBefore As String = CType(layer, ILayer).Name
             CType(layer, ILayer).Name &= suffix
             ' False when the name did not change, e.g. an empty suffix.
-            Return CType(layer, ILayer).Name <> OriginalName
+            Return CType(layer, ILayer).Name <> nameBefore
         Catch ex As Exception
             Return False
         End Try
