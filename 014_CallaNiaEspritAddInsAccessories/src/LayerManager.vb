@@ -12,6 +12,8 @@ Public Class LayerManager
     Private formManager As AnnexLibraries.UtilityAnnex.FormManager
     Private imageList As ImageList
 
+    Private Declare Function DestroyIcon Lib "user32" (hIcon As IntPtr) As Boolean
+
     ''' <summary>
     ''' Saves the current tree layout into the document each time the window closes.
     ''' </summary>
@@ -38,7 +40,9 @@ Public Class LayerManager
     Protected Overrides Sub OnLoad(e As EventArgs)
         MyBase.OnLoad(e)
 
-        Icon = Icon.FromHandle(My.Resources.OrganizeLayers16.GetHicon)
+        Dim iconHandle As IntPtr = My.Resources.OrganizeLayers16.GetHicon
+        Icon = CType(Icon.FromHandle(iconHandle).Clone(), Icon)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
 
         formManager = New AnnexLibraries.UtilityAnnex.FormManager(Me, My.Settings, False)
 
@@ -67,7 +71,7 @@ Public Class LayerManager
                 ' Nothing, every layer is added again.
                 Dim n = allNodeData?.FirstOrDefault(Function(item) layer.Name.Equals(item.Text, StringComparison.OrdinalIgnoreCase))
                 If n Is Nothing Then
-                    treeLayers.Nodes.Add(layer.Name)
+                    treeLayers.Nodes.Add(New TreeNode(layer.Name, 1, 1))
                 End If
             Next
 
