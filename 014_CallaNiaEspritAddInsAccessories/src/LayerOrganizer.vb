@@ -42,7 +42,9 @@ Partial Public Class LayerOrganizer
         btnCancel = New Button()
         AddHandler btnCancel.Click, AddressOf Cancel_Click
         Me.CancelButton = btnCancel
-        Icon = Icon.FromHandle(My.Resources.OrganizeLayers16.GetHicon)
+        Dim iconHandle As IntPtr = My.Resources.OrganizeLayers16.GetHicon
+        Icon = CType(Icon.FromHandle(iconHandle).Clone(), Icon)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
         formManager = New FormManager(Me, My.Settings, False)
 
         'keep track of graphicobjects on which the layers are applied
@@ -101,6 +103,8 @@ Partial Public Class LayerOrganizer
             End With
         End With
     End Sub
+
+    Private Declare Function DestroyIcon Lib "user32" (hIcon As IntPtr) As Boolean
 
     Private Sub Cancel_Click(sender As Object, e As EventArgs)
         Me.Close()
@@ -228,6 +232,7 @@ Partial Public Class LayerOrganizer
                         newPosition = dgvLayers.Rows.Count
                         'append the group -- in order -- to the end of the list
                         '
+                        itemsToMove.Reverse()
                         itemsToMove.ForEach(Sub(item) layersDataSource.Add(item))
                     End If
 
