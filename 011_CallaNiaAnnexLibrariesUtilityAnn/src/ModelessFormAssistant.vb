@@ -9,7 +9,7 @@ Public Class ModelessFormAssistant
 
   Public Sub New(parentForm As Form)
     parent = parentForm
-    AddHandler parent.FormClosing, AddressOf ParentForm_FormClosing
+    AddHandler parent.FormClosed, AddressOf ParentForm_FormClosed
     ' The form sees keys before the focused control does.
     parent.KeyPreview = True
     If parent.MaximizeBox Then parent.MaximizeBox = False
@@ -22,10 +22,10 @@ Public Class ModelessFormAssistant
   ''' <summary>
   ''' Unhooks every handler so the closed form no longer calls into this object.
   ''' </summary>
-  Private Sub ParentForm_FormClosing(sender As Object, e As FormClosingEventArgs)
+  Private Sub ParentForm_FormClosed(sender As Object, e As FormClosedEventArgs)
     RemoveHandler parent.KeyDown, AddressOf Parent_KeyDown
     RemoveHandler parent.KeyUp, AddressOf Parent_KeyUp
-    RemoveHandler parent.FormClosing, AddressOf ParentForm_FormClosing
+    RemoveHandler parent.FormClosed, AddressOf ParentForm_FormClosed
   End Sub
 
   Private Function IsButton(control As Control, Optional ByRef returnButton As Button = Nothing) As Boolean
@@ -56,7 +56,7 @@ Public Class ModelessFormAssistant
     Select Case e.KeyCode
       Case Keys.Escape
         ' Keeps the active control's validation from blocking the close.
-        parent.ActiveControl.CausesValidation = False
+        If parent.ActiveControl IsNot Nothing Then parent.ActiveControl.CausesValidation = False
         parent.Close()
       Case Keys.Tab
         ' The focused control must not act on Tab itself. Focus is moved once, on KeyUp.
