@@ -51,7 +51,9 @@ Partial Public Class ModifyText
 
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
         MyBase.OnLoad(e)
-        Me.Icon = Icon.FromHandle(My.Resources.ModifyText16.GetHicon)
+        Dim hIcon As IntPtr = My.Resources.ModifyText16.GetHicon
+        Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), Icon)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
         With TableLayoutPanel1
             ' The dimension grid starts out removed with its row collapsed. SwapControls brings it
             ' back when a dimension is picked.
@@ -195,6 +197,8 @@ Partial Public Class ModifyText
 
 #Region "Private Methods"
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub SetDimensionText()
         dimensionText = DimensionTextBase.GetDimensionText(selectedDimension)
         dimensionText.AllowNonNumericInput = mnuAllowNonnumericInput.Checked
@@ -218,8 +222,8 @@ Partial Public Class ModifyText
                     originalText &= vbNewLine & CType(.Item(i), Esprit.INote).String
                 Next i
             End With
-            txtNoteText.Text = originalText
         End If
+        txtNoteText.Text = originalText
     End Sub
 
     Private Sub SwapControls(addControl As Control, removeControl As Control)
