@@ -55,7 +55,7 @@ Partial Class MultiCrossSection
         '
         resources.ApplyResources(Me.TableLayoutPanel1, "TableLayoutPanel1")
         Me.TableLayoutPanel1.Controls.Add(Me.TableLayoutPanel2, 0, 11)
-        Me.TableLayoutPanel1.Controls.Add(Me.txtMaximumStep, 0, 4)
+        Me.TableLayoutPanel1.Controls.Add(Me.txtMaximumStep, 1, 4)
         Me.TableLayoutPanel1.Controls.Add(Me.lblMaximumStep, 0, 4)
         Me.TableLayoutPanel1.Controls.Add(Me.lblTopZLimit, 0, 1)
         Me.TableLayoutPanel1.Controls.Add(Me.txtTopZLimit, 1, 1)
