@@ -7,6 +7,8 @@ Public Class MultiCrossSection
     Public ReadOnly MultiCrossSectionInputData As MultiCrossSectionInputData
     Private ReadOnly inputDataPath As String
     Private ReadOnly formManager As FormManager
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
     Public Sub New(ByVal boundingBox As Esprit.ESPBOUNDINGBOX)
         InitializeComponent()
 
@@ -18,7 +20,11 @@ Public Class MultiCrossSection
             .Remove(txtSynchronizeTo)
         End With
 
-        Me.Icon = Icon.FromHandle(My.Resources.MultiCrossSection16.GetHicon)
+        Dim hIcon As IntPtr = My.Resources.MultiCrossSection16.GetHicon
+        Using tempIcon As Icon = Icon.FromHandle(hIcon)
+            Me.Icon = DirectCast(tempIcon.Clone(), Icon)
+        End Using
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
 
         ' This must run before SetDataBindings, because the controls bind to the instance loaded
         ' here. The returned path is where the options are written back on close.
