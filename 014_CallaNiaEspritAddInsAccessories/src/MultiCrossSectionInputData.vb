@@ -112,6 +112,7 @@ Public Class MultiCrossSectionInputData
         End Get
         Set(value As StepStrategyType)
             _StepStrategy = value
+            UpdateZSectionValues()
             Update(True, False)
         End Set
     End Property
