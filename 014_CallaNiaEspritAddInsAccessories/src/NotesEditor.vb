@@ -119,6 +119,7 @@ Public Class NotesEditor
                 ' Watches the temp folder for the temp file name only. A new watcher replaces one
                 ' from an earlier open, and assigning it through the WithEvents field wires its
                 ' Changed and Renamed handlers.
+                If fileSystemWatcher IsNot Nothing Then fileSystemWatcher.Dispose()
                 fileSystemWatcher = New FileSystemWatcher(Path.GetTempPath, TempEditName) With {.EnableRaisingEvents = True}
                 Process.Start(tempPath)
             Else
@@ -242,12 +243,14 @@ Public Class NotesEditor
         rtbNotes.SelectionColor = Color.Black
         cmsApplyFontColor.ForeColor = Color.Black
         tsbApplyFontColor.ForeColor = Color.Black
+        fontColor = Color.Black
     End Sub
 
     Private Sub ResetHighlightColor_Click(sender As Object, e As EventArgs) Handles tsbResetHighlightColor.Click, cmsResetHighlightColor.Click
         rtbNotes.SelectionBackColor = Color.White
         cmsApplyHighlightColor.ForeColor = Color.White
         tsbApplyHighlightColor.ForeColor = Color.White
+        highlightColor = Color.White
     End Sub
 
     Private Sub IncreaseTextSize_Click(sender As Object, e As EventArgs) Handles tsbIncreaseTextSize.Click, tsmiIncreaseTextSize.Click, cmsIncreaseTextSize.Click
@@ -304,6 +307,7 @@ Public Class NotesEditor
         Else
             ' Assigning Nothing to the WithEvents field detaches its handlers, so edits made in
             ' the external editor no longer reach the panel.
+            If fileSystemWatcher IsNot Nothing Then fileSystemWatcher.Dispose()
             fileSystemWatcher = Nothing
 
             ' ClearModified runs after Clear so Modified ends False whatever Clear did, and
