@@ -1,6 +1,7 @@
 Public Class OptionsDialog
 
   Private formManager As AnnexLibraries.UtilityAnnex.FormManager
+  Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
   ''' <summary>
   ''' These flags are set only by SaveSettings. They stay False after Cancel and hold the result of
   ''' the last OK.
@@ -61,7 +62,11 @@ Public Class OptionsDialog
   Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
     MyBase.OnLoad(e)
 
-    Me.Icon = Icon.FromHandle(My.Resources.AccessoriesAddInOptions16.GetHicon)
+    Using iconBitmap As System.Drawing.Bitmap = My.Resources.AccessoriesAddInOptions16
+      Dim hIcon As IntPtr = iconBitmap.GetHicon
+      Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), Icon)
+      If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+    End Using
 
     formManager = New AnnexLibraries.UtilityAnnex.FormManager(Me, My.Settings, False)
 
@@ -101,7 +106,9 @@ Public Class OptionsDialog
 
       Me.OptionEnableFreeFormFeatureCopier.Checked = .EnableFreeFormFeatureCopier
       Me.OptionLockOpenESPRITFile.Checked = .LockOpenEspritFile
+      Me.OptionStandardViewsFromActiveWorkPlane.Checked = .StandardViewsFromActiveWorkPlane
       Me.chkAutoGroupOperationCopies.Checked = .AutoGroupOperationCopies
+      Me.chkSaveAndRestoreGraphicsWindows.Checked = .OptionSaveAndRestoreGraphicsWindows
 
       Me.chkDefaultFilename.Checked = .DefaultFilenameToFirstCadFileImported
       Me.chkDefaultToSameFolderAsCadFile.Checked = .DefaultFilenameToSameFolderAsCadFile
