@@ -89,7 +89,9 @@ Public Class PlungeMillParameters
         End If
 
         ' ReSharper disable once RedundantAssignment
-        Dim operations As Array = document.DecodeTechnologyGeometry(operationTechKey)
+        Dim decodedObject As Object = document.DecodeTechnologyGeometry(operationTechKey)
+        ' A single entity decodes to the object itself rather than an array.
+        Dim operations As Array = If(TryCast(decodedObject, Array), New Object() {decodedObject})
         ' An empty decoded array has an upper bound of -1 and is treated as no operation.
         Dim operation As Object = If(operations.GetUpperBound(0) >= 0, operations.GetValue(0), Nothing)
 
@@ -196,6 +198,7 @@ Public Class PlungeMillParameters
     Private Sub UpdateStepPercent()
         Dim diameter As Double = Math.Abs(CType(stepOver.Value, Double))
         stepOver.Value = diameter
+        If toolDiameter = 0 Then Exit Sub
         ' CInt rounds to a whole percent. Example: a step-over of 3.33 on a 10 mm tool gives 33.3,
         ' stored as 33.
         stepPercent.Value = CInt(diameter/toolDiameter*100)
