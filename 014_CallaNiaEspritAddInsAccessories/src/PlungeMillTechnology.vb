@@ -42,6 +42,7 @@ Public Class PlungeMillTechnology
         If hasPlungeDrill Then
             If technology.HasClCode(PlungeMillCLCodes.CL_.PlungeEntryHoles) Then
                 _PreDrillTechnology = companionTechnology
+                _Technology = technology
             ElseIf companionTechnology IsNot Nothing Then
                 _PreDrillTechnology = technology
                 Select Case companionTechnology.TechnologyType
