@@ -197,7 +197,8 @@ Partial Public Class PlungeMillUtilities
                         preDrillLocations,
                         featurePlane,
                         plungeMillTechnology.PreDrillTechnology,
-                        plungeMillTechnology.PreDrillToolRadius
+                        plungeMillTechnology.PreDrillToolRadius,
+                        existingPreDrillOperationForRebuild
                         )
                     )
             End If
@@ -390,8 +391,8 @@ Partial Public Class PlungeMillUtilities
             '   is the lastPointReturnPlane not designed to use the return plane?
             Dim lastPointReturnPlane As EspritConstants.espDrillReturnPlane = plungeMillTechnology.LastPointReturnPlane
             ' When the last point uses a different return plane, the end of the final rapid is
-            ' moved along W. initialClearance and fullClearance are only read in their matching
-            ' Select cases above and are 0 otherwise. Only a positive result moves the end.
+            ' moved along W. The clearances of the last point's return plane are read from the
+            ' technology here. Only a positive result moves the end.
             If lastPointReturnPlane <> returnPlane Then
                 Dim lastToolPathSegment As ComGeometry.ComSegment = TryCast(toolPathItems.Last.data, ComGeometry.ComSegment)
 
@@ -399,14 +400,14 @@ Partial Public Class PlungeMillUtilities
 
                 If lastPointReturnPlane = CType(1, EspritConstants.espDrillReturnPlane) Then
                     If returnPlane = CType(3, EspritConstants.espDrillReturnPlane) Then
-                        shortenLastToolPathSegment = initialClearance - fullClearance - topLimit
+                        shortenLastToolPathSegment = plungeMillTechnology.InitialClearance - fullClearance - topLimit
                     Else
-                        shortenLastToolPathSegment = initialClearance - clearance - topLimit
+                        shortenLastToolPathSegment = plungeMillTechnology.InitialClearance - clearance - topLimit
                     End If
                 ElseIf lastPointReturnPlane = CType(3, EspritConstants.espDrillReturnPlane) AndAlso
                             returnPlane = CType(0, EspritConstants.espDrillReturnPlane) Then
 
-                    shortenLastToolPathSegment = fullClearance - clearance
+                    shortenLastToolPathSegment = plungeMillTechnology.FullClearance - clearance
                 End If
 
                 If shortenLastToolPathSegment > 0 Then
@@ -436,10 +437,11 @@ Partial Public Class PlungeMillUtilities
             ReplaceArray(returnOperations.Last().ToolPath, toolPathItems, 5)
         Else
 
-            ' Without retracts the plunges become drill points. Sorting is optional here, and
-            ' pre-drill locations are only produced when it runs.
-            If (plungeMillTechnology.CutUphillOnly) Then
-                plungeLocations = SortUphillOnly(plungeLocations, preDrillLocations)
+            ' Without retracts the plunges become drill points. Sorting runs when cutting uphill
+            ' or pre-drilling, and pre-drill locations are only produced when it runs. An entry
+            ' that the sort queues twice is drilled once.
+            If (plungeMillTechnology.CutUphillOnly OrElse preDrillEntryHoles) Then
+                plungeLocations = New Generic.Queue(Of PlungeLocation)(SortUphillOnly(plungeLocations, preDrillLocations).Distinct())
             End If
 
             If (preDrillEntryHoles) Then
@@ -448,7 +450,8 @@ Partial Public Class PlungeMillUtilities
                                     preDrillLocations,
                                     featurePlane,
                                     plungeMillTechnology.PreDrillTechnology,
-                                    plungeMillTechnology.PreDrillToolRadius
+                                    plungeMillTechnology.PreDrillToolRadius,
+                                    existingPreDrillOperationForRebuild
                                     ))
             End If
 
@@ -457,7 +460,8 @@ Partial Public Class PlungeMillUtilities
                                 plungeLocations,
                                 featurePlane,
                                 plungeMillTechnology.GetPlungeDrillTechnology(),
-                                plungeMillTechnology.ToolRadius
+                                plungeMillTechnology.ToolRadius,
+                                existingMainOperationForRebuild
                                 ))
         End If
 
