@@ -266,18 +266,19 @@ Partial Public Class PlungeMillUtilities
 
             plungeLocation.IsEntry = True
             returnEntryHoles.Enqueue(plungeLocation)
+            nextPlungeLocations.Enqueue(plungeLocation)
 
             If climbStepsStack.Any Then
-                nextPlungeLocations.Enqueue(plungeLocation)
-
                 '   reverse the pass direction
                 climbStepsStack.Reverse()
                 climbStepsStack.ForEach(Sub(item) nextPlungeLocations.Enqueue(item))
                 climbStepsStack.Clear()
+                ' The entry is queued again so the descending run starts from it. PlungeMill skips
+                ' the repeated entry.
+                If plungeLocations.Any Then nextPlungeLocations.Enqueue(plungeLocation)
             End If
 
             Do While plungeLocations.Any
-                nextPlungeLocations.Enqueue(plungeLocation)
                 nextPlunge = plungeLocations.Peek()
                 ' The descending run continues through equal or shallower depths. It stops at an
                 ' entry or a deeper location, from which the outer loop starts a new climb.
@@ -285,6 +286,7 @@ Partial Public Class PlungeMillUtilities
                     Exit Do
                 End If
                 plungeLocation = plungeLocations.Dequeue()
+                nextPlungeLocations.Enqueue(plungeLocation)
             Loop
         Loop
 
