@@ -59,12 +59,12 @@ Partial Public Class PlungeMillUtilities
                     retractMovePoint = retractStartPoint
 
                 ' Worked number: retractRadius 1 and retractDistance 1.5 give an offset of
-                ' -sqrt(0.5 * 1.5), about -0.866, along the tool vector from plungeToPoint, then a
+                ' sqrt(1 + 0.5 * 1.5) - 1, about 0.323, along the tool vector from plungeToPoint, then a
                 ' step of 1.5 along retractVector. Here the end is measured from plungeToPoint,
                 ' not retractReference.
                 Case Is > retractRadius
-                    ' create a point along the arc at the same Z as the arc center
-                    Dim retractMoveItemEndPointPointAlongArcY As Double = -System.Math.Sqrt((retractDiameter - retractDistance) * retractDistance)
+                    ' height of the arc above its chord at retractDistance along the chord
+                    Dim retractMoveItemEndPointPointAlongArcY As Double = System.Math.Sqrt(retractRadius * retractRadius + (retractDiameter - retractDistance) * retractDistance) - retractRadius
 
                     ' the final point of the retract move is in a straight line from
                     '  this point along the arc through the retract point perpendicular to the tool vector
@@ -225,10 +225,10 @@ Partial Public Class PlungeMillUtilities
                     '   get ready to rapid clear of all obstructions
                     currentStartPoint = GetComPoint(pecktoPoint, toolVector, clearanceDistance)
 
-                    ' The threshold doubles after every full retract. Example: threshold 4 with
+                    ' The threshold grows by fullRetractIDepth after every full retract. Example: threshold 4 with
                     ' pecks at 3, 5, 7 and 9 gives a short return at 3 and a full retract at 5
                     ' (threshold becomes 8). It then gives a short return at 7 and a full retract
-                    ' at 9 (threshold 16).
+                    ' at 9 (threshold 12).
                     If currentIncrement < retractIDepth Then
                         ' incremental retract
                         If retractVector Is Nothing Then
@@ -247,7 +247,7 @@ Partial Public Class PlungeMillUtilities
                         toolPathItems.Add(CreateRapidSegmentItem(rapidReturnBottom, clearancePoint))
 
                         '   now comes the full retract increment!
-                        retractIDepth += retractIDepth
+                        retractIDepth += CDbl(fullRetractIDepth)
 
                         ' After a full retract the tool rapids back down to clearanceDistance
                         ' above the current peck bottom, ready for the next peck.
@@ -313,6 +313,8 @@ Partial Public Class PlungeMillUtilities
                 currentIncrement += CDbl(peckIncrement)
             Next
         End If
+
+        retractPoint = currentStartPoint
 
     End Sub
 
