@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Imports System.Runtime.InteropServices
 Imports CallaNia.AnnexLibraries.EspritFieldMarshals
 Imports CallaNia.AnnexLibraries.UtilityAnnex
 Imports Esprit
@@ -10,6 +11,7 @@ Public Class PointsAlongInput
     Private helpTopic As String
     Private inputDataPath As String
     Private formManager As FormManager
+    Private iconHandle As IntPtr
 #End Region
 
 #Region " Properties "
@@ -50,12 +52,21 @@ Public Class PointsAlongInput
 
         helpTopic = "PointsAlong"
 
-        Dim formIcon As Icon = Icon.FromHandle(My.Resources.CreatePointsAlong16.GetHicon)
+        iconHandle = My.Resources.CreatePointsAlong16.GetHicon
+        Dim formIcon As Icon = Icon.FromHandle(iconHandle)
         Icon = formIcon
         Text = My.Resources.CreatePointsAlongToolTip
 
         SetDataBindings()
 
+    End Sub
+
+    Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
+        MyBase.OnFormClosed(e)
+        If iconHandle <> IntPtr.Zero Then
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
+            iconHandle = IntPtr.Zero
+        End If
     End Sub
 
 
@@ -93,6 +104,9 @@ Public Class PointsAlongInput
 #End Region
 
 #Region " Helper Methods "
+    <DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+    End Function
     ''' <summary>
     ''' Returns False when the message is shown, because the function result defaults to False.
     ''' </summary>
