@@ -9,6 +9,8 @@ Public Class PolygonDialog
 
     Private WithEvents SelectionSetHandler As SelectionSetHandler
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
 
 #Region " EspritAddIn Specific Overrides "
     Protected Overrides Sub OnFormClosing(ByVal e As System.Windows.Forms.FormClosingEventArgs)
@@ -39,7 +41,11 @@ Public Class PolygonDialog
         dataPath = OptionsManager.GetOptions("Polygon", data, True, Nothing)
 
         ' set form icon
-        Icon = Drawing.Icon.FromHandle(My.Resources.FeatureShapesPolygon16.GetHicon)
+        Dim hIcon As IntPtr = My.Resources.FeatureShapesPolygon16.GetHicon
+        Using tempIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+            Icon = DirectCast(tempIcon.Clone(), Drawing.Icon)
+        End Using
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
 
         ' start form manager
         formManager = New FormWithPictureManager(Me, True)
