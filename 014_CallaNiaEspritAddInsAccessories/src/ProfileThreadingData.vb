@@ -44,7 +44,7 @@ Public Class ProfileThreadingData
                     Where item.Type = EspritConstants.espToolPathItemType.espToolPath_Project OrElse item.Type = EspritConstants.espToolPathItemType.espToolPath_ProjectCircArc
         ' Only segments whose start and end Y agree within system tolerance are kept, so only
         ' level segments become roughing candidates.
-        Dim segmentsQuery = From seg As EspritGeometry.ComSegment In (From item In query Select item.data)
+        Dim segmentsQuery = From seg As EspritGeometry.ComSegment In (From item In query Where TypeOf item.data Is EspritGeometry.ComSegment Select item.data)
                             Where SystemToleranceProvider.EqualWithinTolerance(seg.StartPoint.Y, seg.EndPoint.Y)
         ' Both queries are deferred and only run when the loop below enumerates
         ' radiusSegments.
