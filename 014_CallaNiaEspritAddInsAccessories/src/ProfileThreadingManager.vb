@@ -847,10 +847,10 @@ Public Class ProfileThreadingManager
         newOperation = True
         retryEdit = Nothing
         If standardOp Then
-            technology.Name = My.Resources.ProfileThreadingNewOperationName
+            If String.IsNullOrEmpty(technology.Name) Then technology.Name = My.Resources.ProfileThreadingNewOperationName
             technology.TechnologySubType = ProfileThreadingCLCodes.ProfileThreadingTechnologySubType
         Else
-            technology.Name = My.Resources.ProfileThreadingFinishNewOperationName
+            If String.IsNullOrEmpty(technology.Name) Then technology.Name = My.Resources.ProfileThreadingFinishNewOperationName
             technology.TechnologySubType = ProfileThreadingCLCodes.ProfileThreadingFinishTechnologySubType
         End If
         ' GetThreadingFeature gets no existing feature here, so it always creates a chain and
@@ -888,6 +888,10 @@ Public Class ProfileThreadingManager
                 End If
             Else
                 document.CloseUndoTransaction(False)
+                If errMsg IsNot Nothing Then
+                    Connect.HelpManager.ShowError(errMsg.Message,
+                        GetHelpTopicPath("ProfileThreadingTechnology"))
+                End If
             End If
         ElseIf retryEdit.Equals(True) Then
             ' The retry passes the same technology back in. Its values are therefore kept and
@@ -1269,9 +1273,9 @@ Public Class ProfileThreadingManager
         Dim profileFeatureGeometry As String = profileFeatureParameter.Value.ToString
         If Not String.IsNullOrWhiteSpace(profileFeatureGeometry) Then
             Try
-                returnProfileFeature = CType(
-                    AnnexLibraries.EspritAddIn.Document.DecodeTechnologyGeometry(profileFeatureGeometry), IEnumerable
-                    ).Cast(Of Esprit.FeatureChain).First
+                ' A single entity decodes to the object itself rather than an array.
+                Dim decodedObject As Object = AnnexLibraries.EspritAddIn.Document.DecodeTechnologyGeometry(profileFeatureGeometry)
+                returnProfileFeature = If(TryCast(decodedObject, Esprit.FeatureChain), CType(decodedObject, IEnumerable).Cast(Of Esprit.FeatureChain).First)
                 Return True
             Catch ex As Exception
             End Try
