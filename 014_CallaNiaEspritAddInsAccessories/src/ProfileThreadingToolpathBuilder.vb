@@ -246,7 +246,7 @@ Partial Public Class ProfileThreadingToolpathBuilder
                              X As Double,
                              ByRef returnLastPoint As EspritGeometryBase.IComPoint)
         Dim fromPoint As EspritGeometryBase.IComPoint = returnLastPoint
-        returnLastPoint.Y = X
+        returnLastPoint = ComGeometryUtilities.GetComPoint(fromPoint.X, X, fromPoint.Z)
         newToolPath.Add(ToolPathUtilities.CreateRapidSegmentItem(fromPoint, returnLastPoint))
     End Sub
 
@@ -254,7 +254,7 @@ Partial Public Class ProfileThreadingToolpathBuilder
                              Z As Double,
                              ByRef returnLastPoint As EspritGeometryBase.IComPoint)
         Dim fromPoint As EspritGeometryBase.IComPoint = returnLastPoint
-        returnLastPoint.X = Z
+        returnLastPoint = ComGeometryUtilities.GetComPoint(Z, fromPoint.Y, fromPoint.Z)
         newToolPath.Add(ToolPathUtilities.CreateRapidSegmentItem(fromPoint, returnLastPoint))
     End Sub
 
@@ -263,8 +263,8 @@ Partial Public Class ProfileThreadingToolpathBuilder
                                 previousPosition As EspritGeometryBase.IComPoint)
 
         ' The first finish pass is added as is. Each extra pass reuses one shared link: a
-        ' lead-out from the end of the pass, then a lead-in to the start of the first item's
-        ' segment. Every repeat ends at the same point, so the same link fits each one.
+        ' lead-out from the end of the pass, then a lead-in to the start of the first item
+        ' holding a segment. Every repeat ends at the same point, so the same link fits each one.
         ' Example with 3 passes: pass, link, pass, link, pass.
         newToolPath.AddRange(newFinishToolPath)
 
@@ -274,7 +274,7 @@ Partial Public Class ProfileThreadingToolpathBuilder
             ' point, so the lead-in starts from there.
             AddLeadOut(finishPasses, previousPosition)
             Dim nextThreadStartPoint As EspritGeometryBase.IComPoint =
-                CType(CType(newFinishToolPath.First.data, EspritGeometry.ComSegment).StartPoint,
+                CType(CType(newFinishToolPath.First(Function(item) TypeOf item.data Is EspritGeometry.ComSegment).data, EspritGeometry.ComSegment).StartPoint,
                          EspritGeometryBase.IComPoint)
             AddLeadIn(finishPasses, nextThreadStartPoint, previousPosition)
 
@@ -1197,6 +1197,7 @@ Partial Public Class ProfileThreadingToolpathBuilder
     Private Shared Function IsFeedArcOrSegment(toolpathItemType As EspritConstants.espToolPathItemType) As Boolean
         Select Case toolpathItemType
             Case EspritConstants.espToolPathItemType.espToolPathFeedArc,
+                 EspritConstants.espToolPathItemType.espLINEAR,
                  EspritConstants.espToolPathItemType.espToolPathCWArc,
                  EspritConstants.espToolPathItemType.espToolPathCCWArc,
                  EspritConstants.espToolPathItemType.espToolPathCanonicalSegment
