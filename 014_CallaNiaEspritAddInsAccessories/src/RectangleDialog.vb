@@ -33,7 +33,9 @@ Public Class RectangleDialog
 
         dataPath = OptionsManager.GetOptions("Rectangle", data, True, Nothing)
 
-        Icon = Drawing.Icon.FromHandle(My.Resources.FeatureShapesRectangle16.GetHicon())
+        Dim hIcon = My.Resources.FeatureShapesRectangle16.GetHicon()
+        Icon = DirectCast(Drawing.Icon.FromHandle(hIcon).Clone(), Drawing.Icon)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
         formManager = New FormWithPictureManager(Me, True)
         If Not My.Settings.RectangleDialogShowPicture Then
             FormWithPictureManager.HideShowDialogPicture(TableLayoutPanel1, PictureBox1, mnuHideShowDialogPicture)
@@ -86,6 +88,8 @@ Public Class RectangleDialog
     End Sub
 
     Private WithEvents SelectionSetHandler As SelectionSetHandler
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (hIcon As IntPtr) As Boolean
 
     Private Sub textBox_ClickOrEnter(sender As Object, e As EventArgs) Handles txtLength.Click, txtHeight.Click,
         txtAngle.Click, txtDepth.Click, txtLandDepth.Click, txtDraftAngle.Click, txtFilletRadius.Click,
