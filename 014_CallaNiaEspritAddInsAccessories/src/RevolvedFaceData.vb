@@ -155,7 +155,7 @@ Public Class RevolvedFaceData
             Return Me._Radius
         End Get
         Set(value As Double?)
-            If Me._Radius.HasValue AndAlso value.HasValue Then
+            If value.HasValue Then
                 Me._Radius = Math.Abs(value.Value)
             End If
         End Set
@@ -167,7 +167,7 @@ Public Class RevolvedFaceData
             Return Me._TaperAngle
         End Get
         Set(value As Double?)
-            Me._TaperAngle = value.Value
+            Me._TaperAngle = value
         End Set
     End Property
 
