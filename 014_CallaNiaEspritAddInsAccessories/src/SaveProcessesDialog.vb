@@ -13,6 +13,10 @@ Partial Public Class SaveProcessesDialog
     Private parentFolder As String
     Private saveToFolderPath As String
 
+    <System.Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+    End Function
+
     Public Sub New
         InitializeComponent()
     End Sub
@@ -33,7 +37,11 @@ Partial Public Class SaveProcessesDialog
 
     Protected Overrides Sub OnLoad(e As EventArgs)
         MyBase.OnLoad(e)
-        Me.Icon = Drawing.Icon.FromHandle(My.Resources.SaveAllProcesses16.GetHicon)
+        Dim hIcon = My.Resources.SaveAllProcesses16.GetHicon
+        Using tempIcon = Drawing.Icon.FromHandle(hIcon)
+            Me.Icon = DirectCast(tempIcon.Clone, Drawing.Icon)
+        End Using
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
         formManager = New FormManager(Me, My.Settings, False)
         optionsPath = OptionsManager.GetOptions("SaveProcessesOptions", options, True, Nothing)
         espritFilename = IO.Path.GetFileNameWithoutExtension(document.DocumentProperties.Path)
@@ -76,6 +84,7 @@ Partial Public Class SaveProcessesDialog
     End Sub
 
     Private Sub chkAddSuffix_CheckedChanged(sender As Object, e As EventArgs) Handles chkAddSuffix.CheckedChanged
+        chkAddSuffix.DataBindings("Checked")?.WriteValue()
         UpdateSaveToFolderPath()
     End Sub
 
@@ -169,16 +178,16 @@ Partial Public Class SaveProcessesDialog
                     ' A failed primary save still counts as a failure, but the conversion is still
                     ' attempted.
                     If Not TrySaveTechnology(technology, parentFoldersToConvert(0), filename, successFailCount) Then
-                        WriteErrorSaving(i, partOp.Key, partOp.Name)
+                        WriteErrorSaving(opIndex, partOp.Key, partOp.Name)
                     End If
 
                     Dim secondaryTechnology As EspritTechnology.Technology = Nothing
                     If TechnologyConversionUtilities.TryConvertTechnologyType(technology, secondaryTechnology) Then
                         If Not TrySaveTechnology(secondaryTechnology, parentFoldersToConvert(1), filename, successFailCount) Then
-                            WriteErrorSaving(i, partOp.Key, partOp.Name)
+                            WriteErrorSaving(opIndex, partOp.Key, partOp.Name)
                         End If
                     Else
-                        WriteErrorConverting(i, partOp.Key, partOp.Name)
+                        WriteErrorConverting(opIndex, partOp.Key, partOp.Name)
                     End If
                     ' Convertible operations are saved only to the two subfolders, never to the
                     ' root folder. Non-convertible ones fall through and are saved to the root
@@ -188,7 +197,7 @@ Partial Public Class SaveProcessesDialog
             End If
 
             If Not TrySaveTechnology(technology, saveToFolderPath, filename, successFailCount) Then
-                WriteErrorSaving(i, partOp.Key, partOp.Name)
+                WriteErrorSaving(opIndex, partOp.Key, partOp.Name)
             End If
         Next
 
