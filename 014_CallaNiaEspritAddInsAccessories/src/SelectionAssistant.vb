@@ -72,10 +72,18 @@ Public Class SelectionAssistant
     Protected Overrides Sub OnLoad(e As EventArgs)
         MyBase.OnLoad(e)
         formManager = New FormManager(Me, My.Settings, True)
-        Icon = Icon.FromHandle(My.Resources.SelectionAssistant16.GetHicon)
+        Dim iconHandle As IntPtr = My.Resources.SelectionAssistant16.GetHicon
+        Using handleIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(iconHandle)
+            Icon = DirectCast(handleIcon.Clone, System.Drawing.Icon)
+        End Using
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
         UpdateSearchLevelText()
     End Sub
 
+
+    <Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+    End Function
 
     Private Sub group_OnChanged()
 
@@ -199,8 +207,8 @@ Public Class SelectionAssistant
 
     Private Sub mnuSearchLevelDecrease_Click(sender As Object, e As EventArgs) _
         Handles mnuSearchLevelDecrease.Click
-        ' Decreasing stops at 2. Increasing has no upper limit.
-        If searchLevel <= 2 Then Return
+        ' Decreasing stops at 1. Increasing has no upper limit.
+        If searchLevel <= 1 Then Return
         ChangeSearchLevel(-1)
     End Sub
 
