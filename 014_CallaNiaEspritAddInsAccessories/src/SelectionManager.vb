@@ -43,7 +43,11 @@ Friend Class SelectionManager
 
 
         ' Set the form icon
-        Icon = Icon.FromHandle(My.Resources.SelectionManager16.GetHicon)
+        Dim hIcon As IntPtr = My.Resources.SelectionManager16.GetHicon
+        Using handleIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+            Icon = CType(handleIcon.Clone(), System.Drawing.Icon)
+        End Using
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
 
         ' Manage the form
         formManager = New FormManager(Me, My.Settings, True)
@@ -534,6 +538,8 @@ Friend Class SelectionManager
 #End Region
 
 #Region "Resize"
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     'Determine the minimum size of the form based on this array:
     'The more controls need to be visible for one width and partially offscreen
     'for the second width
