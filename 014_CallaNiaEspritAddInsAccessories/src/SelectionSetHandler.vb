@@ -7,11 +7,34 @@ Imports CallaNia.AnnexLibraries.EspritFieldMarshals
 
 Partial Public Class SelectionSetHandler
 
+  Public Delegate Sub OnAddEventHandler(ByVal objects() As Object, ByVal DigitizedInfo As Object, ByRef clearSelection As Boolean)
+
+  Private onAddHandlers As OnAddEventHandler
+
+  ''' <summary>
+  ''' No handler is attached while the constructor runs, so grouped items wait for the first one.
+  ''' </summary>
+  Private processGroupedItemsPending As Boolean
+
   ''' <summary>
   ''' clearSelection is ByRef and starts True, so a handler sets it False to keep the picks after
   ''' the event.
   ''' </summary>
-  Public Event OnAdd(ByVal objects() As Object, ByVal DigitizedInfo As Object, ByRef clearSelection As Boolean)
+  Public Custom Event OnAdd As OnAddEventHandler
+    AddHandler(value As OnAddEventHandler)
+      onAddHandlers = CType([Delegate].Combine(onAddHandlers, value), OnAddEventHandler)
+      If processGroupedItemsPending Then
+        processGroupedItemsPending = False
+        ProcessGroupedItems()
+      End If
+    End AddHandler
+    RemoveHandler(value As OnAddEventHandler)
+      onAddHandlers = CType([Delegate].Remove(onAddHandlers, value), OnAddEventHandler)
+    End RemoveHandler
+    RaiseEvent(objects() As Object, DigitizedInfo As Object, ByRef clearSelection As Boolean)
+      If onAddHandlers IsNot Nothing Then onAddHandlers(objects, DigitizedInfo, clearSelection)
+    End RaiseEvent
+  End Event
 
   Private ReadOnly application As Esprit.Application = EspritAddIn.Application
 
@@ -45,6 +68,8 @@ Partial Public Class SelectionSetHandler
                  Optional processGroupedItems As Boolean = False)
 
     InitializeSelection(digitizePrompt, digitzeMask)
+
+    processGroupedItemsPending = processGroupedItems
 
   End Sub
 
