@@ -7,6 +7,8 @@ Public Class SlotDialog
     Private formManager As FormWithPictureManager
     Private WithEvents SelectionSetHandler As SelectionSetHandler
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
         OptionsManager.Save(data, dataPath)
 
@@ -34,7 +36,13 @@ Public Class SlotDialog
         ' path is where OnFormClosing saves the options.
         dataPath = OptionsManager.GetOptions("Slot", data, True, Nothing)
 
-        Me.Icon = System.Drawing.Icon.FromHandle(My.Resources.FeatureShapesSlot16.GetHicon())
+        Using bmp = My.Resources.FeatureShapesSlot16
+            Dim hIcon As IntPtr = bmp.GetHicon()
+            Using tmp = System.Drawing.Icon.FromHandle(hIcon)
+                Me.Icon = DirectCast(tmp.Clone(), System.Drawing.Icon)
+            End Using
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        End Using
         formManager = New FormWithPictureManager(Me, True)
 
         ' The toggle flips the current state and the designer starts with the picture shown, so it
