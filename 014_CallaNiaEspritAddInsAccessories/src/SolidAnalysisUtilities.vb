@@ -124,7 +124,7 @@ Public Class SolidAnalysisUtilities
 			Case Else
 				Return False
 		End Select
-		Return returnRevolvedFaceData.CenterAxis IsNot Nothing
+		Return returnRevolvedFaceData?.CenterAxis IsNot Nothing
 	End Function
 
 	''' <summary>
