@@ -24,9 +24,11 @@ Public Class SolidEntityContainer
 
 		Dim data As EspritSolids.MinimumDistanceData = Nothing
 		If MinimumDistanceUtilities.TryGetMinimumDistanceData(digitizePoint, solidEntity, data) Then
-			' Set only when the distance lookup succeeds. Otherwise SortDimension stays 0, the
-			' same value as a solid touching the point.
+			' Set the measured distance when the lookup succeeds. Otherwise SortDimension is the
+			' largest value, so the solid sorts after every measured solid.
 			_SortDimension = DirectCast(data, EspritSolids.IMinimumDistanceData).Distance
+		Else
+			_SortDimension = Double.MaxValue
 		End If
 	End Sub
 
