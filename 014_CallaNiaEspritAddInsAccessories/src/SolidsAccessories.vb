@@ -31,6 +31,7 @@ Public Class SolidsAccessories
             Connect.HelpManager.ShowError(My.Resources.MultiCrossSectionGroupErrorMessage,
                                           My.Resources.MultiCrossSectionToolTip,
                                           NameOf(MultiCrossSection))
+            SelectionSetUtilities.RemoveSelectionSet(sset)
             Return
         End If
 
@@ -44,6 +45,7 @@ Public Class SolidsAccessories
             Connect.HelpManager.ShowError(My.Resources.BoundingBoxGroupError,
                                           My.Resources.MultiCrossSectionToolTip,
                                           NameOf(MultiCrossSection))
+            SelectionSetUtilities.RemoveSelectionSet(sset)
             Return
         End Try
 
@@ -61,107 +63,115 @@ Public Class SolidsAccessories
 
         ApplicationUtilities.StartProcessing()
         doc.OpenUndoTransaction()
+        Dim transactionClosed As Boolean = False
+        Try
+            Dim returnExternalFeatures As FeatureSet = doc.FeatureSets.Add(espFeatureType.espFeatureChain)
+            returnExternalFeatures.Name = My.Resources.MultiCrossSectionFeatureSetName
 
-        Dim returnExternalFeatures As FeatureSet = doc.FeatureSets.Add(espFeatureType.espFeatureChain)
-        returnExternalFeatures.Name = My.Resources.MultiCrossSectionFeatureSetName
-
-        ' Nothing means internal profiles are unwanted; AnalyzeCrossSections then deletes them
-        ' from the document.
-        Dim returnInternalFeatures As FeatureSet = Nothing
-        If Not multiCrossSectionData.IgnoreInternalFeatures Then
-            returnInternalFeatures = doc.FeatureSets.Add(espFeatureType.espFeatureChain)
-            returnInternalFeatures.Name = My.Resources.MultiCrossSectionInternalFeaturesSetName
-        End If
-
-        Dim crossSectionFeatures As IEnumerable(Of FeatureChain) = Nothing
-
-        Dim currentPlane As Plane = PlaneUtilities.ClonePlane(doc.ActivePlane)
-
-        Dim currentZ As Double
-        Dim stepBetweenSections As Double
-        Dim finalZSection As Double
-        If multiCrossSectionData.SectionOrder = MultiCrossSectionInputData.SectionOrderType.TopDown Then
-            currentZ = multiCrossSectionData.TopZSection
-            ' Top-down negates the step so the same loop walks downward.
-            stepBetweenSections = -multiCrossSectionData.StepBetweenSections
-            finalZSection = multiCrossSectionData.BottomZSection
-        Else
-            currentZ = multiCrossSectionData.BottomZSection
-            stepBetweenSections = multiCrossSectionData.StepBetweenSections
-            finalZSection = multiCrossSectionData.TopZSection
-        End If
-
-        Dim previousZ As Double = currentZ
-
-        ' The plane is a clone of the active plane, so every later move is relative to where
-        ' this first offset puts it.
-        currentPlane.Parallel(0, 0, currentZ)
-        ' Runs NumberOfFullSteps + 1 times because both ends are inclusive, so the starting
-        ' height is sectioned too. With 4 full steps, sections are cut at the start height and
-        ' 4 steps beyond it.
-        For stepIndex As Integer = 0 To multiCrossSectionData.NumberOfFullSteps
-            ' A height that yields no profiles, or whose API call fails, is skipped, but the
-            ' plane and previousZ still advance.
-            If TryCreateCrossSectionFeatures(sset, currentPlane, crossSectionFeatures) Then
-                ' Chains cut from loose faces or dimensions are stitched end to end first.
-                ' Groups holding only solids skip this costly pass.
-                If facesFoundInGroup Then
-                    crossSectionFeatures = TryCombineFeatures(crossSectionFeatures)
-                End If
-
-                AnalyzeCrossSections(crossSectionFeatures,
-                                     previousZ,
-                                     multiCrossSectionData.IgnoreVerticalHoles,
-                                     reversedPlaneMatrix,
-                                     stepIndex,
-                                     returnExternalFeatures,
-                                     returnInternalFeatures)
+            ' Nothing means internal profiles are unwanted; AnalyzeCrossSections then deletes them
+            ' from the document.
+            Dim returnInternalFeatures As FeatureSet = Nothing
+            If Not multiCrossSectionData.IgnoreInternalFeatures Then
+                returnInternalFeatures = doc.FeatureSets.Add(espFeatureType.espFeatureChain)
+                returnInternalFeatures.Name = My.Resources.MultiCrossSectionInternalFeaturesSetName
             End If
 
-            previousZ += stepBetweenSections
-            currentPlane.Parallel(0, 0, stepBetweenSections)
-        Next
+            Dim crossSectionFeatures As IEnumerable(Of FeatureChain) = Nothing
 
-        ' After the loop the plane sits one step past the last section cut. A further section
-        ' is cut at finalZSection only when that position differs from it beyond tolerance.
-        If multiCrossSectionData.StepStrategy = MultiCrossSectionInputData.StepStrategyType.FixedUntilLast AndAlso
-           Not SystemToleranceProvider.EqualWithinTolerance(currentPlane.Z, finalZSection) Then
-            previousZ = finalZSection
-            ' Parallel moves the plane by an offset, so the remaining distance is passed. For
-            ' example, at Z 12 with finalZSection 10, the plane moves by -2.
-            currentPlane.Parallel(0, 0, finalZSection - currentPlane.Z)
+            Dim currentPlane As Plane = PlaneUtilities.ClonePlane(doc.ActivePlane)
 
-            If TryCreateCrossSectionFeatures(sset, currentPlane, crossSectionFeatures) Then
-                If facesFoundInGroup Then
-                    crossSectionFeatures = TryCombineFeatures(crossSectionFeatures)
-                End If
-
-                AnalyzeCrossSections(crossSectionFeatures,
-                                     previousZ,
-                                     multiCrossSectionData.IgnoreVerticalHoles,
-                                     reversedPlaneMatrix,
-                                     multiCrossSectionData.NumberOfFullSteps + 1,
-                                     returnExternalFeatures,
-                                     returnInternalFeatures)
-            End If
-        End If
-
-        ' Internal profiles end up nested inside the external set. An empty internal set is
-        ' deleted rather than left behind.
-        If returnInternalFeatures IsNot Nothing Then
-            If returnInternalFeatures.Count > 0 Then
-                returnExternalFeatures.Add(returnInternalFeatures)
+            Dim currentZ As Double
+            Dim stepBetweenSections As Double
+            Dim finalZSection As Double
+            If multiCrossSectionData.SectionOrder = MultiCrossSectionInputData.SectionOrderType.TopDown Then
+                currentZ = multiCrossSectionData.TopZSection
+                ' Top-down negates the step so the same loop walks downward.
+                stepBetweenSections = -multiCrossSectionData.StepBetweenSections
+                finalZSection = multiCrossSectionData.BottomZSection
             Else
-                doc.GraphicsCollection.Remove(returnInternalFeatures.GraphicsCollectionIndex)
+                currentZ = multiCrossSectionData.BottomZSection
+                stepBetweenSections = multiCrossSectionData.StepBetweenSections
+                finalZSection = multiCrossSectionData.TopZSection
             End If
-        End If
 
-        doc.CloseUndoTransaction(True)
-        doc.Refresh()
+            Dim previousZ As Double = currentZ
 
-        SelectionSetUtilities.RemoveSelectionSet(sset)
+            ' The plane is a clone of the active plane, so every later move is relative to where
+            ' this first offset puts it.
+            currentPlane.Parallel(0, 0, currentZ)
+            ' Runs NumberOfFullSteps + 1 times because both ends are inclusive, so the starting
+            ' height is sectioned too. With 4 full steps, sections are cut at the start height and
+            ' 4 steps beyond it.
+            For stepIndex As Integer = 0 To multiCrossSectionData.NumberOfFullSteps
+                ' A height that yields no profiles, or whose API call fails, is skipped, but the
+                ' plane and previousZ still advance.
+                If TryCreateCrossSectionFeatures(sset, currentPlane, crossSectionFeatures) Then
+                    ' Chains cut from loose faces or dimensions are stitched end to end first.
+                    ' Groups holding only solids skip this costly pass.
+                    If facesFoundInGroup Then
+                        crossSectionFeatures = TryCombineFeatures(crossSectionFeatures)
+                    End If
 
-        ApplicationUtilities.StopProcessing()
+                    AnalyzeCrossSections(crossSectionFeatures,
+                                         previousZ,
+                                         multiCrossSectionData.IgnoreVerticalHoles,
+                                         reversedPlaneMatrix,
+                                         stepIndex,
+                                         returnExternalFeatures,
+                                         returnInternalFeatures)
+                End If
+
+                previousZ += stepBetweenSections
+                currentPlane.Parallel(0, 0, stepBetweenSections)
+            Next
+
+            ' After the loop the plane sits one step past the last section cut. A further section
+            ' is cut at finalZSection only when the last section cut differs from it beyond tolerance.
+            If multiCrossSectionData.StepStrategy = MultiCrossSectionInputData.StepStrategyType.FixedUntilLast AndAlso
+               Not SystemToleranceProvider.EqualWithinTolerance(currentPlane.Z - stepBetweenSections, finalZSection) Then
+                previousZ = finalZSection
+                ' Parallel moves the plane by an offset, so the remaining distance is passed. For
+                ' example, at Z 12 with finalZSection 10, the plane moves by -2.
+                currentPlane.Parallel(0, 0, finalZSection - currentPlane.Z)
+
+                If TryCreateCrossSectionFeatures(sset, currentPlane, crossSectionFeatures) Then
+                    If facesFoundInGroup Then
+                        crossSectionFeatures = TryCombineFeatures(crossSectionFeatures)
+                    End If
+
+                    AnalyzeCrossSections(crossSectionFeatures,
+                                         previousZ,
+                                         multiCrossSectionData.IgnoreVerticalHoles,
+                                         reversedPlaneMatrix,
+                                         multiCrossSectionData.NumberOfFullSteps + 1,
+                                         returnExternalFeatures,
+                                         returnInternalFeatures)
+                End If
+            End If
+
+            ' Internal profiles end up nested inside the external set. An empty internal set is
+            ' deleted rather than left behind.
+            If returnInternalFeatures IsNot Nothing Then
+                If returnInternalFeatures.Count > 0 Then
+                    returnExternalFeatures.Add(returnInternalFeatures)
+                Else
+                    doc.GraphicsCollection.Remove(returnInternalFeatures.GraphicsCollectionIndex)
+                End If
+            End If
+
+            doc.CloseUndoTransaction(True)
+            transactionClosed = True
+            doc.Refresh()
+
+        Finally
+            If Not transactionClosed Then
+                doc.CloseUndoTransaction(False)
+            End If
+
+            SelectionSetUtilities.RemoveSelectionSet(sset)
+
+            ApplicationUtilities.StopProcessing()
+        End Try
     End Sub
 
     Private Shared Sub AnalyzeCrossSections(ByVal crossSections As IEnumerable(Of FeatureChain),
