@@ -122,6 +122,10 @@ Partial Public Class SplitFaceManager
             ' Deselecting puts the stored elements back on the face itself and the stored solid
             ' elements back onto their features.
             faces.ToList.ForEach(Sub(face) AddElements(face, New EspritSolids.SolidFace() {face}))
+            For Each face In faces
+                splitFacesElements.Remove(face.Tag)
+                splitFacesSolidElements.Remove(face.Tag)
+            Next
             ' Remove from list
             splitFaces = splitFaces.Except(faces).ToList
         End If
