@@ -394,8 +394,9 @@ Public Class SubFeatureDialog
         If supportedFeatures.Any Then
 
             For Each feature In supportedFeatures
-                ' Add the list item from the newly created feature to the proper list.
-                Me.GetFeatureList(feature).Add(Me.GetFeatureListItem(feature))
+                ' Add the list item from the newly created feature to the proper list, if it is built.
+                Dim list = Me.GetFeatureList(feature)
+                If list IsNot Nothing Then list.Add(Me.GetFeatureListItem(feature))
             Next
 
             ' Select the current feature.
@@ -421,7 +422,7 @@ Public Class SubFeatureDialog
                 Dim list = Me.GetFeatureList(feature)
                 ' If the key is not found, FirstOrDefault returns a default pair with Key 0, so a
                 ' Key above 0 means the item exists.
-                Dim item = list.FirstOrDefault(Function(listItem) listItem.Key = key)
+                Dim item = If(list Is Nothing, New KeyValuePair(Of Integer, String), list.FirstOrDefault(Function(listItem) listItem.Key = key))
 
                 If item.Key > 0 Then
 
@@ -440,7 +441,7 @@ Public Class SubFeatureDialog
             Next
 
             ' Select the next valid selected feature.
-            If Not Me.ResetFeatureSelectedValue() Then
+            If Not Me.ResetFeatureSelectedValue() AndAlso Me.selectedFeature Is Nothing Then
                 Me.cboFeature.SelectedValue = 0
                 Me.SetDataGridDataSource(Nothing, True)
             End If
