@@ -231,6 +231,7 @@ Partial Public Class ToolUsageDialog
         Try
             document.GUI.EditTechnology(technology)
         Catch ex As Exception
+            Connect.HelpManager.ShowError(ex.Message, My.Resources.ShowToolUsageDialogToolTip, "ShowToolUsage")
         End Try
         AddInManager.ClearEditTechnologyActive()
     End Sub
