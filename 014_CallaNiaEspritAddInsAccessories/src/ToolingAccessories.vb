@@ -81,7 +81,7 @@ Public Class ToolingAccessories
                                                                     SystemToleranceProvider.DefaultSystemTolerance.Value, SystemToleranceProvider.DefaultSystemTolerance.Value, SystemToleranceProvider.DefaultSystemTolerance.Value)
                     OutputWindowUtilities.WriteLine("turningProfileFeatures.Length = " & If(turningProfileFeatures Is Nothing, Nothing, CStr(turningProfileFeatures.Length)))
                 Catch ex As Exception
-
+                    OutputWindowUtilities.WriteLine("CreateTurningProfile error: " & ex.Message)
                 End Try
 
                 featureRecognition = Nothing
