@@ -238,10 +238,10 @@ Partial Public Class TransformationAccessories
                 sourceSelection.AddGroup()
 
                 'Collect all selected feature chains
-                Dim sourceFeatureChains As IEnumerable(Of FeatureChain) = sourceSelection.OfType(Of FeatureChain)()
+                Dim sourceFeatureChains As IEnumerable(Of FeatureChain) = sourceSelection.OfType(Of FeatureChain)().ToList()
 
                 'Collect all selected curves
-                Dim sourceCurves As IEnumerable(Of Curve) = sourceSelection.OfType(Of Curve)()
+                Dim sourceCurves As IEnumerable(Of Curve) = sourceSelection.OfType(Of Curve)().ToList()
 
                 'Remove the current selection set
                 CallaNia.AnnexLibraries.EspritAnnex.SelectionSetUtilities.RemoveSelectionSet(sourceSelection)
