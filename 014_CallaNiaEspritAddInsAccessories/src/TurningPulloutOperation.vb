@@ -103,6 +103,9 @@ Public Class TurningPulloutOperation
          ' This sets featurePlaneZX and defaultRetractVector, which every later geometry step
          ' reads.
          AnalyzeFeature(grooveLocations, spindleOrientation, featurePlaneZX)
+         If defaultRetractVector Is Nothing Then
+            Exit Sub
+         End If
 
          ' If original coolant is true...insert 7 code (determine insert based on ADD and OVR and tool type)...original coolant calls for ADD and OVR only if IS is enabled
          '  Else original coolant can be:  0 for no coolant...as 7254 SF     So for clearance outbound, turn off, for clearance inbound, turn on previous value
@@ -113,7 +116,9 @@ Public Class TurningPulloutOperation
          If GetCoolantOverride(pulloutOperation) Then
             ' Insert Override "Coolant On" after traverse into pullout, clearing in retract beyond feature without pullout
             Dim pulloutOverrideCoolantCode As EspritTechnology.Parameter = If(pulloutOperation.HasClCode(CLCodes.CL.Coolant_7254), pulloutOperation.Item("7254"), Nothing)
-            coolantOverride = CInt(pulloutOverrideCoolantCode.Value)
+            If pulloutOverrideCoolantCode IsNot Nothing Then
+               coolantOverride = CInt(pulloutOverrideCoolantCode.Value)
+            End If
          End If
          Dim isAddandOvr As Boolean = False
          If coolantOverride.HasValue Then
@@ -864,7 +869,7 @@ Public Class TurningPulloutOperation
          Dim rapidX As Integer = rapids.FindIndex(Function(item) item.IsRapid)
          Select Case rapidX
             Case > 0
-               newToolPath.AddRange(rapidProfile.ToolPathItems.Skip(intSameTolerance))
+               newToolPath.AddRange(rapidProfile.ToolPathItems.Skip(intSameTolerance).Take(rapidX))
             Case < 0
                newToolPath.AddRange(rapidProfile.ToolPathItems.Skip(intSameTolerance).Take(rapidX - 1))
          End Select
@@ -883,11 +888,11 @@ Public Class TurningPulloutOperation
             ' For retract if profile movement is not the final rapid, add full retract before setting up any additional rapid profiles
             newToolPath.AddRange(GetParkItemsWithCoolantChanges(clearancePosition))
             AddApproachItems(newToolPath, clearancePosition, firstPoint)
-            ' The rapid ending at firstPoint is replaced by the approach items, which is why one
-            ' more item is skipped.
-            If rapidProfile.ToolPathItems.Count > intSameTolerance + 1 Then
+            ' The rapid ending at firstPoint is replaced by the approach items, which is why the
+            ' items through it are skipped.
+            If rapidProfile.ToolPathItems.Count > intSameTolerance + rapidX + 1 Then
                ' Add remainder of any rapids beyond same tolerance point
-               newToolPath.AddRange(rapidProfile.ToolPathItems.Skip(intSameTolerance + 1))
+               newToolPath.AddRange(rapidProfile.ToolPathItems.Skip(intSameTolerance + rapidX + 1))
             End If
             newToolPath.AddRange(insertPulloutOnItems)
 
@@ -934,12 +939,13 @@ Public Class TurningPulloutOperation
                   clearancePositions(0) = GetClearancePosition(clearancePositions)
                End If
 
-               ' Once findInPrevious is set it is never cleared in this loop, so every later
-               ' non-feed profile goes through InsertPulloutInRapid.
+               ' Once findInPrevious is set, the next non-feed profile goes through
+               ' InsertPulloutInRapid, and then it is cleared.
                If findInPrevious Then
                   ' Copy the rapids to the end of the retract of the prior profile with the pullout calls
                   InsertPulloutInRapid(newToolPath, profiles, profile, clearancePositions(0))
                   remainingCutLength = pulloutTech.MaximumCutLength
+                  findInPrevious = False
                Else
                   newToolPath.AddRange(profile.ToolPathItems)
                   ' Set the remaining cut to the maximum unless a park is inserted with the pullout
@@ -1042,6 +1048,9 @@ Public Class TurningPulloutOperation
                   ' If remaining passes, add now...Next feed movement will trigger the pullout
                   newToolPath.AddRange(profile.ToolPathItems)
 
+               ElseIf Not pulloutTech.InsertPulloutPark AndAlso Not pulloutTech.InsertPulloutChipBreak Then
+                  newToolPath.AddRange(profile.ToolPathItems)
+                  remainingNumberOfPasses = pulloutTech.NumberOfPasses
                Else
                   InsertPulloutInRapid(newToolPath, profiles, profile, clearancePositions(0))
                   remainingNumberOfPasses = pulloutTech.NumberOfPasses
@@ -1207,6 +1216,8 @@ Public Class TurningPulloutOperation
             End Select
          ElseIf newGroup(1) Is Nothing Then
             newGroup(1) = New List(Of Esprit.ToolPathItem)
+         ElseIf pulloutItems IsNot Nothing Then
+            newGroup(1).AddRange(pulloutItems)
          End If
 
          ' Replace the tool path with the new groups followed by the remaining items
