@@ -188,7 +188,18 @@ Public Class TurningToolPathProfile
     ''' </summary>
     Private Function CacheInvalidated() As Boolean
 
-        Return cachedItemCount <> _Items.Count
+        If cachedItemCount = _Items.Count Then Return False
+        cachedItemCount = _Items.Count
+        _IQ = Nothing
+        _BoundingBoxes = Nothing
+        _MaximumX = Nothing
+        _MaximumY = Nothing
+        _MaximumZ = Nothing
+        _MinimumX = Nothing
+        _MinimumY = Nothing
+        _MinimumZ = Nothing
+        _ToolPathItems = Nothing
+        Return True
 
     End Function
 
