@@ -49,7 +49,9 @@ Partial Public Class WrapUnwrapInputDialog
         If unwrap Then
             helpTopic = "UnwrapFeatures"
 
-            Me.Icon = Drawing.Icon.FromHandle(My.Resources.Resources.UnwrapFeatures16.GetHicon)
+            Dim iconHandle As IntPtr = My.Resources.Resources.UnwrapFeatures16.GetHicon
+            Me.Icon = DirectCast(Drawing.Icon.FromHandle(iconHandle).Clone, Drawing.Icon)
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
             Me.Text = My.Resources.Resources.UnwrapFeaturesToolTip
 
             ' Must run after the options are loaded, because it reads inputData.Axis. It must also
@@ -59,7 +61,9 @@ Partial Public Class WrapUnwrapInputDialog
         Else
             helpTopic = "WrapFeatures"
 
-            Me.Icon = Drawing.Icon.FromHandle(My.Resources.Resources.WrapFeature16.GetHicon)
+            Dim iconHandle As IntPtr = My.Resources.Resources.WrapFeature16.GetHicon
+            Me.Icon = DirectCast(Drawing.Icon.FromHandle(iconHandle).Clone, Drawing.Icon)
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
             Me.Text = My.Resources.Resources.WrapFeatureToolTip
         End If
 
@@ -135,6 +139,10 @@ Partial Public Class WrapUnwrapInputDialog
 
 #End Region
 #Region "Helper Methods"
+
+    <Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+    End Function
 
     ''' <summary>
     ''' Only an exact zero is rejected; negative values pass.
@@ -329,8 +337,8 @@ Partial Public Class WrapUnwrapInputDialog
         Dim fullRotationsCount As Integer = Nothing
         Dim lastXPosition As Double = Nothing
         Dim point As IComPoint = feature.Extremity(espExtremityType.espBegin)
-        ' True when the start has X <= 0.
-        returnFeatureStartsQ1OrQ2 = point.X <= 0
+        ' True when the start has X >= 0.
+        returnFeatureStartsQ1OrQ2 = point.X >= 0
 
         Dim arc As Point = UnwrapPointAboutY(point, unwrapInputData.Radius, fullRotationsCount, lastXPosition)
         unwrappedFeature = AttributesUtilities.CheckAttributes(document.FeatureChains.Add(arc))
