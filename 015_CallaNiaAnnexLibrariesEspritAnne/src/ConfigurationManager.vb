@@ -11,14 +11,16 @@ Public Class ConfigurationManager
 	''' </summary>
 	Private Const ConfigurationManagerPropertiesName As String = "CallaNia_ConfigurationManager"
 	Private Shared myConfigurationManagerProperties As CustomProperties
+	Private Shared myDocumentProperties As CustomProperties
 
 #Region " ConfigurationManagerProperties"
 	Private Shared ReadOnly Property ConfigurationManagerProperties As CustomProperties
 		Get
-			' The set is looked up or created once, on first access, and then cached. Only this
-			' getter assigns the field, so it stays bound to the set it first found or created.
-			If myConfigurationManagerProperties Is Nothing Then
+			' The set is looked up or created on first access, and then cached. Only this
+			' getter assigns the field, and it is looked up again when the document changes.
+			If myConfigurationManagerProperties Is Nothing OrElse myDocumentProperties IsNot EspritManager.DocumentCustomProperties Then
 				Dim docProperties As CustomProperties = EspritManager.DocumentCustomProperties
+				myDocumentProperties = docProperties
 				' When the set already exists, the lookup fills the cached field. Otherwise an
 				' empty set is created and cached.
 				If Not CustomPropertyUtilities.HasCustomProperties(docProperties, ConfigurationManagerPropertiesName, myConfigurationManagerProperties) Then
@@ -112,6 +114,7 @@ Public Class ConfigurationManager
 
 	'''<summary>Saves the current technology activation settings for future retrieval.</summary>
 	Public Shared Function SaveConfiguration(ByVal baseName As String, Optional ByVal generateUniqueName As Boolean = False) As CustomProperties
+		If generateUniqueName Then baseName = GetUniqueConfigurationName(baseName)
 		Dim newConfiguration As CustomProperties = CustomPropertyUtilities.AddCustomProperties(ConfigurationManagerProperties, baseName, False, True, Nothing, Nothing)
 		For Each OpKey As PartOperation In EspritManager.PartOperations
 			' Each entry is keyed by the operation Key and holds its current Suppress flag.
