@@ -219,7 +219,7 @@ Partial Public NotInheritable Class EspritAnnexManager
     ' re-recorded.
     Try
       Return DateDiff(DateInterval.Minute,
-                      CType(lastSaved.Value, Date),
+                      Date.Parse(CStr(lastSaved.Value), System.Globalization.CultureInfo.InvariantCulture),
                       CType(EspritManager.Document.DocumentProperties.DateLastSaved, Date)) > 0
     Catch ex As System.Exception
       Return False
