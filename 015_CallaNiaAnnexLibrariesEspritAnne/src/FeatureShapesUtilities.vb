@@ -281,6 +281,8 @@ Public Class FeatureShapesUtilities
 
         Dim document As Esprit.Document = center.Document
 
+        If plane Is Nothing Then plane = document.ActivePlane
+
         ' The odd slots first hold the corners, which are also the fillet centres. With fillets
         ' they are overwritten by the arc start points.
         vertex(1) = document.GetPoint(x, -y, 0)
@@ -439,6 +441,8 @@ Public Class FeatureShapesUtilities
         Dim vertex(4) As Esprit.Point
 
         Dim document As Esprit.Document = center.Document
+
+        If plane Is Nothing Then plane = document.ActivePlane
 
         arcs(0) = document.GetArc(document.GetPoint(xr, yr, 0),
                                   Y, theAngle - PiHalves, theAngle + PiHalves)
