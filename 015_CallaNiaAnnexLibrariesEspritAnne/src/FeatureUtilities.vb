@@ -234,7 +234,7 @@ Public Class FeatureUtilities
                  "NewStartElementNumber", "Value cannot be greater than the featureChain.Count")
 
             If newStartElementNumber < 0 Then
-                newStartElementNumber = .Count - newStartElementNumber
+                newStartElementNumber = .Count + newStartElementNumber + 1
             End If
 
             ChangeFeatureChainStart(featureChain, newStartElementNumber)
@@ -269,7 +269,7 @@ Public Class FeatureUtilities
                 "NewStartElementNumber", "Value cannot be greater than the featurePtop.Count")
 
             If newStartElementNumber < 0 Then
-                newStartElementNumber = .Count - newStartElementNumber
+                newStartElementNumber = .Count + newStartElementNumber + 1
             End If
 
             ChangeFeaturePtopStart(featurePtop, newStartElementNumber)
@@ -356,12 +356,14 @@ Public Class FeatureUtilities
 
         ' A new chain starts at the first point and takes the ptop's attributes. A ptop with no
         ' points makes First throw here.
+        Dim pointsToAdd = allPoints
         If toFeatureChain Is Nothing Then
             toFeatureChain = EspritManager.Document.FeatureChains.Add(allPoints.First())
             AttributesUtilitiesBase.CopyAttributes(fromFeaturePtop, toFeatureChain)
+            pointsToAdd = allPoints.Skip(1)
         End If
 
-        For Each point In allPoints.Skip(1)
+        For Each point In pointsToAdd
             toFeatureChain.Add(point)
         Next
 
@@ -653,7 +655,7 @@ Public Class FeatureUtilities
     ''' </summary>
     Public Shared Function GetLength(feature As Esprit.IFeature) As Double
         Try
-            Dim comFeature = DirectCast(feature, EspritFeatures.ComFeature)
+            Dim comFeature = DirectCast(feature.ComGraphicObject, EspritFeatures.ComFeature)
             Return FeatureUtility.Length(comFeature)
         Catch ex As Exception
             Return 0
@@ -1236,7 +1238,7 @@ Public Class FeatureUtilities
                 Dim startObject = parentFeature.Item(startIndex)
                 Dim i As Integer
 
-                If startIndex < endIndex Then
+                If startIndex <= endIndex Then
                     ' Simple case, not crossing the zero vector.
                     theSibling = .Add(GeometryUtilities.GetStartPoint(startObject))
                     For i = startIndex To endIndex
@@ -1255,7 +1257,7 @@ Public Class FeatureUtilities
                             theSibling.Add(parentFeature.Item(i))
                         Next
                     Else
-                        ' For an open parent with startIndex at or after endIndex, elements
+                        ' For an open parent with startIndex after endIndex, elements
                         ' endIndex..startIndex are added and then reversed. Start 4 and end 2 add
                         ' 2 3 4, and the result then runs from element 4 back to element 2.
                         theSibling = .Add(GeometryUtilities.GetStartPoint(startObject))
