@@ -549,12 +549,12 @@ Public Class GroupUtilities
 #Region "Reset Group"
 
 	Public Shared Sub ResetGroup()
-		' The positions 1 to Count are captured as Object before Clear empties the group; those
-		' numbers are what is passed back to Add.
+		' The items at positions 1 to Count are captured as Object before Clear empties the group;
+		' those items are what is passed back to Add.
 		Dim groupIndices As New List(Of Object)
 		With EspritManager.Group
 			For index As Integer = 1 To .Count
-				groupIndices.Add(index)
+				groupIndices.Add(.Item(index))
 			Next
 			.Clear()
 			groupIndices.ForEach(Sub(item) .Add(item))
@@ -596,7 +596,7 @@ Public Class GroupUtilities
 		returnSelectionSet.AddGroup()
 		' OfType keeps only items of type T, so an empty result can mean the group holds other
 		' kinds of items.
-		returnItems = returnSelectionSet.OfType(Of T)
+		returnItems = returnSelectionSet.OfType(Of T).ToList()
 
 		If newSelectionSet Then SelectionSetUtilities.RemoveSelectionSet(returnSelectionSet)
 
@@ -621,7 +621,7 @@ Public Class GroupUtilities
 			If newSelectionSet Then returnSelectionSet = SelectionSetUtilities.GetSelectionSet()
 
 			returnSelectionSet.AddGroup()
-			returnItems = returnSelectionSet.OfType(Of T)
+			returnItems = returnSelectionSet.OfType(Of T).ToList()
 
 			If newSelectionSet Then SelectionSetUtilities.RemoveSelectionSet(returnSelectionSet)
 
