@@ -136,6 +136,7 @@ Public Class HelpManager
          Using f As Form = UtilityAnnex.FormUtilities.GetHiddenForm(FormStartPosition.CenterScreen)
             Help.ShowHelp(f, Me.HelpFilePath, HelpNavigator.TableOfContents)
          End Using
+         Return True
       End If
    End Function
 
