@@ -60,8 +60,10 @@ Public Class KBMAnnex
 			If TryGetKbmToolGuid(tool, kbmToolGuid) Then
 				' Each tool is assumed to be a Tool, so this cast throws otherwise.
 				Dim toolId As String = CType(tool, Tool).ToolID
-				' Add throws if two tools carry the same KBM Guid, which ends the whole call.
-				kbmToolGuids.Add(kbmToolGuid, toolId)
+				' If two tools carry the same KBM Guid, the first one found is kept.
+				If Not kbmToolGuids.ContainsKey(kbmToolGuid) Then
+					kbmToolGuids.Add(kbmToolGuid, toolId)
+				End If
 			End If
 		Next
 		Return kbmToolGuids
