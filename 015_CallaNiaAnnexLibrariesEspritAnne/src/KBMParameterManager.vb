@@ -359,7 +359,8 @@ Public Class KBMParameterManager
 			If Guid.Parse(row(guidColumnName).ToString()).Equals(guidToMatch) Then
 				' CInt throws if _CLFileCode is DBNull or not numeric.
 				Dim clCode As Integer = CInt(row("_CLFileCode"))
-				If TryAddParameter(Me.ToolAddedParameters, technology, clCode, row("_Value"), hasExpression, isTool:=False) Then
+				Dim isTool As Boolean = EspritManager.TechnologyUtility.IsTool(technology.TechnologyType)
+				If TryAddParameter(If(isTool, Me.ToolAddedParameters, Me.ProcessAddedParameters), technology, clCode, row("_Value"), hasExpression, isTool:=isTool) Then
 					' Setting the function name sets the return value without exiting, so every
 					' matching row is still processed. The result is True if any one row added a
 					' parameter.
