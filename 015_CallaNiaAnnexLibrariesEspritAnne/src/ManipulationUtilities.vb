@@ -482,7 +482,7 @@ Public Class ManipulationUtilities
     ''' </returns>
     Public Shared Function AlignTo(Of T As ComGeoBounded)(comGeometryElements As IEnumerable(Of T), referenceMatrix As IComMatrix) As IEnumerable(Of T)
         ' The matrix's own P serves as the reference point, so the translator computed in the
-        ' three-argument overload is (0,0,0). When IsXYZ is false for the matrix, that
+        ' three-argument overload moves the objects to P. When IsXYZ is false for the matrix, that
         ' overload also clears P on the caller's matrix.
         Return AlignTo(comGeometryElements, referenceMatrix, referenceMatrix.P)
     End Function
@@ -514,10 +514,9 @@ Public Class ManipulationUtilities
             Return ManipulateByMatrix(comGeometryElements, referenceMatrix, False)
         End If
 
-        ' This must run before P is cleared below. Example: P at (10,0,0) and referencePoint
-        ' at (15,5,0) give a translator of (5,5,0). When both are the same point, it is
-        ' (0,0,0).
-        Dim translator As ComVector = ManipulationUtilities.GetTranslator(referenceMatrix.P, referencePoint)
+        ' The translator runs from the origin to referencePoint. Example: referencePoint at
+        ' (15,5,0) gives a translator of (15,5,0).
+        Dim translator As ComVector = ManipulationUtilities.GetTranslator(referencePoint)
         ' When IsXYZ holds for the matrix, only the translation is applied, and the matrix is
         ' neither applied nor modified.
         If ComGeometryUtilities.IsXYZ(referenceMatrix) Then
@@ -529,9 +528,8 @@ Public Class ManipulationUtilities
             Next
         Else
             ' This overwrites P on the caller's matrix object, so after the call
-            ' referenceMatrix no longer carries its position. The translator is computed
-            ' before this line for that reason; computed afterwards, it would measure from the
-            ' origin instead.
+            ' referenceMatrix no longer carries its position. The translator does not depend
+            ' on P, so it is unaffected.
             referenceMatrix.P = ComGeometryUtilities.ComOrigin
             For Each elem As IManipulation In comGeometryElements
                 ' The matrix, now without its position, changes orientation only, and the
