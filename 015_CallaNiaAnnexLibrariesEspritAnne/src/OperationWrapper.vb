@@ -42,9 +42,9 @@ Public Class OperationWrapper
       Return Drawing.ColorTranslator.FromOle(CInt(_Operation.Color))
     End Get
     Set(value As Color)
-      ' ToOle gives system colours such as SystemColors.Window a value with the top bit set. That
-      ' value is negative as Integer, and CUInt then throws OverflowException.
-      _Operation.Color = CUInt(Drawing.ColorTranslator.ToOle(value))
+      ' ToWin32 stores the resolved RGB value, so system colours such as SystemColors.Window are
+      ' kept as their current RGB and the value is never negative.
+      _Operation.Color = CUInt(Drawing.ColorTranslator.ToWin32(value))
     End Set
   End Property
 
