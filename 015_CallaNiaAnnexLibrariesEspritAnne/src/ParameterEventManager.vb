@@ -56,7 +56,9 @@ Public Class ParameterEventManager
             Return False
         End If
         Dim OnModifyManager As ParameterOnModifyManager = Nothing
+        Dim WasAdded As Boolean = False
         If OnModifyManagers.TryGetValue(parameter.ClCode, OnModifyManager) Then
+            WasAdded = OnModifyManager.OnModifyHandlerAdded
             ' Detach first so this write does not raise OnModify into the add-in's own handler.
             OnModifyManager.RemoveOnModifyHandler()
         End If
@@ -66,7 +68,7 @@ Public Class ParameterEventManager
             Result = True
         Catch ex As Exception
         End Try
-        If OnModifyManager IsNot Nothing Then
+        If OnModifyManager IsNot Nothing AndAlso WasAdded Then
             OnModifyManager.AddOnModifyHandler()
         End If
         Return Result
