@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.Runtime.CompilerServices
+Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
 Imports EspritMenus
 Imports ESPRIT.NetApi
@@ -116,7 +117,7 @@ Public Class RibbonUtilities
 
   Public Shared Function AddButton(ribbonItems As IRibbonItems, key As String, caption As String, iconBitmap As Bitmap, Optional largeButton As Boolean = False) As IRibbonButton
     ' A missing bitmap gives a button without an icon.
-    Dim icon As Icon = If(iconBitmap Is Nothing, Nothing, Icon.FromHandle(iconBitmap.GetHicon))
+    Dim icon As Icon = If(iconBitmap Is Nothing, Nothing, IconFromBitmap(iconBitmap))
     Return ribbonItems.AddButton(key, caption, largeButton, icon)
 
   End Function
@@ -130,8 +131,23 @@ Public Class RibbonUtilities
   End Function
 
   Public Shared Function CreateButtonInfo(key As String, iconBitmap As Bitmap, Optional caption As String = Nothing) As RibbonButtonInfo
-    Dim icon As Icon = Icon.FromHandle(iconBitmap.GetHicon)
+    Dim icon As Icon = IconFromBitmap(iconBitmap)
     Return CreateButtonInfo(key, icon, caption)
+  End Function
+
+  <DllImport("user32.dll")>
+  Private Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+  End Function
+
+  Private Shared Function IconFromBitmap(iconBitmap As Bitmap) As Icon
+    Dim hIcon As IntPtr = iconBitmap.GetHicon
+    Try
+      Using temp As Icon = Icon.FromHandle(hIcon)
+        Return CType(temp.Clone, Icon)
+      End Using
+    Finally
+      If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+    End Try
   End Function
 
   Public Shared Function CreateButtonInfo(key As String, icon As Icon, Optional caption As String = Nothing) As RibbonButtonInfo
