@@ -149,7 +149,7 @@ Public Class SelectionsManager
                         Dim count As Integer
                         ' Only the first active group in the file is used.
                         If StringUtilities.UnquoteMe(thisLine(0)).StartsWith(oldGroupsActiveGroupNamePrefix) AndAlso Integer.TryParse(thisLine(1), count) AndAlso count > 0 Then
-                            activeselectionName = GetGroupMembers(thisLineIndex, count, oldGroups)
+                            activeselectionName = GetGroupMembers(thisLineIndex, count, oldGroups)?.Substring(1)
                             Exit Do
                         End If
                         ' Skips the member lines of a group that is not the active one.
@@ -162,7 +162,8 @@ Public Class SelectionsManager
 
         If Not String.IsNullOrWhiteSpace(activeselectionName) Then
             ' Entries that decode to Nothing are skipped rather than added to the group.
-            Dim savedObjects As Object() = EspritManager.Document.DecodeTechnologyGeometry(activeselectionName)
+            Dim decodedObject As Object = EspritManager.Document.DecodeTechnologyGeometry(activeselectionName)
+            Dim savedObjects As Object() = If(TryCast(decodedObject, Object()), New Object() {decodedObject})
             savedObjects.ToList.ForEach(Sub(item)
                                             If item IsNot Nothing Then
                                                 EspritManager.Group.Add(item)
@@ -317,7 +318,8 @@ Public Class SelectionsManager
             ' Decoding runs once per name. Later calls reuse the cached array until it is
             ' overwritten by a save or append.
             If Not selectionObjects.TryGetValue(selectionName, savedObjects) Then
-                savedObjects = EspritManager.Document.DecodeTechnologyGeometry(selectionString)
+                Dim decodedObject As Object = EspritManager.Document.DecodeTechnologyGeometry(selectionString)
+                savedObjects = If(decodedObject Is Nothing, Nothing, If(TryCast(decodedObject, Array), New Object() {decodedObject}))
                 selectionObjects.Add(selectionName, savedObjects)
             End If
 
@@ -326,7 +328,7 @@ Public Class SelectionsManager
             ''So it looks like that if only a single object is returned it used to return it
             ''as an object (Esprit.Points in my case) rather than ObjectSet with a single object.
             returnDecodedObjects = TryCast(savedObjects, Object())
-            ' Nothing when the result is not an array, False when it is empty, True otherwise.
+            ' Nothing when nothing was decoded, False when it is empty, True otherwise.
             ' Nothing is also returned for an unknown name.
             selectionExists = returnDecodedObjects?.Any
         End If
@@ -375,7 +377,7 @@ Public Class SelectionsManager
             Throw New ArgumentException("Name cannot be null or empty.", "newName")
         End If
         Dim success As Boolean
-        If SavedSelectionExists(selectionName) AndAlso Not SavedSelectionExists(newName) Then
+        If SavedSelections.ContainsKey(selectionName) AndAlso Not SavedSelectionExists(newName) Then
             SavedSelections.Add(newName, SavedSelections(selectionName))
             SavedSelections.Remove(selectionName)
             RaiseEvent SelectionsChanged()
@@ -410,7 +412,7 @@ Public Class SelectionsManager
                 fromSelectionSet = EspritManager.Document.ActiveSelectionSet
             End If
         End If
-        Dim encodedObjects As IEnumerable(Of Object) = fromSelectionSet.Cast(Of Object)()
+        Dim encodedObjects As IEnumerable(Of Object) = fromSelectionSet.Cast(Of Object)().ToList()
         If tempSelectionSetName IsNot Nothing Then
             SelectionSetUtilities.RemoveSelectionSet(tempSelectionSetName)
         End If
@@ -426,6 +428,7 @@ Public Class SelectionsManager
         Dim objects As String
 
         objects = EspritManager.Document.EncodeTechnologyGeometry(currentObjects.ToArray)
+        Dim saved As Boolean = allowReplace OrElse Not SavedSelections.ContainsKey(selectionName)
         If SavedSelections.ContainsKey(selectionName) Then
             If allowReplace Then SavedSelections(selectionName) = objects
         Else
@@ -434,9 +437,10 @@ Public Class SelectionsManager
         End If
         If Not selectionObjects?.ContainsKey(selectionName) = True Then
             selectionObjects.Add(selectionName, currentObjects.ToArray)
-        ElseIf allowReplace Then
+        ElseIf saved Then
             selectionObjects(selectionName) = currentObjects.ToArray
         End If
+        Return saved
     End Function
 
     ''' <summary>
