@@ -673,6 +673,7 @@ Public Class SolidAnalysis
 					Else
 						With FaceLimits
 							_Normal = SolidSurface.NormalAlong(.U.Average, .V.Average)
+							If Not SameSenseAsSurface Then _Normal.Reverse()
 						End With
 					End If
 				End If
@@ -689,7 +690,7 @@ Public Class SolidAnalysis
 		End Sub
 
 		Public Function GetLocalNormal(matrix As EspritGeometryBase.IComMatrix) As EspritGeometry.ComVector
-			Return ComGeometryUtilities.LocalVector(_Normal, matrix)
+			Return ComGeometryUtilities.LocalVector(Normal, matrix)
 		End Function
 
 		Public Shared Shadows Function IsPlanar(solidFace As EspritSolids.SolidFace, ByRef returnFacePlanarData As FacePlanarData) As Boolean
@@ -792,8 +793,9 @@ Public Class SolidAnalysis
 
 				_LongitudeArcsAtExtremities = .LongitudeArcsAtExtremities
 				_SurfaceType = .SurfaceType
-				' Reading IsNormalOut evaluates it on the source, sampling its grid if needed.
-				_IsNormalOut = .IsNormalOut
+				' Reading IsNormalOut evaluates it on the source, sampling its grid if needed. The
+				' longitude test is left to this object's own getter.
+				If setIsNormalOutByLatitude Then _IsNormalOut = .IsNormalOut
 			End With ' revolvedFaceData
 
 		End Sub
