@@ -897,8 +897,9 @@ Partial Public Class SolidEntityUtilities
                      Return firstEdgeExtremities
                   Else
                      ' Find either item index.
-                     Dim mismatchEndItemIndex As Integer = pointIndex + 1
                      For previousItem As Integer = itemIndex - 1 To 0 Step -1
+                        Dim previousExtremities As IComPoint() = ComGeometryUtilities.GetExtremityPoints(DirectCast(solidEdges(previousItem).EdgeGeometry, ComGeoBounded))
+                        Dim mismatchEndItemIndex As Integer = If(point.IsSame(previousExtremities(0)), 1, 2)
                         returnExtremityValues(previousItem) -= mismatchEndItemIndex
                      Next
                   End If
