@@ -1,4 +1,5 @@
 Imports System.Runtime.CompilerServices
+Imports System.Runtime.InteropServices
 Imports EspritConstants
 Imports ESPRIT.TechPageGUI
 Imports CallaNia.AnnexLibraries.UtilityAnnex
@@ -843,14 +844,21 @@ Partial Public Class TechPageUtilities
 
 #Region "RegisterIcon"
 
+	<DllImport("user32.dll", SetLastError:=True)>
+	Private Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+	End Function
+
 	Public Shared Sub RegisterIcon(technologyType As espTechnologyType, technologySubType As Integer, bitmap As System.Drawing.Bitmap)
 		' Registration errors are caught and discarded in this overload only. The other three
 		' overloads let them propagate to the caller.
-		Dim picture = StdOleUtilities.ToIPictureDisp(System.Drawing.Icon.FromHandle(bitmap.GetHicon()))
+		Dim hIcon = bitmap.GetHicon()
+		Dim picture = StdOleUtilities.ToIPictureDisp(System.Drawing.Icon.FromHandle(hIcon))
 		Try
 			' The size is fixed at 16 here. Use the size overloads for other sizes.
 			EspritManager.TechnologyUtility.RegisterIcon(technologyType, technologySubType, 16, picture)
 		Catch ex As Exception
+		Finally
+			If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
 		End Try
 	End Sub
 
@@ -867,8 +875,13 @@ Partial Public Class TechPageUtilities
 	''' The caller chooses the size. This overload has no error handling.
 	''' </summary>
 	Public Shared Sub RegisterIcon(technologyType As espTechnologyType, technologySubType As Integer, bitmap As System.Drawing.Bitmap, size As Integer)
-		Dim picture = StdOleUtilities.ToIPictureDisp(System.Drawing.Icon.FromHandle(bitmap.GetHicon()))
-		EspritManager.TechnologyUtility.RegisterIcon(technologyType, technologySubType, size, picture)
+		Dim hIcon = bitmap.GetHicon()
+		Try
+			Dim picture = StdOleUtilities.ToIPictureDisp(System.Drawing.Icon.FromHandle(hIcon))
+			EspritManager.TechnologyUtility.RegisterIcon(technologyType, technologySubType, size, picture)
+		Finally
+			If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+		End Try
 	End Sub
 
 	Public Shared Sub RegisterIcon(technologyType As espTechnologyType, technologySubType As Integer, icon As System.Drawing.Icon, size As Integer)
