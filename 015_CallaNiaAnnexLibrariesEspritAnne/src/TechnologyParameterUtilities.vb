@@ -1232,7 +1232,9 @@ Public Class TechnologyParameterUtilities
                                 Optional ByRef returnParameter As EspritTechnology.Parameter = Nothing) As Boolean
         returnParameter = Nothing
 
-        If Not technology.HasClCode(parameterName) Then Return False
+        Dim CLCode As Integer
+
+        If Integer.TryParse(parameterName, CLCode) AndAlso Not technology.HasClCode(CLCode) Then Return False
 
         ' Any exception from the name lookup is treated as absent, with returnParameter left
         ' Nothing.
