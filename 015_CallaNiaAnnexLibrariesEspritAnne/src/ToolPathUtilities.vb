@@ -1251,10 +1251,10 @@ Public Class ToolPathUtilities
          .Insert(itemIndex,
                  CreateToolPathItem(espToolPathItemType.espENDINSERT))
 
-         ' Every code is inserted at the same index, so the codes end up in reverse of argument
-         ' order. Pairs (A, 1), (B, 2) give Begin, B, A, End, and a single Begin and End Insert
-         ' wrap the whole set.
-         For i As Integer = 1 To CLCodesAndValuesUpperBound Step 2
+         ' Every code is inserted at the same index, so the pairs are walked from last to first to
+         ' keep argument order. Pairs (A, 1), (B, 2) give Begin, A, B, End, and a single Begin and
+         ' End Insert wrap the whole set.
+         For i As Integer = ((CLCodesAndValuesUpperBound + 1) \ 2) * 2 - 1 To 1 Step -2
 
             Dim CLCode As espToolPathItemType = DirectCast(CLCodesAndValues(i - 1), espToolPathItemType)
             Dim value As Double = CDbl(CLCodesAndValues(i))
@@ -1620,8 +1620,9 @@ Public Class ToolPathUtilities
          Return
       End If
 
-      ' The length includes every bounded item in the range, rapids included.
-      Dim computedTotalRampedLength As Double = ToolPathLengthFromTo(toolPath, fromItem, toItem)
+      ' The length includes every bounded item in the range except rapids, which are not ramped.
+      Dim computedTotalRampedLength As Double =
+         GetComGeoBoundedData(GetItemCopyArray(toolPath, fromItem, toItem).Where(Function(item) Not IsRapidType(item))).Sum(Function(element) element.Length)
 
       ' A zero length would divide by zero below, so the toolpath is then left unchanged.
       If computedTotalRampedLength <> 0.0 Then
