@@ -597,12 +597,11 @@ Public Class ToolUtilities
     ''' <remarks>Remember to delete the returned items when done using them.</remarks>
     Public Shared Function PlotCutterProfile(ByVal tool As Tech.Tool) As Esprit.GraphicObject()
         Dim profile As Feat.IComDraftConicFeature = Nothing
-        ' Any failure to build the profile is swallowed. profile stays Nothing and PlotProfile
-        ' then throws ArgumentNullException for "profile" instead of the original error.
+        ' Any failure to build the profile is passed on to the caller with its original error.
         Try
             profile = EspritManager.Document.CreateCutterProfile(tool.ToolID)
         Catch ex As Exception
-            'do nothing
+            Throw
         End Try
         Return PlotProfile(profile)
     End Function
@@ -613,12 +612,11 @@ Public Class ToolUtilities
     ''' <remarks>Remember to delete the returned items when done using them.</remarks>
     Public Shared Function PlotHolderProfile(ByVal tool As Tech.Tool) As Esprit.GraphicObject()
         Dim profile As Feat.IComDraftConicFeature = Nothing
-        ' Failures are swallowed as in PlotCutterProfile, ending in an ArgumentNullException from
-        ' PlotProfile.
+        ' Failures are passed on to the caller as in PlotCutterProfile.
         Try
             profile = EspritManager.Document.CreateHolderProfile(tool.ToolID)
         Catch ex As Exception
-            'do nothing
+            Throw
         End Try
         Return PlotProfile(profile)
     End Function
@@ -629,12 +627,11 @@ Public Class ToolUtilities
     ''' <remarks>Remember to delete the returned items when done using them.</remarks>
     Public Shared Function PlotShankProfile(ByVal tool As Tech.Tool) As Esprit.GraphicObject()
         Dim profile As Feat.IComDraftConicFeature = Nothing
-        ' Failures are swallowed as in PlotCutterProfile, ending in an ArgumentNullException from
-        ' PlotProfile.
+        ' Failures are passed on to the caller as in PlotCutterProfile.
         Try
             profile = EspritManager.Document.CreateShankProfile(tool.ToolID)
         Catch ex As Exception
-            'do nothing
+            Throw
         End Try
         Return PlotProfile(profile)
     End Function
@@ -645,12 +642,11 @@ Public Class ToolUtilities
     ''' <remarks>Remember to delete the returned items when done using them.</remarks>
     Public Shared Function PlotToolProfile(ByVal tool As Tech.Tool) As Esprit.GraphicObject()
         Dim profile As Feat.IComDraftConicFeature = Nothing
-        ' Failures are swallowed as in PlotCutterProfile, ending in an ArgumentNullException from
-        ' PlotProfile.
+        ' Failures are passed on to the caller as in PlotCutterProfile.
         Try
             profile = EspritManager.Document.CreateToolProfile(tool.ToolID)
         Catch ex As Exception
-            'do nothing
+            Throw
         End Try
         Return PlotProfile(profile)
     End Function
