@@ -181,6 +181,7 @@ Public Class VbeUtilities
 
   Public Shared Function TryCopyReference(ByVal reference As Reference, ByVal destination As VBProject,
                                           Optional ByRef returnReference As Reference = Nothing) As Boolean
+    returnReference = Nothing
     With reference
       Try
         ' Failures are swallowed, so the result only reports whether a reference was obtained.
