@@ -13,6 +13,8 @@ Public Class VersionInfoDialog
   Private ReadOnly locationSizeManager As UtilityAnnex.FormManager
   Private ReadOnly helpManager As HelpManager
 
+  Private Declare Function DestroyIcon Lib "user32.dll" (hIcon As IntPtr) As Boolean
+
   ''' <summary>
   ''' An empty URL hides the update button. Nothing for the group text falls back to the resource
   ''' title.
@@ -103,7 +105,14 @@ Public Class VersionInfoDialog
       Me.grpEspritVersion.Text = My.Resources.ESPRIT_EDGE_Version
     End If
 
-    Me.Icon = Icon.FromHandle(My.Resources.VersionInformation16.GetHicon())
+    Dim hIcon As IntPtr = My.Resources.VersionInformation16.GetHicon()
+    Try
+      Using tempIcon As Icon = Icon.FromHandle(hIcon)
+        Me.Icon = DirectCast(tempIcon.Clone(), Icon)
+      End Using
+    Finally
+      If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+    End Try
     Me.KeyPreview = True
     Me.Text = My.Resources.VersionInformationToolTip
 
