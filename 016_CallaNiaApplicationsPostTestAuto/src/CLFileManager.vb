@@ -79,9 +79,9 @@ Partial Friend Class CLFileManager
 		Try
 			File.WriteAllLines(path:=fileName, contents:=output.ToArray())
 		Catch ex As Exception
+			Return False
 		End Try
-		' Write errors are swallowed; the result only reports whether a file exists at the path
-		' afterwards.
+		' The result reports whether a file exists at the path after a successful write.
 		Return File.Exists(path:=fileName)
 	End Function
 
@@ -416,6 +416,8 @@ Partial Friend Class CLFileManager
 
 					Next
 
+					Exit For
+
 				Next
 
 				If rebuildFailureCount = 0 Then
@@ -496,6 +498,8 @@ Partial Friend Class CLFileManager
 						End With
 					Next
 
+					Exit For
+
 				Next
 
 			End If
@@ -510,7 +514,7 @@ Partial Friend Class CLFileManager
 				' written.
 				If operationOutputTechnologies.Any Then
 					Try
-						CreateFile(processFile, processList)
+						If Not CreateFile(processFile, processList) Then Throw New IOException(processFile)
 						Main.BackgroundWorker.ReportProgress(percentProgress:=1,
 							userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.ProcessFileSuccessfullySaved, defaultFormat:="Processes saved to: {0}", arg0:=processFile)})
 						If processRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputSuccessfullyCreated})
