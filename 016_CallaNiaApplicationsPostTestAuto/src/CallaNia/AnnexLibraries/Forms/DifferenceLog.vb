@@ -293,6 +293,8 @@ Public Class DifferenceLog
                 Return
             End If
 
+            Me.lastRowIndex(0) = -1
+
             ' Remove file info for rows that removed.
             Me.ignoreRowsRemoved = True
             For fileIndex As Integer = 0 To .Count - 2
@@ -311,7 +313,7 @@ Public Class DifferenceLog
         With Me.DifferenceGrid.SelectedRows
             If .Count > 0 Then
                 Dim rowIndex As Integer = .Item(0).Index
-                SelectDifference(If(rowIndex < .Count - 1, rowIndex, 0), False)
+                SelectDifference(If(rowIndex < Me.DifferenceGrid.RowCount, rowIndex, 0), False)
             End If
         End With
     End Sub
@@ -342,7 +344,7 @@ Public Class DifferenceLog
                 SelectComparison(.RowCount - 1)
             Else
                 ' All comparisons have been removed.
-                Me.DifferenceGrid.Rows.Clear()
+                Me.DifferenceGrid.DataSource = Nothing
                 Me.lastRowIndex(0) = -1
                 Me.lastRowIndex(1) = -1
             End If
