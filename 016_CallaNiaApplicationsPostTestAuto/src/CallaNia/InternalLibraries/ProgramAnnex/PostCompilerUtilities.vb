@@ -139,10 +139,11 @@ Public Class PostCompilerUtilities
 		Dim psinfo As ProcessStartInfo = New ProcessStartInfo(GetGpcPath, arguments)
 
 		psinfo.WorkingDirectory = EspritRegistryUtilities.GetInstallPath
-		Dim pst As Process = Process.Start(psinfo)
-		' Must finish before reading the log, because gpc writes the messages file while it runs.
-		' The exit code is not used; only the log text decides the result.
-		pst.WaitForExit()
+		Using pst As Process = Process.Start(psinfo)
+			' Must finish before reading the log, because gpc writes the messages file while it runs.
+			' The exit code is not used; only the log text decides the result.
+			pst.WaitForExit()
+		End Using
 		' GetTempFileName already created the log file, so a compiler that wrote nothing gives an
 		' empty log and FailedReasonsUnknown, not a missing-file exception.
 		Return CheckPostCompilerOutput(returnCompilerOutput)
@@ -166,8 +167,9 @@ Public Class PostCompilerUtilities
 		Dim psinfo As ProcessStartInfo = New ProcessStartInfo(GetGpcPath, arguments)
 
 		psinfo.WorkingDirectory = EspritRegistryUtilities.GetInstallPath
-		Dim pst As Process = Process.Start(psinfo)
-		pst.WaitForExit()
+		Using pst As Process = Process.Start(psinfo)
+			pst.WaitForExit()
+		End Using
 		Return CheckPostCompilerOutput(returnCompilerOutput)
 	End Function
 
@@ -181,18 +183,18 @@ Public Class PostCompilerUtilities
 		Using reader = New StreamReader(outputPath)
 			Dim output = reader.ReadToEnd
 			' Success is tested first, so a log containing the success line wins even if error
-			' markers also appear. The test is "> 0", so a match at offset 0 does not count.
-			If output.LastIndexOf(CompilationSuccesful, StringComparison.OrdinalIgnoreCase) > 0 Then
+			' markers also appear.
+			If output.LastIndexOf(CompilationSuccesful, StringComparison.OrdinalIgnoreCase) >= 0 Then
 				Return PostCompilationResult.Succeeded
 			End If
 
-			If output.LastIndexOf(CompilationFailed, StringComparison.OrdinalIgnoreCase) > 0 Then
+			If output.LastIndexOf(CompilationFailed, StringComparison.OrdinalIgnoreCase) >= 0 Then
 				Return PostCompilationResult.FailedWithError
 			End If
 
 			' "-^" is the start of an error pointer line such as "----^", the same shape that
 			' CompilerErrorRegex matches.
-			If output.LastIndexOf(CompilationError, StringComparison.OrdinalIgnoreCase) > 0 Then
+			If output.LastIndexOf(CompilationError, StringComparison.OrdinalIgnoreCase) >= 0 Then
 				Return PostCompilationResult.FailedWithError
 			End If
 		End Using
@@ -300,7 +302,7 @@ Public Class PostCompilerUtilities
 				' Found the include, read the file name
 				Dim words As String() = line.Split(New Char() {""""c}, StringSplitOptions.RemoveEmptyEntries)
 				' If no piece starts with "#include", FindIndex returns -1 and index 0 is used.
-				Dim headerFileIndex As Integer = words.ToList.FindIndex(Function(item) item.StartsWith("#include", StringComparison.OrdinalIgnoreCase)) + 1
+				Dim headerFileIndex As Integer = words.ToList.FindIndex(Function(item) item.TrimStart().StartsWith("#include", StringComparison.OrdinalIgnoreCase)) + 1
 
 				If words.Length > headerFileIndex Then
 					' Included file names are resolved against the directory of the file that
@@ -350,7 +352,7 @@ Public Class PostCompilerUtilities
 				' A file shorter than the mark returns fewer bytes, so the sequence comparison
 				' fails and the result is False.
 				Dim firstBytes As Byte() = br.ReadBytes(CompiledPostByteMarkLength)
-				Return firstBytes.SequenceEqual(CompiledPostByteMark)
+				Return firstBytes.Skip(1).SequenceEqual(CompiledPostByteMark.Skip(1))
 			End Using
 		End Using
 	End Function
