@@ -142,8 +142,9 @@ Public Class PostProcessorUtilities
 																		If(String.IsNullOrWhiteSpace(lookupFilePath), Nothing, singleSpace & StringUtilities.QuoteMe(lookupFilePath)), _
 																	  singleSpace, _
 																		StringUtilities.QuoteMe(outputPath))
-		Dim pstinfo As Process = Process.Start(GpPath, arguments)
-		pstinfo.WaitForExit()
+		Using pstinfo As Process = Process.Start(GpPath, arguments)
+			pstinfo.WaitForExit()
+		End Using
 		If File.Exists(outputPath) Then
 			Return RunPostResult.RunPostSucceeded
 		End If
@@ -198,8 +199,9 @@ Public Class PostProcessorUtilities
 			' Standard mode passes no option.
 			arguments = String.Concat(postOption, singleSpace, arguments)
 		End If
-		Dim pstinfo As Process = Process.Start(GpPath, arguments)
-		pstinfo.WaitForExit()
+		Using pstinfo As Process = Process.Start(GpPath, arguments)
+			pstinfo.WaitForExit()
+		End Using
 		If File.Exists(ncOutputPath) Then
 			Return RunPostResult.RunPostSucceeded
 		End If
@@ -227,9 +229,9 @@ Public Class PostProcessorUtilities
 			Case EspritConstants.espNCCodeType.espNCCodeTypeExtended
 				Return RunPostExtended(compiledPostPath, clFilePath, lookupFilePath, returnNCOutputFile)
 			Case EspritConstants.espNCCodeType.espNCCodeTypeCL
-				' CL output uses CLFileExtension without CLFileSuffix, so it can differ from
-				' OutputFileNameEndings and from returnNCOutputFile.
-				Return ListCLFile(clFilePath, lookupFilePath, ncOutputBaseName & CLFileExtension)
+				' CL output is written to returnNCOutputFile, which uses the CL entry of
+				' OutputFileNameEndings.
+				Return ListCLFile(clFilePath, lookupFilePath, returnNCOutputFile)
 			Case Else
 				Return RunPostResult.RunPostAbortedInvalidOption
 		End Select
