@@ -735,11 +735,10 @@ Public Class MachineTool
                 Next
                 ' sort the table by Part/File if requested to do so.
                 If Main.SortByPartFile Then
-                    ' With a single result, Count - 1 would be zero and Resize would be given
-                    ' no rows, so sorting is skipped.
+                    ' With a single result there is nothing to sort, so sorting is skipped.
                     If allComparisonResults.Count > 1 Then
-                        Dim sortFirstCell As Excel.Range = headerCell.Resize(allComparisonResults.Count - 1)
-                        Dim sortCellsRange As Excel.Range = headerCell.Resize(allComparisonResults.Count - 1, 15)
+                        Dim sortFirstCell As Excel.Range = headerCell.Resize(allComparisonResults.Count)
+                        Dim sortCellsRange As Excel.Range = headerCell.Resize(allComparisonResults.Count, 15)
                         ' Rows are sorted on the first column, the part name.
                         sortCellsRange.Sort(sortFirstCell, Excel.XlSortOrder.xlAscending, Type.Missing, Type.Missing, Excel.XlSortOrder.xlAscending, Type.Missing, Excel.XlSortOrder.xlAscending, Excel.XlYesNoGuess.xlNo, Type.Missing, Type.Missing, Excel.XlSortOrientation.xlSortColumns, Excel.XlSortMethod.xlPinYin, Excel.XlSortDataOption.xlSortNormal, Excel.XlSortDataOption.xlSortNormal, Excel.XlSortDataOption.xlSortNormal)
                     End If
