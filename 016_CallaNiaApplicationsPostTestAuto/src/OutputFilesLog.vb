@@ -28,6 +28,7 @@ Public Class OutputFilesLog
 
     Public Shared Sub Clear()
         Items.Clear()
+        processingIndex.Clear()
     End Sub
 
     ''' <summary>
