@@ -57,6 +57,7 @@ Public Class PartFileLog
 
     Public Shared Sub Clear()
         Items.Clear()
+        processingIndex.Clear()
     End Sub
 
     ''' <summary>
