@@ -103,7 +103,7 @@ Friend Class PostTestUtilities
     ''' </summary>
     Friend Shared ReadOnly Property DefaultSubHeaders(ByVal index As Integer, ByVal displayLineNumbers As Boolean, ByVal includeColumnForComments As Boolean, ByVal incrementalBaseline As Boolean) As String()
         Get
-            If _DefaultSubHeaders Is Nothing Then
+            If _DefaultSubHeaders(0) Is Nothing Then
                 SetDefaultSubHeaders()
             End If
             If displayLineNumbers Then
