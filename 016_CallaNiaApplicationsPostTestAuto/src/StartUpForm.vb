@@ -270,6 +270,14 @@ Public Class StartUpForm
   ''' comparison reports, 1 for verification reports and 2 for the remaining tab.
   ''' </summary>
   Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+    If (e.Error IsNot Nothing) Then
+      ReturnInterfaceToInitialState()
+      MessageBox.Show(Me, e.Error.Message, My.Application.Info.Description, MessageBoxButtons.OK)
+      If (closeAfterEscapePending) Then
+        Me.Close()
+      End If
+      Exit Sub
+    End If
     Dim result As Integer = Convert.ToInt32(e.Result)
     If (result = PostTestAutomationTask.CompareOutput) Then
       'Only show the comparison log if any setup errors have been dismissed
@@ -446,7 +454,7 @@ Public Class StartUpForm
     End With
     ' Any manual check change means the list no longer matches a saved configuration, so the name
     ' is cleared.
-    ClearTestConfigurationSelection()
+    Me.BeginInvoke(New MethodInvoker(AddressOf ClearTestConfigurationSelection))
   End Sub
 
   Private Sub MachineToolsList_SelectedValueChanged(sender As Object, e As EventArgs) Handles MachineToolsList.SelectedValueChanged
@@ -469,6 +477,7 @@ Public Class StartUpForm
     ConfigurationManager.ActiveTestConfiguration = postTestConfiguration
     If Not (SetDataSources()) Then
       Me.Close()
+      Exit Sub
     End If
     EnableForms()
     RefreshLists()
@@ -676,6 +685,7 @@ Public Class StartUpForm
     TestConfigurationSelection.Text = ConfigurationManager.ActiveTestConfiguration.Name
     If Not (SetDataSources()) Then
       Me.Close()
+      Exit Sub
     End If
     EnableForms()
     RefreshLists()
@@ -712,6 +722,7 @@ Public Class StartUpForm
         .Enabled = True
         .Show()
       End With
+      configurationDetailsWereOpen = False
     End If
   End Sub
 
@@ -922,7 +933,7 @@ Public Class StartUpForm
     Dim previousPath As String = PostTestAutomationParent
     Dim pathRoot As String = PathNameUtilities.UnSlashEnd(IO.Path.GetPathRoot(PostTestAutomationParent))
     Do
-      If (PostTestAutomationParent <> pathRoot) Then
+      If (PathNameUtilities.UnSlashEnd(PostTestAutomationParent) <> pathRoot) Then
         PostTestAutomationParent = IO.Directory.GetParent(PostTestAutomationParent).FullName
       Else
         PostTestAutomationParent = previousPath
