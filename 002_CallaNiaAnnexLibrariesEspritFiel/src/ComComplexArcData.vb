@@ -30,7 +30,7 @@ Public Class ComComplexArcData :
     Public ReadOnly Property CollapsedValue As String Implements IExpandableProperty.CollapsedValue
         Get
 
-            Return _CollapsedValue
+            Return If(_CollapsedValue, My.Resources.ComplexArcLabel)
 
         End Get
     End Property
