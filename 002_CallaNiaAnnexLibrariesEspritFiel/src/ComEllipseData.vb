@@ -27,7 +27,7 @@ Public Class ComEllipseData :
     Public ReadOnly Property CollapsedValue As String Implements IExpandableProperty.CollapsedValue
         Get
 
-            Return _CollapsedValue
+            Return If(_CollapsedValue, My.Resources.EllipseLabel)
 
         End Get
     End Property
