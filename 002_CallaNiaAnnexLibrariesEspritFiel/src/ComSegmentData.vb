@@ -26,7 +26,7 @@ Public Class ComSegmentData
 
     <Browsable(False)> Public ReadOnly Property CollapsedValue As String Implements IExpandableProperty.CollapsedValue
         Get
-            Return _CollapsedValue
+            Return If(_CollapsedValue, My.Resources.SegmentLabel)
         End Get
     End Property
 
