@@ -24,7 +24,7 @@ Public Class ComLineData
 
     <Browsable(False)> Public ReadOnly Property CollapsedValue As String Implements IExpandableProperty.CollapsedValue
         Get
-            Return _CollapsedValue
+            Return If(_CollapsedValue, My.Resources.LineLabel)
         End Get
     End Property
 
