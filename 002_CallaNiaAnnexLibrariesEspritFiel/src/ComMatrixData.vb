@@ -21,7 +21,7 @@ Public Class ComMatrixData
 
     Public ReadOnly Property CollapsedValue As String Implements IExpandableProperty.CollapsedValue
         Get
-            Return _CollapsedValue
+            Return If(_CollapsedValue, My.Resources.MatrixLabel)
         End Get
     End Property
     Public Sub New()
