@@ -168,6 +168,7 @@ Partial Public Class eMergePackage
                 merged.Add(featureData)
             End If
         Next
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(backingStream)
         Return merged
     End Function
 
