@@ -11,6 +11,8 @@ Public Class GridTranslation
     Private optionsPath As String
     Private options As GridTranslationOptions
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Protected Overrides Sub OnHelpRequested(hevent As HelpEventArgs)
         Connect.HelpManager.ShowHelp(Me)
         hevent.Handled = True
@@ -20,7 +22,9 @@ Public Class GridTranslation
 
     Protected Overrides Sub OnLoad(e As EventArgs)
         MyBase.OnLoad(e)
-        Me.Icon = System.Drawing.Icon.FromHandle(My.Resources.GridTranslation16.GetHicon)
+        Dim iconHandle As IntPtr = My.Resources.GridTranslation16.GetHicon
+        Me.Icon = CType(System.Drawing.Icon.FromHandle(iconHandle).Clone(), System.Drawing.Icon)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(iconHandle)
         frmManager = New FormManager(Me, My.Settings, False)
         optionsPath = OptionsManager.GetOptions(Of GridTranslationOptions)("GridTranslation", options, True)
         SetDataBindings()
