@@ -94,7 +94,9 @@ Partial Public Class GraphicObjectUtilities
     ''' <summary>The objects a technology geometry text stands for; Nothing when it cannot be decoded.</summary>
     Public Shared Function Decode(encodedElements As String) As Object()
         Try
-            Return EspritManager.Document.DecodeTechnologyGeometry(encodedElements)
+            ' A single entity decodes to the object itself rather than an array.
+            Dim decoded As Object = EspritManager.Document.DecodeTechnologyGeometry(encodedElements)
+            Return If(decoded Is Nothing, Nothing, If(TryCast(decoded, Object()), New Object() {decoded}))
         Catch ex As Exception
             Return Nothing
         End Try
