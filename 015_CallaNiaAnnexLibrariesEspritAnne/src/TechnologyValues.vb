@@ -117,12 +117,12 @@ Public Class TechnologyValues
 #Region "GetValue Functions"
 
     ''' <summary>
-    ''' Name-based overloads: the same name is used for both the existence check and the Item
-    ''' lookup.
+    ''' Name-based overloads: the name is a parameter's name or its CL code's text, checked as in
+    ''' ParameterExists before the Item lookup.
     ''' </summary>
     Public Shared Function GetBooleanValue(ByVal technology As EspritTechnology.ITechnology, ByVal parameterName As String) As Boolean
         With technology
-            If .HasClCode(parameterName) Then
+            If TechnologyParameterUtilities.ParameterExists(technology, parameterName) Then
                 Return CBool(.Item(parameterName).Value)
             End If
         End With
@@ -130,7 +130,7 @@ Public Class TechnologyValues
 
     Public Shared Function GetDoubleValue(ByVal technology As EspritTechnology.ITechnology, ByVal parameterName As String) As Double
         With technology
-            If .HasClCode(parameterName) Then
+            If TechnologyParameterUtilities.ParameterExists(technology, parameterName) Then
                 Return CDbl(.Item(parameterName).Value)
             End If
         End With
@@ -138,7 +138,7 @@ Public Class TechnologyValues
 
     Public Shared Function GetIntegerValue(ByVal technology As EspritTechnology.ITechnology, ByVal parameterName As String) As Integer
         With technology
-            If .HasClCode(parameterName) Then
+            If TechnologyParameterUtilities.ParameterExists(technology, parameterName) Then
                 Return CInt(.Item(parameterName).Value)
             End If
         End With
@@ -146,7 +146,7 @@ Public Class TechnologyValues
 
     Public Shared Function GetStringValue(ByVal technology As EspritTechnology.ITechnology, ByVal parameterName As String) As String
         With technology
-            If .HasClCode(parameterName) Then
+            If TechnologyParameterUtilities.ParameterExists(technology, parameterName) Then
                 Return CStr(.Item(parameterName).Value)
             End If
         End With
@@ -160,7 +160,7 @@ Public Class TechnologyValues
     Public Shared Function TryGetBooleanValue(ByVal technology As EspritTechnology.ITechnology, ByVal parameterName As String, _
                                                         ByRef returnBooleanValue As Boolean) As Boolean
         With technology
-            If .HasClCode(parameterName) Then
+            If TechnologyParameterUtilities.ParameterExists(technology, parameterName) Then
                 returnBooleanValue = CBool(.Item(parameterName).Value)
                 Return True
             End If
@@ -170,7 +170,7 @@ Public Class TechnologyValues
     Public Shared Function TryGetDoubleValue(ByVal technology As EspritTechnology.ITechnology, ByVal parameterName As String, _
                                               ByRef returnDoubleValue As Double) As Boolean
         With technology
-            If .HasClCode(parameterName) Then
+            If TechnologyParameterUtilities.ParameterExists(technology, parameterName) Then
                 returnDoubleValue = CDbl(.Item(parameterName).Value)
                 Return True
             End If
@@ -180,7 +180,7 @@ Public Class TechnologyValues
     Public Shared Function TryGetIntegerValue(ByVal technology As EspritTechnology.ITechnology, ByVal parameterName As String, _
                                               ByRef returnIntegerValue As Integer) As Boolean
         With technology
-            If .HasClCode(parameterName) Then
+            If TechnologyParameterUtilities.ParameterExists(technology, parameterName) Then
                 returnIntegerValue = CInt(.Item(parameterName).Value)
                 Return True
             End If
@@ -190,7 +190,7 @@ Public Class TechnologyValues
     Public Shared Function TryGetStringValue(ByVal technology As EspritTechnology.ITechnology, ByVal parameterName As String, _
                                              ByRef returnStringValue As String) As Boolean
         With technology
-            If .HasClCode(parameterName) Then
+            If TechnologyParameterUtilities.ParameterExists(technology, parameterName) Then
                 returnStringValue = CStr(.Item(parameterName).Value)
                 Return True
             End If
