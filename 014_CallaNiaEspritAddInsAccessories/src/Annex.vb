@@ -126,17 +126,17 @@ Friend Class EnumResourceConverter : Inherits ComponentModel.EnumConverter
     ''' <summary>
     ''' value must be a named member of the enum: GetName returns Nothing for any other value,
     ''' such as a combination of flags, and GetField then throws. A found description is
-    ''' returned whatever destinationType is.
+    ''' returned only when a string is asked for.
     ''' </summary>
     Public Overrides Function ConvertTo(context As ComponentModel.ITypeDescriptorContext, culture As Globalization.CultureInfo, value As Object, destinationType As Type) As Object
         Dim retVal As Object
         Dim fld As Reflection.FieldInfo = _enumType.GetField([Enum].GetName(_enumType, value))
         Dim descriptionAttribute As DescriptionResourceAttribute = TryCast(Attribute.GetCustomAttribute(fld, descriptionResourceAttributeType), DescriptionResourceAttribute)
-        If descriptionAttribute Is Nothing = False Then
+        If descriptionAttribute Is Nothing = False AndAlso destinationType.Equals(stringType) Then
             retVal = descriptionAttribute.Description
         Else
             Dim defaultDescriptionAttribute As ComponentModel.DescriptionAttribute = TryCast(Attribute.GetCustomAttribute(fld, descriptionAttributeType), ComponentModel.DescriptionAttribute)
-            If defaultDescriptionAttribute Is Nothing = False Then
+            If defaultDescriptionAttribute Is Nothing = False AndAlso destinationType.Equals(stringType) Then
                 retVal = defaultDescriptionAttribute.Description
             Else
                 If MyBase.CanConvertTo(context, destinationType) Then
