@@ -73,12 +73,12 @@ Friend Class EnumResourceConverter
         ' also the text ConvertFrom matches on the way back.
         Dim fName As FieldInfo = _enumType.GetField(System.[Enum].GetName(_enumType, value))
         Dim at As DescriptionResourceAttribute = TryCast(Attribute.GetCustomAttribute(fName, descriptionResourceAttributeType), DescriptionResourceAttribute)
-        If at IsNot Nothing Then
+        If at IsNot Nothing AndAlso destinationType.Equals(stringType) Then
             Return at.Description
         End If
 
         Dim at2 As DescriptionAttribute = TryCast(Attribute.GetCustomAttribute(fName, descriptionAttributeType), DescriptionAttribute)
-        If at2 IsNot Nothing Then
+        If at2 IsNot Nothing AndAlso destinationType.Equals(stringType) Then
             Return at2.Description
         End If
 
