@@ -98,13 +98,12 @@ Friend Class EnumResourceConverter
         Dim field As FieldInfo = _enumType.GetField([Enum].GetName(_enumType, value))
         Dim customAttribute As DescriptionResourceAttribute = TryCast(System.Attribute.GetCustomAttribute(field, descriptionResourceAttributeType), DescriptionResourceAttribute)
         ' A resource description wins over a plain Description, and the member name is used only
-        ' when neither exists. In both attribute cases a string is returned whatever
-        ' destinationType asks for.
-        If customAttribute IsNot Nothing Then
+        ' when neither exists or another type than a string is asked for.
+        If customAttribute IsNot Nothing AndAlso destinationType.Equals(stringType) Then
             result = customAttribute.Description
         Else
             Dim displayAttribute As DescriptionAttribute = TryCast(System.Attribute.GetCustomAttribute(field, descriptionAttributeType), DescriptionAttribute)
-            If displayAttribute IsNot Nothing Then
+            If displayAttribute IsNot Nothing AndAlso destinationType.Equals(stringType) Then
                 result = displayAttribute.Description
             Else
                 If MyBase.CanConvertTo(context, destinationType) Then
