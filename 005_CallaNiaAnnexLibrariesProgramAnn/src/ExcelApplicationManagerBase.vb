@@ -154,7 +154,7 @@ Public Class ExcelApplicationManagerBase
         Dim currentProcessList = GetProcesses()
 
         For Each currentProcess In currentProcessList
-            If Not previousProcessList.Contains(currentProcess) Then
+            If Not previousProcessList.Any(Function(previousProcess) previousProcess.Id = currentProcess.Id) Then
 
                 ManagedProcesses.Add(currentProcess)
             End If
