@@ -147,6 +147,16 @@ Public Class EspritFieldMarshalsTests
     End Sub
 
     <Fact>
+    Public Sub ShapeDialogDataSavesAndLoads()
+        Dim rectangle As RectangleData = Nothing, slot As SlotData = Nothing, polygon As PolygonData = Nothing
+        Assert.True(SerializationUtilities.TryDeserialize(SerializationUtilities.SerializeDataContract(New RectangleData() With {.Length = 6, .Height = 4}), rectangle))
+        Assert.True(SerializationUtilities.TryDeserialize(SerializationUtilities.SerializeDataContract(New SlotData() With {.Length = 8, .Height = 2}), slot))
+        Assert.True(SerializationUtilities.TryDeserialize(SerializationUtilities.SerializeDataContract(New PolygonData() With {.NumberOfSides = 6, .SideLength = 3, .FilletRadius = 0.5}), polygon))
+        Assert.Equal({6.0, 4.0, 8.0, 2.0}, {rectangle.Length, rectangle.Height, slot.Length, slot.Height})
+        Assert.Equal({6.0, 3.0, 0.5}, {polygon.NumberOfSides, polygon.SideLength, polygon.FilletRadius})
+    End Sub
+
+    <Fact>
     Public Sub RulesTheJobsRestOn()
         ' A D-hole's flat must cut its circle: an offset at or past the radius, or a radius at or
         ' below the offset, is ignored.
