@@ -157,6 +157,15 @@ Public Class EspritFieldMarshalsTests
     End Sub
 
     <Fact>
+    Public Sub CenterLineOptionsSaveAndLoad()
+        Dim options As New CenterLineDimensionOptions() With {.CrossHairRadius = 5, .InsideGapDistance = 3, .OutsideExtensionDistance = 7, .InsideDimensionsPercent = False}
+        Dim loaded As CenterLineDimensionOptions = Nothing
+        Assert.True(SerializationUtilities.TryDeserialize(SerializationUtilities.SerializeDataContract(options), loaded))
+        Assert.Equal({5.0, 8.0, 3.0, 7.0}, {loaded.CrossHairRadius, loaded.InsideRadius, loaded.InsideGapDistance, loaded.OutsideExtensionDistance})
+        Assert.False(loaded.InsideDimensionsPercent)
+    End Sub
+
+    <Fact>
     Public Sub RulesTheJobsRestOn()
         ' A D-hole's flat must cut its circle: an offset at or past the radius, or a radius at or
         ' below the offset, is ignored.
