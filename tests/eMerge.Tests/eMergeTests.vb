@@ -165,6 +165,16 @@ Public Class eMergeTests
     End Sub
 
     <Fact>
+    Public Sub ImportIntoTheSameDocumentReusesItsWorkCoordinate()
+        Dim packagePath As String = Path.Combine(folder, "Same.emp")
+        Using manager As New eMergeManager()
+            manager.AutoExport(document, packagePath, Nothing)
+            Assert.True(manager.AutoImport(document, packagePath, True))
+        End Using
+        Assert.Equal("Setup 1", document.WorkCoordinates.Cast(Of Esprit.WorkCoordinate).Single().Name)
+    End Sub
+
+    <Fact>
     Public Sub ColumnChooserHidesAColumnAndTheLayoutIsRestored()
         Dim configFolder As String = Nothing
         EspritAddInUtilities.HasConfigFolder("CallaNia.EspritAddIns.eMerge", configFolder)
