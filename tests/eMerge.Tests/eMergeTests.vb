@@ -175,6 +175,18 @@ Public Class eMergeTests
     End Sub
 
     <Fact>
+    Public Sub CustomizeShowsNoTabForAKindTheDocumentLacks()
+        Dim stlGrids As Control() = Nothing
+        Using manager As New eMergeManager()
+            manager.SetDocument(document, Nothing)
+            RunDialog(Sub() manager.ShowDialog(),
+                      Sub() Find(Of Button)(manager, "CustomizeButton").PerformClick(),
+                      Sub() stlGrids = Newest().Controls.Find("STLModelsGrid", True))
+        End Using
+        Assert.Empty(stlGrids)
+    End Sub
+
+    <Fact>
     Public Sub ColumnChooserHidesAColumnAndTheLayoutIsRestored()
         Dim configFolder As String = Nothing
         EspritAddInUtilities.HasConfigFolder("CallaNia.EspritAddIns.eMerge", configFolder)
