@@ -23,4 +23,11 @@ Public Class MathAnnexTests
         Assert.True(tolerance.WithinTolerance(0.005))
         Assert.True(tolerance.OverTolerance(-0.02))
     End Sub
+
+    <Fact>
+    Public Sub MathUtilitiesTakeEveryCountAndPercentTheyAccept()
+        Assert.Equal(0.25, MathUtilities.AverageOf(16, 0.2, 0.3), 15)
+        Assert.Equal(3.1415926535, MathUtilities.Trunc(3.14159265358979, 10), 12)
+        Assert.Equal(0.0, MathUtilities.ToRatio(0.0))
+    End Sub
 End Class
