@@ -31,3 +31,22 @@ Public Class StringExtensionsTests
     End Sub
 
 End Class
+
+Public Class FileUtilitiesTests
+
+    <Fact>
+    Public Sub ShortFilesAndFailedCopiesAreReportedWithoutLosingData()
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Try
+            Dim listing = IO.Path.Combine(folder, "part.txt")
+            IO.File.WriteAllText(listing, "one line")
+            Assert.False(FileUtilities.IsEspritCLFileListing(listing))
+            Assert.False(FileUtilities.TryOverwriteFile(IO.Path.Combine(folder, "missing.txt"), listing))
+            Assert.Equal("one line", IO.File.ReadAllText(listing))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+End Class
