@@ -50,3 +50,15 @@ Public Class FileUtilitiesTests
     End Sub
 
 End Class
+
+Public Class DirectoryUtilitiesTests
+
+    <Fact>
+    Public Sub RootPathHasNoParent()
+        Dim root = IO.Path.GetPathRoot(IO.Path.GetTempPath())
+        Assert.Equal(root, DirectoryUtilities.GetSurvivingParent(root))
+        Dim parent As IO.DirectoryInfo = Nothing
+        Assert.False(DirectoryUtilities.TryGetParentDirectory(root, parent))
+    End Sub
+
+End Class
