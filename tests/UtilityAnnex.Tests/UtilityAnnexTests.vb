@@ -62,3 +62,14 @@ Public Class DirectoryUtilitiesTests
     End Sub
 
 End Class
+
+Public Class StringUtilitiesTests
+
+    <Fact>
+    Public Sub SeparateListTakesValueArraysAndRounds()
+        Assert.Equal("1,2", StringUtilities.CommaSeparate(New Integer() {1, 2}))
+        Assert.Equal("", StringUtilities.TabSeparate())
+        Assert.Equal("1" & vbTab & "3", StringUtilities.TabSeparateRounded(0, New Double() {1.4, 2.6}))
+    End Sub
+
+End Class
