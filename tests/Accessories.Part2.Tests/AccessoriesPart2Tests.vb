@@ -515,6 +515,26 @@ Public Class AccessoriesPart2Tests
     End Sub
 
     <Fact>
+    Public Sub CoordinateDimensionOpensWithItsSavedZOptionAndLabelsInItsSavedThreeValueFormat()
+        host.Run("point p1 1 2 3")
+        host.Run("point p2 5 6 0")
+        host.Application.Configuration.ConfigurationAnnotation.Font = New TestFont With {.Name = "Arial", .Size = 10}
+        ' The options as the dialog saved them last: with Z, in a custom format of three values.
+        Dim optionsPath As String = OptionsManager.GetOptions("CoordinateDimensionOptions", New CoordinateDimensionOptions())
+        OptionsManager.Save(New CoordinateDimensionOptions With {.IncludeZ = True, .Format = CoordinateDimensionFormat.Custom, .CustomFormat = "X# Y# Z#"}, optionsPath)
+        Try
+            RunCommand("CoordinateDimension")
+            Dim dialog As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Single(Function(form) form.GetType().Name = "CoordinateDimension")
+            document.ActiveSelectionSet.Digitize(host.Items("p1"))
+            document.ActiveSelectionSet.Digitize(host.Items("p2"))
+            dialog.Close()
+            Assert.Equal("X1 Y2 Z3", document.GraphicsCollection.OfType(Of Esprit.Dimension)().Single().Notes(1).String)
+        Finally
+            File.Delete(optionsPath)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FeatureShapeDialogsOpenOnceAndMakeAFeatureAtEachPickedPoint()
         host.Run("point p1 0 0 0")
         host.Run("point p2 20 0 0")
