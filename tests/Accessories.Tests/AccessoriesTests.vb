@@ -346,6 +346,20 @@ Public Class AccessoriesTests
     End Sub
 
     <Fact>
+    Public Sub ATechnologyPageWithoutAGeneralGroupOpensWhileTheFeedUnitOptionIsOn()
+        Settings("ShowFeedUnit") = True
+        Dim document As Esprit.Document = host.Application.Document
+        ' Rough turning (394) with its speed (191) and feed (416), on a page of the Custom group only.
+        Dim technology = CType(New EspritTechnology.TechnologyUtility().CreateTechnology(CType(394, EspritConstants.espTechnologyType), document.SystemUnit), EspritTechnology.Technology)
+        For Each clCode As Integer In {191, 416}
+            technology.AddParameter(New EspritTechnology.Parameter With {.Name = CStr(clCode), .ClCode = clCode, .Value = 1.0})
+        Next
+
+        document.GUI.EditTechnology(technology)
+        Assert.Equal({"Custom"}, document.GUI.LastTechPage.Groups.Select(Function(group) group.Name))
+    End Sub
+
+    <Fact>
     Public Sub ANewRoughTurningOperationWithDwellPulloutsGetsADwellAfterEachMaximumCutLengthOfItsFeed()
         host.Run("disconnect")
         Settings("EnableTurningInsertPullouts") = True
