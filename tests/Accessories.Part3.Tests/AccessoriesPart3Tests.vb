@@ -385,6 +385,21 @@ Public Class AccessoriesPart3Tests
     End Sub
 
     <Fact>
+    Public Sub ExpressionEditorByParameterNameListsNothingWhenNoParameterHasAnExpression()
+        AddOperationWithFeed("Rough", "")
+        RunCommand("ExpressionEditor")
+        Dim editor As ExpressionEditor = Windows.Forms.Application.OpenForms.OfType(Of ExpressionEditor)().Single()
+        Try
+            editor.cboDisplayMode.SelectedIndex = 5
+            Raise(editor.cboDisplayMode, "OnSelectionChangeCommitted", EventArgs.Empty)
+            Assert.Empty(editor.cboDisplayItem.Items)
+            Assert.False(editor.dgvExpressions.ColumnHeadersVisible)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SelectionManagerSavesTheGroupUnderANewNameAppendsToItAndActivatesItAskingAgainForANameInUse()
         host.Run("point p1 0 0 0")
         host.Run("point p2 5 0 0")
