@@ -205,6 +205,24 @@ Public Class AccessoriesPart2Tests
     End Sub
 
     <Fact>
+    Public Sub ModifyTextShowsNoTextForANotesObjectWithoutNotesPickedAfterANote()
+        Dim notes As New Esprit.Notes()
+        notes.Add().String = "first"
+        Dim empty As New Esprit.Notes()
+        document.GraphicsCollection.Add(notes)
+        document.GraphicsCollection.Add(empty)
+        document.Group.Clear()
+        document.Group.Add(notes)
+        RunCommand("ModifyText")
+        Dim dialog As Windows.Forms.Form = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Single(Function(form) form.Name = "ModifyText")
+        Dim noteText As Windows.Forms.TextBox = AllControls(dialog).OfType(Of Windows.Forms.TextBox)().Single(Function(box) box.Name = "txtNoteText")
+        Assert.Equal("first", noteText.Text)
+        document.ActiveSelectionSet.Digitize(empty)
+        Assert.Equal("", noteText.Text)
+        dialog.Close()
+    End Sub
+
+    <Fact>
     Public Sub AnalysisParametersAreSavedToAFileAndOpenedBackWithTheChosenParts()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "Accessories.Part2.Tests", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
