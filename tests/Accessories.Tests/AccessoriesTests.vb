@@ -146,6 +146,18 @@ Public Class AccessoriesTests
     End Sub
 
     <Fact>
+    Public Sub TheOptionsDialogKeepsTheStoredValuesOfTheOptionsItHides()
+        Settings("StandardViewsFromActiveWorkPlane") = True
+        Settings("OptionSaveAndRestoreGraphicsWindows") = True
+        Settings.Save()
+        WhileModal(Sub() RunCommand("Options"), Sub(form) CType(form, OptionsDialog).ButtonOK.PerformClick())
+
+        Settings.Reload()
+        Assert.True(CBool(Settings("StandardViewsFromActiveWorkPlane")))
+        Assert.True(CBool(Settings("OptionSaveAndRestoreGraphicsWindows")))
+    End Sub
+
+    <Fact>
     Public Sub VersionInformationOpensItsDialogAndHelpEntriesFollowTheHelpFilesThere()
         Dim shown As String = WhileModal(Sub() RunCommand("About2"))
         Assert.NotNull(shown)
