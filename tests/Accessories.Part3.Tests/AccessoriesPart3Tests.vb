@@ -745,4 +745,26 @@ Public Class AccessoriesPart3Tests
         Assert.All(feeds, Sub(feed) Assert.Equal({0.0, -5}, {feed.StartPoint.Z, feed.EndPoint.Z}))
     End Sub
 
+    <Fact>
+    Public Sub PlungeMillPlungesEachLocationOnceUpToTheLastAlongAFloorRisingFromItsStart()
+        Dim finishing = AddFinishingOperation(EspritConstants.espToolType.espMillToolEndMill, 0, 20)
+        CType(finishing.ToolPath.Items.Cast(Of Esprit.ToolPathItem)().Last().data, EspritGeometry.ComSegment).EndPoint = New EspritGeometry.ComPointClass(20, 0, -1)
+        Dim utility = CType(document.TechnologyUtility, EspritTechnology.TechnologyUtility)
+        Dim typeStep As EspritTechnology.TechnologyUtility.OnCustomizeGuiEventHandler =
+            Sub(technology, page)
+                CType(technology, EspritTechnology.Technology)("217").Value = 10.0
+                CType(technology, EspritTechnology.Technology)("353").Value = 2.0
+            End Sub
+        AddHandler utility.OnCustomizeGui, typeStep
+        Try
+            document.Group.Add(finishing)
+            MachiningAccessories.PlungeMill(Nothing)
+        Finally
+            RemoveHandler utility.OnCustomizeGui, typeStep
+        End Try
+        Dim plunge = document.PartOperations.Cast(Of Esprit.PartOperation)().Last()
+        Dim plunges = plunge.ToolPath.Items.Cast(Of Esprit.ToolPathItem)().Where(Function(item) item.Type = EspritConstants.espToolPathItemType.espLINEAR).Select(Function(item) CType(item.data, EspritGeometry.ComSegment)).Where(Function(feed) feed.EndPoint.Z < feed.StartPoint.Z).ToList()
+        Assert.Equal({0.0, 10, 20}, plunges.Select(Function(feed) feed.StartPoint.X))
+    End Sub
+
 End Class
