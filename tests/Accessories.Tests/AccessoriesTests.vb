@@ -399,6 +399,33 @@ Public Class AccessoriesTests
     End Sub
 
     <Fact>
+    Public Sub ARoughTurningOperationWithDwellPulloutsByNumberOfPassesKeepsEachCutOnce()
+        host.Run("disconnect")
+        Settings("EnableTurningInsertPullouts") = True
+        Start()
+        Dim document As Esprit.Document = host.Application.Document
+        Dim profile As Esprit.FeatureChain = document.FeatureChains.Add(Nothing)
+        profile.Add(document.Segments.Add(document.GetPoint(20, 0, 0), document.GetPoint(20, 0, -35)))
+
+        ' Rough turning (394) with dwell pullouts (7) after every pass (4071 = 1, 4073 = 1), turret 1.
+        Dim technology = CType(New EspritTechnology.TechnologyUtility().CreateTechnology(CType(394, EspritConstants.espTechnologyType), document.SystemUnit), EspritTechnology.Technology)
+        For Each clCodeAndValue In {({792, 1.0}), ({4069, 7.0}), ({4071, 1.0}), ({4073, 1.0}), ({261, 0.0}), ({172, 2.0})}
+            technology.AddParameter(New EspritTechnology.Parameter With {.Name = CStr(clCodeAndValue(0)), .ClCode = CInt(clCodeAndValue(0)), .Value = clCodeAndValue(1)})
+        Next
+        Dim operation As New Esprit.PartOperation With {.Technology = technology, .Feature = profile}
+        Dim item = Function(type As Integer, data As Object) New Esprit.ToolPathItem With {.Type = CType(type, EspritConstants.espToolPathItemType), .data = data, .ElementData = New Double(9) {}}
+        Dim cut = Function(x As Double) item(14, New EspritGeometry.ComSegmentClass With {.StartPoint = New EspritGeometry.ComPointClass(x, 0, 0), .EndPoint = New EspritGeometry.ComPointClass(x, 0, -35)})
+        operation.ToolPath.Items.AddRange({item(24, Nothing), item(27, New EspritGeometry.ComPointClass(25, 0, 2)), cut(21),
+                                           item(26, New EspritGeometry.ComPointClass(25, 0, 2)), cut(20),
+                                           item(26, New EspritGeometry.ComPointClass(25, 0, 2)), item(25, Nothing)})
+
+        document.PartOperations.Add(operation)
+
+        Dim cuts = operation.ToolPath.Items.Where(Function(i) CInt(i.Type) = 14).Select(Function(i) CType(i.data, EspritGeometry.ComSegment).StartPoint.X)
+        Assert.Equal({21.0, 20.0}, cuts)
+    End Sub
+
+    <Fact>
     Public Sub ATurningPageShowsThePulloutFieldsAndItsOKKeepsTheirValuesAsTheNextDefaults()
         host.Run("disconnect")
         Settings("EnableTurningInsertPullouts") = True
