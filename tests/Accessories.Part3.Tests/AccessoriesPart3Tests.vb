@@ -257,6 +257,26 @@ Public Class AccessoriesPart3Tests
     End Sub
 
     <Fact>
+    Public Sub SaveAllProcessesLeavesTheSuffixOutOnceItsBoxIsClearedAgain()
+        Dim folder As String = Path.Combine(settingsFolder, "SaveAllProcessesSuffix")
+        Directory.CreateDirectory(folder)
+        document.SaveAs(Path.Combine(folder, "Part.esprit"))
+        document.PartOperations.Add(New EspritTechnology.Technology() With {.TechnologyType = EspritConstants.espTechnologyType.espTechChamfer}).Name = "Rough"
+        AnswerDialogs(Sub() RunCommand("SaveAllProcesses"),
+                      Sub(form)
+                          Dim dialog = CType(form, SaveProcessesDialog)
+                          dialog.chkAddSuffix.Checked = True
+                          dialog.txtSuffix.Text = "_A"
+                          Raise(dialog.txtSuffix, "OnValidating", New ComponentModel.CancelEventArgs())
+                          Raise(dialog.txtSuffix, "OnValidated", EventArgs.Empty)
+                          dialog.chkAddSuffix.Checked = False
+                          Click("OK")(dialog)
+                      End Sub, Click("OK"))
+        Assert.True(Directory.Exists(Path.Combine(folder, "Part")))
+        Assert.False(Directory.Exists(Path.Combine(folder, "Part_A")))
+    End Sub
+
+    <Fact>
     Public Sub RemoveUnusedToolsKeepsOnlyTheToolsOperationsUse()
         For Each id As String In {"T1", "T2", "T3", "T4"}
             host.Run($"tool {id} espMillEndMill")
