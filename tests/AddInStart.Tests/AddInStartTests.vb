@@ -116,6 +116,21 @@ Partial Public Class AddInStartTests
     End Sub
 
     <Fact>
+    Public Sub SelectionSavedAgainUnderARemovedNameActivatesItsNewEntities()
+        host.Run("open Selections.esp")
+        host.Run("segment s1 0 0 0 10 0 0")
+        host.Run("circle c1 20 0 0 4")
+        host.Run("select s1")
+        Assert.True(SelectionsManager.SaveSelection("Selection 2"))
+        Assert.True(SelectionsManager.RemoveSelection("Selection 2"))
+        host.Run("select c1")
+        Assert.True(SelectionsManager.SaveSelection("Selection 2"))
+        host.Run("select")
+        Assert.True(SelectionsManager.ActivateSavedSelection("Selection 2"))
+        Assert.Equal({host.Items("c1")}, host.Application.Document.ActiveSelectionSet.Cast(Of Object)())
+    End Sub
+
+    <Fact>
     Public Sub SavedConfigurationKeepsEachOperationsSuppressState()
         Dim operations As Esprit.PartOperations = host.Application.Document.PartOperations
         operations.Add(New EspritTechnology.Technology()).Suppress = True
