@@ -145,6 +145,17 @@ Partial Public Class AddInStartTests
     End Sub
 
     <Fact>
+    Public Sub ConfigurationIsSavedInTheDocumentOpenedAfterAClose()
+        host.Run("open Configurations.esp")
+        host.Run("click Test.SaveConfiguration")
+        host.Run("close")
+        host.Run("open Other.esp")
+        host.Run("click Test.SaveConfiguration")
+        Dim saved = DirectCast(host.Application.Document.CustomProperties("CallaNia_ConfigurationManager"), EspritProperties.CustomProperties)
+        Assert.Equal("Configuration 1", saved(1).Name)
+    End Sub
+
+    <Fact>
     Public Sub GeometryGoesToComGeometryAndBackIntoTheDocument()
         host.Run("segment s1 1 2 3 4 6 3")
         host.Run("arc a1 0 0 0 5 0 90")
