@@ -74,4 +74,22 @@ Public Class EspritAnnexTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ANegativeStartElementCountsFromTheEndOfAClosedChain()
+        Dim document = application.OpenDocument("chain.esp")
+        Try
+            Dim corners = {document.Points.Add(0, 0, 0), document.Points.Add(10, 0, 0), document.Points.Add(10, 10, 0), document.Points.Add(0, 10, 0)}
+            Dim chain = document.FeatureChains.Add(corners(0))
+            For i = 0 To 3
+                chain.Add(document.Segments.Add(corners(i), corners((i + 1) Mod 4)))
+            Next
+            Dim last = chain.Item(4)
+            FeatureUtilities.ChangeStartElement(chain, -1)
+            Assert.Same(last, chain.Item(1))
+            Assert.Equal(4, chain.Count)
+        Finally
+            application.CloseDocument()
+        End Try
+    End Sub
+
 End Class
