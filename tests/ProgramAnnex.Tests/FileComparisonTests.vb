@@ -57,6 +57,20 @@ Public Class FileComparisonTests
     End Sub
 
     <Fact>
+    Public Sub TextComparer_ComparesToTheEndWhenOneFileReachesItsLastLineFirst()
+        Dim shortFile As String = MakeFile("a.txt", "alpha", "beta", "gamma")
+        Dim longFile As String = MakeFile("b.txt", "alpha", "beta", "other", "added 1", "added 2")
+        Dim lastMatches As String = MakeFile("c.txt", "alpha", "one", "two", "omega")
+        Dim longer As String = MakeFile("d.txt", "alpha", "uno", "dos", "omega", "added")
+
+        Dim results As ITextFileComparisonResults = New TextFileComparer().Compare(shortFile, longFile)
+        Dim searched As ITextFileComparisonResults = New TextFileComparer().Compare(lastMatches, longer)
+
+        Assert.Equal({"alpha", "beta", "other", "added 1", "added 2"}, results.Lines.Select(Function(line) line.File2Line))
+        Assert.Equal({"alpha", "uno", "dos", "omega", "added"}, searched.Lines.Where(Function(line) line.File2Line IsNot Nothing).Select(Function(line) line.File2Line))
+    End Sub
+
+    <Fact>
     Public Sub ClComparer_LineNumbersOnlyAreCosmetic()
         Dim file1 As String = MakeFile("a.cl", "1 LOAD/TOOL,1", "2 GOTO/0,0,5", "3 FEDRAT/100", "FINI")
         Dim file2 As String = MakeFile("b.cl", "10 LOAD/TOOL,1", "20 GOTO/0,0,5", "30 FEDRAT/100", "FINI")
