@@ -71,6 +71,20 @@ Public Class FileComparisonTests
     End Sub
 
     <Fact>
+    Public Sub NcCodeUtilities_StripsEachCommentAloneAndReadsAFeedrateWithADecimalPoint()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim feedrate As Double
+            Assert.Equal("G1X1", NCCodeUtilities.StripComment("G1(A)X1(B)"))
+            Assert.Equal("G1X1", NCCodeUtilities.StripFeedrate("G1X1F12.5", feedrate))
+            Assert.Equal(12.5, feedrate)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClComparer_LineNumbersOnlyAreCosmetic()
         Dim file1 As String = MakeFile("a.cl", "1 LOAD/TOOL,1", "2 GOTO/0,0,5", "3 FEDRAT/100", "FINI")
         Dim file2 As String = MakeFile("b.cl", "10 LOAD/TOOL,1", "20 GOTO/0,0,5", "30 FEDRAT/100", "FINI")
