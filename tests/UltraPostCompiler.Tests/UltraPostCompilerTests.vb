@@ -125,6 +125,17 @@ Public Class UltraPostCompilerTests
     End Sub
 
     <Fact>
+    Public Sub TngOptionFindsAnIndentedInclude()
+        Using run As New UltraPostCompilerRun
+            run.Post("version.inc", "PostProcessorVersion: 2")
+            run.Post("versioned.asc", "  #include ""version.inc""", "@start_of_job", "end")
+            run.Compile("-q -tng versioned.asc")
+            Assert.Equal(0, run.ExitCode)
+            Assert.Contains("The file was successfully compiled.", run.Output)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PathThatDoesNotExistIsDropped()
         Using run As New UltraPostCompilerRun
             run.Post("good.asc", GoodPost)
