@@ -107,7 +107,7 @@ Friend Class VerificationSheetUtilities
     ''' Adds one sheet per NC file, named by position ("Head 1", "Head 2", ...), and pastes the
     ''' code at row 5 under the header. A file that throws is logged and the loop continues.
     ''' </summary>
-    Friend Shared Function TryCreateWorkbook(workbookPath As String, ncFiles() As String, returnWorkbook As Excel.Workbook) As Boolean
+    Friend Shared Function TryCreateWorkbook(workbookPath As String, ncFiles() As String, ByRef returnWorkbook As Excel.Workbook) As Boolean
 
         ' Set up paths (use output workbook name in method below)
         Dim workbookName As String = IO.Path.GetFileName(workbookPath)
@@ -477,8 +477,8 @@ Friend Class VerificationSheetUtilities
 
         Dim foundSequenceNumberCell As Excel.Range = Nothing
         ' Searching after the stored cell keeps matches moving down the old code; Range.Find
-        ' wraps past the last row back to the top. Matching is partial, so any cell containing
-        ' the text counts.
+        ' wraps past the last row back to the top. Matching is partial, but a match followed
+        ' by another digit is skipped.
         If previousSequenceNumberCell IsNot Nothing Then
             ' Start find after previous find
             foundSequenceNumberCell = entireSheetSearchRange.Find(sequenceNumber, previousSequenceNumberCell, , Excel.XlLookAt.xlPart, Excel.XlSearchOrder.xlByRows, Excel.XlSearchDirection.xlNext)
@@ -486,6 +486,11 @@ Friend Class VerificationSheetUtilities
             ' Start search at beginning if first find
             foundSequenceNumberCell = entireSheetSearchRange.Find(sequenceNumber, , , Excel.XlLookAt.xlPart, Excel.XlSearchOrder.xlByRows, Excel.XlSearchDirection.xlNext)
         End If
+        Dim firstFoundRow As Integer = If(foundSequenceNumberCell IsNot Nothing, foundSequenceNumberCell.Row, 0)
+        Do While foundSequenceNumberCell IsNot Nothing AndAlso Not IsWholeSequenceNumber(foundSequenceNumberCell, sequenceNumber)
+            foundSequenceNumberCell = entireSheetSearchRange.Find(sequenceNumber, foundSequenceNumberCell, , Excel.XlLookAt.xlPart, Excel.XlSearchOrder.xlByRows, Excel.XlSearchDirection.xlNext)
+            If foundSequenceNumberCell IsNot Nothing AndAlso foundSequenceNumberCell.Row = firstFoundRow Then foundSequenceNumberCell = Nothing
+        Loop
 
         ' If not found, mark as alignment failure
         If foundSequenceNumberCell Is Nothing Then
@@ -572,7 +577,7 @@ Friend Class VerificationSheetUtilities
         ' Try original format
         foundCell = range.Find("%", , , Excel.XlLookAt.xlWhole, Excel.XlSearchOrder.xlByRows, Excel.XlSearchDirection.xlNext)
         If foundCell IsNot Nothing Then
-            foundStartOfHeader = foundCell.Offset(1, 0).Value.ToString.StartsWith("O")
+            foundStartOfHeader = Convert.ToString(foundCell.Offset(1, 0).Value).StartsWith("O")
         Else
             ' Try new format
             foundCell = range.Find(";%*", , , Excel.XlLookAt.xlWhole, Excel.XlSearchOrder.xlByRows, Excel.XlSearchDirection.xlNext)
@@ -587,6 +592,13 @@ Friend Class VerificationSheetUtilities
 
         ' Return flag
         Return foundStartOfHeader
+    End Function
+
+    Private Shared Function IsWholeSequenceNumber(cell As Excel.Range, sequenceNumber As String) As Boolean
+        Dim text As String = Convert.ToString(cell.Value)
+        Dim index As Integer = text.IndexOf(sequenceNumber, StringComparison.OrdinalIgnoreCase)
+        Dim endIndex As Integer = index + sequenceNumber.Length
+        Return index >= 0 AndAlso (endIndex >= text.Length OrElse Not Char.IsDigit(text(endIndex)))
     End Function
 
     ''' <summary>
