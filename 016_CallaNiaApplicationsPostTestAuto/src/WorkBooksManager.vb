@@ -127,7 +127,7 @@ Public Class WorkbooksManager
         Dim _selectedIndex As Integer = TabControl1.SelectedIndex
 
         If _selectedIndex >= 1 AndAlso Not My.Settings.EnableZaldaNoGroupFunctions Then
-            _selectedIndex -= 1
+            _selectedIndex += 1
         End If
 
         Select Case _selectedIndex
@@ -194,10 +194,6 @@ Public Class WorkbooksManager
     End Sub
 
     Friend Sub SelectTab(ByVal tabIndex As Integer)
-        If tabIndex >= 1 AndAlso Not My.Settings.EnableZaldaNoGroupFunctions Then
-            tabIndex -= 1
-        End If
-
         Select Case tabIndex
             Case 0
                 SelectLastItem(ComparisonReportList)
@@ -206,6 +202,10 @@ Public Class WorkbooksManager
             Case 2
                 SelectLastItem(LogWorkbooksList)
         End Select
+
+        If tabIndex >= 1 AndAlso Not My.Settings.EnableZaldaNoGroupFunctions Then
+            tabIndex -= 1
+        End If
 
         TabControl1.SelectTab(tabIndex)
     End Sub
