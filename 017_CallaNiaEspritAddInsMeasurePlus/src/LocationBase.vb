@@ -53,9 +53,10 @@ Public Class LocationBase
     Public Overridable Function Clone() As ILocation Implements ILocation.Clone
 
         ' MemberwiseClone is shallow, so the clone would hold the original's point reference.
-        ' It also keeps the original's LocationChanged handlers, because the event's backing
-        ' field is copied too.
+        ' It would also keep the original's LocationChanged handlers, because the event's backing
+        ' field is copied too, so that field is cleared on the clone.
         Dim clonedLocation As LocationBase = MemberwiseClone()
+        clonedLocation.LocationChangedEvent = Nothing
         clonedLocation._Location = Location.Clone
         Return clonedLocation
     End Function
