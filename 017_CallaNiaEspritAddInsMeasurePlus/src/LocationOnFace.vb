@@ -25,6 +25,7 @@ Public Class LocationOnFace
 
 
     Private _SolidFace As SolidFace
+    Private suppressValueChanged As Boolean
 
 
     Private ReadOnly rawUMaximum As Decimal
@@ -72,7 +73,11 @@ Public Class LocationOnFace
         rawVRange = rawVMaximum - rawVMinimum
 
         rawUPercent = digitizedSurfacePercentUV(0).ToPercent
-        rawVPercent = digitizedSurfacePercentUV(1).ToPercent
+        If solidFace.SameSenseAsSurface Then
+            rawVPercent = digitizedSurfacePercentUV(1).ToPercent
+        Else
+            rawVPercent = 100 - digitizedSurfacePercentUV(1).ToPercent
+        End If
     End Sub
 
     Public Overrides Function Clone() As ILocation
@@ -359,7 +364,14 @@ Public Class LocationOnFace
         _Location = solidSurface.PointAlong(U, V)
         ' The percentages are clamped before they reach the controls, so a point outside the
         ' face limits pins the spinners at 0 or 100.
-        If updatePercentages Then SetUV(GetUPercentage(U), GetVPercentage(V))
+        If updatePercentages Then
+            suppressValueChanged = True
+            Try
+                SetUV(GetUPercentage(U), GetVPercentage(V))
+            Finally
+                suppressValueChanged = False
+            End Try
+        End If
         OnLocationChanged()
 
     End Sub
@@ -390,26 +402,24 @@ Public Class LocationOnFace
     Private Sub numericUpDown_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
         ' One control may already be released, since ClearUV clears U before V, or not yet
         ' assigned.
-        If Not numericUpDownU Is Nothing AndAlso Not numericUpDownV Is Nothing Then
+        If Not suppressValueChanged AndAlso Not numericUpDownU Is Nothing AndAlso Not numericUpDownV Is Nothing Then
             SetLocation(GetUCoordinate(numericUpDownU.Value), GetVCoordinate(numericUpDownV.Value))
         End If
     End Sub
 
     Private Sub TextBox_ClickOrEnter(ByVal sender As Object, ByVal e As EventArgs) Handles textBoxUIncrement.Enter, textBoxVIncrement.Enter, textBoxUIncrement.Click, textBoxVIncrement.Click
         With DirectCast(sender, TextBox)
-            ' The text is selected only when the box is not focused, so a click inside a
-            ' focused box keeps the caret where clicked.
-            If Not .Focused Then .SelectAll()
+            ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+            ' inside a box that already has focus places the caret.
+            If Not TypeOf e Is MouseEventArgs AndAlso .IsHandleCreated Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
     End Sub
 
     Private Sub textBoxUIncrement_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles textBoxUIncrement.KeyUp
         If e.KeyCode = Keys.Enter Then
             Dim lastValue As Decimal
-            ' TryParse leaves 0 on failure, and the setter accepts 0 as in range.
-            Decimal.TryParse(textBoxUIncrement.Text, lastValue)
-
-            UIncrementPercent = lastValue
+            ' TryParse leaves 0 on failure, so the value is applied only when parsing succeeds.
+            If Decimal.TryParse(textBoxUIncrement.Text, lastValue) Then UIncrementPercent = lastValue
 
             Dim forward As Boolean = Not e.Shift
             parentForm.SelectNextControl(textBoxUIncrement, forward, True, True, True)
@@ -424,9 +434,7 @@ Public Class LocationOnFace
     Private Sub textBoxVIncrement_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles textBoxVIncrement.KeyUp
         If e.KeyCode = Keys.Enter Then
             Dim lastValue As Decimal
-            Decimal.TryParse(textBoxVIncrement.Text, lastValue)
-
-            VIncrementPercent = lastValue
+            If Decimal.TryParse(textBoxVIncrement.Text, lastValue) Then VIncrementPercent = lastValue
 
             Dim forward As Boolean = Not e.Shift
             parentForm.SelectNextControl(textBoxVIncrement, forward, True, True, True)
