@@ -21,6 +21,7 @@ Public Class LocationOnLine
         ' place through SetXyz, so the caller sees every move.
         _Location = digitizedPoint
         _RawDistanceAlong = ComGeometryUtilities.Distance2Points(line.Point, digitizedPoint)
+        If (digitizedPoint.X - line.Point.X) * line.Vector.X + (digitizedPoint.Y - line.Point.Y) * line.Vector.Y + (digitizedPoint.Z - line.Point.Z) * line.Vector.Z < 0 Then _RawDistanceAlong = -_RawDistanceAlong
         Me.Refresh()
     End Sub
 
