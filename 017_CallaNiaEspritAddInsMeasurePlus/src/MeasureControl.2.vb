@@ -431,10 +431,11 @@ Partial Public Class MeasureControl
     ''' <param name="checkText">Text of the target selection (to be reset.)</param>
     ''' <remarks></remarks>
     Private Sub ResetSelection(ByVal checkText As String)
-        ' Element0 is checked first. When both elements show the text, only Element0 is reset.
+        ' Element0 is checked first. When both elements show the text, both are reset.
         If Element0.Text = checkText Then
             SetSelection(Element0, 0)
-        ElseIf Element1.Text = checkText Then
+        End If
+        If Element1.Text = checkText Then
             SetSelection(Element1, 1)
         End If
     End Sub
