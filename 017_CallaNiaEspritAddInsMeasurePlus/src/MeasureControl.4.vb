@@ -229,9 +229,9 @@ Partial Public Class MeasureControl
 
     Private Sub TextBox_ClickOrEnter(ByVal sender As Object, ByVal e As EventArgs) Handles TotalDistanceTextBox.Click, TotalDistanceTextBox.Enter, Length1.Click, Length1.Enter, Length0.Click, Length0.Enter
         With DirectCast(sender, TextBox)
-            ' Selects all only when focus arrives, so clicking inside a box that already has focus
-            ' places the caret.
-            If Not .Focused Then .SelectAll()
+            ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+            ' inside a box that already has focus places the caret.
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
     End Sub
 
@@ -365,8 +365,11 @@ Partial Public Class MeasureControl
                 End With
             ElseIf TypeOf locationOnElement Is LocationOnLine Then
                 ' For a line, the position is the straight distance from the line's point to the
-                ' picked point.
-                newDistance = ComGeometryUtilities.Distance2Points(DirectCast(locationOnElement, LocationOnLine).Element.Point, newLocation)
+                ' picked point, negative before the line's point.
+                With DirectCast(locationOnElement, LocationOnLine).Element
+                    newDistance = ComGeometryUtilities.Distance2Points(.Point, newLocation)
+                    If (newLocation.X - .Point.X) * .Vector.X + (newLocation.Y - .Point.Y) * .Vector.Y + (newLocation.Z - .Point.Z) * .Vector.Z < 0 Then newDistance = -newDistance
+                End With
             Else
                 Return False
             End If
@@ -396,9 +399,10 @@ Partial Public Class MeasureControl
                 Return False
             End If
         ElseIf TypeOf locationOnElement Is LocationOnLine Then
-            ' TryParse writes straight into DistanceAlong, and VB copies the ByRef result back
-            ' even when parsing fails, so invalid text leaves DistanceAlong at 0.
-            If Double.TryParse(locationOn, DirectCast(locationOnElement, LocationOnLine).DistanceAlong) Then
+            ' TryParse leaves 0 on failure, so DistanceAlong is set only when parsing succeeds.
+            Dim distanceAlong As Double
+            If Double.TryParse(locationOn, distanceAlong) Then
+                DirectCast(locationOnElement, LocationOnLine).DistanceAlong = distanceAlong
                 If Not String.IsNullOrWhiteSpace(ErrorProvider1.GetError(locationOnComboBox)) Then ErrorProvider1.SetError(locationOnComboBox, Nothing)
             Else
                 DisplayError(locationOnComboBox, locationOn, My.Resources.InvalidValueEntered)
