@@ -106,8 +106,10 @@ Partial Public Class MeasureControl
                     elementIndex -= 1
                     measurementElement =
                         GetLocationOn(selectedElement(0), digitizedPoint, elementIndex,
-                                      digitizedOperation.ToolPath.Count)
+                                      digitizedToolPath.Count)
                 End If
+                digitizedToolPath.Close()
+                digitizedToolPath = Nothing
                 elementName = StringUtilities.SafeFormat(My.Resources.ElementLabelOperation,
                                                          "Operation {0}", digitizedObject.Key, elementIndex)
 
