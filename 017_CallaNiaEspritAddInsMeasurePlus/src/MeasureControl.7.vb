@@ -532,11 +532,11 @@ Partial Public Class MeasureControl
 		selectionSet.AddCopiesToSelectionSet = True
 		CType(document, Esprit.IDualDocument).OpenUndoTransaction()
 		If CType(CType(document, Esprit.IDualDocument).Application, Esprit.IDualApplication).Configuration.UseDefaultAttributes Then
-			' The toolpaths are taken before the smash so that only the new ones get
+			' The existing graphic objects are taken before the smash so that only the new ones get
 			' CheckAttributes.
-			Dim existingToolpaths As List(Of Esprit.IGraphicObject) = CType(document, Esprit.IDualDocument).GraphicsCollection.Cast(Of Esprit.IGraphicObject)().ToList().FindAll(Function(item) item.GraphicObjectType = espGraphicObjectType.espToolpath)
+			Dim existingToolpaths As List(Of Esprit.IGraphicObject) = CType(document, Esprit.IDualDocument).GraphicsCollection.Cast(Of Esprit.IGraphicObject)().ToList()
 			selectionSet.Smash(False, True, False, espWireFrameElementType.espWireFrameElementAll, SystemToleranceProvider.DefaultSystemTolerance.Value, 0)
-			Dim newToolpaths As List(Of Esprit.IGraphicObject) = CType(document, Esprit.IDualDocument).GraphicsCollection.Cast(Of Esprit.IGraphicObject)().ToList().FindAll(Function(item) item.GraphicObjectType = espGraphicObjectType.espToolpath).Except(existingToolpaths).ToList()
+			Dim newToolpaths As List(Of Esprit.IGraphicObject) = CType(document, Esprit.IDualDocument).GraphicsCollection.Cast(Of Esprit.IGraphicObject)().Except(existingToolpaths).ToList()
 			newToolpaths.ForEach(Sub(item) CheckAttributes(item))
 		Else
 			selectionSet.Smash(False, True, False, espWireFrameElementType.espWireFrameElementAll, SystemToleranceProvider.DefaultSystemTolerance.Value, 0)
