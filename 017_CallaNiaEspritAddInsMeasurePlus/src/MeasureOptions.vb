@@ -12,13 +12,25 @@ Public Class MeasureOptions
 
     ''' <summary>
     ''' DefaultValue only informs the property grid and serializers; it assigns nothing. The
-    ''' snap defaults are set here to match their attributes, and every other setting starts at
-    ''' its type's default value.
+    ''' defaults are set here to match their attributes, and the settings whose default is False
+    ''' or Box start at their type's default value.
     ''' </summary>
     Public Sub New()
 
         DefaultSnapLocationArcCircle = SnapTypeWithCenter.CenterPoint
         DefaultSnapLocation = SnapType.EndPoint
+        ShowDelta2Tab = True
+        DatumElementColor = Color.Orange
+        DatumLocationColor = Color.Magenta
+        MostRecentElementColor = Color.DeepSkyBlue
+        MostRecentLocationColor = Color.Lime
+        MeasuredDistanceColor = Color.Yellow
+        MeasuredDistanceLineType = VisualizationLineType.Dashed
+        DatumElementWeight = VisualizationLineWeight.Bold
+        DatumLocationWeight = VisualizationLineWeight.Thick
+        MostRecentElementWeight = VisualizationLineWeight.Bold
+        MostRecentLocationWeight = VisualizationLineWeight.Thick
+        MeasuredDistanceWeight = VisualizationLineWeight.Bold
     End Sub
 
     Private _DefaultSnapLocationArcCircle As SnapTypeWithCenter
