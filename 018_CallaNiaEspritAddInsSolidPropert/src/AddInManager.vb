@@ -196,7 +196,7 @@ Partial Public Class AddInManager
             ' A batch at least as large as the document's solid count is handled by hiding the tab
             ' and resetting the pane instead of removing entries one by one.
             If solids.Count >= CType(Me._Document.Solids, Esprit.Solids).Count Then
-               Me.solidsControl.HideSolidsTab(False)
+               Me.solidsControl?.HideSolidsTab(False)
                EspritAnnex.PaneUtilities.ResetControl(Me.solidsPane)
             Else
                ' If the pane is missing, it is built from the remaining solids before the removal
@@ -214,7 +214,7 @@ Partial Public Class AddInManager
       If Not IgnoreGraphicsCollectionEvents() Then
          Dim solids As IEnumerable(Of Esprit.Solid) = EspritAnnex.GraphicsArrayUtilities.GetSolids(graphicsArray)
          If solids.Any Then
-            Me.solidsControl.Refresh(solids, False)
+            Me.solidsControl?.Refresh(solids, False)
          End If
       End If
    End Sub
