@@ -269,14 +269,13 @@ Public Class BoudingSolidData
     Set(ByVal Value As Double)
       Dim newLength As Double = Me.originalLength + 2 * Value
       Dim newWidth As Double = Me.originalWidth + 2 * Value
-      ' Height is left as it is. The X and Y center take the offsets of the stored per-side
-      ' margins.
+      ' Height is left as it is. The X and Y center stay at the original center.
       If newLength > 0 AndAlso newWidth > 0 Then
         Me._UniformXYMargin = Value
         Me._Length = newLength
         Me._Width = newWidth
-        Me._Center.X = Me.originalCenter.X + (Me._RightMargin - Me._LeftMargin) / 2
-        Me._Center.Y = Me.originalCenter.Y + (Me._BackMargin - Me._FrontMargin) / 2
+        Me._Center.X = Me.originalCenter.X
+        Me._Center.Y = Me.originalCenter.Y
       End If
     End Set
   End Property
