@@ -416,6 +416,7 @@ Public Class BoundingBoxData
   Public Function GetBoxLocal() As ComSegment(,)
     If boxLocal Is Nothing Then
       boxLocal = CreateBoxLocal(boxCorners(0), boxCorners(1), ReferenceMatrix, boxLocalIsRectangle)
+      If Not cachedBoundingBoxes.Contains(Me) Then cachedBoundingBoxes.Add(Me)
     End If
     Return boxLocal
   End Function
@@ -424,6 +425,7 @@ Public Class BoundingBoxData
     ' Rebuilds if either part was cleared by Invalidate, using the current ReferenceMatrix.
     If boxLocal Is Nothing OrElse sideCenters Is Nothing Then
       boxLocal = CreateBoxLocal(boxCorners(0), boxCorners(1), ReferenceMatrix, sideCenters, boxLocalIsRectangle)
+      If Not cachedBoundingBoxes.Contains(Me) Then cachedBoundingBoxes.Add(Me)
     End If
     ' A copy is returned so that callers cannot change the cached list.
     returnSideCenters = New List(Of ComPoint)(sideCenters) ' Make a copy
