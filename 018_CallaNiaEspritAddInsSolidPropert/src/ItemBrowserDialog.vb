@@ -265,7 +265,7 @@ Public Class ItemBrowserDialog
             Dim maximumValue As Decimal = .Items.Count + 1
             ' Raise Maximum before assigning Value, because NumericUpDown rejects a Value above
             ' its Maximum.
-            If .SelectedItemIndex > ItemIndex.Maximum Then
+            If .SelectedItemIndex >= ItemIndex.Maximum Then
                 Me.ItemIndex.Maximum = maximumValue
             End If
 
