@@ -109,6 +109,8 @@ Public Class OptionsDialog
 
 			.NumberOfDecimalPlacesMetric = DefaultSolidPropertyOptions.NumberOfDecimalPlacesMetric
 
+			.NumberOfDecimalPlacesParametricUV = DefaultSolidPropertyOptions.NumberOfDecimalPlacesParametricUV
+
 			.SubElementColor = DefaultSolidPropertyOptions.SubElementColor
 
 			.SubElementWeight = DefaultSolidPropertyOptions.SubElementWeight
@@ -238,6 +240,8 @@ Public Class OptionsDialog
 			.NumberOfDecimalPlacesInch = My.Settings.NumberOfDecimalPlacesInch
 
 			.NumberOfDecimalPlacesMetric = My.Settings.NumberOfDecimalPlacesMetric
+
+			.NumberOfDecimalPlacesParametricUV = My.Settings.NumberOfDecimalPlacesParametricUV
 
 			.SmashNormalsLengthInch = My.Settings.AnalysisSmashNormalLengthInch
 

@@ -572,6 +572,18 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("6")>
+        Public Property NumberOfDecimalPlacesParametricUV() As Integer
+            Get
+                Return CType(Me("NumberOfDecimalPlacesParametricUV"), Integer)
+            End Get
+            Set
+                Me("NumberOfDecimalPlacesParametricUV") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
          Global.System.Configuration.DefaultSettingValueAttribute("False")>
         Public Property OptionAllVisibleBodiesChecked() As Boolean
             Get
