@@ -37,11 +37,20 @@ Namespace CallaNia.EspritAddIns.SolidProperties
         ''' </summary>
         Public Overloads Overrides Sub Refresh(displayOptions As SolidPropertyOptions)
             Me.BoundingBox.Refresh(displayOptions)
-            Me.PhysicalProperties.Refresh(displayOptions)
+            If Me.PhysicalProperties IsNot Nothing Then
+                Me.PhysicalProperties.Refresh(displayOptions)
+            End If
         End Sub
 
         Public Overrides Sub SetEntity(solidBody As EspritSolids.SolidBody, solidSession As EspritSolids.ISolidSession)
             MyBase.SetEntity(solidBody, solidSession)
+            Me._ColorPalette = Nothing
+            Me._PhysicalProperties = Nothing
+            Me.triedGetPhysicalProperties = False
+            Me._SolidFaceTags = Nothing
+            Me.triedGetSolidFaceTags = False
+            Me._SolidVertexTags = Nothing
+            Me.triedGetSolidVertexTags = False
             ' Both are built after MyBase.SetEntity, because their constructors resolve the
             ' entity. BrowsableItems reads SolidFaceTags.
             Me._General = New SolidBodyDataGeneral(Me, solidBody)
