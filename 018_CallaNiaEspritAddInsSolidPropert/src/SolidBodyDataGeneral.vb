@@ -121,7 +121,7 @@ Namespace CallaNia.EspritAddIns.SolidProperties
                     Dim solid As Esprit.Solid = AnnexLibraries.EspritAnnex.SolidUtilities.GetSolid(solidBody)
                     ' The stored colour is read as an OLE colour value. The grid gets Nothing when
                     ' the body or solid cannot be resolved.
-                    Return If(solid Is Nothing, Nothing, System.Drawing.ColorTranslator.FromOle(CInt(solid.Color)))
+                    Return If(solid Is Nothing, CType(Nothing, System.Nullable(Of System.Drawing.Color)), System.Drawing.ColorTranslator.FromOle(CInt(solid.Color)))
                 End If
                 Return Nothing
             End Get
