@@ -24,6 +24,7 @@ Namespace CallaNia.EspritAddIns.SolidProperties
             Dim secondary As EspritGeometryBase.IComVector = ComGeometryUtilities.CrossProduct(orientation, normal, True)
             Dim returnPlane As Esprit.Plane = PlaneUtilities.GetPlane(planeName, False)
             PlaneUtilities.SetOriginAndVectors(returnPlane, axisSegment.StartPoint, secondary, orientation, normal)
+            If withView Then returnPlane.IsView = True
             Return returnPlane
         End Function
 
