@@ -30,7 +30,7 @@ Namespace CallaNia.EspritAddIns.SolidProperties
         ''' </summary>
         Public Overloads Overrides Sub Refresh(displayOptions As SolidPropertyOptions)
             Me.BoundingBox.Refresh(displayOptions)
-            Me.EdgeGeometry.Refresh(displayOptions)
+            If Me.EdgeGeometry IsNot Nothing Then Me.EdgeGeometry.Refresh(displayOptions)
         End Sub
 
         Public Overrides Sub SetEntity(solidEdge As EspritSolids.SolidEdge, solidSession As EspritSolids.ISolidSession)
