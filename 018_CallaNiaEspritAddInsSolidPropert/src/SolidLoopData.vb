@@ -17,7 +17,7 @@ Public Class SolidLoopData
     ''' options.
     ''' </summary>
     Public Overrides Sub Refresh(displayOptions As SolidPropertyOptions)
-        BoundingBox.Refresh(displayOptions)
+        BoundingBox?.Refresh(displayOptions)
     End Sub
     Public Overrides Sub SetEntity(solidLoop As SolidLoop, solidSession As ISolidSession)
         MyBase.SetEntity(solidLoop, solidSession)
