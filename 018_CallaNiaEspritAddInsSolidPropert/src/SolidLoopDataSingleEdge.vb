@@ -10,7 +10,7 @@ Public Class SolidLoopDataSingleEdge
         ' The base Refresh goes through the overridable BoundingBox, not the Shadows property
         ' below.
         MyBase.Refresh(displayOptions)
-        EdgeGeometry.Refresh(displayOptions)
+        EdgeGeometry?.Refresh(displayOptions)
     End Sub
 
 #Region " Browsable Properties "
