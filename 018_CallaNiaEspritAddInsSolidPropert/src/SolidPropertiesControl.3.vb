@@ -283,7 +283,9 @@ Namespace CallaNia.EspritAddIns.SolidProperties
         Case Keys.Down
           If arrowKeyAtLimit(1) Then
             arrowKeyAtLimit(1) = False
-            faceSelector.SelectedIndex = 0
+            If faceSelectionHistory.Count > 0 Then
+              faceSelector.SelectedIndex = 0
+            End If
             SetFaceSelection(faceSelector)
           End If
       End Select
