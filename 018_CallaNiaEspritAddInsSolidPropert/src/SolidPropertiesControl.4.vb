@@ -179,10 +179,9 @@ Namespace CallaNia.EspritAddIns.SolidProperties
 		Private Sub TextBox_ClickOrEnter(sender As Object, e As EventArgs) Handles UIncrementTextBox1.Click, UIncrementTextBox1.Enter, VIncrementTextBox1.Click, VIncrementTextBox1.Enter, UIncrementTextBox2.Click, UIncrementTextBox2.Enter, VIncrementTextBox2.Click, VIncrementTextBox2.Enter
 			' This code enables selecting the entire TextBox content when the TextBox receives the focus directly or through a click event.
 			Dim clickedTextBox As TextBox = sender
-			' A click on a box that already has focus leaves the caret where the user put it.
-			If Not clickedTextBox.Focused Then
-				clickedTextBox.SelectAll()
-			End If
+			' Selects all after pending mouse input is handled; a click on a box that already has focus
+			' leaves the caret where the user put it.
+			If Not TypeOf e Is MouseEventArgs Then clickedTextBox.BeginInvoke(New MethodInvoker(AddressOf clickedTextBox.SelectAll))
 		End Sub
 
 		Private Sub boundingSolidDialog_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
@@ -481,7 +480,7 @@ Namespace CallaNia.EspritAddIns.SolidProperties
 				Next
 			Else
 				Dim bodyTag As Integer = FaceTypesBodySelector.SelectedItem
-				If GraphicsCollectionUtilities.SolidExists(bodyTag, foundSolid) Then faces = SolidEntityUtilities.GetFacesByType(foundSolid.SolidBody, surfaceType)
+				If GraphicsCollectionUtilities.SolidExists(bodyTag, foundSolid) Then faces = SolidEntityUtilities.GetFacesByType(foundSolid.SolidBody, surfaceType) Else faces = New List(Of SolidFace)
 			End If
 
 			' The drawn visualizations are removed before the list is cleared; clearing first
