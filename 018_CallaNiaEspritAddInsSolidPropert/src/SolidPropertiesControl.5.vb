@@ -37,13 +37,13 @@ Partial Public Class SolidPropertiesControl
                 SetViewModeWireframe()
             Else
                 With FaceTypeMatchingFaces
-                    Dim activeFaceTag As Integer
+                    Dim activeFaceTag As Integer = -1
                     ' While several faces are selected, the active face is kept in the selection.
                     ' The flag is raised only around the add, so the change it causes is ignored
                     ' by the handler that checks the flag.
                     If ActiveFaceSelection IsNot Nothing Then
-                        activeFaceTag = .SelectedItems.IndexOf(ActiveFaceSelection.Tag)
-                        If activeFaceTag < 0 Then
+                        activeFaceTag = .Items.IndexOf(ActiveFaceSelection.Tag)
+                        If .SelectedItems.IndexOf(ActiveFaceSelection.Tag) < 0 Then
                             IgnoreFaceTypeMatchingFacesSelectedIndexChanged = True
                             .SelectedItems.Add(ActiveFaceSelection.Tag)
                             IgnoreFaceTypeMatchingFacesSelectedIndexChanged = False
@@ -212,14 +212,16 @@ Partial Public Class SolidPropertiesControl
     Private Sub FaceColorsGrid_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles FaceColorsGrid.CellMouseDown
         If e.Button = MouseButtons.Left AndAlso e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 Then
             LastCellMouseDownRow = e.RowIndex
+            RemoveHandler FaceColorsGrid.SelectionChanged, AddressOf FaceColorsGrid_SelectionChanged
             AddHandler FaceColorsGrid.SelectionChanged, AddressOf FaceColorsGrid_SelectionChanged
         End If
     End Sub
 
     Private Sub FaceColorsGrid_CellMouseUp(sender As Object, e As DataGridViewCellMouseEventArgs) Handles FaceColorsGrid.CellMouseUp
-        ' A release over a different row than the press means a drag selection, so the
-        ' visualization is rebuilt to cover every selected row.
-        If e.Button = MouseButtons.Left AndAlso e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 AndAlso e.RowIndex <> LastCellMouseDownRow Then
+        RemoveHandler FaceColorsGrid.SelectionChanged, AddressOf FaceColorsGrid_SelectionChanged
+        ' The release rebuilds the visualization from the final selection, after a drag and after
+        ' a plain click alike: Mono changes the selection before CellMouseDown or in several steps.
+        If e.Button = MouseButtons.Left AndAlso e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 Then
             RefreshFaceColorsVisualization()
         End If
     End Sub
@@ -363,6 +365,7 @@ Partial Public Class SolidPropertiesControl
         Dim planeName As String = StringUtilities.SafeFormat(Resources.CreatePlaneNameFormat, "Face {0} (U={1}%, V={2}%)", LastSelectedFaceTag.Value, Math.Round(UPercent.Value, UPercent.DecimalPlaces), Math.Round(VPercent.Value, VPercent.DecimalPlaces))
         Dim plane As Esprit.Plane = PlaneUtilities.GetPlane(planeName, False)
         PlaneUtilities.SetOriginAndVectors(plane, ComConversionUtilities.ConvertToVirtualPoint(EvaluationP), EvaluationU, EvaluationV, EvaluationW)
+        If withViewPlane Then plane.IsView = True
         If activate Then
             plane.Activate()
         End If
