@@ -97,6 +97,9 @@ Partial Public Class SolidPropertiesControl
   Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) _
     Handles BackgroundWorker1.RunWorkerCompleted
     ' Flags and Enabled are reset even when cancelled, undoing what CurvatureButtonClicked set.
+    If e.Error IsNot Nothing Then
+      System.Windows.Forms.MessageBox.Show(e.Error.Message)
+    End If
     If Not e.Cancelled Then
       CurvatureProperties.SelectedObject = activeCurvatureProperties
       CurvatureProperties.ExpandAllGridItems()
