@@ -494,6 +494,12 @@ Partial Public Class SolidPropertiesControl
         document.ActivePart = currentPart
         document.ResumeRedraw()
 
+        Try
+            File.Delete(tempFileName)
+        Catch ex As Exception
+
+        End Try
+
         With CType(document.Application, IDualApplication).Configuration.ParasolidFile
             If .Solid <> solidPreference Then
                 .Solid = solidPreference
