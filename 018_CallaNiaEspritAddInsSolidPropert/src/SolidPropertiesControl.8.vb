@@ -153,11 +153,13 @@ Partial Public Class SolidPropertiesControl
 
                 Try
 
-                    ' Failures inside CreateWallFeatures are swallowed, which leaves the list
+                    ' Failures inside CreateWallFeatures are reported, which leaves the list
                     ' Nothing. The undo transaction below is then closed with nothing added.
                     wallfeaturechains = document.FeatureRecognition.CreateWallFeatures(New SolidFace() {solidfacesurface}, newplane)?.Cast(Of Esprit.FeatureChain).ToList
 
                 Catch ex As Exception
+
+                    Connect.HelpManager.ShowError(Me, ex.Message, My.Resources.AddInFriendlyName, NameOf(CreateWallFeature))
 
                 End Try
 
@@ -351,9 +353,8 @@ Partial Public Class SolidPropertiesControl
 
         Dim exploreVisualizationsRemoved As Boolean
 
-        ' lastSelectedSolid is read without a Nothing check, so this overload relies on a solid
-        ' having been selected.
-        If solidKeysDeleted.Contains(lastSelectedSolid.Key) Then
+        ' lastSelectedSolid may be Nothing when no solid is currently shown.
+        If lastSelectedSolid IsNot Nothing AndAlso solidKeysDeleted.Contains(lastSelectedSolid.Key) Then
 
             If activeMainTabIndex = 0 Then
                 exploreVisualizationsRemoved = RemoveExploreVisualizations()
