@@ -100,16 +100,18 @@ Namespace CallaNia.EspritAddIns.SolidProperties
 
             With solidVertex
                 Me._SolidBodyTag = .SolidBody.Tag
-                ' If the edges cannot be read, the edge tags keep their previous value. On a first
-                ' call that is Nothing, so no browsable items are built and BrowsableItems stays
-                ' Nothing.
+                ' If the edges cannot be read, the edge tags are cleared, so no browsable items are
+                ' built and BrowsableItems is Nothing.
                 Try
                     Me._SolidEdgeTags = SolidEntityUtilities.GetTags(.SolidEdges, True)
                 Catch ex As Exception
+                    Me._SolidEdgeTags = Nothing
                 End Try
             End With
             If Me._SolidEdgeTags IsNot Nothing Then
                 Me._BrowsableItems = New SolidVertexDataBrowsableItems(Me)
+            Else
+                Me._BrowsableItems = Nothing
             End If
         End Sub
 
