@@ -28,6 +28,7 @@ Public Class SurfaceSpunData
             If radii.Any Then
                 _StartRadius = radii.Min
                 _EndRadius = radii.Max
+                _MaximumDiameter = 2 * radii.Max
             End If
 
         End If
