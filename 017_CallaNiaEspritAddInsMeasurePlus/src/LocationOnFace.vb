@@ -81,10 +81,10 @@ Public Class LocationOnFace
     End Sub
 
     Public Overrides Function Clone() As ILocation
-        ' MemberwiseClone is shallow, so the clone shares the face, surface, controls and
-        ' parent form with the original. Only the location is replaced, with Location.Clone().
-        Dim cloned As LocationOnFace = DirectCast(MemberwiseClone(), LocationOnFace)
-        cloned._Location = DirectCast(Location.Clone(), EspritGeometryBase.IComPoint)
+        ' The base clone is shallow, so the clone shares the face, surface, controls and
+        ' parent form with the original. Only the location is replaced, with Location.Clone(),
+        ' and the original's LocationChanged handlers are cleared.
+        Dim cloned As LocationOnFace = DirectCast(MyBase.Clone(), LocationOnFace)
         Return cloned
     End Function
 
