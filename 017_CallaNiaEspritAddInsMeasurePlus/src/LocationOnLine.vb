@@ -32,8 +32,8 @@ Public Class LocationOnLine
     End Property
 
     Public Overrides Function Clone() As ILocation
-        Dim cloned As LocationOnLine = DirectCast(MemberwiseClone(), LocationOnLine)
-        cloned._Location = DirectCast(Location.Clone(), IComPoint)
+        ' The base clone replaces the location and clears the original's LocationChanged handlers.
+        Dim cloned As LocationOnLine = DirectCast(MyBase.Clone(), LocationOnLine)
         Return cloned
     End Function
 
