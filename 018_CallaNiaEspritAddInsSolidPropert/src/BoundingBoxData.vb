@@ -98,7 +98,7 @@ Public Class BoundingBoxData
   ''' added to the cache.
   ''' </summary>
   Public Sub New(solidVertex As ISolidVertex)
-    _Center = solidVertex.Geometry
+    If solidVertex Is Nothing = False Then _Center = solidVertex.Geometry
   End Sub
 
   Public Function CreateFacingFeatureTopOnly(document As Document,
@@ -538,8 +538,8 @@ Public Class BoundingBoxData
 
   Public Sub Refresh(displayOptions As SolidPropertyOptions)
 
-    ' Update or re-calculate the location data
-    CenterData.Refresh(displayOptions)
+    ' Update or re-calculate the location data (none for an entity that could not be resolved)
+    If _Diagonal IsNot Nothing OrElse _Center IsNot Nothing Then CenterData.Refresh(displayOptions)
 
     ' Update or re-calculate the location data
     _FirstCorner?.Refresh(displayOptions)
