@@ -86,7 +86,7 @@ Namespace CallaNia.EspritAddIns.SolidProperties
         Public Overloads Overrides Sub Refresh(displayOptions As SolidPropertyOptions)
 
             Me.BoundingBox.Refresh(displayOptions)
-            Me.Geometry.Refresh(displayOptions)
+            If Me.Geometry IsNot Nothing Then Me.Geometry.Refresh(displayOptions)
 
         End Sub
 
