@@ -29,8 +29,8 @@ Public Class SurfaceBlendData
     End Property
 
     ''' <summary>
-    ''' Only the center axis is kept from the revolved face analysis. The viewer shows the blend
-    ''' surface type descriptor when collapsed.
+    ''' The center axis and the maximum diameter are kept from the revolved face analysis. The
+    ''' viewer shows the blend surface type descriptor when collapsed.
     ''' </summary>
     Public Sub New(ByVal solidFace As SolidFace, ByVal solidFaceDataParent As SolidFaceData)
         Dim innerBoundaryArcs() As ComArc = Nothing
@@ -38,6 +38,7 @@ Public Class SurfaceBlendData
         If SolidDataUtilitiesLocal.GetRevolvedFaceData(solidFace, solidFaceDataParent, _CenterAxis, innerBoundaryArcs, True, True, outerBoundaryArcs, True) Then
             'Obtain all of the radii.
             Dim radiiSorted = SolidDataUtilitiesLocal.GetRadiiSorted(innerBoundaryArcs)
+            If radiiSorted IsNot Nothing Then _MaximumDiameter = 2 * radiiSorted.Max
         End If
         ' Runs whether or not the analysis succeeded. The null-conditional call in Refresh does
         ' nothing when there is no axis.
