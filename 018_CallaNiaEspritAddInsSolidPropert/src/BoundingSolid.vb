@@ -361,7 +361,7 @@ Partial Public Class BoundingSolid
     End Sub
 
     ''' <summary>
-    ''' Select all the text if not already focused.
+    ''' Select all the text when focus arrives, not on a mouse click, which places the caret.
     ''' (A workaround for an apparent bug in TextBoxes in a Form that leaves text partially unselected on first click.)
     ''' </summary>
     Private Sub allTextBoxes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLeft.Click, txtRight.Click, txtFront.Click, _
@@ -369,13 +369,13 @@ Partial Public Class BoundingSolid
                 txtUniformMargin.Click, txtXYMargin.Click, txtLeftRight.Click, txtBackFront.Click, txtBottomTop.Click
 
         With CType(sender, TextBox)
-            If Not .Focused Then .SelectAll()
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
 
     End Sub
 
     ''' <summary>
-    ''' Select all the text if not already focused.
+    ''' Select all the text when focus arrives, after pending mouse input is handled.
     ''' (A workaround for an apparent bug in TextBoxes in a Form that leaves text partially unselected on first Enter.)
     ''' </summary>
     Private Sub allTextBoxes_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLeft.Enter, txtRight.Enter, txtFront.Enter, _
@@ -383,7 +383,7 @@ Partial Public Class BoundingSolid
                 txtUniformMargin.Enter, txtXYMargin.Enter, txtLeftRight.Enter, txtBackFront.Enter, txtBottomTop.Enter
 
         With CType(sender, TextBox)
-            If Not .Focused Then .SelectAll()
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
 
     End Sub
@@ -419,7 +419,6 @@ Partial Public Class BoundingSolid
 
         HighlightSide(FaceSide.Bottom)
         HighlightSide(FaceSide.Top)
-        If Not Me.txtBottomTop.Focused Then Me.txtBottomTop.SelectAll()
 
     End Sub
 
