@@ -90,11 +90,9 @@ Partial Public Class SaveProcessesDialog
 
     Private Sub textBox_ClickOrEnter(sender As Object, e As EventArgs) Handles txtFolderPath.Click, txtSuffix.Enter, txtSuffix.Click, txtFolderPath.Enter
         With DirectCast(sender, TextBox)
-            ' Selecting all only on first entry lets the user replace the text in one step, while
-            ' later clicks place the caret normally.
-            If Not .Focused Then
-                .SelectAll
-            End If
+            ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+            ' inside a box that already has focus places the caret.
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
     End Sub
 
