@@ -197,10 +197,9 @@ Public Class GapCheckDisplay
 
 		Dim textBox = DirectCast(sender, TextBox)
 
-		' Select all the text if the textbox is clicked or gains focus from tab key.
-		If textBox.Focused = False Then
-			textBox.SelectAll()
-		End If
+		' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+		' inside a box that already has focus places the caret.
+		If Not TypeOf e Is MouseEventArgs Then textBox.BeginInvoke(New MethodInvoker(AddressOf textBox.SelectAll))
 	End Sub
 
 	Private Sub txtGapCheckTolerance_Validated(sender As Object, e As EventArgs) _
