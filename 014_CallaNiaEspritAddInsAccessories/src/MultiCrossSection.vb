@@ -93,11 +93,9 @@ Public Class MultiCrossSection
 
     Private Sub TextBox_ClickOrEnter(sender As Object, e As EventArgs) Handles txtMaximumStep.Click, txtStepBetweenSections.Click, txtSynchronizeTo.Click, txtBottomZLimit.Click, txtTopZLimit.Click, txtNumberOfSections.Click, txtMaximumStep.Enter, txtStepBetweenSections.Enter, txtSynchronizeTo.Enter, txtBottomZLimit.Enter, txtTopZLimit.Enter, txtNumberOfSections.Enter
         Dim txt = DirectCast(sender, TextBox)
-        ' Text is selected only when the box is gaining focus. A click in a box that already has
-        ' focus leaves the caret where the user put it.
-        If Not txt.Focused Then
-            txt.SelectAll()
-        End If
+        ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+        ' inside a box that already has focus places the caret.
+        If Not TypeOf e Is MouseEventArgs Then txt.BeginInvoke(New MethodInvoker(AddressOf txt.SelectAll))
         txt = Nothing
     End Sub
 
