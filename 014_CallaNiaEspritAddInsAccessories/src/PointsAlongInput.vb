@@ -92,13 +92,10 @@ Public Class PointsAlongInput
 
     Private Sub textBox_ClickOrEnter(sender As Object, e As EventArgs) _
         Handles txtDiameter.Click, txtMaximumStep.Click, txtDiameter.Enter, txtMaximumStep.Enter
-        'selects all the text of a textbox that is clicked or entered while it doesn't have the focus
         Dim txtBox As TextBox = DirectCast(sender, TextBox)
-        ' Only the first click or entry selects all; once the box has focus, clicks place the
-        ' caret normally.
-        If Not txtBox.Focused Then
-            txtBox.SelectAll()
-        End If
+        ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+        ' inside a box that already has focus places the caret.
+        If Not TypeOf e Is MouseEventArgs Then txtBox.BeginInvoke(New MethodInvoker(AddressOf txtBox.SelectAll))
         txtBox = Nothing
     End Sub
 #End Region
