@@ -41,8 +41,8 @@ Public Class GridTranslation
         txtDistance1.Enter, txtDistance2.Enter, txtAngle1.Enter, txtAngle2.Enter
 
         With DirectCast(sender, TextBox)
-            ' A click in a box that already has focus leaves the caret where it was clicked.
-            If Not .Focused Then .SelectAll()
+            ' Selects all once pending mouse input is handled; a click in a focused box places the caret.
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
     End Sub
 
