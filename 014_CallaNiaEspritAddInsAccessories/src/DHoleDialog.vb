@@ -91,8 +91,8 @@ Public Class DHoleDialog
 
   Private Sub textBox_ClickOrEnter(sender As Object, e As EventArgs) Handles txtDepth.Enter, txtDiameter.Enter, txtDraftAngle.Enter, txtFlatAngle.Enter, txtFlatOffset.Enter, txtLandDepth.Enter, txtDepth.Click, txtDiameter.Click, txtDraftAngle.Click, txtFlatAngle.Click, txtFlatOffset.Click, txtLandDepth.Click
     With DirectCast(sender, TextBox)
-      ' Only a box gaining focus gets select-all; clicking into a focused box keeps the caret.
-      If Not .Focused Then .SelectAll()
+      ' Selects all once pending mouse input is handled; a click in a focused box places the caret.
+      If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
     End With
   End Sub
 
