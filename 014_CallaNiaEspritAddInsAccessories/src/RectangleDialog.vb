@@ -95,9 +95,9 @@ Public Class RectangleDialog
         txtAngle.Click, txtDepth.Click, txtLandDepth.Click, txtDraftAngle.Click, txtFilletRadius.Click,
         txtLength.Enter, txtHeight.Enter, txtAngle.Enter, txtDepth.Enter, txtLandDepth.Enter, txtDraftAngle.Enter, txtFilletRadius.Enter
         With DirectCast(sender, TextBox)
-            ' Selects all only while the box lacks focus, so clicking inside a focused box keeps
-            ' the caret where it lands.
-            If .Focused = False Then .SelectAll()
+            ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+            ' inside a box that already has focus places the caret.
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
     End Sub
 End Class
