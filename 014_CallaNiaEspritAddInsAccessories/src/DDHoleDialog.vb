@@ -88,9 +88,9 @@ Public Class DDHoleDialog
         txtFlatAngle.Click, txtFlatOffset.Click, txtLandDepth.Click, txtDepth.Enter, txtDiameter.Enter, txtDraftAngle.Enter,
         txtFlatAngle.Enter, txtFlatOffset.Enter, txtLandDepth.Enter
         With DirectCast(sender, TextBox)
-            ' Text is selected only while the box lacks focus, so a click inside a box that
-            ' already has focus places the caret instead.
-            If Not .Focused Then .SelectAll()
+            ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+            ' inside a box that already has focus places the caret.
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
     End Sub
 End Class
