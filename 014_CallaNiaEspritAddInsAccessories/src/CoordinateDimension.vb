@@ -151,13 +151,9 @@ Public Class CoordinateDimension
 
         With DirectCast(sender, TextBox)
 
-            ' Text is selected only on entry. A click in a box that already has focus places the
-            ' caret instead of reselecting.
-            If Not .Focused Then
-
-                Call .SelectAll()
-
-            End If
+            ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+            ' inside a box that already has focus places the caret.
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
 
         End With
 
