@@ -35,11 +35,9 @@ Partial Public Class AnalysisCurvatureInput
 
     Private Sub textBox_ClickOrEnter(sender As Object, e As EventArgs) Handles txtMinimumRadius.Enter, txtMinimumRadius.Click, txtMaximumRadius.Enter, txtMaximumRadius.Click, txtBaseSteps.Enter, txtBaseSteps.Click
         With DirectCast(sender, TextBox)
-            ' The following prevents a selection when we click in an active textbox and drag to alter the insertion point.
-            ' In the Enter event, assume that Click will be called.
-            If Not (.Focused) Then
-                .SelectAll()
-            End If
+            ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+            ' inside a box that already has focus places the caret.
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
     End Sub
 
