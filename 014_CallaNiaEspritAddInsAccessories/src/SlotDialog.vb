@@ -108,9 +108,7 @@ Public Class SlotDialog
         'http://stackoverflow.com/questions/36743/what-is-the-correct-way-to-select-the-text-in-a-textbox-when-you-click-on-the-c
 
         With DirectCast(sender, TextBox)
-            If .Focused = False Then
-                .SelectAll()
-            End If
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
     End Sub
 
