@@ -138,11 +138,9 @@ Public Class CenterLineDimension
         txtCrossHairRadius.Click, txtCrossHairRadius.Enter, txtGapDistance.Click, txtGapDistance.Enter, txtInsideRadius.Click, txtInsideRadius.Enter
 
         Dim textBox = DirectCast(sender, TextBox)
-        ' A click in a box that already has focus leaves the caret where the user put it.
-        If Not textBox.Focused Then
-            ' Select the entire text inside the text box
-            textBox.SelectAll()
-        End If
+        ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+        ' inside a box that already has focus places the caret.
+        If Not TypeOf e Is MouseEventArgs Then textBox.BeginInvoke(New MethodInvoker(AddressOf textBox.SelectAll))
     End Sub
 
     ''' <summary>
