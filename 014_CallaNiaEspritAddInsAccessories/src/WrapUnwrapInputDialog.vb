@@ -120,9 +120,9 @@ Partial Public Class WrapUnwrapInputDialog
 
     Private Sub textBox_ClickOrEnter(sender As System.Object, e As System.EventArgs) Handles txtDiameter.Click, txtDiameter.Enter, txtMaximumStep.Click, txtMaximumStep.Enter, txtTolerance.Click, txtTolerance.Enter
         With DirectCast(sender, System.Windows.Forms.TextBox)
-            ' Selects all only while the box is not yet focused, so a later click in a focused box
-            ' places the caret instead.
-            If Not .Focused Then .SelectAll()
+            ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+            ' inside a box that already has focus places the caret.
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
         End With
     End Sub
 
