@@ -121,11 +121,9 @@ Public Class PolygonDialog
         txtSideLength.Click, txtSideLength.Enter
 
         With DirectCast(sender, TextBox)
-            ' Text is selected only when the box gains focus, so clicking inside a box that
-            ' already has focus just moves the caret.
-            If Not .Focused Then
-                .SelectAll()
-            End If
+            ' Selects all only when focus arrives, after pending mouse input is handled, so clicking
+            ' inside a box that already has focus places the caret.
+            If Not TypeOf e Is MouseEventArgs Then .BeginInvoke(New MethodInvoker(AddressOf .SelectAll))
 
         End With
     End Sub
