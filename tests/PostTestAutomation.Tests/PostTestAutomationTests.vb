@@ -224,4 +224,22 @@ Public Class PostTestAutomationTests
                     End Sub)
     End Sub
 
+    <Fact>
+    Public Sub I_UpdateReports_AlignsTheNewCodeByWholeNNumbersBesideTheAcceptedSheet()
+        program.Run(Sub()
+                    ' H's sheet, accepted beside the part, as an older post wrote it: the part's name on a
+                    ' line of its own without N10 (N100 follows later), and a "%" noted in the comments.
+                    Dim updated As String = Path.Combine(TestConfiguration.MachineToolFolder, "Updated Verification Sheets", "Bracket.xlsx")
+                    File.WriteAllText(Path.Combine(TestConfiguration.MachineToolFolder, "Part Files", "Bracket.xlsx"),
+                                      File.ReadAllText(updated).Replace("s:N10 (Bracket)", "s:(Bracket)") & "29" & vbTab & "2" & vbTab & "s:%" & vbLf)
+
+                    TestConfiguration.RunTask(form, form.UpdateReportsButton)
+
+                    ' The new code goes in column 3 beside the old code; N10 is not found and stays on its line.
+                    Dim cells As String() = File.ReadAllLines(updated)
+                    Assert.Contains("8" & vbTab & "3" & vbTab & "s:N10 (Bracket)", cells)
+                    Assert.Contains("10" & vbTab & "3" & vbTab & "s:N20 T1 M6 (Drill D6)", cells)
+                    End Sub)
+    End Sub
+
 End Class
