@@ -371,4 +371,19 @@ Public Class MeasurePlusTests
         Assert.Null(control.Coordinates0.SelectedObject)
     End Sub
 
+    <Fact>
+    Public Sub BothElementsOnTheActivePlaneFollowItsChange()
+        For Each element As ComboBox In {control.Element0, control.Element1}
+            element.SelectedItem = "Active Plane"
+            Raise(element.Name & "_SelectionChangeCommitted", element, EventArgs.Empty)
+        Next
+
+        Dim side As Esprit.Plane = document.Planes.Add("Side")
+        side.Z = 5
+        document.ActivePlane = side
+        host.Application.AddIn.UpdateCommandUI()
+
+        Assert.Equal({5.0, 5.0}, {Coordinates(0).ZAbsolute, Coordinates(1).ZAbsolute})
+    End Sub
+
 End Class
