@@ -386,4 +386,17 @@ Public Class MeasurePlusTests
         Assert.Equal({5.0, 5.0}, {Coordinates(0).ZAbsolute, Coordinates(1).ZAbsolute})
     End Sub
 
+    <Fact>
+    Public Sub ASmashedFaceGetsTheDefaultAttributes()
+        host.Application.Configuration.DefaultColor = 255UI
+        host.Run("box b1 0 0 0 10 10 5")
+        host.Run("pick b1 2 3 5")
+        Dim segments As Integer = document.Segments.Count
+
+        control.SmashFirstElementItem.PerformClick()
+        host.Application.Configuration.DefaultColor = 0UI
+
+        Assert.Equal({255UI, 255UI, 255UI, 255UI}, document.Segments.Cast(Of Esprit.Segment)().Skip(segments).Select(Function(segment) segment.Color).ToArray())
+    End Sub
+
 End Class
