@@ -399,4 +399,13 @@ Public Class MeasurePlusTests
         Assert.Equal({255UI, 255UI, 255UI, 255UI}, document.Segments.Cast(Of Esprit.Segment)().Skip(segments).Select(Function(segment) segment.Color).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub ALinePickBeforeTheLinePointShowsANegativeDistanceAlong()
+        Dim line As Esprit.Line = document.Lines.Add(document.Points.Add(0, 0, 0), 1, 0, 0)
+
+        Pick(line, -3, 0, 0)
+
+        Assert.Equal("-3", control.Snap0.Text)
+    End Sub
+
 End Class
