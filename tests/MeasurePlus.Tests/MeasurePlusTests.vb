@@ -408,4 +408,17 @@ Public Class MeasurePlusTests
         Assert.Equal("-3", control.Snap0.Text)
     End Sub
 
+    <Fact>
+    Public Sub AFaceIncrementThatIsNoNumberIsNotTaken()
+        host.Run("box b1 0 0 0 10 10 5")
+        host.Run("pick b1 2 3 5")
+        Dim location As LocationOnFace = CType(GetType(MeasureControl).GetProperty("element0Location", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), LocationOnFace)
+        Dim box As TextBox = CType(GetType(MeasureControl).GetField("uIncrement", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control), TextBox())(0)
+
+        box.Text = "abc"
+        GetType(LocationOnFace).GetMethod("textBoxUIncrement_KeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(location, {box, New KeyEventArgs(Keys.Enter)})
+
+        Assert.Equal(DefaultMeasureOptionsProvider.DefaultMeasureOptions.UIncrementPercent, location.UIncrementPercent)
+    End Sub
+
 End Class
