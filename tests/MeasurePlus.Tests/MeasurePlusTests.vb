@@ -421,4 +421,17 @@ Public Class MeasurePlusTests
         Assert.Equal(DefaultMeasureOptionsProvider.DefaultMeasureOptions.UIncrementPercent, location.UIncrementPercent)
     End Sub
 
+    <Fact>
+    Public Sub GetShortestKeepsANearestPointBeforeTheLinePointOnItsSide()
+        Dim line As Esprit.Line = document.Lines.Add(document.Points.Add(0, 0, 0), 1, 0, 0)
+        Pick(line, 2, 0, 0)
+        Dim location As Object = GetType(MeasureControl).GetProperty("element0Location", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(control)
+
+        ' What Get Shortest runs for the nearest point it found on the line.
+        GetType(MeasureControl).GetMethod("ParseMinimumDistanceItem", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control,
+            {New EspritSolids.MinimumDistanceItem With {.Point = New ComPointClass(-3, 0, 0)}, 0, location, line, control.Snap0})
+
+        Assert.Equal(-3, Coordinates(0).XAbsolute)
+    End Sub
+
 End Class
