@@ -367,4 +367,25 @@ Public Class SolidPropertiesTests
         Click("CreateBoundingBoxMenuItem")
         Assert.Equal(segmentsBefore, document.Segments.Count)
     End Sub
+
+    <Fact>
+    Public Sub ItemBrowserKeepsTheStepOnAGroupWhenGoingBackFromASmallerOne()
+        SelectTab("ExploreTabPage")
+        SelectFace(FaceOf(box1, 6))
+        GridItem(Member(Of PropertyGrid)("ExploreDetailsGrid"), Function(item) item.Label IsNot Nothing AndAlso TypeOf item.Value Is SolidEntityBrowsableItems AndAlso
+                                                                CType(item.Value, SolidEntityBrowsableItems).Type = SolidEntityBrowsableItemsType.EdgesOnFace).Select()
+        Application.DoEvents()
+        Dim browser = Member(Of ItemBrowserDialog)("itemBrowserDialog")
+        Dim index = Member(Of NumericUpDown)(browser, "ItemIndex")
+        ' The third of four edges, then its two vertices, then back to the edges.
+        index.Value = 3
+        Application.DoEvents()
+        GridItem(Member(Of PropertyGrid)(browser, "ItemProperties"), Function(item) item.Label IsNot Nothing AndAlso TypeOf item.Value Is SolidEntityBrowsableItems AndAlso
+                                                                     CType(item.Value, SolidEntityBrowsableItems).Type = SolidEntityBrowsableItemsType.VerticesOnEdge).Select()
+        Application.DoEvents()
+        Member(Of Button)(browser, "BackButton").PerformClick()
+        Application.DoEvents()
+        Assert.Equal(3D, index.Value)
+        browser.Close()
+    End Sub
 End Class
