@@ -388,4 +388,24 @@ Public Class SolidPropertiesTests
         Assert.Equal(3D, index.Value)
         browser.Close()
     End Sub
+
+    <Fact>
+    Public Sub OptionsDialogSavesTheParametricUVPlacesAndEscapeRestoresThem()
+        Dim provider = GetType(Connect).Assembly.GetType("CallaNia.EspritAddIns.SolidProperties.DefaultSolidPropertyOptionsProvider")
+        Dim options = CType(provider.GetProperty("DefaultSolidPropertyOptions", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Nothing), SolidPropertyOptions)
+        ' 3 is kept by a plain close; 9 is undone by Escape.
+        For Each places In {3, 9}
+            Dim edit As EventHandler =
+                Sub(sender, e)
+                    Dim dialog = Application.OpenForms.OfType(Of OptionsDialog).FirstOrDefault()
+                    If dialog Is Nothing OrElse Not dialog.Visible Then Return
+                    RemoveHandler Application.Idle, edit
+                    options.NumberOfDecimalPlacesParametricUV = places
+                    If places = 3 Then dialog.Close() Else GetType(OptionsDialog).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dialog, {New KeyEventArgs(Keys.Escape)})
+                End Sub
+            AddHandler Application.Idle, edit
+            Click("OptionsMenuItem")
+        Next
+        Assert.Equal(3, options.NumberOfDecimalPlacesParametricUV)
+    End Sub
 End Class
