@@ -408,4 +408,15 @@ Public Class SolidPropertiesTests
         Next
         Assert.Equal(3, options.NumberOfDecimalPlacesParametricUV)
     End Sub
+
+    <Fact>
+    Public Sub FaceTypesOfOneBodyInADocumentWithoutSolidsListNoFaces()
+        host.Run("new")
+        Dim emptyPane = CType(host.Application.Panes("CallaNia.EspritAddIns.SolidProperties").Control, SolidPropertiesControl)
+        form.Controls.Add(emptyPane)
+        Member(Of RadioButton)(emptyPane, "OptionOnBody").Checked = True
+        Dim tabs = Member(Of TabControl)(emptyPane, "MainTabControl")
+        tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(page) page.Name = "FaceTypesTabPage")
+        Assert.Equal(0, Member(Of ListBox)(emptyPane, "FaceTypeMatchingFaces").Items.Count)
+    End Sub
 End Class
