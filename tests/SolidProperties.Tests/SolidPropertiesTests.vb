@@ -419,4 +419,15 @@ Public Class SolidPropertiesTests
         tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(page) page.Name = "FaceTypesTabPage")
         Assert.Equal(0, Member(Of ListBox)(emptyPane, "FaceTypeMatchingFaces").Items.Count)
     End Sub
+
+    <Fact>
+    Public Sub SelectAllWithNoActiveFaceHighlightsEveryMatchingFace()
+        ' The face picked sets the face type; picking its solid then leaves no active face.
+        SelectFace(FaceOf(box1, 1))
+        document.Group.Clear()
+        document.Group.Add(box1)
+        SelectTab("FaceTypesTabPage")
+        Click("SelectAllMenuItem")
+        Assert.Equal(6, document.VisualAttributes.Count)
+    End Sub
 End Class
