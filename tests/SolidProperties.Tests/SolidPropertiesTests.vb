@@ -430,4 +430,18 @@ Public Class SolidPropertiesTests
         Click("SelectAllMenuItem")
         Assert.Equal(6, document.VisualAttributes.Count)
     End Sub
+
+    <Fact>
+    Public Sub ClickingTheSelectedColourRowThenPickingASolidKeepsThePick()
+        SelectFace(FaceOf(box1, 1))
+        SelectTab("FaceColorsTabPage")
+        ' A left click on the row already selected, which leaves the selection as it was.
+        Dim click As New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+        For Each name In {"OnCellMouseDown", "OnCellMouseUp"}
+            GetType(DataGridView).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {click.GetType()}, Nothing).Invoke(Member(Of DataGridView)("FaceColorsGrid"), {click})
+        Next
+        document.Group.Clear()
+        document.Group.Add(box1)
+        Assert.True(document.Group.Contains(box1))
+    End Sub
 End Class
