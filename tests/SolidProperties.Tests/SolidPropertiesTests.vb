@@ -444,4 +444,17 @@ Public Class SolidPropertiesTests
         document.Group.Add(box1)
         Assert.True(document.Group.Contains(box1))
     End Sub
+
+    <Fact>
+    Public Sub DeletingSolidsWhileAFaceIsShownDropsThemFromTheBodies()
+        ' Two of four solids go, so the pane is updated rather than reset; no solid was shown.
+        document.Solids.Add(Box(0, 50, 0, 1, 51, 1))
+        document.Solids.Add(Box(0, 60, 0, 1, 61, 1))
+        SelectFace(FaceOf(box1, 1))
+        document.Group.Add(box1)
+        document.Group.Add(box2)
+        document.Group.Delete()
+        SelectTab("BodiesTabPage")
+        Assert.Equal(2, Member(Of DataGridView)("BodyTypesGrid").Rows.Count)
+    End Sub
 End Class
