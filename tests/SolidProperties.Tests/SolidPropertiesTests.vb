@@ -457,4 +457,13 @@ Public Class SolidPropertiesTests
         SelectTab("BodiesTabPage")
         Assert.Equal(2, Member(Of DataGridView)("BodyTypesGrid").Rows.Count)
     End Sub
+
+    <Fact>
+    Public Sub AUniformXYMarginKeepsTheBoundingSolidCentredInXAndY()
+        Dim data As New BoudingSolidData(New BoundingBoxData(box1.SolidBody))
+        data.LeftMargin = 2
+        data.Margins = BoudingSolidData.MarginsType.UniformXY
+        data.UniformXYMargin = 1
+        Assert.Equal({5.0, 10.0}, {data.Center.X, data.Center.Y})
+    End Sub
 End Class
