@@ -466,4 +466,10 @@ Public Class SolidPropertiesTests
         data.UniformXYMargin = 1
         Assert.Equal({5.0, 10.0}, {data.Center.X, data.Center.Y})
     End Sub
+
+    <Fact>
+    Public Sub ACenterAxisPlaneWithViewIsAViewPlane()
+        Dim axis As New EspritGeometry.ComSegmentClass With {.EndPoint = New EspritGeometry.ComPointClass(0, 0, 10)}
+        Assert.True(SolidDataUtilitiesLocal.GetAxisPlane(document, axis, "Axis", True).IsView)
+    End Sub
 End Class
