@@ -472,4 +472,21 @@ Public Class SolidPropertiesTests
         Dim axis As New EspritGeometry.ComSegmentClass With {.EndPoint = New EspritGeometry.ComPointClass(0, 0, 10)}
         Assert.True(SolidDataUtilitiesLocal.GetAxisPlane(document, axis, "Axis", True).IsView)
     End Sub
+    <Fact>
+    Public Sub ClickingAColourRowThatMonoSelectedBeforeTheMouseDownHighlightsItsFaces()
+        pane.SolidEntitiesData.SolidFacesData.GetData(FaceOf(box1, 1)).General.Color = Drawing.Color.Blue
+        SelectFace(FaceOf(box1, 1))
+        SelectTab("FaceColorsTabPage")
+        Dim grid = Member(Of DataGridView)("FaceColorsGrid")
+        Dim row = If(CType(grid.Rows(0).DataBoundItem, FaceColorPaletteItem).Color = Drawing.Color.Blue, 1, 0)
+        ' Mono moves the selection to the clicked cell before it raises CellMouseDown.
+        grid.ClearSelection()
+        grid(1, row).Selected = True
+        Dim click As New DataGridViewCellMouseEventArgs(1, row, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+        For Each name In {"OnCellMouseDown", "OnCellMouseUp"}
+            GetType(DataGridView).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {click.GetType()}, Nothing).Invoke(grid, {click})
+        Next
+        ' The other five faces of the box share the other colour.
+        Assert.Equal(5, document.VisualAttributes.Count)
+    End Sub
 End Class
