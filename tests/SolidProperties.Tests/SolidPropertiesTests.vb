@@ -472,6 +472,7 @@ Public Class SolidPropertiesTests
         Dim axis As New EspritGeometry.ComSegmentClass With {.EndPoint = New EspritGeometry.ComPointClass(0, 0, 10)}
         Assert.True(SolidDataUtilitiesLocal.GetAxisPlane(document, axis, "Axis", True).IsView)
     End Sub
+
     <Fact>
     Public Sub ClickingAColourRowThatMonoSelectedBeforeTheMouseDownHighlightsItsFaces()
         pane.SolidEntitiesData.SolidFacesData.GetData(FaceOf(box1, 1)).General.Color = Drawing.Color.Blue
@@ -488,5 +489,13 @@ Public Class SolidPropertiesTests
         Next
         ' The other five faces of the box share the other colour.
         Assert.Equal(5, document.VisualAttributes.Count)
+    End Sub
+
+    <Fact>
+    Public Sub WithViewPlaneMakesTheEvaluatedPlaneAViewPlane()
+        SelectFace(FaceOf(box1, 6))
+        SelectTab("EvaluateTabPage")
+        Click("WithViewPlaneMenuItem")
+        Assert.True(document.Planes(document.Planes.Count).IsView)
     End Sub
 End Class
