@@ -40,7 +40,7 @@ Public Class UltraPostCompilerRun
     ''' threads are dumped into the output (mono does so on SIGQUIT), it is stopped and False returned.
     ''' </summary>
     Public Function Compile(arguments As String, Optional waitSeconds As Integer = 60) As Boolean
-        Dim exePath = Path.Combine(RepositoryRoot, "013_CallaNia", "src", "bin", Configuration, "net48", "CallaNia.UltraPostCompiler.exe")
+        Dim exePath = Path.Combine(RepositoryRoot, "CallaNia.UltraPostCompiler", "src", "bin", Configuration, "net48", "CallaNia.UltraPostCompiler.exe")
         Return Run(exePath, arguments, waitSeconds)
     End Function
 
