@@ -273,7 +273,7 @@ Namespace EspritSolids
 
   ''' <summary>
   ''' A box-shaped body between two corners, made with its faces, loops, edges and vertices
-  ''' (Part018.vb).
+  ''' (ForSolidProperties.vb).
   ''' </summary>
   Public Class SolidBodyClass
     Implements SolidBody

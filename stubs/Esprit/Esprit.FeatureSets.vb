@@ -1,6 +1,6 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): the members that the
 ' Accessories commands of part 2 (analysis, features, layers and planes, transformation,
-' dimensioning) call beyond Part014, with plain behaviour.
+' dimensioning) call beyond ForAccessories.vb, with plain behaviour.
 Imports EspritConstants
 
 Namespace Esprit
