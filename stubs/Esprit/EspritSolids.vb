@@ -15,7 +15,7 @@ Namespace EspritSolids
     seEdge = 2005
     seVertex = 2010
     seFin = 2006
-    ' The names 018 uses, with the host's numbers that its tables are keyed by.
+    ' The names Solid Properties uses, with the host's numbers that its tables are keyed by.
     espNONE = 2000
     Body = 2001
     Face = 2002
@@ -46,7 +46,7 @@ Namespace EspritSolids
     geoSurfaceTypeCone = 3
     geoSurfaceTypeSphere = 4
     geoSurfaceTypeTorus = 5
-    ' The names 018 uses (bare, esp...SurfaceType, geoSurface..., sws...Surface).
+    ' The names Solid Properties uses (bare, esp...SurfaceType, geoSurface..., sws...Surface).
     Plane = 0
     Cylinder = 2
     Cone = 3

@@ -1,5 +1,5 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): what the Accessories
-' add-in's tooling and machining commands (014) call and the other parts lack.
+' add-in's tooling and machining commands call and the other parts lack.
 
 Namespace EspritTechnology
 

@@ -1,5 +1,5 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): what the Accessories add-in's
-' (014) plunge-mill command calls and the rest of the stand-in lacks. A technology made by type holds
+' plunge-mill command calls and the rest of the stand-in lacks. A technology made by type holds
 ' every parameter of its type: one that code reads or sets by CL code for the first time is made
 ' then, empty, so that it reads as its kind's default (0, False, nothing).
 

@@ -14,7 +14,7 @@ End Namespace
 Namespace Esprit
 
   ' A segment, an arc or a line of the document is also the COM geometry that the suite casts it
-  ' to (006's conversions); the members are those of its COM interface (ForMeasurePlus.vb).
+  ' to (EspritExtensions' conversions); the members are those of its COM interface (ForMeasurePlus.vb).
 
   Partial Public Class Segment
     Implements Global.EspritGeometry.ComSegment

@@ -1,5 +1,5 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): the members that the
-' Accessories add-in (014) calls and the other parts do not, with plain behaviour.
+' Accessories add-in calls and the other parts do not, with plain behaviour.
 Imports EspritConstants
 
 

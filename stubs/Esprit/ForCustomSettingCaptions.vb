@@ -1,5 +1,5 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): the members that the Custom
-' Setting Caption Manager (004) and Designer (012) call and the base lacks. A document's machine
+' Setting Caption Manager and Designer call and the base lacks. A document's machine
 ' setup names its machine file and raises OnModify when another is set; a technology created by type
 ' holds its parameters (ten custom settings among them); the technology page lists the visible
 ' parameters of a technology by caption.

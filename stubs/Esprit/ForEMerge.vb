@@ -1,5 +1,5 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): the members that the eMerge
-' add-in (003) calls, with plain behaviour.
+' add-in calls, with plain behaviour.
 
 Namespace ESPRIT.NetApi.Ribbon
 

@@ -1,5 +1,5 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): the members that
-' EspritFieldMarshals (002) calls and the base stand-in lacks. A property keeps what is set; a
+' EspritFieldMarshals calls and the base stand-in lacks. A property keeps what is set; a
 ' collection holds what is added; simple answers are computed from stored values.
 
 Imports EspritConstants

@@ -1,5 +1,5 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): what the MeasurePlus add-in
-' (017) calls and the base lacks. The document keeps its visual attributes and its active work
+' calls and the base lacks. The document keeps its visual attributes and its active work
 ' coordinate (raising OnActiveWorkCoordinateChanged when it changes) and counts its redraws; the
 ' add-in object raises OnCommandUI when the host asks for the state of the commands
 ' (UpdateCommandUI); a pick carries the picked graphic object, the digitized point and the U, V

@@ -1,5 +1,5 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): the members that ProgramAnnex
-' (005) and Post Test Automation (016) call and the base lacks. The host application is reached
+' and Post Test Automation call and the base lacks. The host application is reached
 ' from outside by CreateObject("Esprit.Application.20"). A part document is a plain text file:
 ' "Name=value" lines for its properties and its machine setup's "MachineFileName", then
 ' "Tool=id|name" and "Operation=key|name|CL record;CL record;..." lines. NC output of a document
@@ -269,7 +269,7 @@ Namespace EspritConstants
     espStockAutomationStateUnavailable = 4
   End Enum
 
-  ''' <summary>Numbered as 016's output file name endings are indexed.</summary>
+  ''' <summary>Numbered as Post Test Automation's output file name endings are indexed.</summary>
   Public Enum espNCCodeType
     espNCCodeTypeStandard = 0
     espNCCodeTypeLong = 1

@@ -1,5 +1,5 @@
 ' Plain stand-in of the host CAM program's API (not the maker's code): what the Solid Properties
-' add-in (018) calls and the base lacks. Panes raise OnPaneNotifyChange when activated or hidden;
+' add-in calls and the base lacks. Panes raise OnPaneNotifyChange when activated or hidden;
 ' visual attributes are kept in a list; a box solid body holds six planar faces, each with one
 ' loop of four edges, and eight vertices, numbered by tag in the solid session, with the
 ' geometry computed from its two corners. The host's Parasolid import is replaced by a plain text
