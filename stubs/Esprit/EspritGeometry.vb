@@ -75,7 +75,7 @@ Namespace EspritGeometry
     Public Function Clone() As ComGeoBase Implements ComGeoBase.Clone
       Dim copy = CType(MemberwiseClone(), ComGeometry)
       copy.CopyParts()
-      Return CType(copy, ComGeoBase)
+      Return copy
     End Function
 
     ''' <summary>Replaces the points and vectors held by copies of them (after MemberwiseClone).</summary>

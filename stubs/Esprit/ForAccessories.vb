@@ -921,7 +921,7 @@ Namespace EspritTechnology
 
     Public ReadOnly Property Parameters As TechnologyParameters Implements ITechnology.Parameters
       Get
-        Return New TechnologyParameters(CType(Me, ITechnology))
+        Return New TechnologyParameters(Me)
       End Get
     End Property
 
