@@ -2,7 +2,7 @@
 ' CreateObject("Excel.Application") makes the Application below through its ProgId. Workbooks,
 ' worksheets, ranges and cells are kept in memory; formatting calls are kept as values on the
 ' worksheet; SaveAs/Save write the cells to the file named and Workbooks.Open reads that file back.
-' Only the members that ProgramAnnex (005) and Post Test Automation (016) call are here.
+' Only the members that ProgramAnnex and Post Test Automation call are here.
 Imports System.IO
 Imports System.Runtime.InteropServices
 

@@ -1,5 +1,5 @@
 ' Plain stand-in of the VBA IDE object model (not the maker's code): what the Accessories add-in
-' (014) calls and the base lacks: removing components and references, and a project's protection.
+' calls and the base lacks: removing components and references, and a project's protection.
 
 Namespace Microsoft.Vbe.Interop
 
