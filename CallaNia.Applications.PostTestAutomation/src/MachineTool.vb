@@ -430,7 +430,7 @@ Public Class MachineTool
 
     ' this process determines the order of processing when performing the 3 primary functions:
     ' (1) compare test output to baselines, (2) copy test output to baseline, (3) create new test output.
-    Private Sub ProcessOutputTypes(outputTypes As List(Of OutputFileType), process1 As ProcessPartFilePostOutputDelegate, process2 As ProcessPartFileOutputDelegate)
+    Private Sub ProcessOutputTypes(outputTypes As List(Of OutputFileType), processNCOutput As ProcessPartFilePostOutputDelegate, processOtherOutput As ProcessPartFileOutputDelegate)
         ' sameParts is True only for the first enabled post of the first output type. Because
         ' it is passed as firstPost, warnings about disabled parts are reported once rather
         ' than once per post and type.
@@ -444,7 +444,7 @@ Public Class MachineTool
                             ' A True result ends the whole run for this machine tool,
                             ' including any output types not yet processed.
                             If Main.CheckProgress(PostTestUtilities.ProgressReportingLevel.PostProcessor, New String() {Name, .FriendlyName, My.Resources.ProcessingPartFilesForThisPost}) Then Exit Sub
-                            ProcessPartFilesPostOutput(process1, sameParts, [post], outputType)
+                            ProcessPartFilesPostOutput(processNCOutput, sameParts, [post], outputType)
                             Main.BackgroundWorker.ReportProgress(PostTestUtilities.ProgressReportingLevel.CoreSubtask, My.Resources.ProcessedAllSelectedPartFiles)
                             sameParts = False
                         Else
@@ -453,7 +453,7 @@ Public Class MachineTool
                     End With
                 Next
             Else
-                ProcessPartFilesOutput(process2, outputType)
+                ProcessPartFilesOutput(processOtherOutput, outputType)
                 sameParts = False
             End If
         Next
@@ -700,21 +700,21 @@ Public Class MachineTool
         data(totalsRowIndex, 3) = totals(0)
         data(totalsRowIndex, 4) = totals(1)
 
-        Dim totalLines1 As Integer = totals(0) + totals(1)
+        Dim grandTotalLines As Integer = totals(0) + totals(1)
 
         data(totalsRowIndex, 5) = totals(2)
-        data(totalsRowIndex, 6) = ChangeScore(totals(2), totalLines1)
+        data(totalsRowIndex, 6) = ChangeScore(totals(2), grandTotalLines)
 
         data(totalsRowIndex, 7) = totals(3)
-        data(totalsRowIndex, 8) = ChangeScore(totals(3), totalLines1)
+        data(totalsRowIndex, 8) = ChangeScore(totals(3), grandTotalLines)
 
         data(totalsRowIndex, 9) = totals(4)
-        data(totalsRowIndex, 10) = ChangeScore(totals(4), totalLines1)
+        data(totalsRowIndex, 10) = ChangeScore(totals(4), grandTotalLines)
 
         data(totalsRowIndex, 11) = totals(5)
-        data(totalsRowIndex, 12) = ChangeScore(totals(5), totalLines1)
+        data(totalsRowIndex, 12) = ChangeScore(totals(5), grandTotalLines)
 
-        Dim totalCommentChanges = ChangeScore(totals(5) + totals(2), totalLines1)
+        Dim totalCommentChanges = ChangeScore(totals(5) + totals(2), grandTotalLines)
         data(totalsRowIndex, 13) = totalCommentChanges
         If totalCommentChanges = 100 Then fullChangeRows.Add(totalsRowIndex + 2)
 
@@ -827,26 +827,26 @@ Public Class MachineTool
     End Function
 
     Private Function TryDisplayComparisonResults(results As ITextFileComparisonResults, partNameWithoutExtension As String, mainHeader As String, outputType As OutputFileType, Optional ByRef returnWorkSheetName As String = Nothing) As TryDisplayResults
-        Dim differenceColumn As Excel.Worksheet = Nothing
+        Dim differenceWorksheet As Excel.Worksheet = Nothing
         Dim subHeaders As String() = PostTestUtilities.DefaultSubHeaders(outputType, Main.DisplayLineNumbers, Main.IncludeColumnForComments, ConfigurationManager.IncrementalBaseline)
-        If WorkbookManager IsNot Nothing AndAlso WorkbookManager.TryGetWorksheet(partNameWithoutExtension, differenceColumn, True, ExcelWorkBookManager.NewWorksheetPosition.InsertAtEnd) Then
-            returnWorkSheetName = differenceColumn.Name
+        If WorkbookManager IsNot Nothing AndAlso WorkbookManager.TryGetWorksheet(partNameWithoutExtension, differenceWorksheet, True, ExcelWorkBookManager.NewWorksheetPosition.InsertAtEnd) Then
+            returnWorkSheetName = differenceWorksheet.Name
             ' Each new comparison starts at the first free column of row 1, so several outputs
             ' on one sheet sit side by side.
-            Dim firstEmptyColumn As Integer = ExcelUtilities.NextAvailableColumn(differenceColumn, 1)
+            Dim firstEmptyColumn As Integer = ExcelUtilities.NextAvailableColumn(differenceWorksheet, 1)
             If Main.DisplayLineNumbers Then
-                FileComparisonUtilities.DisplayComparisonResults(differenceColumn, results, PostTestUtilities.ComparisonColors, True, Main.IncludeColumnForComments, 3, firstEmptyColumn)
-                ExcelUtilities.SetColumnHeaders(differenceColumn, mainHeader, subHeaders, firstEmptyColumn, Excel.XlHAlign.xlHAlignCenter, Excel.XlHAlign.xlHAlignLeft)
+                FileComparisonUtilities.DisplayComparisonResults(differenceWorksheet, results, PostTestUtilities.ComparisonColors, True, Main.IncludeColumnForComments, 3, firstEmptyColumn)
+                ExcelUtilities.SetColumnHeaders(differenceWorksheet, mainHeader, subHeaders, firstEmptyColumn, Excel.XlHAlign.xlHAlignCenter, Excel.XlHAlign.xlHAlignLeft)
             Else
-                FileComparisonUtilities.DisplayComparisonResults(differenceColumn, results, PostTestUtilities.ComparisonColors, Main.IncludeColumnForComments, 3, firstEmptyColumn)
-                ExcelUtilities.SetColumnHeaders(differenceColumn, mainHeader, subHeaders, firstEmptyColumn, Excel.XlHAlign.xlHAlignCenter, Excel.XlHAlign.xlHAlignLeft)
+                FileComparisonUtilities.DisplayComparisonResults(differenceWorksheet, results, PostTestUtilities.ComparisonColors, Main.IncludeColumnForComments, 3, firstEmptyColumn)
+                ExcelUtilities.SetColumnHeaders(differenceWorksheet, mainHeader, subHeaders, firstEmptyColumn, Excel.XlHAlign.xlHAlignCenter, Excel.XlHAlign.xlHAlignLeft)
             End If
             With results
                 ' The tab defaults to ComparisonColors(6). Cosmetic-only results switch it to
                 ' ComparisonColors(1) only when the tab color reads 0. Results with
                 ' differences only of type 7 switch it to ComparisonColors(7) unless the tab
                 ' already shows ComparisonColors(6).
-                Dim currentColor As Integer = Convert.ToInt32(differenceColumn.Tab.Color)
+                Dim currentColor As Integer = Convert.ToInt32(differenceWorksheet.Tab.Color)
                 Dim resultColor As Color = PostTestUtilities.ComparisonColors(6)
                 If .CosmeticDifferencesOnly Then
                     If currentColor = 0 Then resultColor = PostTestUtilities.ComparisonColors(1)
@@ -856,7 +856,7 @@ Public Class MachineTool
                         resultColor = PostTestUtilities.ComparisonColors(7)
                     End If
                 End If
-                differenceColumn.Tab.Color = ColorTranslator.ToOle(resultColor)
+                differenceWorksheet.Tab.Color = ColorTranslator.ToOle(resultColor)
             End With
             Return TryDisplayResults.Xls
         Else
