@@ -986,12 +986,12 @@ Public Class StartUpForm
   Private Sub UpdateConfigurationDetails()
     Dim selectedIndex As Integer = MachineToolsList.SelectedIndex
     If (selectedIndex >= 0) Then
-      Dim maschineTool As MachineTool = DirectCast(MachineToolsList.SelectedItem, MachineTool)
-      If Not (maschineTool.Enabled) Then
+      Dim machineTool As MachineTool = DirectCast(MachineToolsList.SelectedItem, MachineTool)
+      If Not (machineTool.Enabled) Then
         'If the selected tool is not enabled find the first one that is from top to bottom.
         For machineToolsIndex As Integer = 0 To MachineToolsList.Items.Count - 1
-          maschineTool = DirectCast(MachineToolsList.Items(machineToolsIndex), MachineTool)
-          If (maschineTool.Enabled) Then
+          machineTool = DirectCast(MachineToolsList.Items(machineToolsIndex), MachineTool)
+          If (machineTool.Enabled) Then
             selectedIndex = machineToolsIndex
             Exit For
           End If
