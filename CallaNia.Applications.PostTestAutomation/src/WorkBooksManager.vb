@@ -161,15 +161,15 @@ Public Class WorkbooksManager
     Private Sub CloseWorkbooks(ByVal sender As Object, ByVal workbooksManager As ExcelWorkbooksManager)
         Enabled = False
 
-        For Each _workBook As ExcelWorkBookManager In CType(sender, ListBox).SelectedItems
+        For Each workbookManager As ExcelWorkBookManager In CType(sender, ListBox).SelectedItems
             ' Workbooks that are not OK to close are skipped and stay listed.
-            If _workBook.OKToClose Then
-                _workBook.Close(False)
+            If workbookManager.OKToClose Then
+                workbookManager.Close(False)
                 ' The entry is removed only once the close is confirmed. Errors from Remove are
                 ' swallowed so the remaining selected items still get processed.
-                If _workBook.WorkbookWasClosed() Then
+                If workbookManager.WorkbookWasClosed() Then
                     Try
-                        workbooksManager.Remove(_workBook)
+                        workbooksManager.Remove(workbookManager)
                     Catch ex As Exception
                     End Try
                 End If
@@ -233,27 +233,27 @@ Public Class WorkbooksManager
     End Sub
 
     Private Function TryActivateWorkbookManager(ByVal listBox As ListBox, ByVal workBooksManager As ExcelWorkbooksManager, ByVal setDataSourceDelegate As SetDataSourceDelegate) As Boolean
-        Dim _selectedItems As ListBox.SelectedObjectCollection = listBox.SelectedItems
+        Dim selectedItems As ListBox.SelectedObjectCollection = listBox.SelectedItems
 
         ' Activation happens only for a single selection. With several items selected, nothing is
         ' brought to the front, but the buttons stay enabled.
-        If _selectedItems.Count = 1 Then
-            Dim _workBookManager As ExcelWorkBookManager = CType(_selectedItems.Item(0), ExcelWorkBookManager)
+        If selectedItems.Count = 1 Then
+            Dim workbookManager As ExcelWorkBookManager = CType(selectedItems.Item(0), ExcelWorkBookManager)
 
             Try
                 ' A workbook that cannot be activated, or that throws, is removed from its manager
                 ' and the list is rebound. Rebinding selects the new last item, which retries
                 ' activation on that item in turn.
-                If Not _workBookManager.TryActivate() Then
-                    TryRemoveWorkbookManager(listBox, workBooksManager, setDataSourceDelegate, _workBookManager)
+                If Not workbookManager.TryActivate() Then
+                    TryRemoveWorkbookManager(listBox, workBooksManager, setDataSourceDelegate, workbookManager)
                 End If
             Catch ex As Exception
-                TryRemoveWorkbookManager(listBox, workBooksManager, setDataSourceDelegate, _workBookManager)
+                TryRemoveWorkbookManager(listBox, workBooksManager, setDataSourceDelegate, workbookManager)
             End Try
         End If
 
         ' The selected collection is live, so this counts the selection after any rebinding above.
-        Return _selectedItems.Count > 0
+        Return selectedItems.Count > 0
     End Function
 
     Private Sub TryRemoveWorkbookManager(ByVal listBox As ListBox, ByVal workBooksManager As ExcelWorkbooksManager, ByVal setDataSourceDelegate As SetDataSourceDelegate, ByVal workBookManager As ExcelWorkBookManager)
