@@ -30,7 +30,7 @@ Public Class LogViewer
     Private Sub LogViewer_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
         If Visible Then
             'ensure form is visible in current screen configuration
-            Call ValidateScreenLocation(CType(Me, Form))
+            Call ValidateScreenLocation(Me)
             With My.Settings
                 ' Splitter distances are applied each time the form is shown; the saved values
                 ' have to fit within the panel minimum sizes set in GetSettings.
@@ -57,7 +57,7 @@ Public Class LogViewer
             Me.Size = .LogViewerSize
             'set form location after size to avoid moving to available screen
             '  home screen may be different from preferred screen for normal window
-            ValidateScreenLocation(CType(Me, Form), .LogViewerLocation, .LogViewerWindowState)
+            ValidateScreenLocation(Me, .LogViewerLocation, .LogViewerWindowState)
         End With
     End Sub
 

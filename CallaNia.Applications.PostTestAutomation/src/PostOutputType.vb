@@ -16,7 +16,7 @@ Public Class PostOutputType
         Get
             ' Indexes by the enum's integer value, so OutputTypeNames must list its names in the
             ' same order as the enum.
-            Return OutputTypeNames(CInt(value))
+            Return OutputTypeNames(value)
         End Get
     End Property
     Dim _Enabled As Boolean
