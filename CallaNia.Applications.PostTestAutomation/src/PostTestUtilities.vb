@@ -153,13 +153,11 @@ Friend Class PostTestUtilities
     ''' directories, or GetParent returns Nothing and FullName throws.
     ''' </summary>
     Friend Shared Function GetComparisonWorkbookName(ByVal s As String) As String
-        Dim result As String
         Dim fileName As String = IO.Path.GetFileName(s)
         Dim directory As String = IO.Directory.GetParent(s).FullName
         Dim rootDir As String = IO.Directory.GetParent(directory).FullName
         Dim outputRootDir As String = IO.Directory.GetParent(rootDir).FullName
-        result = IO.Path.Combine(outputRootDir, fileName)
-        Return result
+        Return IO.Path.Combine(outputRootDir, fileName)
     End Function
 
     Friend Shared Sub SetComparisonColors()

@@ -629,11 +629,10 @@ Public Class StartUpForm
   ''' </summary>
   Private Function GetSelectionCountStrings(machineTool As MachineTool) As String()
     Dim optionTotals As Integer() = {machineTool.GetEnabledPartFileCount, machineTool.GetEnabledPostProcessorCount, ConfigurationManager.ActiveTestConfiguration.GetEnabledOutputTypeCount}
-    Dim selectionCountStrings As String() = {machineTool.Name _
+    Return {machineTool.Name _
                 , LogDataUtilities.GetCountDescription(optionTotals(0), My.Resources.OutputTextPart, My.Resources.OutputTextParts) _
                 , LogDataUtilities.GetCountDescription(optionTotals(1), My.Resources.OutputTextPost, My.Resources.OutputTextPosts) _
                 , LogDataUtilities.GetCountDescription(optionTotals(2), My.Resources.OutputTextOutputType, My.Resources.OutputTextOutputTypes)}
-    Return selectionCountStrings
   End Function
 
   ''' <summary>
