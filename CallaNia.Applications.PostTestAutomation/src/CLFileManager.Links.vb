@@ -5,7 +5,7 @@ Partial Friend Class CLFileManager
 	''' NC output is made. True when the run was cancelled meanwhile (Esc in the log viewer).
 	''' </summary>
 	Private Function LinksCalculationCancelled() As Boolean
-		Main.BackgroundWorker.ReportProgress(1, {_machineToolName, partName, My.Resources.WaitingForLinks})
+		Main.BackgroundWorker.ReportProgress(PostTestUtilities.ProgressReportingLevel.Warning, {_machineToolName, partName, My.Resources.WaitingForLinks})
 		activeDocument.FlushEvents()
 		_LinksReady = Not Main.BackgroundWorker.CancellationPending
 		If _LinksReady Then

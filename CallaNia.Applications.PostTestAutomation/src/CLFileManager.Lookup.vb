@@ -21,7 +21,7 @@ Partial Friend Class CLFileManager
 
 		If FileUtilities.TryOverwriteFile(source:=hostLookupFile, destination:=returnLookupFile) Then Return True
 
-		Main.BackgroundWorker.ReportProgress(percentProgress:=1, userState:={_machineToolName, partName, My.Resources.WarningUnableToOverwriteLookupTable})
+		Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning, userState:={_machineToolName, partName, My.Resources.WarningUnableToOverwriteLookupTable})
 		returnLookupFile = Path.GetTempFileName()
 		FileUtilities.TryOverwriteFile(source:=hostLookupFile, destination:=returnLookupFile)
 		Return False

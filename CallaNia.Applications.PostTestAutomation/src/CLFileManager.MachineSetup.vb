@@ -18,7 +18,7 @@ Partial Friend Class CLFileManager
 				emsSaved = True
 			Catch ex As Exception
 			End Try
-			Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+			Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 				userState:={_machineToolName, partName, If(emsSaved, My.Resources.MachineSetupEmsSuccessfullySaved, My.Resources.WarningUnableToSaveMachineSetup)})
 			Try
 				.Export(FileName:=exportFile)
@@ -28,15 +28,15 @@ Partial Friend Class CLFileManager
 		End With
 
 		If Not xmlExported Then
-			Main.BackgroundWorker.ReportProgress(percentProgress:=1, userState:={_machineToolName, partName, My.Resources.WarningUnableToExportMachineSetup})
+			Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning, userState:={_machineToolName, partName, My.Resources.WarningUnableToExportMachineSetup})
 		ElseIf FileUtilities.TryOverwriteFile(source:=exportFile, deleteSource:=FileUtilities.DeleteSourceAfterCopy.Always, destination:=machineSetupFiles(1)) Then
-			Main.BackgroundWorker.ReportProgress(percentProgress:=1, userState:={_machineToolName, partName, My.Resources.MachineSetupXmlSuccessfullyExported})
+			Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning, userState:={_machineToolName, partName, My.Resources.MachineSetupXmlSuccessfullyExported})
 		Else
-			Main.BackgroundWorker.ReportProgress(percentProgress:=1, userState:={_machineToolName, partName, My.Resources.WarningMachineSetupExportedButUnableToCopy})
+			Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning, userState:={_machineToolName, partName, My.Resources.WarningMachineSetupExportedButUnableToCopy})
 			xmlExported = False
 		End If
 
-		If machineSetupRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0,
+		If machineSetupRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Result,
 			userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, PostOutputType.OutputTypeNames(OutputFileType.MachineSetup),
 			If(emsSaved AndAlso xmlExported, My.Resources.TestOutputSuccessfullyCreated, My.Resources.TestOutputNotCreated)})
 

@@ -33,7 +33,7 @@ Partial Friend Class CLFileManager
 
 	Private Function CreateBackup() As Boolean
 
-		Main.BackgroundWorker.ReportProgress(1, {_machineToolName, partName, My.Resources.CreatingBackupFileEspritEdge})
+		Main.BackgroundWorker.ReportProgress(PostTestUtilities.ProgressReportingLevel.Warning, {_machineToolName, partName, My.Resources.CreatingBackupFileEspritEdge})
 
 		' Cached CL data is backed up to a ".CL" subfolder inside the backup folder.
 		Dim backupFolderPath As String = GetBackupFolderPath, backupCLPath As String = Path.Combine(path1:=backupFolderPath, path2:=".CL")
@@ -54,7 +54,7 @@ Partial Friend Class CLFileManager
 		' the part, so the backup folder holds matching files.
 		If previousLastSavedVersionsMatched Then
 
-			Main.BackgroundWorker.ReportProgress(1, {_machineToolName, partName, My.Resources.BackingUpPreviousCLFileData})
+			Main.BackgroundWorker.ReportProgress(PostTestUtilities.ProgressReportingLevel.Warning, {_machineToolName, partName, My.Resources.BackingUpPreviousCLFileData})
 
 			' Back up previous CL file data
 			For Each clDataFileExtension As String In clDataFileExtensions
@@ -125,13 +125,13 @@ Partial Friend Class CLFileManager
 			' "a.b" and "a.b.0" count as different.
 			If Enumerable.SequenceEqual(GetVersionInfo(.BuildLastSaved), CurrentEspritVersion) Then
 
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.FileVersionIsCurrent,
 					defaultFormat:="Build last saved = {0}; file version is current.", arg0:=.BuildLastSaved)})
 
 			Else
 
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.OlderFileVersionDetected,
 					defaultFormat:="Build last saved = {0}; older file version detected.", arg0:=.BuildLastSaved)})
 
@@ -160,7 +160,7 @@ Partial Friend Class CLFileManager
 			' A changed save date means the part was edited after its CL file was generated.
 			If .DateLastSaved <> cachedFileProperties.DateLastSaved Then
 
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.FileChanged,
 						defaultFormat:="Date last saved = {0}; file has changed since last tested.", arg0:= .DateLastSaved)})
 
@@ -168,7 +168,7 @@ Partial Friend Class CLFileManager
 
 			End If
 
-			Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+			Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 				userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.FileNotChanged,
 				defaultFormat:="Date last saved = {0}; file has not changed since last tested.", arg0:= .DateLastSaved)})
 
@@ -242,7 +242,7 @@ Partial Friend Class CLFileManager
 	End Function
 
 	Private Sub ReportException(areaPrefix As String, operation As PartOperation, ex As Exception)
-		Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+		Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 		userState:={_machineToolName, partName, areaPrefix & " threw exception on " & GetKeyAndName(operation) & ex.Message})
 	End Sub
 
@@ -251,7 +251,7 @@ Partial Friend Class CLFileManager
 	''' </summary>
 	Private Function CheckStockAutomationStatus() As Boolean
 
-		Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+		Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 			userState:={_machineToolName, partName, My.Resources.CheckingStockAutomationStatus})
 
 		Dim problemCount As Integer = 0
@@ -328,29 +328,29 @@ Partial Friend Class CLFileManager
 
 		If Not clFileUpdateNeeded Then
 			If Main.RebuildAlways Then
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, My.Resources.CLFileWillBeUpdatedForAlwaysRebuildEspritEdge})
 			ElseIf Main.ForceCLFileUpdate Then
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, My.Resources.CLFileWillBeUpdatedByForceEspritEdge})
 			ElseIf machineSetupCheckRequired OrElse processCleanupRequired OrElse toolsCleanupRequired Then
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, My.Resources.FileOpenRequiredForSelectedOutputEspritEdge})
 			Else
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, My.Resources.FilesAreUpToDateUsingExistingCL})
 				' Only this path leaves the document unopened and keeps the existing CL file.
 				Return TriState.UseDefault
 			End If
 		Else
-			Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+			Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 				userState:={_machineToolName, partName, My.Resources.CLFileNeedsUpdatingEspritEdge})
 		End If
 
 		' Only parts after the first do this. A failure only warns, and opening continues.
 		If Not _firstPart Then
 			If Not EspritApplicationManager.TrySetSaved(saved:=True) Then
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, My.Resources.WarningUnableToSetSavedFlag})
 			End If
 		End If
@@ -359,7 +359,7 @@ Partial Friend Class CLFileManager
 		If Main.EspritManager Is Nothing Then Main.EspritManager = EspritManager.GetEspritManager(EspritApplication:=EspritApplicationManager.EspritApplication)
 		If Not EspritApplicationManager.TryOpenDocument(path:=_partFile.Path, returnDocument:=activeDocument) Then
 
-			Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+			Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 				userState:={_machineToolName, partName, My.Resources.ErrorUnableToOpenEspritEdge})
 			Return TriState.False
 
@@ -398,10 +398,10 @@ Partial Friend Class CLFileManager
 				Dim rebuildFailureCount As Integer = 0
 
 				If Main.RebuildAlways Then
-					Main.BackgroundWorker.ReportProgress(percentProgress:=8,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.PartFile,
 						userState:={_machineToolName, partName, My.Resources.RebuildingOperations})
 				Else
-					Main.BackgroundWorker.ReportProgress(percentProgress:=8,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.PartFile,
 						userState:={_machineToolName, partName, My.Resources.RebuildingOperationsOlderFile})
 				End If
 
@@ -423,19 +423,19 @@ Partial Friend Class CLFileManager
 				If rebuildFailureCount = 0 Then
 
 					If Main.RebuildAlways Then
-						Main.BackgroundWorker.ReportProgress(percentProgress:=10,
+						Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.PartFileCompleted,
 							userState:={_machineToolName, partName, My.Resources.RebuiltAll})
 					Else
-						Main.BackgroundWorker.ReportProgress(percentProgress:=10,
+						Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.PartFileCompleted,
 							userState:={_machineToolName, partName, My.Resources.RebuiltAllOlderFile})
 					End If
 
 				ElseIf Main.RebuildAlways Then
-					Main.BackgroundWorker.ReportProgress(percentProgress:=10,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.PartFileCompleted,
 						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.RebuildFinishedWithFailures,
 						defaultFormat:="Rebuild finished ('Always Rebuild' option is turned on); {0} operations failed to rebuild.", arg0:=rebuildFailureCount)})
 				Else
-					Main.BackgroundWorker.ReportProgress(percentProgress:=10,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.PartFileCompleted,
 						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.RebuildOlderFileFinishedWithFailures,
 						defaultFormat:="Rebuild finished ('Rebuild Older File Versions Only' option is turned on); {0} operations failed to rebuild.", arg0:=rebuildFailureCount)})
 				End If
@@ -447,7 +447,7 @@ Partial Friend Class CLFileManager
 					' A cancelled links calculation stops the run before the file is resaved.
 					If LinksCalculationCancelled() Then Return TriState.False
 
-					Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 						userState:={_machineToolName, partName, My.Resources.ResavingAfterRebuildEspritEdge})
 
 					' A save exception is only logged, so success is judged by whether
@@ -477,7 +477,7 @@ Partial Friend Class CLFileManager
 
 			Else
 
-				If needsRebuild Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				If needsRebuild Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, My.Resources.WarningFileVersionOlderMayNeedRebuildEspritEdge})
 
 				For Each espritPart As Part In .Parts
@@ -515,18 +515,18 @@ Partial Friend Class CLFileManager
 				If operationOutputTechnologies.Any Then
 					Try
 						If Not CreateFile(processFile, processList) Then Throw New IOException(processFile)
-						Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+						Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 							userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.ProcessFileSuccessfullySaved, defaultFormat:="Processes saved to: {0}", arg0:=processFile)})
-						If processRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputSuccessfullyCreated})
+						If processRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Result, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputSuccessfullyCreated})
 					Catch ex As Exception
-						Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+						Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 							userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.WarningUnableToSaveProcessFile, defaultFormat:="Warning: unable to save process file: {0}", arg0:=processFile)})
-						If processRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
+						If processRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Result, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
 					End Try
 				Else
-					Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 						userState:={_machineToolName, partName, My.Resources.WarningNoUnsuppressedOperations})
-					If processRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
+					If processRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Result, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
 				End If
 
 				techUtility = Nothing
@@ -543,13 +543,13 @@ Partial Friend Class CLFileManager
 					If .Count > 0 Then
 						Try
 							.Save(toolsFile)
-							Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+							Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 								userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.ToolsSuccessfullySaved, defaultFormat:="Tools saved to: {0}", arg0:= toolsFile)})
-							If toolsRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputSuccessfullyCreated})
+							If toolsRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Result, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputSuccessfullyCreated})
 						Catch ex As Exception
-							Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+							Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 								userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.WarningUnableToSaveToolsFile, defaultFormat:="Warning: unable to save tools file: {0}", arg0:=toolsFile)})
-							If toolsRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=0, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
+							If toolsRequested Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Result, userState:={_machineToolName, partName, My.Resources.NotApplicableAbbreviation, outputName, My.Resources.TestOutputNotCreated})
 						End Try
 					End If
 				End With
@@ -568,7 +568,7 @@ Partial Friend Class CLFileManager
 				Return TriState.False
 			End If
 
-			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 				userState:={_machineToolName, partName, "Trying to create CL File via CreateProgramNCOutput API call..."})
 
 			Try
@@ -576,9 +576,9 @@ Partial Friend Class CLFileManager
 				' caller.
 				programNCCode.CreateProgramNCOutput(Output:=Nothing, OutputType:=espNCCodeType.espNCCodeTypeActivePostFile, ShowPostMessages:=False)
 			Catch ex As COMException
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.ErrorUnableToCreateNCOutput, defaultFormat:="Error: Unable to create NC Output: {0}", arg0:=ex.Message)})
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, My.Resources.CheckingPartOperationStates})
 				' This runs only after NC output fails, to list operations whose state explains
 				' the failure.
@@ -596,16 +596,16 @@ Partial Friend Class CLFileManager
 				Return TriState.False
 			End Try
 
-			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 				userState:={_machineToolName, partName, "CreateProgramNCOutput exited without throwing exception."})
 
 
 			If Main.DebugMode Then
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, "CL File .Path = " & programNCCode.Path})
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, "CF File exists = " & CStr(File.Exists(path:=programNCCode.Path))})
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, "Trying to copy CL File to destination @ " & returnClFile})
 			End If
 
@@ -613,7 +613,7 @@ Partial Friend Class CLFileManager
 			' the XML properties are not written further down, so the cache still looks stale and
 			' the next run regenerates the CL file.
 			If Not FileUtilities.TryOverwriteFile(source:=programNCCode.Path, destination:=returnClFile) Then
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.WarningUnableToOverwriteCLFile, defaultFormat:="Warning: using temporary CL File; unable to overwrite: {0}", arg0:=returnClFile)})
 				returnClFile = Path.GetTempFileName()
 				FileUtilities.TryOverwriteFile(source:=programNCCode.Path, destination:=returnClFile)
@@ -626,7 +626,7 @@ Partial Friend Class CLFileManager
 
 			If returnClFileDestinationFileExists Then
 
-				If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, "Trying to update XML data @ " & filePropertiesPath})
 
 				Try
@@ -635,32 +635,32 @@ Partial Friend Class CLFileManager
 					' file.
 					SerializationUtilities.SerializeDataContract(obj:=New PartFileProperties(documentProperties:= .DocumentProperties), filePath:=filePropertiesPath)
 				Catch ex As Exception
-					Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.WarningUnableToUpdateFileProperties, defaultFormat:="Warning: unable to update file properties: {0}", arg0:=filePropertiesPath)})
 				End Try
 
 			End If
 
-			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+			If Main.DebugMode Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 				userState:={_machineToolName, partName, "Setting .Saved flag..."})
 
 			' This is set whether or not the rebuilt document was resaved.
 			.Saved = True
 
 			If Main.DebugMode Then
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, ".Saved = " & CStr(.Saved)})
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, "returnClFile = " & returnClFile})
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, "returnClFile exists = " & CStr(File.Exists(returnClFile))})
 			End If
 
 			If File.Exists(returnClFile) Then
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 						userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.CLFileSuccessfullyUpdated, defaultFormat:="CL File successfully updated to {0}", arg0:=.DocumentProperties.BuildLastSaved)})
 			Else
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 						userState:={_machineToolName, partName, My.Resources.ErrorCLFileNotUpdated})
 				Return TriState.False
 			End If
@@ -686,17 +686,17 @@ Partial Friend Class CLFileManager
 					rebuildFailureCount += 1
 					Dim extendedMessage As String = StringUtilities.SafeFormat(customFormat:=My.Resources.ErrorRebuildingOperation, defaultFormat:="Error rebuilding operation, operation.key = {0}; operation.name = {1}", arg0:=.Key, arg1:=.Name)
 					ExceptionLog.AddItem(_machineToolName, partName, extendedMessage, ex)
-					Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+					Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 						userState:={_machineToolName, partName, extendedMessage & "; " & ex.Message})
 					If Main.SkipFilesWithRebuildErrors Then
-						Main.BackgroundWorker.ReportProgress(percentProgress:=10, userState:={_machineToolName, partName, My.Resources.SkippingFileDueToRebuildErrors})
-						If Not EspritApplicationManager.TrySetSaved(saved:=True) Then Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+						Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.PartFileCompleted, userState:={_machineToolName, partName, My.Resources.SkippingFileDueToRebuildErrors})
+						If Not EspritApplicationManager.TrySetSaved(saved:=True) Then Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 								userState:={_machineToolName, partName, My.Resources.WarningUnableToSetSavedFlag})
 						Return False
 					End If
 				End Try
 			Else
-				Main.BackgroundWorker.ReportProgress(percentProgress:=1,
+				Main.BackgroundWorker.ReportProgress(percentProgress:=PostTestUtilities.ProgressReportingLevel.Warning,
 					userState:={_machineToolName, partName, StringUtilities.SafeFormat(customFormat:=My.Resources.WarningOperationNotRebuildable, defaultFormat:="Warning: operation flagged as not rebuildable: operation.key = {0}; operation.name = {1}", arg0:=.Key, arg1:=.Name)})
 			End If
 			Dim operationTechnology As EspritTechnology.Technology = CType(.Technology, EspritTechnology.Technology)

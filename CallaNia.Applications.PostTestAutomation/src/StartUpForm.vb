@@ -239,27 +239,27 @@ Public Class StartUpForm
     'The GUI only needs to provide feedback from the parallel thread
     With e
       Select Case .ProgressPercentage
-        Case 0
+        Case PostTestUtilities.ProgressReportingLevel.Result
           OutputFilesLog.AddItem(DirectCast(.UserState, String()))
-        Case 1
+        Case PostTestUtilities.ProgressReportingLevel.Warning
           PartFileLog.AddItem(DirectCast(.UserState, String()))
         Case 2
           PartFileLog.AddItem(.UserState.ToString)
-        Case 3
+        Case PostTestUtilities.ProgressReportingLevel.PostProcessor
           PostProcessorLog.AddItem(DirectCast(.UserState, String()))
-        Case 4
+        Case PostTestUtilities.ProgressReportingLevel.CoreTask
           OutputFilesLog.ModifyLastComment(.UserState.ToString)
         Case 5
           PartFileLog.ModifyLastComment(.UserState.ToString)
-        Case 6
+        Case PostTestUtilities.ProgressReportingLevel.CoreSubtask
           PostProcessorLog.ModifyLastComment(.UserState.ToString)
         Case 7
           OutputFilesLog.StartProcessing(DirectCast(.UserState, String()))
-        Case 8
+        Case PostTestUtilities.ProgressReportingLevel.PartFile
           PartFileLog.StartProcessing(DirectCast(.UserState, String()))
         Case 9
           OutputFilesLog.StopProcessing(DirectCast(.UserState, String()))
-        Case 10
+        Case PostTestUtilities.ProgressReportingLevel.PartFileCompleted
           PartFileLog.StopProcessing(DirectCast(.UserState, String()))
       End Select
     End With
@@ -646,7 +646,7 @@ Public Class StartUpForm
         process.Invoke()
         Main.BackgroundWorker.ReportProgress(9, selectionCountStrings)
       ElseIf (LogMachineToolsSkipped) Then
-        Main.BackgroundWorker.ReportProgress(0, {.Name, My.Resources.All, My.Resources.All, My.Resources.All, My.Resources.MachineToolNotEnabled})
+        Main.BackgroundWorker.ReportProgress(PostTestUtilities.ProgressReportingLevel.Result, {.Name, My.Resources.All, My.Resources.All, My.Resources.All, My.Resources.MachineToolNotEnabled})
       End If
     End With
     Return TaskResult.Completed
@@ -665,7 +665,7 @@ Public Class StartUpForm
         process.Invoke(outputTypes)
         Main.BackgroundWorker.ReportProgress(9, selectionCountStrings)
       ElseIf (LogMachineToolsSkipped) Then
-        Main.BackgroundWorker.ReportProgress(0, {.Name, My.Resources.All, My.Resources.All, My.Resources.All, My.Resources.MachineToolNotEnabled})
+        Main.BackgroundWorker.ReportProgress(PostTestUtilities.ProgressReportingLevel.Result, {.Name, My.Resources.All, My.Resources.All, My.Resources.All, My.Resources.MachineToolNotEnabled})
       End If
     End With
     Return TaskResult.Completed
