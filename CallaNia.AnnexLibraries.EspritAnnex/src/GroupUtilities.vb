@@ -96,9 +96,7 @@ Public Class GroupUtilities
 		' unchanged.
 		Try
 			returnFirstItem = collection.Cast(Of T).FirstOrDefault(Function(item) item.Grouped)
-			' The value is boxed because T is not constrained to a class, so comparing it to
-			' Nothing directly is not allowed.
-			Return CType(returnFirstItem, Object) IsNot Nothing
+			Return returnFirstItem IsNot Nothing
 
 		Catch ex As Exception
 		End Try
@@ -128,7 +126,7 @@ Public Class GroupUtilities
 			' SingleOrDefault throws when two or more items are grouped; the Catch then returns
 			' False, so True means exactly one grouped item.
 			returnSingleItem = collection.Cast(Of T).SingleOrDefault(Function(item) item.Grouped)
-			Return CType(returnSingleItem, Object) IsNot Nothing
+			Return returnSingleItem IsNot Nothing
 		Catch ex As Exception
 		End Try
 	End Function

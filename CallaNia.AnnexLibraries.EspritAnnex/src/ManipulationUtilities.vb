@@ -751,10 +751,9 @@ Public Class ManipulationUtilities
     ''' Otherwise a copies of <paramref name="comGeoBoundedObjects"/>.
     ''' </returns>
     Public Shared Function Reverse(Of T As ComGeoBounded)(comGeoBoundedObjects As List(Of T), Optional createCopies As Boolean = False) As List(Of T)
-        ' The CType binds the call to the sequence overload of Clone. ToList materializes the
-        ' copies, so the reversal below works on one fixed set of objects and the caller's
-        ' list stays as it was.
-        If createCopies Then comGeoBoundedObjects = ComGeometryUtilities.Clone(Of T)(CType(comGeoBoundedObjects, IEnumerable(Of T))).ToList()
+        ' ToList materializes the copies, so the reversal below works on one fixed set of objects
+        ' and the caller's list stays as it was.
+        If createCopies Then comGeoBoundedObjects = ComGeometryUtilities.Clone(Of T)(comGeoBoundedObjects).ToList()
 
         ' Each element's direction is flipped first and then the order of the list, so a
         ' chained path stays chained when walked backward. Example: [A from p0 to p1, B from

@@ -1807,7 +1807,7 @@ Partial Public Class SolidEntityUtilities
    End Function
 
    Public Shared Function ToList(solidFaces As ISolidFaces) As List(Of SolidFace)
-      Return DirectCast(solidFaces, ISolidFaces).Cast(Of SolidFace)().ToList()
+      Return solidFaces.Cast(Of SolidFace)().ToList()
    End Function
 
    Public Shared Function ToList(solidFins As ISolidFins) As List(Of SolidFin)

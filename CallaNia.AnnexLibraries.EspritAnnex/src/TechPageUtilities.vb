@@ -402,11 +402,10 @@ Partial Public Class TechPageUtilities
 	Public Shared Function AddMultiLineText(group As [Group], name As String, clCode As Integer, Optional height As Integer = 63, Optional maxLines As Integer = 100, Optional verticalScrollBar As Boolean = True, Optional hideCaption As Boolean = True) As TechParameterMultiLineText
 		Dim multiLineText = AddGuiItem(Of TechParameterMultiLineText)(group.GuiItems, name, clCode)
 
-		Dim techMultiLineText = DirectCast(multiLineText, TechParameterMultiLineText)
-		techMultiLineText.HideCaption = hideCaption
-		techMultiLineText.Height = If(height > 0, height, 63)
-		techMultiLineText.MaxLines = If(maxLines > 0, maxLines, 100)
-		techMultiLineText.vScrollBar = verticalScrollBar
+		multiLineText.HideCaption = hideCaption
+		multiLineText.Height = If(height > 0, height, 63)
+		multiLineText.MaxLines = If(maxLines > 0, maxLines, 100)
+		multiLineText.vScrollBar = verticalScrollBar
 		Return multiLineText
 	End Function
 
@@ -423,11 +422,10 @@ Partial Public Class TechPageUtilities
 	Public Shared Function AddMultiLineText(subGroup As SubGroup, name As String, clCode As Integer, Optional height As Integer = 63, Optional maxLines As Integer = 100, Optional verticalScrollBar As Boolean = True, Optional hideCaption As Boolean = True) As TechParameterMultiLineText
 		Dim multiLineText = AddGuiItem(Of TechParameterMultiLineText)(subGroup.GuiItems, name, clCode)
 
-		Dim techMultiLineText = DirectCast(multiLineText, TechParameterMultiLineText)
-		techMultiLineText.HideCaption = hideCaption
-		techMultiLineText.Height = If(height > 0, height, 63)
-		techMultiLineText.MaxLines = If(maxLines > 0, maxLines, 100)
-		techMultiLineText.vScrollBar = verticalScrollBar
+		multiLineText.HideCaption = hideCaption
+		multiLineText.Height = If(height > 0, height, 63)
+		multiLineText.MaxLines = If(maxLines > 0, maxLines, 100)
+		multiLineText.vScrollBar = verticalScrollBar
 		Return multiLineText
 	End Function
 
@@ -750,11 +748,10 @@ Partial Public Class TechPageUtilities
 	Public Shared Function GetMultiLineText(name As String, clCode As Integer, Optional height As Integer = 63, Optional maxLines As Integer = 100, Optional verticalScrollBar As Boolean = True, Optional hideCaption As Boolean = True) As TechParameterMultiLineText
 		Dim multiLineText = GetGuiItem(Of TechParameterMultiLineText)(name, clCode)
 
-		Dim techMultiLineText = DirectCast(multiLineText, TechParameterMultiLineText)
-		techMultiLineText.HideCaption = hideCaption
-		techMultiLineText.Height = If(height > 0, height, 63)
-		techMultiLineText.MaxLines = If(maxLines > 0, maxLines, 100)
-		techMultiLineText.vScrollBar = verticalScrollBar
+		multiLineText.HideCaption = hideCaption
+		multiLineText.Height = If(height > 0, height, 63)
+		multiLineText.MaxLines = If(maxLines > 0, maxLines, 100)
+		multiLineText.vScrollBar = verticalScrollBar
 		Return multiLineText
 	End Function
 

@@ -648,7 +648,7 @@ Public Class ToolPathUtilities
                ' A fraction of the length: 0.25 on an element 8 long gives 2.
                returnDistance = distance * .Length
             Else
-               returnDistance = CDbl(distance)
+               returnDistance = distance
             End If
 
             ' A split at or past either end would leave an empty half. When this returns False,
