@@ -632,12 +632,12 @@ Partial Public Class ComGeometryUtilities
     ''' </summary>
     Public Shared Function AngleBetween(ByVal vector1 As EspritGeometryBase.IComVector,
                                         ByVal vector2 As EspritGeometryBase.IComVector,
-                                        ByVal withResepctToW As EspritGeometryBase.IComVector) As Double
+                                        ByVal withRespectToW As EspritGeometryBase.IComVector) As Double
         ' V = W x vector1, so the frame is (vector1, V, W) and Atan2 gives a signed angle in (-PI,
         ' PI] about W. For example, vector1 = X, vector2 = -Y and W = Z give V = Y and -PI/2.
         ' vector1 must not be parallel to W, or V is zero. The part of vector2 along W is ignored.
-        Dim directionV = CrossProduct(withResepctToW, vector1, True)
-        Dim matrix = GetComMatrix(vector1, directionV, withResepctToW)
+        Dim directionV = CrossProduct(withRespectToW, vector1, True)
+        Dim matrix = GetComMatrix(vector1, directionV, withRespectToW)
         Return AngleProjected(vector2, matrix)
     End Function
 
@@ -866,12 +866,12 @@ Partial Public Class ComGeometryUtilities
         Dim point0Collection = extremityPoints.SelectMany(Function(item) item.Take(1))
         Dim point1Collection = extremityPoints.SelectMany(Function(item) item.Skip(1))
         Dim minimumXCorner = point0Collection.Select(Function(item) item.X).Min
-        Dim miminumYCorner = point0Collection.Select(Function(item) item.Y).Min
+        Dim minimumYCorner = point0Collection.Select(Function(item) item.Y).Min
         Dim minimumZCorner = point0Collection.Select(Function(item) item.Z).Min
         Dim maximumXCorner = point1Collection.Select(Function(item) item.X).Max
         Dim maximumYCorner = point1Collection.Select(Function(item) item.Y).Max
         Dim maximumZCorner = point1Collection.Select(Function(item) item.Z).Max
-        Return {GetComPoint(minimumXCorner, miminumYCorner, minimumZCorner),
+        Return {GetComPoint(minimumXCorner, minimumYCorner, minimumZCorner),
                 GetComPoint(maximumXCorner, maximumYCorner, maximumZCorner)}
     End Function
 
@@ -880,10 +880,10 @@ Partial Public Class ComGeometryUtilities
         Dim point0Collection = boxes.SelectMany(Function(item) item.Take(1))
         Dim point1Collection = boxes.SelectMany(Function(item) item.Skip(1))
         Dim minimumXCorner = point0Collection.Select(Function(item) item.X).Min
-        Dim miminumYCorner = point0Collection.Select(Function(item) item.Y).Min
+        Dim minimumYCorner = point0Collection.Select(Function(item) item.Y).Min
         Dim maximumXCorner = point1Collection.Select(Function(item) item.X).Max
         Dim maximumYCorner = point1Collection.Select(Function(item) item.Y).Max
-        Return {GetComPoint(minimumXCorner, miminumYCorner, 0),
+        Return {GetComPoint(minimumXCorner, minimumYCorner, 0),
                 GetComPoint(maximumXCorner, maximumYCorner, 0)}
     End Function
 
