@@ -260,15 +260,15 @@ Public Class CustomSettingUtilities
         name As String,
         newValue As Boolean
         ) As Boolean
-        Dim csg As Esprit.CustomSetting = Nothing
-        Dim cv As Boolean
-        If CustomSettingUtilities.HasCustomBoolean(CustomSettings, name, cv, csg) Then
-            If cv <> newValue Then
-                csg.Value = newValue
+        Dim customSetting As Esprit.CustomSetting = Nothing
+        Dim currentValue As Boolean
+        If CustomSettingUtilities.HasCustomBoolean(CustomSettings, name, currentValue, customSetting) Then
+            If currentValue <> newValue Then
+                customSetting.Value = newValue
             End If
             ' Equals on the boxed value compares value and type, so a stored value of another type
             ' reads as failure.
-            Return csg.Value.Equals(newValue)
+            Return customSetting.Value.Equals(newValue)
         End If
     End Function
 
@@ -277,15 +277,15 @@ Public Class CustomSettingUtilities
         name As String,
         newValue As Double
         ) As Boolean
-        Dim csg As Esprit.CustomSetting = Nothing
-        Dim cv As Double
+        Dim customSetting As Esprit.CustomSetting = Nothing
+        Dim currentValue As Double
         ' Exact comparison, no tolerance. For example, 0.1 + 0.2 differs from 0.3 and triggers a
         ' write.
-        If CustomSettingUtilities.HasCustomDouble(CustomSettings, name, cv, csg) Then
-            If cv <> newValue Then
-                csg.Value = newValue
+        If CustomSettingUtilities.HasCustomDouble(CustomSettings, name, currentValue, customSetting) Then
+            If currentValue <> newValue Then
+                customSetting.Value = newValue
             End If
-            Return csg.Value.Equals(newValue)
+            Return customSetting.Value.Equals(newValue)
         End If
     End Function
 
@@ -294,13 +294,13 @@ Public Class CustomSettingUtilities
         name As String,
         newValue As Int32
         ) As Boolean
-        Dim csg As Esprit.CustomSetting = Nothing
-        Dim cv As Int32
-        If CustomSettingUtilities.HasCustomInt32(CustomSettings, name, cv, csg) Then
-            If cv <> newValue Then
-                csg.Value = newValue
+        Dim customSetting As Esprit.CustomSetting = Nothing
+        Dim currentValue As Int32
+        If CustomSettingUtilities.HasCustomInt32(CustomSettings, name, currentValue, customSetting) Then
+            If currentValue <> newValue Then
+                customSetting.Value = newValue
             End If
-            Return csg.Value.Equals(newValue)
+            Return customSetting.Value.Equals(newValue)
         End If
     End Function
 
@@ -309,15 +309,15 @@ Public Class CustomSettingUtilities
         name As String,
         newValue As String
         ) As Boolean
-        Dim csg As Esprit.CustomSetting = Nothing
-        Dim cv As String = Nothing
+        Dim customSetting As Esprit.CustomSetting = Nothing
+        Dim currentValue As String = Nothing
         ' VB's <> on strings treats Nothing and "" as equal, so setting "" on an empty setting
         ' skips the write.
-        If CustomSettingUtilities.HasCustomString(CustomSettings, name, cv, csg) Then
-            If cv <> newValue Then
-                csg.Value = newValue
+        If CustomSettingUtilities.HasCustomString(CustomSettings, name, currentValue, customSetting) Then
+            If currentValue <> newValue Then
+                customSetting.Value = newValue
             End If
-            Return csg.Value.Equals(newValue)
+            Return customSetting.Value.Equals(newValue)
         End If
     End Function
 
@@ -329,12 +329,12 @@ Public Class CustomSettingUtilities
         CustomSettings As Esprit.ICustomSettings,
         name As String
         ) As Boolean
-        Dim csg As Esprit.CustomSetting = Nothing
-        Dim cv As Boolean
-        If CustomSettingUtilities.HasCustomBoolean(CustomSettings, name, cv, csg) Then
-            Dim newValue As Boolean = Not cv
-            csg.Value = newValue
-            Return csg.Value.Equals(newValue)
+        Dim customSetting As Esprit.CustomSetting = Nothing
+        Dim currentValue As Boolean
+        If CustomSettingUtilities.HasCustomBoolean(CustomSettings, name, currentValue, customSetting) Then
+            Dim newValue As Boolean = Not currentValue
+            customSetting.Value = newValue
+            Return customSetting.Value.Equals(newValue)
         End If
     End Function
 End Class

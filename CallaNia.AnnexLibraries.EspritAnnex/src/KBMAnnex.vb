@@ -73,15 +73,15 @@ Public Class KBMAnnex
 #Region " KBM Guids are stored in Tech Custom Props"
 	Private Shared Function TryGetGuid(technology As ITechnology, guidPropertyName As String, ByRef returnGuid As Guid) As Boolean
 
-		Dim propertyToChow As CustomProperties = technology.CustomProperties
-		Dim ToolGuidProp As CustomProperty = Nothing
+		Dim technologyProperties As CustomProperties = technology.CustomProperties
+		Dim guidProperty As CustomProperty = Nothing
 
 		' Only a string-typed property is read.
-		If CustomPropertyUtilities.HasCustomString(propertyToChow, guidPropertyName, ToolGuidProp) Then
+		If CustomPropertyUtilities.HasCustomString(technologyProperties, guidPropertyName, guidProperty) Then
 			Try
 				' Text that is not a valid Guid throws. The exception is caught, the method
 				' returns False, and returnGuid is left unchanged.
-				returnGuid = New Guid(ToolGuidProp.Value.ToString())
+				returnGuid = New Guid(guidProperty.Value.ToString())
 				Return True
 			Catch ex As System.Exception
 			End Try
