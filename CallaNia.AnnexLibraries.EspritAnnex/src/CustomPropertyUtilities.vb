@@ -19,8 +19,7 @@ Partial Public Class CustomPropertyUtilities
                                                Optional caption As String = Nothing, Optional description As String = Nothing) As CustomProperties
         Dim existing As CustomProperties = Nothing
         If HasCustomProperties(properties, name, existing) Then Return existing
-        Dim added = TryCast(AddProperty(properties, name, espPropertyType.espPTCollection, Nothing, isReadOnly, isVisible, caption, description), CustomProperties)
-        Return added
+        Return TryCast(AddProperty(properties, name, espPropertyType.espPTCollection, Nothing, isReadOnly, isVisible, caption, description), CustomProperties)
     End Function
 
     ''' <summary>Adds a copy of a set under a new name.</summary>

@@ -111,8 +111,7 @@ Public Class OperationUtilities
     Public Shared Function GetOperations() As IEnumerable(Of Esprit.PartOperation)
         ' The sequence is lazy, so each enumeration rereads the current PartOperations collection.
         ' Cast throws InvalidCastException if an item is not a PartOperation.
-        Dim partOps = EspritManager.PartOperations.Cast(Of Esprit.PartOperation)
-        Return partOps
+        Return EspritManager.PartOperations.Cast(Of Esprit.PartOperation)
     End Function
 
     Public Shared Function GetOperationsDictionary() As Dictionary(Of String, Esprit.PartOperation)
@@ -125,8 +124,7 @@ Public Class OperationUtilities
     End Function
 
     Public Shared Function GetPartOperations() As IEnumerable(Of Esprit.PartOperation)
-        Dim partOps = EspritManager.PartOperations.Cast(Of Esprit.PartOperation)
-        Return partOps
+        Return EspritManager.PartOperations.Cast(Of Esprit.PartOperation)
     End Function
 
     Public Shared Function GetPartOperationsUsingTool(toolId As String) As IEnumerable(Of Esprit.PartOperation)
