@@ -53,8 +53,7 @@ Public Class TrigonometryUtilities
 			Throw New ArgumentOutOfRangeException("value", ExceptionMessage)
 		End If
 		' Returns an angle from 0 to π. NaN passes the range check and returns NaN.
-		Dim result As Double = Math.Acos(1.0 / value)
-		Return result
+		Return Math.Acos(1.0 / value)
 	End Function
 	''' <summary>The inverse of the csc function.</summary>
 	Public Shared Function ArcCsc(ByVal value As Double) As Double
@@ -62,8 +61,7 @@ Public Class TrigonometryUtilities
 			Throw New ArgumentOutOfRangeException("value", ExceptionMessage)
 		End If
 		' Returns an angle from -π/2 to π/2.
-		Dim result As Double = Math.Asin(1.0 / value)
-		Return result
+		Return Math.Asin(1.0 / value)
 	End Function
 	''' <summary>The inverse of the cot function.</summary>
 	Public Shared Function ArcCot(ByVal value As Double) As Double
