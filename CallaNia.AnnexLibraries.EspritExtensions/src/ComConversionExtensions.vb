@@ -260,9 +260,7 @@ Public Module ComConversionExtensions
 
         With comLine
 
-            Dim projectLine As Esprit.Line = EspritManager.Document.GetLine(EspritManager.Document.GetPoint(.Point.X, .Point.Y, .Point.Z), .Vector.X, .Vector.Y, .Vector.Z)
-
-            Return projectLine
+            Return EspritManager.Document.GetLine(EspritManager.Document.GetPoint(.Point.X, .Point.Y, .Point.Z), .Vector.X, .Vector.Y, .Vector.Z)
 
         End With
 
@@ -285,9 +283,7 @@ Public Module ComConversionExtensions
 
         With comPoint
 
-            Dim projectPoint As Esprit.Point = EspritManager.Document.GetPoint(.X, .Y, .Z)
-
-            Return projectPoint
+            Return EspritManager.Document.GetPoint(.X, .Y, .Z)
 
         End With
 
@@ -319,9 +315,7 @@ Public Module ComConversionExtensions
             projectPoint(0) = EspritManager.Document.GetPoint(.StartPoint.X, .StartPoint.Y, .StartPoint.Z)
             projectPoint(1) = EspritManager.Document.GetPoint(.EndPoint.X, .EndPoint.Y, .EndPoint.Z)
 
-            Dim projectSegment As Esprit.Segment = EspritManager.Document.GetSegment(projectPoint(0), projectPoint(1))
-
-            Return projectSegment
+            Return EspritManager.Document.GetSegment(projectPoint(0), projectPoint(1))
 
         End With
 
