@@ -180,18 +180,18 @@ Public Class SerializationUtilities
     ''' </summary>
     Public Shared Function TryReadXml(Of T)(ByVal xmlFileName As String, ByRef returnObject As T) As Boolean
         Dim x As Object = Nothing
-        Dim qta As New XmlDictionaryReaderQuotas
+        Dim quotas As New XmlDictionaryReaderQuotas
         Dim readers(1) As XmlDictionaryReader, returnType As Type = GetType(T)
         Try
             Using fs As FileStream = New FileStream(xmlFileName, FileMode.Open)
-                readers(0) = XmlDictionaryReader.CreateTextReader(fs, qta)
+                readers(0) = XmlDictionaryReader.CreateTextReader(fs, quotas)
                 Using r1 As XmlDictionaryReader = readers(0)
                     x = TryReadFrom(r1, returnType)
                 End Using
             End Using
             If x Is Nothing Then
                 Using fs As FileStream = New FileStream(xmlFileName, FileMode.Open)
-                    readers(1) = XmlDictionaryReader.CreateBinaryReader(fs, qta)
+                    readers(1) = XmlDictionaryReader.CreateBinaryReader(fs, quotas)
                     Using r2 As XmlDictionaryReader = readers(1)
                         x = TryReadFrom(r2, returnType)
                     End Using
@@ -210,18 +210,18 @@ Public Class SerializationUtilities
     ''' </summary>
     Public Shared Function TryReadXml(Of T)(ByVal xmlFileName As String, ByRef returnObject As T, ByVal maxStringContentLength As Integer) As Boolean
         Dim x As Object = Nothing
-        Dim qta As New XmlDictionaryReaderQuotas With {.MaxStringContentLength = maxStringContentLength}
+        Dim quotas As New XmlDictionaryReaderQuotas With {.MaxStringContentLength = maxStringContentLength}
         Dim readers(1) As XmlDictionaryReader, returnType As Type = GetType(T)
         Try
             Using fs As FileStream = New FileStream(xmlFileName, FileMode.Open)
-                readers(0) = XmlDictionaryReader.CreateTextReader(fs, qta)
+                readers(0) = XmlDictionaryReader.CreateTextReader(fs, quotas)
                 Using r1 As XmlDictionaryReader = readers(0)
                     x = TryReadFrom(r1, returnType)
                 End Using
             End Using
             If x Is Nothing Then
                 Using fs As FileStream = New FileStream(xmlFileName, FileMode.Open)
-                    readers(1) = XmlDictionaryReader.CreateBinaryReader(fs, qta)
+                    readers(1) = XmlDictionaryReader.CreateBinaryReader(fs, quotas)
                     Using r2 As XmlDictionaryReader = readers(1)
                         x = TryReadFrom(r2, returnType)
                     End Using
