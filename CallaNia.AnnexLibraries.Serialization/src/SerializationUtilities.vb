@@ -181,18 +181,16 @@ Public Class SerializationUtilities
     Public Shared Function TryReadXml(Of T)(ByVal xmlFileName As String, ByRef returnObject As T) As Boolean
         Dim x As Object = Nothing
         Dim quotas As New XmlDictionaryReaderQuotas
-        Dim readers(1) As XmlDictionaryReader, returnType As Type = GetType(T)
+        Dim returnType As Type = GetType(T)
         Try
             Using fs As FileStream = New FileStream(xmlFileName, FileMode.Open)
-                readers(0) = XmlDictionaryReader.CreateTextReader(fs, quotas)
-                Using r1 As XmlDictionaryReader = readers(0)
+                Using r1 As XmlDictionaryReader = XmlDictionaryReader.CreateTextReader(fs, quotas)
                     x = TryReadFrom(r1, returnType)
                 End Using
             End Using
             If x Is Nothing Then
                 Using fs As FileStream = New FileStream(xmlFileName, FileMode.Open)
-                    readers(1) = XmlDictionaryReader.CreateBinaryReader(fs, quotas)
-                    Using r2 As XmlDictionaryReader = readers(1)
+                    Using r2 As XmlDictionaryReader = XmlDictionaryReader.CreateBinaryReader(fs, quotas)
                         x = TryReadFrom(r2, returnType)
                     End Using
                 End Using
@@ -211,18 +209,16 @@ Public Class SerializationUtilities
     Public Shared Function TryReadXml(Of T)(ByVal xmlFileName As String, ByRef returnObject As T, ByVal maxStringContentLength As Integer) As Boolean
         Dim x As Object = Nothing
         Dim quotas As New XmlDictionaryReaderQuotas With {.MaxStringContentLength = maxStringContentLength}
-        Dim readers(1) As XmlDictionaryReader, returnType As Type = GetType(T)
+        Dim returnType As Type = GetType(T)
         Try
             Using fs As FileStream = New FileStream(xmlFileName, FileMode.Open)
-                readers(0) = XmlDictionaryReader.CreateTextReader(fs, quotas)
-                Using r1 As XmlDictionaryReader = readers(0)
+                Using r1 As XmlDictionaryReader = XmlDictionaryReader.CreateTextReader(fs, quotas)
                     x = TryReadFrom(r1, returnType)
                 End Using
             End Using
             If x Is Nothing Then
                 Using fs As FileStream = New FileStream(xmlFileName, FileMode.Open)
-                    readers(1) = XmlDictionaryReader.CreateBinaryReader(fs, quotas)
-                    Using r2 As XmlDictionaryReader = readers(1)
+                    Using r2 As XmlDictionaryReader = XmlDictionaryReader.CreateBinaryReader(fs, quotas)
                         x = TryReadFrom(r2, returnType)
                     End Using
                 End Using
