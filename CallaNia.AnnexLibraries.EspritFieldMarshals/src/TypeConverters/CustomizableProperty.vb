@@ -10,7 +10,7 @@ Namespace TypeConverters
         Inherits TypeConverter
 
         Public Overrides Function ConvertTo(ByVal context As ITypeDescriptorContext, ByVal culture As CultureInfo, ByVal value As Object, ByVal destinationType As Type) As Object
-            If destinationType Is TypeContants.StringType Then
+            If destinationType Is TypeConstants.StringType Then
                 Dim customizableValue As ICustomizableProperty = TryCast(value, ICustomizableProperty)
                 If customizableValue IsNot Nothing Then
                     Return customizableValue.DisplayValue

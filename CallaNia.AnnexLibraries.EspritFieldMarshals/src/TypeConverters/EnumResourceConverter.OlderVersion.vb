@@ -38,14 +38,14 @@ Namespace TypeConverters
 
         Public Overrides Function CanConvertFrom(ByVal context As ITypeDescriptorContext, ByVal sourceType As Type) As Boolean
             ' Strings are accepted so a picked description can be turned back into a member.
-            If sourceType.Equals(TypeContants.StringType) OrElse MyBase.CanConvertFrom(context, sourceType) Then
+            If sourceType.Equals(TypeConstants.StringType) OrElse MyBase.CanConvertFrom(context, sourceType) Then
                 Return True
             End If
             Return False
         End Function
 
         Public Overrides Function CanConvertTo(ByVal context As ITypeDescriptorContext, ByVal destinationType As Type) As Boolean
-            If destinationType.Equals(TypeContants.StringType) OrElse MyBase.CanConvertFrom(context, destinationType) Then
+            If destinationType.Equals(TypeConstants.StringType) OrElse MyBase.CanConvertFrom(context, destinationType) Then
                 Return True
             End If
             Return False
@@ -82,11 +82,11 @@ Namespace TypeConverters
             Dim fieldInfo As FieldInfo = _enumType.GetField([Enum].GetName(_enumType, value))
 
             Dim attribute1 As DescriptionResourceAttribute = TryCast(Attribute.GetCustomAttribute(fieldInfo, descriptionResourceAttributeType), DescriptionResourceAttribute)
-            If attribute1 IsNot Nothing AndAlso destinationType.Equals(TypeContants.StringType) Then
+            If attribute1 IsNot Nothing AndAlso destinationType.Equals(TypeConstants.StringType) Then
                 Return attribute1.Description
             Else
                 Dim attribute2 As DescriptionAttribute = TryCast(Attribute.GetCustomAttribute(fieldInfo, descriptionAttributeType), DescriptionAttribute)
-                If attribute2 IsNot Nothing AndAlso destinationType.Equals(TypeContants.StringType) Then
+                If attribute2 IsNot Nothing AndAlso destinationType.Equals(TypeConstants.StringType) Then
                     Return attribute2.Description
                 End If
             End If

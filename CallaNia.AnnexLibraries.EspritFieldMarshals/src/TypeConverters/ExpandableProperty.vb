@@ -10,7 +10,7 @@ Namespace TypeConverters
         Inherits ExpandableObjectConverter
 
         Public Overrides Function ConvertTo(ByVal context As ITypeDescriptorContext, ByVal culture As CultureInfo, ByVal value As Object, ByVal destinationType As Type) As Object
-            If destinationType Is TypeContants.StringType Then
+            If destinationType Is TypeConstants.StringType Then
                 Dim expandableValue As IExpandableProperty = TryCast(value, IExpandableProperty)
                 If expandableValue IsNot Nothing Then
                     Return expandableValue.CollapsedValue

@@ -3,7 +3,7 @@ Namespace TypeConverters
     ''' <summary>
     ''' Shared String type used by the converters for type checks.
     ''' </summary>
-    Friend Class TypeContants
+    Friend Class TypeConstants
 
         Public Shared ReadOnly StringType As Type = GetType(String)
 
