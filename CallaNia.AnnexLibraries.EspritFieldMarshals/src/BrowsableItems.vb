@@ -23,18 +23,18 @@ Public MustInherit Class BrowsableItems
     End Property
     Protected _ItemDescription As String
     ''' <summary>
-    ''' This is the untyped view of ufItems. The derived typed Items properties return the same
+    ''' This is the list in untypedItems, seen as an IList. The derived typed Items properties return the same
     ''' list object.
     ''' </summary>
     Public ReadOnly Property Items() As IList
         Get
-            Return ufItems
+            Return untypedItems
         End Get
     End Property
     ''' <summary>
     ''' Derived classes store their typed List here through their _Items setters.
     ''' </summary>
-    Protected ufItems As IList
+    Protected untypedItems As IList
     Public ReadOnly Property ItemType() As Integer Implements IBrowsableItems.ItemType
         Get
             Return _ItemType

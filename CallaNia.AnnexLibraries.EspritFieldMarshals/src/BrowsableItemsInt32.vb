@@ -16,13 +16,13 @@ Public Class BrowsableItemsInt32
     End Property
     Protected Property _Items() As List(Of Integer)
         Get
-            ' The cast throws InvalidCastException when ufItems holds something other than a
+            ' The cast throws InvalidCastException when untypedItems holds something other than a
             ' List(Of Integer). Nothing passes through unchanged.
             Return CType(MyBase.Items, List(Of Integer))
         End Get
         Set(ByVal Value As List(Of Integer))
             ' This writes the shared base storage, so both Items views see the new list.
-            ufItems = Value
+            untypedItems = Value
         End Set
     End Property
 

@@ -12,13 +12,13 @@ Public Class BrowsableItemsString
     End Property
     Protected Property _Items() As List(Of String)
         Get
-            ' The cast throws InvalidCastException when ufItems holds any other list type.
+            ' The cast throws InvalidCastException when untypedItems holds any other list type.
             ' Nothing passes through unchanged.
             Return CType(MyBase.Items, List(Of String))
         End Get
         Set(ByVal Value As List(Of String))
             ' This writes the shared base storage used by both Items views.
-            ufItems = Value
+            untypedItems = Value
         End Set
     End Property
 End Class
