@@ -262,7 +262,7 @@ Public Class ComVectorAngleData
 		End If
 		' AssignFrom already calls Refresh, and that call dispatches to this class's override,
 		' so Angle is computed there as well.
-		CType(Me, ComVectorData).AssignFrom(comVector)
+		AssignFrom(comVector)
 		Refresh(DefaultDisplayOptionsProvider.DefaultDisplayOptions)
 	End Sub
 
