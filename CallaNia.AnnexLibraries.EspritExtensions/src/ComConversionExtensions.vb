@@ -162,13 +162,13 @@ Public Module ComConversionExtensions
 
         With comArc
 
-            Dim projectArc As Esprit.Arc = EspritManager.Document.GetArc(EspritManager.Document.GetPoint(.CenterPoint.X, .CenterPoint.Y, .CenterPoint.Z), .Radius, .StartAngle, .EndAngle)
+            Dim virtualArc As Esprit.Arc = EspritManager.Document.GetArc(EspritManager.Document.GetPoint(.CenterPoint.X, .CenterPoint.Y, .CenterPoint.Z), .Radius, .StartAngle, .EndAngle)
 
             ' The inner With changes what a leading dot refers to, so the source values must name
             ' comArc explicitly. The U and V axes are set after GetArc because GetArc takes only a
             ' centre, radius and angles. Without them the orientation is whatever GetArc gives,
             ' not that of comArc.
-            With projectArc
+            With virtualArc
                 .Ux = comArc.U.X
                 .Uy = comArc.U.Y
                 .Uz = comArc.U.Z
@@ -177,7 +177,7 @@ Public Module ComConversionExtensions
                 .Vz = comArc.V.Z
             End With
 
-            Return projectArc
+            Return virtualArc
 
         End With
 
@@ -204,11 +204,11 @@ Public Module ComConversionExtensions
 
         With comCircle
 
-            Dim projectCircle As Esprit.Circle = EspritManager.Document.GetCircle(EspritManager.Document.GetPoint(.CenterPoint.X, .CenterPoint.Y, .CenterPoint.Z), .Radius)
+            Dim virtualCircle As Esprit.Circle = EspritManager.Document.GetCircle(EspritManager.Document.GetPoint(.CenterPoint.X, .CenterPoint.Y, .CenterPoint.Z), .Radius)
 
-            ' Inside this block a leading dot refers to projectCircle, so comCircle must be named
+            ' Inside this block a leading dot refers to virtualCircle, so comCircle must be named
             ' for the source values.
-            With projectCircle
+            With virtualCircle
 
                 .Ux = comCircle.U.X
                 .Uy = comCircle.U.Y
@@ -219,7 +219,7 @@ Public Module ComConversionExtensions
 
             End With
 
-            Return projectCircle
+            Return virtualCircle
 
         End With
 
@@ -308,14 +308,14 @@ Public Module ComConversionExtensions
     <Extension>
     Public Function ToVirtualSegment(comSegment As IComSegment) As Esprit.Segment
 
-        Dim projectPoint(1) As Esprit.Point
+        Dim virtualPoints(1) As Esprit.Point
 
         With comSegment
 
-            projectPoint(0) = EspritManager.Document.GetPoint(.StartPoint.X, .StartPoint.Y, .StartPoint.Z)
-            projectPoint(1) = EspritManager.Document.GetPoint(.EndPoint.X, .EndPoint.Y, .EndPoint.Z)
+            virtualPoints(0) = EspritManager.Document.GetPoint(.StartPoint.X, .StartPoint.Y, .StartPoint.Z)
+            virtualPoints(1) = EspritManager.Document.GetPoint(.EndPoint.X, .EndPoint.Y, .EndPoint.Z)
 
-            Return EspritManager.Document.GetSegment(projectPoint(0), projectPoint(1))
+            Return EspritManager.Document.GetSegment(virtualPoints(0), virtualPoints(1))
 
         End With
 
