@@ -145,7 +145,7 @@ Partial Public Class MeasureControl
 		' The old highlight is removed before the new one is made. Otherwise repeated picks would
 		' leave stale graphics behind.
 		If visualElement(controlIndex) IsNot Nothing Then
-			CType(document, Esprit.IDualDocument)?.VisualAttributes?.Remove(visualElement(controlIndex))
+			document?.VisualAttributes?.Remove(visualElement(controlIndex))
 		End If
 		If element IsNot Nothing Then
 			visualElement(controlIndex) = Visualize(element, GetElementColor(controlIndex), GetElementWeight(controlIndex), espLineType.espLINESOLID, False)
@@ -207,7 +207,7 @@ Partial Public Class MeasureControl
 		activeDistanceMeasurements2D(controlIndex) = locationCoordinate
 
 		If visualLocation(controlIndex) IsNot Nothing Then
-			CType(document, Esprit.IDualDocument)?.VisualAttributes?.Remove(visualLocation(controlIndex))
+			document?.VisualAttributes?.Remove(visualLocation(controlIndex))
 		End If
 
 		visualLocation(controlIndex) = Visualize(locationCoordinate, GetLocationColor(controlIndex), GetLocationWeight(controlIndex), espLineType.espLINESOLID, False)
@@ -220,7 +220,7 @@ Partial Public Class MeasureControl
 			Delta2Grid.SelectedObject = activeDistanceMeasurements2D
 
 			If visualMeasurement IsNot Nothing Then
-				CType(document, Esprit.IDualDocument)?.VisualAttributes?.Remove(visualMeasurement)
+				document?.VisualAttributes?.Remove(visualMeasurement)
 			End If
 
 			' The segment is built once from both locations. Later picks only move the endpoint of
@@ -255,7 +255,7 @@ Partial Public Class MeasureControl
 		VisualizationVisibility.Enabled = True
 		VisualizationVisibility.Text = My.Resources.Resources.HideVisualization
 		visualizationVisible = True
-		CType(document, Esprit.IDualDocument).Refresh()
+		document.Refresh()
 	End Sub
 
 	''' <summary>
@@ -263,7 +263,7 @@ Partial Public Class MeasureControl
 	''' end.
 	''' </summary>
 	Private Sub SetMeasureMode(ByVal mode As MeasureMode)
-		CType(ActiveGraphicsSelector, GraphicsSelectorBase).Enabled = False
+		ActiveGraphicsSelector.Enabled = False
 		activeMeasureMode = mode
 		SetModeButton()
 		If activeMeasureMode = MeasureMode.Datum2 OrElse activeMeasureMode = MeasureMode.Datum1 Then
@@ -286,10 +286,10 @@ Partial Public Class MeasureControl
 			' True.
 			changeColor = SetVisualAttributesDatum(inactiveElementIndex) Or SetVisualAttributesNonDatum(activeElementIndex)
 			If changeColor Then
-				CType(document, Esprit.IDualDocument).Refresh()
+				document.Refresh()
 			End If
 
-			CType(ActiveGraphicsSelector, GraphicsSelectorBase).Prompt = If(ElementSelection(inactiveElementIndex).SelectedItem Is Nothing, My.Resources.Resources.SelectDatumElementPrompt, My.Resources.Resources.SelectElementPrompt)
+			ActiveGraphicsSelector.Prompt = If(ElementSelection(inactiveElementIndex).SelectedItem Is Nothing, My.Resources.Resources.SelectDatumElementPrompt, My.Resources.Resources.SelectElementPrompt)
 		Else
 			' Outside the datum modes, new picks go to slot 1 once it has an item.
 			If Element1.SelectedItem IsNot Nothing Then
@@ -301,11 +301,11 @@ Partial Public Class MeasureControl
 			End If
 
 			If ElementSelection(0).SelectedItem Is Nothing Then
-				CType(ActiveGraphicsSelector, GraphicsSelectorBase).Prompt = My.Resources.Resources.SelectFirstElementPrompt
+				ActiveGraphicsSelector.Prompt = My.Resources.Resources.SelectFirstElementPrompt
 			ElseIf ElementSelection(1).SelectedItem Is Nothing Then
-				CType(ActiveGraphicsSelector, GraphicsSelectorBase).Prompt = My.Resources.Resources.SelectSecondElementPrompt
+				ActiveGraphicsSelector.Prompt = My.Resources.Resources.SelectSecondElementPrompt
 			Else
-				CType(ActiveGraphicsSelector, GraphicsSelectorBase).Prompt = My.Resources.Resources.SelectElementPrompt
+				ActiveGraphicsSelector.Prompt = My.Resources.Resources.SelectElementPrompt
 			End If
 
 			FirstElementGroup.Text = If(Element0Item.Visible, My.Resources.Resources.FirstElementAndItem, My.Resources.Resources.FirstElement)
@@ -319,19 +319,19 @@ Partial Public Class MeasureControl
 			End If
 		End If
 
-		CType(ActiveGraphicsSelector, GraphicsSelectorBase).Enabled = True
+		ActiveGraphicsSelector.Enabled = True
 	End Sub
 
 	Private Sub SetSelectorPrompt()
 		If activeMeasureMode = MeasureMode.Datum2 OrElse activeMeasureMode = MeasureMode.Datum1 Then
-			CType(ActiveGraphicsSelector, GraphicsSelectorBase).Prompt = If(ElementSelection(inactiveElementIndex).SelectedItem Is Nothing, My.Resources.Resources.SelectDatumElementPrompt, My.Resources.Resources.SelectElementPrompt)
+			ActiveGraphicsSelector.Prompt = If(ElementSelection(inactiveElementIndex).SelectedItem Is Nothing, My.Resources.Resources.SelectDatumElementPrompt, My.Resources.Resources.SelectElementPrompt)
 		Else
 			If ElementSelection(0).SelectedItem Is Nothing Then
-				CType(ActiveGraphicsSelector, GraphicsSelectorBase).Prompt = My.Resources.Resources.SelectFirstElementPrompt
+				ActiveGraphicsSelector.Prompt = My.Resources.Resources.SelectFirstElementPrompt
 			ElseIf ElementSelection(1).SelectedItem Is Nothing Then
-				CType(ActiveGraphicsSelector, GraphicsSelectorBase).Prompt = My.Resources.Resources.SelectSecondElementPrompt
+				ActiveGraphicsSelector.Prompt = My.Resources.Resources.SelectSecondElementPrompt
 			Else
-				CType(ActiveGraphicsSelector, GraphicsSelectorBase).Prompt = My.Resources.Resources.SelectElementPrompt
+				ActiveGraphicsSelector.Prompt = My.Resources.Resources.SelectElementPrompt
 			End If
 		End If
 	End Sub
@@ -463,9 +463,9 @@ Partial Public Class MeasureControl
 
 	Private Sub ShowVisualizations()
 		' Re-adds every stored visual. The document is refreshed only if something was added.
-		If CType(document, Esprit.IDualDocument)?.VisualAttributes IsNot Nothing Then
+		If document?.VisualAttributes IsNot Nothing Then
 			Dim updateVisualizations As Boolean = False
-			With CType(document, Esprit.IDualDocument).VisualAttributes
+			With document.VisualAttributes
 				If visualElement(0) IsNot Nothing Then
 					.Add(visualElement(0))
 					updateVisualizations = True
@@ -501,7 +501,7 @@ Partial Public Class MeasureControl
 			End If
 
 			If updateVisualizations Then
-				CType(document, Esprit.IDualDocument).Refresh()
+				document.Refresh()
 			End If
 		End If
 
@@ -530,22 +530,22 @@ Partial Public Class MeasureControl
 		Dim selectionSet As Esprit.SelectionSet = faceSelectionSet
 		selectionSet.Add(face)
 		selectionSet.AddCopiesToSelectionSet = True
-		CType(document, Esprit.IDualDocument).OpenUndoTransaction()
-		If CType(CType(document, Esprit.IDualDocument).Application, Esprit.IDualApplication).Configuration.UseDefaultAttributes Then
+		document.OpenUndoTransaction()
+		If CType(document.Application, Esprit.IDualApplication).Configuration.UseDefaultAttributes Then
 			' The existing graphic objects are taken before the smash so that only the new ones get
 			' CheckAttributes.
-			Dim existingToolpaths As List(Of Esprit.IGraphicObject) = CType(document, Esprit.IDualDocument).GraphicsCollection.Cast(Of Esprit.IGraphicObject)().ToList()
+			Dim existingToolpaths As List(Of Esprit.IGraphicObject) = document.GraphicsCollection.Cast(Of Esprit.IGraphicObject)().ToList()
 			selectionSet.Smash(False, True, False, espWireFrameElementType.espWireFrameElementAll, SystemToleranceProvider.DefaultSystemTolerance.Value, 0)
-			Dim newToolpaths As List(Of Esprit.IGraphicObject) = CType(document, Esprit.IDualDocument).GraphicsCollection.Cast(Of Esprit.IGraphicObject)().Except(existingToolpaths).ToList()
+			Dim newToolpaths As List(Of Esprit.IGraphicObject) = document.GraphicsCollection.Cast(Of Esprit.IGraphicObject)().Except(existingToolpaths).ToList()
 			newToolpaths.ForEach(Sub(item) CheckAttributes(item))
 		Else
 			selectionSet.Smash(False, True, False, espWireFrameElementType.espWireFrameElementAll, SystemToleranceProvider.DefaultSystemTolerance.Value, 0)
 		End If
 
-		CType(document, Esprit.IDualDocument).CloseUndoTransaction(True)
-		CType(document, Esprit.IDualDocument).Refresh()
+		document.CloseUndoTransaction(True)
+		document.Refresh()
 		selectionSet = Nothing
 		' The set is removed by name after the undo transaction is closed.
-		CType(document, Esprit.IDualDocument).SelectionSets.Remove(faceSelectionSet.Name)
+		document.SelectionSets.Remove(faceSelectionSet.Name)
 	End Sub
 End Class

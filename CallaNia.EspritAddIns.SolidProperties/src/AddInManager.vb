@@ -47,10 +47,10 @@ Partial Public Class AddInManager
       Dim panes As Esprit.Panes = Me.espritApplication.Panes
       ' An existing pane with this key is reused rather than adding a second one.
       Me.solidsPane = If(panes.Contains(solidPropertiesPaneKey), panes(solidPropertiesPaneKey), panes.Add(solidPropertiesPaneKey))
-      CType(Me.solidsPane, Esprit.IPane).Caption = My.Resources.SolidsTabCaption
-      CType(Me.solidsPane, Esprit.IPane).SetControl(Me.solidsControl)
-      CType(Me.solidsPane, Esprit.IPane).SetIcon(My.Resources.SolidProperties.Handle.ToInt32)
-      CType(Me.solidsPane, Esprit.IPane).Visible = My.Settings.SolidsTabVisible
+      Me.solidsPane.Caption = My.Resources.SolidsTabCaption
+      Me.solidsPane.SetControl(Me.solidsControl)
+      Me.solidsPane.SetIcon(My.Resources.SolidProperties.Handle.ToInt32)
+      Me.solidsPane.Visible = My.Settings.SolidsTabVisible
       ' Settings are read only while the list is unset; after that the in-memory list takes
       ' precedence.
       If Me.lastActivatedPaneKeys Is Nothing Then
@@ -179,7 +179,7 @@ Partial Public Class AddInManager
          If solids.Any Then
             ' When the batch holds at least as many solids as the document, every solid is new and
             ' the pane is rebuilt rather than updated.
-            If solids.Count >= CType(Me._Document.Solids, Esprit.Solids).Count Then
+            If solids.Count >= Me._Document.Solids.Count Then
                AddSolidsPane()
             ElseIf Me.solidsControl Is Nothing OrElse Me.solidsControl.SolidEntitiesData Is Nothing Then
                AddSolidsPane(True)
@@ -195,7 +195,7 @@ Partial Public Class AddInManager
          If solids.Any AndAlso Me._Document IsNot Nothing Then
             ' A batch at least as large as the document's solid count is handled by hiding the tab
             ' and resetting the pane instead of removing entries one by one.
-            If solids.Count >= CType(Me._Document.Solids, Esprit.Solids).Count Then
+            If solids.Count >= Me._Document.Solids.Count Then
                Me.solidsControl?.HideSolidsTab(False)
                EspritAnnex.PaneUtilities.ResetControl(Me.solidsPane)
             Else
@@ -221,7 +221,7 @@ Partial Public Class AddInManager
    Private Sub group_BeforeDelete(ByRef Override As Boolean)
       ' Keys and body tags of grouped solids are captured here because group_AfterDelete needs
       ' them once the solids are gone.
-      Dim solidsToBeDeleted As IEnumerable(Of Esprit.Solid) = CType(Me.Document.Solids, Esprit.Solids).Cast(Of Esprit.Solid).Where(Function(solid As Esprit.Solid) solid.Grouped)
+      Dim solidsToBeDeleted As IEnumerable(Of Esprit.Solid) = Me.Document.Solids.Cast(Of Esprit.Solid).Where(Function(solid As Esprit.Solid) solid.Grouped)
       If solidsToBeDeleted.Any Then
          Me.solidsKeysDeleted = solidsToBeDeleted.Select(Function(solid As Esprit.Solid) solid.Key).ToList
          Me.solidBodyTagsDeleted = solidsToBeDeleted.Select(Function(solid As Esprit.Solid) CType(solid.SolidBody, EspritSolids.SolidBody).Tag).ToList
