@@ -192,10 +192,10 @@ Partial Public Class AddInManager
 
         If Not values.Any() Then Return Nothing
 
-        Dim sb As String = ""
-        values.ForEach(Sub(item) sb = sb & item & "|")
+        Dim encoded As String = ""
+        values.ForEach(Sub(item) encoded = encoded & item & "|")
 
-        Return sb
+        Return encoded
 
     End Function
 

@@ -51,13 +51,13 @@ Friend Class EnumResourceConverter
             For Each fld As FieldInfo In fieldList
                 ' A field matches if either its resource or its plain description equals the
                 ' text; fields are checked in declaration order and the first match wins.
-                Dim at As DescriptionResourceAttribute = TryCast(Attribute.GetCustomAttribute(fld, descriptionResourceAttributeType), DescriptionResourceAttribute)
-                If at IsNot Nothing AndAlso (at.Description = valueString) Then
+                Dim resourceDescription As DescriptionResourceAttribute = TryCast(Attribute.GetCustomAttribute(fld, descriptionResourceAttributeType), DescriptionResourceAttribute)
+                If resourceDescription IsNot Nothing AndAlso (resourceDescription.Description = valueString) Then
                     Return [Enum].Parse(_enumType, fld.Name)
                 End If
 
-                Dim at2 As DescriptionAttribute = TryCast(Attribute.GetCustomAttribute(fld, descriptionAttributeType), DescriptionAttribute)
-                If at2 IsNot Nothing AndAlso (at2.Description = valueString) Then
+                Dim plainDescription As DescriptionAttribute = TryCast(Attribute.GetCustomAttribute(fld, descriptionAttributeType), DescriptionAttribute)
+                If plainDescription IsNot Nothing AndAlso (plainDescription.Description = valueString) Then
                     Return [Enum].Parse(_enumType, fld.Name)
                 End If
             Next
@@ -71,15 +71,15 @@ Friend Class EnumResourceConverter
     Public Overrides Function ConvertTo(context As ITypeDescriptorContext, culture As CultureInfo, value As Object, destinationType As Type) As Object
         ' The resource description comes first, so the grid shows the localized text, which is
         ' also the text ConvertFrom matches on the way back.
-        Dim fName As FieldInfo = _enumType.GetField(System.[Enum].GetName(_enumType, value))
-        Dim at As DescriptionResourceAttribute = TryCast(Attribute.GetCustomAttribute(fName, descriptionResourceAttributeType), DescriptionResourceAttribute)
-        If at IsNot Nothing AndAlso destinationType.Equals(stringType) Then
-            Return at.Description
+        Dim field As FieldInfo = _enumType.GetField(System.[Enum].GetName(_enumType, value))
+        Dim resourceDescription As DescriptionResourceAttribute = TryCast(Attribute.GetCustomAttribute(field, descriptionResourceAttributeType), DescriptionResourceAttribute)
+        If resourceDescription IsNot Nothing AndAlso destinationType.Equals(stringType) Then
+            Return resourceDescription.Description
         End If
 
-        Dim at2 As DescriptionAttribute = TryCast(Attribute.GetCustomAttribute(fName, descriptionAttributeType), DescriptionAttribute)
-        If at2 IsNot Nothing AndAlso destinationType.Equals(stringType) Then
-            Return at2.Description
+        Dim plainDescription As DescriptionAttribute = TryCast(Attribute.GetCustomAttribute(field, descriptionAttributeType), DescriptionAttribute)
+        If plainDescription IsNot Nothing AndAlso destinationType.Equals(stringType) Then
+            Return plainDescription.Description
         End If
 
         Return If(MyBase.CanConvertTo(context, destinationType), MyBase.ConvertTo(context, culture, value, destinationType), value.ToString())

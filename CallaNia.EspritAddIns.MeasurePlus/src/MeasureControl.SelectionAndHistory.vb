@@ -145,9 +145,9 @@ Partial Public Class MeasureControl
                     Case EspritSolids.SolidEntityType.espSolidEdge
 
                         Dim solidEdge As EspritSolids.SolidEdge = solidEntity
-                        Dim covertedElement As EGB.ComGeoBounded = solidEdge.EdgeGeometry
+                        Dim convertedElement As EGB.ComGeoBounded = solidEdge.EdgeGeometry
 
-                        measurementElement = GetLocationOn(covertedElement, digitizedPoint)
+                        measurementElement = GetLocationOn(convertedElement, digitizedPoint)
                         elementName = StringUtilities.SafeFormat(My.Resources.ElementLabelSolidEdge,
                                                                  "SolidEdge {0}", solidEdge.Tag)
 

@@ -181,7 +181,7 @@ Partial Public Class SolidPropertiesControl
 
     ' The grid is rebuilt only when empty, forced, or when an increment differs from the one used
     ' for the last build.
-    If analysisVisualization.Any() = False OrElse forceRefresh OrElse UPercent.Increment <> previousUCoordinateInrement OrElse VPercent.Increment <> previousVCoordinateInrement Then
+    If analysisVisualization.Any() = False OrElse forceRefresh OrElse UPercent.Increment <> previousUCoordinateIncrement OrElse VPercent.Increment <> previousVCoordinateIncrement Then
       If analysisVisualization.Any() Then
         RemoveVisualizations(analysisVisualization)
         analysisVisualization.Clear()
@@ -213,8 +213,8 @@ Partial Public Class SolidPropertiesControl
         Next
         If UPercent.Increment = 0 Then Exit For ' in case Step is zero for increment
       Next
-      previousUCoordinateInrement = UPercent.Increment
-      previousVCoordinateInrement = VPercent.Increment
+      previousUCoordinateIncrement = UPercent.Increment
+      previousVCoordinateIncrement = VPercent.Increment
       ' New attributes are not on screen yet. These flags make the block below add them and set W
       ' for the current mode.
       analysisVisualizationVisible = False

@@ -125,8 +125,8 @@ Partial Public Class SolidPropertiesControl
     ''' Unlike the nullable percentages above, this is a plain Decimal. It starts at 0, and 0 cannot
     ''' be told apart from a value that was never set.
     ''' </summary>
-    Private previousUCoordinateInrement As Decimal
-    Private previousVCoordinateInrement As Decimal
+    Private previousUCoordinateIncrement As Decimal
+    Private previousVCoordinateIncrement As Decimal
     Private boundingBoxVisualization As List(Of Esprit.VisualAttribute)
     Private exploreVisualization As Esprit.VisualAttribute
     Private pointItemVisualization As Esprit.VisualAttribute
