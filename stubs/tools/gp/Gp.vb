@@ -1,6 +1,6 @@
 ' Stand-in for the host's post processor gp.exe; not the host's program. It turns a CL file
 ' (APT-style records such as PARTNO, LOAD/TOOL, SPINDL, FEDRAT, RAPID, GOTO, COOLNT, FINI) into
-' NC code, or lists the CL file, as the calls of Post Test Automation (016) expect:
+' NC code, or lists the CL file, as the calls of Post Test Automation expect:
 '   gp [-l | -x] "post.pst" "file.cl" ["lookup"] "out.nc"   standard, long or extended NC code
 '   gp -d "file.cl" ["lookup"] "listing.txt"                  numbered listing of the CL file
 ' The NC program is numbered O0001 (the compiled post is a temporary file of each run, so its

@@ -1,5 +1,5 @@
 ' Stand-in of the host's post compiler gpc.exe: not the real compiler, a small program that lets
-' UltraPostCompiler (013) run on this machine. The real gpc.exe ships with the CAM host.
+' UltraPostCompiler run on this machine. The real gpc.exe ships with the CAM host.
 '
 ' gpc.exe "<post>" "<compiled post>" -o "<compiler output>" [-secured <key>]
 '   Reads the post and writes the compiler output: the errors it finds, each as the source line, a
