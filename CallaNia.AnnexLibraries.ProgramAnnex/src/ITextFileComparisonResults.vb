@@ -50,8 +50,8 @@ Public Enum TextFileLineComparisonResult
    NotCompared = LinesIdentical        ' Counted with the identical lines.
    Changed = CosmeticChange            ' Matched on the text compared, but the raw lines differ.
    IgnoredBlankLine = SingleLineChanged ' A single pair between matches that is not blank on both sides.
-   ChangedNcWordOrder = 7              ' NC blocks matched without their feed and speed words, which differ
-   '     (NcCodeComparisonResult.BlockFeedSpeedChange).
+   ChangedNcWordOrder = NcCodeComparisonResult.BlockFeedSpeedChange ' NC blocks matched without their feed and
+   '     speed words, which differ.
 End Enum
 
 ''' <summary>
