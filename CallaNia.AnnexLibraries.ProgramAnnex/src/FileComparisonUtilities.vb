@@ -34,10 +34,7 @@ Public Class FileComparisonUtilities
                                           Optional ignoreBlankLines As Boolean = False) As List(Of String)
         Dim differences As List(Of String) = New List(Of String)
         Dim comparer As CLFileComparer = New CLFileComparer
-        ' The DirectCast needs CLFileComparer to inherit LineNumberedTextFileComparer. The
-        ' call binds to that base type's Compare, so a Shadows member declared in
-        ' CLFileComparer would not run.
-        Dim comparisonResults = DirectCast(comparer, LineNumberedTextFileComparer).Compare(file1, file2, ignoreBlankLines)
+        Dim comparisonResults = comparer.Compare(file1, file2, ignoreBlankLines)
 
         For Each line In comparisonResults.Lines
             differences.Add(line.ToString(Nothing))
