@@ -29,14 +29,10 @@ Namespace InternalLibraries.ProgramAnnex
 
             'These variables capture the results of compiling
             Dim compilationResult As PostCompilerUtilities.PostCompilationResult
-            ' resultOutput below is this same list, so every line added through it ends up in the
-            ' returned result.
+            'Messages for the user are collected in the console output
             Dim consoleOutput As New List(Of String)
             Dim compilerErrorFile As String = String.Empty
             Dim returnPath As String = String.Empty
-
-            'Messages for the user are collected in the console output
-            Dim resultOutput As List(Of String) = consoleOutput
 
             'Perform the compilation and capture the results
             If secureCompilation Then
@@ -50,9 +46,9 @@ Namespace InternalLibraries.ProgramAnnex
 
                 'Success!
                 'If appropriate, copy the compiled file to the pst path
-                resultOutput.Add(My.Resources.SuccessfullyCompiled)
+                consoleOutput.Add(My.Resources.SuccessfullyCompiled)
                 ' The post path goes on its own line right after the status message.
-                resultOutput.Add(postFile)
+                consoleOutput.Add(postFile)
                 If createCopy Then
                     'Copy the compiled file
                     Dim copyPath As String = PostCompilerUtilities.GetCompiledPostPath(postFile)
@@ -60,20 +56,20 @@ Namespace InternalLibraries.ProgramAnnex
                     ' succeeded.
                     If FileUtilities.TryOverwriteFile(returnPath, copyPath) Then
                         ' The blank line separates the copy report from the compile report.
-                        resultOutput.Add(String.Empty)
+                        consoleOutput.Add(String.Empty)
                         If secureCompilation Then
                             ' Shown only when a key was supplied and the copy succeeded.
-                            resultOutput.Add("Note: Security keywords detected; .pst automatically compiled secured.")
+                            consoleOutput.Add("Note: Security keywords detected; .pst automatically compiled secured.")
                         End If
-                        resultOutput.Add(My.Resources.CopyCompiledFileCreated)
-                        resultOutput.Add(copyPath)
+                        consoleOutput.Add(My.Resources.CopyCompiledFileCreated)
+                        consoleOutput.Add(copyPath)
                     Else
                         ' Replace the result so the caller can tell a failed copy apart from a
                         ' full success.
                         compilationResult = PostCompilerUtilities.PostCompilationResult.SucceededCannotOverwrite
-                        resultOutput.Add(String.Empty)
-                        resultOutput.Add(My.Resources.CopyCompiledFileError)
-                        resultOutput.Add(copyPath)
+                        consoleOutput.Add(String.Empty)
+                        consoleOutput.Add(My.Resources.CopyCompiledFileError)
+                        consoleOutput.Add(copyPath)
                     End If
                 End If
                 'Done with the .pun - - if exists, remove it
@@ -85,8 +81,8 @@ Namespace InternalLibraries.ProgramAnnex
             Else
 
                 'Failure
-                resultOutput.Add(My.Resources.CompilationFailed)
-                resultOutput.Add(postFile)
+                consoleOutput.Add(My.Resources.CompilationFailed)
+                consoleOutput.Add(postFile)
 
                 'Was any compiler output generated?
                 If IO.File.Exists(compilerErrorFile) Then
@@ -106,16 +102,16 @@ Namespace InternalLibraries.ProgramAnnex
                     '- Security is specified but security keywords are not present
                     '- Security is not specified but security keywords are present
                     '- Security is not specified and security keywords are disabled but were not disabled in the output .asc (Compiler bug)
-                    resultOutput.Add(String.Empty)
+                    consoleOutput.Add(String.Empty)
                     ' No error file exists, so the hints depend only on whether a key was
                     ' supplied.
-                    resultOutput.Add(My.Resources.CompilerOutputNotCreated)
+                    consoleOutput.Add(My.Resources.CompilerOutputNotCreated)
                     If secureCompilation Then
-                        resultOutput.Add("Secure Option Specified: Make sure that security key was correct")
-                        resultOutput.Add("and that .asc file contains all the necessary security keywords.")
+                        consoleOutput.Add("Secure Option Specified: Make sure that security key was correct")
+                        consoleOutput.Add("and that .asc file contains all the necessary security keywords.")
                     Else
-                        resultOutput.Add("Make sure that .asc file does not contain any security keywords;")
-                        resultOutput.Add("secured .pst files cannot be compiled with the options specified.")
+                        consoleOutput.Add("Make sure that .asc file does not contain any security keywords;")
+                        consoleOutput.Add("secured .pst files cannot be compiled with the options specified.")
                     End If
                     ' No error file is passed, so the result carries none.
                     Return New UltraPostCompilerResult(postFile, compilationResult, consoleOutput)
