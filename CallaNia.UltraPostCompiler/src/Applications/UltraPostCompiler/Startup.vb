@@ -187,8 +187,8 @@ Namespace Applications.UltraPostCompiler
                             compilationResult = InternalLibraries.ProgramAnnex.UltraPostCompiler.UltraCompile(singleFile, False)
                             With compilationResult
                                 ' The warning is added only when a copy was requested and the
-                                ' result is 0, the success code.
-                                If createCopy AndAlso .PostCompilationResult = 0 Then
+                                ' compilation succeeded.
+                                If createCopy AndAlso .PostCompilationResult = PostCompilerUtilities.PostCompilationResult.Succeeded Then
                                     With .ConsoleOutput
                                         .Add(String.Empty)
                                         .Add(My.Resources.DisabledSecurityKeywordsDetected)
@@ -206,7 +206,7 @@ Namespace Applications.UltraPostCompiler
                     ' Kept at module level because it also indexes the pop-up settings below.
                     latestCompilationResult = .PostCompilationResult
                     Select Case latestCompilationResult
-                        Case 1
+                        Case PostCompilerUtilities.PostCompilationResult.FailedWithError
                             'Compilation failed w/compiler output file
                             Environment.ExitCode += 1
                             If openErrFiles Then
@@ -244,7 +244,7 @@ Namespace Applications.UltraPostCompiler
                                     .ConsoleOutput.Add(errorCopy)
                                 End If
                             End If
-                        Case 2
+                        Case PostCompilerUtilities.PostCompilationResult.FailedReasonsUnknown
                             'Compilation failed without compiler output file
                             Environment.ExitCode += 1
                     End Select
@@ -314,10 +314,10 @@ Namespace Applications.UltraPostCompiler
             ' The keys must match every result code that Main can produce.
             showMessage = New Dictionary(Of Integer, Boolean)
             With My.Settings
-                showMessage.Add(2, .ShowCompilationFailedReasonsUnknown)
-                showMessage.Add(1, .ShowCompilationFailed)
-                showMessage.Add(0, .ShowComplationSucceeded)
-                showMessage.Add(3, .ShowComplationSucceededCannotOverwrite)
+                showMessage.Add(PostCompilerUtilities.PostCompilationResult.FailedReasonsUnknown, .ShowCompilationFailedReasonsUnknown)
+                showMessage.Add(PostCompilerUtilities.PostCompilationResult.FailedWithError, .ShowCompilationFailed)
+                showMessage.Add(PostCompilerUtilities.PostCompilationResult.Succeeded, .ShowComplationSucceeded)
+                showMessage.Add(PostCompilerUtilities.PostCompilationResult.SucceededCannotOverwrite, .ShowComplationSucceededCannotOverwrite)
                 showMessage.Add(-1, .ShowCannotCompileErrFile)
                 showMessage.Add(-2, .ShowCannotCompilePstFile)
                 showMessage.Add(-3, .ShowPostFileSkipped)
@@ -329,10 +329,10 @@ Namespace Applications.UltraPostCompiler
             ' GetSettings must run first. All seven keys are written back, even those left
             ' unchanged.
             With My.Settings
-                .ShowCompilationFailed = showMessage.Item(1)
-                .ShowCompilationFailedReasonsUnknown = showMessage.Item(2)
-                .ShowComplationSucceeded = showMessage.Item(0)
-                .ShowComplationSucceededCannotOverwrite = showMessage.Item(3)
+                .ShowCompilationFailed = showMessage.Item(PostCompilerUtilities.PostCompilationResult.FailedWithError)
+                .ShowCompilationFailedReasonsUnknown = showMessage.Item(PostCompilerUtilities.PostCompilationResult.FailedReasonsUnknown)
+                .ShowComplationSucceeded = showMessage.Item(PostCompilerUtilities.PostCompilationResult.Succeeded)
+                .ShowComplationSucceededCannotOverwrite = showMessage.Item(PostCompilerUtilities.PostCompilationResult.SucceededCannotOverwrite)
                 .ShowCannotCompileErrFile = showMessage.Item(-1)
                 .ShowCannotCompilePstFile = showMessage.Item(-2)
                 .ShowPostFileSkipped = showMessage.Item(-3)
