@@ -40,10 +40,10 @@ Public Class PostCompilerUtilities
 #Region " Compiler Calls "
 
     Public Overloads Shared Function CompilePost(ByVal postPath As String) As PostCompilationResult
-        Dim nullReturnValue As String = Nothing
+        Dim nullCompilerOutput As String = Nothing
         Dim nullCompiledPath As String = Nothing
-        Dim returnResult As PostCompilationResult = CompilePost(postPath, nullReturnValue, nullCompiledPath)
-        If IO.File.Exists(nullReturnValue) Then IO.File.Delete(nullReturnValue)
+        Dim returnResult As PostCompilationResult = CompilePost(postPath, nullCompilerOutput, nullCompiledPath)
+        If IO.File.Exists(nullCompilerOutput) Then IO.File.Delete(nullCompilerOutput)
         If IO.File.Exists(nullCompiledPath) Then IO.File.Delete(nullCompiledPath)
         Return returnResult
     End Function
