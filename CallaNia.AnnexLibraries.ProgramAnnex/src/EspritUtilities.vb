@@ -71,9 +71,9 @@ Public Class EspritUtilities
                 ' neither exists, the esprit.exe path is still returned.
                 _EspritExecutablePath = Path.Combine(EspritProgFolder, "esprit.exe")
                 If Not File.Exists(_EspritExecutablePath) Then
-                    Dim _EspritExecutablePath2 = Path.Combine(EspritProgFolder, "espritedge.exe")
-                    If File.Exists(_EspritExecutablePath2) Then
-                        _EspritExecutablePath = _EspritExecutablePath2
+                    Dim espritEdgeExecutablePath = Path.Combine(EspritProgFolder, "espritedge.exe")
+                    If File.Exists(espritEdgeExecutablePath) Then
+                        _EspritExecutablePath = espritEdgeExecutablePath
                     End If
                 End If
             End If
