@@ -132,19 +132,19 @@ Public Class CabinetUtilities
 
 			' A copy is used so the ByRef destination goes back to the caller unquoted and
 			' without an added backslash.
-			Dim str As String = destination
+			Dim destinationArgument As String = destination
 
 			' The archive tool treats the last argument as a folder only when it ends in a
 			' backslash.
-			If Not str.EndsWith("\") Then
-				str &= "\"
+			If Not destinationArgument.EndsWith("\") Then
+				destinationArgument &= "\"
 			End If
 
-			If PathNameUtilities.ContainsSpaces(str) Then
-				str = StringUtilities.QuoteMe(str & "\")
+			If PathNameUtilities.ContainsSpaces(destinationArgument) Then
+				destinationArgument = StringUtilities.QuoteMe(destinationArgument & "\")
 			End If
 
-			Dim args As String = String.Format("{0} {1} {2}", "-p X", archivePath, str)
+			Dim args As String = String.Format("{0} {1} {2}", "-p X", archivePath, destinationArgument)
 
 			' Unlike TryCreateArchive, success here is exit code 0.
 			Return ProcessUtilities.RunProcess(CabArcPath, args, returnStandardOutput, returnStandardError) = 0
