@@ -338,14 +338,12 @@ Public Class StringUtilities
   End Function
 
   Public Shared Function RemoveEnd(text As String, count As Integer) As String
-    Dim str As String = text
-
     ' A count equal to Length returns an empty string.
-    If count > str.Length Then
+    If count > text.Length Then
       Throw New ArgumentOutOfRangeException("count", "count must be less than the Length of the text String.")
     End If
     Try
-      Return str.Remove(str.Length - count)
+      Return text.Remove(text.Length - count)
     Catch
       Throw
     End Try
