@@ -8,7 +8,7 @@ Imports ESPRIT.NetApi.Ribbon
 
 ''' <summary>
 ''' A small add-in for the tests only: it starts as every add-in of the suite does (MEF export,
-''' EspritAddIn, a 015 ConnectionManager) and records the events it gets.
+''' EspritAddIn, an EspritAnnex ConnectionManager) and records the events it gets.
 ''' </summary>
 Public MustInherit Class RecordingAddIn
     Inherits EspritAddIn

@@ -34,7 +34,7 @@ Public Class CaptionDesignerTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Designer.Main.unsavedChanges = False
-        ' Schemes share one pool of available types (002), so the types taken are given back.
+        ' Schemes share one pool of available types (EspritFieldMarshals), so the types taken are given back.
         For Each group In Scheme().Groups.Values.ToList()
             Scheme().RemoveGroup(group)
         Next
