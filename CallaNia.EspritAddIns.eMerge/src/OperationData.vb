@@ -71,8 +71,8 @@ Public Class OperationData
             ' The main technology is always element 0. Insert technologies follow in order,
             ' indexed from 1 through InsertTechnologyCount; for example, a count of 2 gives three
             ' strings.
-            Dim laserTech As EspritTechnology.Technology = DirectCast(.Technology, EspritTechnology.Technology)
-            Me.Technology = New List(Of String) From {laserTech.SaveToString}
+            Dim mainTechnology As EspritTechnology.Technology = DirectCast(.Technology, EspritTechnology.Technology)
+            Me.Technology = New List(Of String) From {mainTechnology.SaveToString}
 
             For i As Integer = 1 To .InsertTechnologyCount
                 Me.Technology.Add(DirectCast(.InsertTechnologyItem(i), EspritTechnology.Technology).SaveToString)
@@ -83,8 +83,8 @@ Public Class OperationData
             ' already linked and saved in the local database are left out. Two codes that hold the
             ' same ID add it twice.
             For Each clcode As Integer In ToolUtilities.ToolIDCLCodeValues
-                If laserTech.HasClCode(clcode) Then
-                    Dim toolId As String = laserTech(CStr(clcode)).Value.ToString
+                If mainTechnology.HasClCode(clcode) Then
+                    Dim toolId As String = mainTechnology(CStr(clcode)).Value.ToString
 
                     If Not ToolIsLinkedAndAvailableInDatabase(operation.Document, toolId) Then
                         Me.ToolIds.Add(toolId)

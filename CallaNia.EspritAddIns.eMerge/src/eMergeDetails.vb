@@ -285,11 +285,11 @@ Public Class eMergeDetails
     If Not IO.Directory.Exists(Connect.ConfigFolder) Then IO.Directory.CreateDirectory(Connect.ConfigFolder)
 
     If IO.Directory.Exists(Connect.ConfigFolder) Then
-      Dim clean As List(Of ColumnsInfo) = AllColumnsInfo.Values.ToList
+      Dim columnsInfoList As List(Of ColumnsInfo) = AllColumnsInfo.Values.ToList
       ' The layout is serialized to a temp file first. The target file is overwritten only if that
       ' temp file exists.
       Dim tempFileName As String = IO.Path.GetTempFileName()
-      SerializationUtilities.SerializeDataContract(clean, tempFileName)
+      SerializationUtilities.SerializeDataContract(columnsInfoList, tempFileName)
 
       If IO.File.Exists(tempFileName) Then
         FileUtilities.TryOverwriteFile(tempFileName, columnsInfoFilePath)

@@ -283,18 +283,18 @@ Partial Public Class eMergePackage
                 Dim matchingPlane As Esprit.Plane = Nothing
                 If PlaneUtilities.PlaneExists(wp.Name, matchingPlane) Then
                     Dim suffix As Integer = 1
-                    Dim use_e As Boolean = False
-                    Dim name_e As String = Nothing
+                    Dim nameInUse As Boolean = False
+                    Dim uniqueName As String = Nothing
 
                     'Get the next suffix that would make the plane name unique
                     Do
                         suffix += 1
-                        name_e = $"{wp.Name} ({suffix})"
-                        use_e = PlaneUtilities.PlaneExists(name_e, matchingWorkPlane)
-                    Loop While use_e
+                        uniqueName = $"{wp.Name} ({suffix})"
+                        nameInUse = PlaneUtilities.PlaneExists(uniqueName, matchingWorkPlane)
+                    Loop While nameInUse
 
                     'Use the unique plane name for the new work plane
-                    wp.Name = name_e
+                    wp.Name = uniqueName
                 End If
                 wp.CopyTo(document.Planes.Add(wp.Name))
             End If
@@ -312,16 +312,16 @@ Partial Public Class eMergePackage
                 Dim names As List(Of String) = (From item As Esprit.WorkCoordinate In document.WorkCoordinates Select itemName = item.Name).ToList
                 If names.Exists(Function(item) String.Equals(item, name, StringComparison.OrdinalIgnoreCase)) Then
                     Dim suffix As Integer = 1
-                    Dim name_e As String = Nothing
+                    Dim uniqueName As String = Nothing
 
                     'Get the next suffix that would make the WCS name unique
                     Do
                         suffix += 1
-                        name_e = $"{name} ({suffix})"
-                    Loop While names.Exists(Function(item) String.Equals(item, name_e, StringComparison.OrdinalIgnoreCase))
+                        uniqueName = $"{name} ({suffix})"
+                    Loop While names.Exists(Function(item) String.Equals(item, uniqueName, StringComparison.OrdinalIgnoreCase))
 
                     'Use the unique WCS name for the new work coordinate
-                    workCoordinateData.Name = name_e
+                    workCoordinateData.Name = uniqueName
                 End If
                 Dim newWorkCoordinate As Esprit.WorkCoordinate = document.WorkCoordinates.Add(workCoordinateData.Name)
                 workCoordinateData.CopyTo(newWorkCoordinate)
@@ -839,11 +839,11 @@ Partial Public Class eMergePackage
         Dim backingStream As IStream = Nothing
         If Not OleUtilities.TryOpenRead(filePath, backingStream) Then Return False
         Try
-            Dim coordinateCount As Integer? = OleUtilities.TryReadInt32(backingStream)
-            If Not coordinateCount.HasValue OrElse coordinateCount = 0 Then Return False
+            Dim featurePtopCount As Integer? = OleUtilities.TryReadInt32(backingStream)
+            If Not featurePtopCount.HasValue OrElse featurePtopCount = 0 Then Return False
 
             With document
-                For k As Integer = 1 To coordinateCount
+                For k As Integer = 1 To featurePtopCount
                     Dim key As String = OleUtilities.TryReadInt32(backingStream).Value.ToString
                     Dim pointCount As Integer = OleUtilities.TryReadInt32(backingStream).Value
                     Dim x As Double = OleUtilities.TryReadDouble(backingStream)
@@ -982,18 +982,18 @@ Partial Public Class eMergePackage
         If Not selectedItems.Any Then Return False
 
         returnFileName = Path.GetTempFileName()
-        Dim opkbs As IStream = Nothing
-        If Not OleUtilities.TryOpenWrite(returnFileName, opkbs) Then Return False
+        Dim backingStream As IStream = Nothing
+        If Not OleUtilities.TryOpenWrite(returnFileName, backingStream) Then Return False
 
-        OleUtilities.TryWriteInt32(opkbs, selectedItems.Count)
+        OleUtilities.TryWriteInt32(backingStream, selectedItems.Count)
 
         For Each op In selectedItems
-            Dim strtLen As Integer = (From item In op.Technology Select item.Length).Max
-            If strtLen > returnMaxTechStringLenth Then returnMaxTechStringLenth = strtLen
-            WriteOperationToolPath(opkbs, op.GraphicObject)
+            Dim techStringLength As Integer = (From item In op.Technology Select item.Length).Max
+            If techStringLength > returnMaxTechStringLenth Then returnMaxTechStringLenth = techStringLength
+            WriteOperationToolPath(backingStream, op.GraphicObject)
         Next
-        opkbs.Commit(0)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(opkbs)
+        backingStream.Commit(0)
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(backingStream)
 
         Return File.Exists(returnFileName) AndAlso New FileInfo(returnFileName).Length > 0
     End Function
@@ -1092,9 +1092,9 @@ Partial Public Class eMergePackage
         If operation.ToolPath Is Nothing Then
             OleUtilities.TryWriteInt32(backingStream, 0)
         Else
-            Dim opEx() As Esprit.ToolPathItem = ToolPathUtilities.GetItemCopyArray(operation.ToolPath)
-            OleUtilities.TryWriteInt32(backingStream, opEx.Count)
-            For Each TPI In opEx
+            Dim toolPathItems() As Esprit.ToolPathItem = ToolPathUtilities.GetItemCopyArray(operation.ToolPath)
+            OleUtilities.TryWriteInt32(backingStream, toolPathItems.Count)
+            For Each TPI In toolPathItems
                 OleUtilities.TryWriteInt32(backingStream, TPI.AuxCode)
                 OleUtilities.TryWriteInt32(backingStream, TPI.Type)
                 For Each data In TPI.ElementData
