@@ -388,7 +388,7 @@ Partial Public Class eMergePackage
                     If models.Count = 1 Then
                         Dim model As Esprit.ISTL_Model = models.First
                         generatedRefs.Add(model)
-                        CType(stlModelData, IGraphicObjectData(Of Esprit.ISTL_Model, STLModelData)).CopyTo(model)
+                        stlModelData.CopyTo(model)
                         LayerUtilities.RemoveLayer(emergeLayer.Name)
                     End If
                 End If
@@ -680,7 +680,7 @@ Partial Public Class eMergePackage
         Dim returnFeature As T = Nothing
         Dim wrapperData As TData = Nothing
         If dataDictionary.TryGetValue(key, wrapperData) Then
-            returnFeature = CType(wrapperData, IGraphicObjectData(Of T, TData)).GraphicObject
+            returnFeature = wrapperData.GraphicObject
         End If
         Return returnFeature
     End Function
