@@ -172,12 +172,7 @@ Public NotInheritable Class Connect
         ' disconnect clears it.
         _HelpManager = New HelpManager(Me, HelpHtmlFileName, Nothing)
 
-        Dim Name = Me.Name
-        ' The value passes through a local and is assigned back after the call, so any change the
-        ' call makes to the local reaches the shared property.
-        Dim ConfigFolder = Connect.ConfigFolder
         Dim hasFolder = UtilityAnnex.EspritAddInUtilities.HasConfigFolder(Name, ConfigFolder)
-        Connect.ConfigFolder = ConfigFolder
         ' A missing folder is only traced at Info level; the connection carries on.
         If Not hasFolder Then
             OutputWindowUtilities.WriteTrace(TraceLevel.Info, My.Resources.ConfigFolderNotFound, Nothing)
