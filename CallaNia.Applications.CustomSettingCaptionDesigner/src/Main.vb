@@ -41,9 +41,9 @@ Public Module Main
     ''' TechnologyTypeDescriptor or DirectCast throws. With no selection nothing happens.
     ''' </summary>
     Friend Sub ViewTechnology(owner As IWin32Window, sender As DataGridView, Optional unit As espUnitType? = Nothing)
-        Dim technologyTypeDescriptor As DataGridViewSelectedRowCollection = sender.SelectedRows
-        If technologyTypeDescriptor.Count > 0 Then
-            Dim selectedTechnologyType As espTechnologyType = DirectCast(technologyTypeDescriptor(0).DataBoundItem, TechnologyTypeDescriptor).TechnologyType
+        Dim selectedRows As DataGridViewSelectedRowCollection = sender.SelectedRows
+        If selectedRows.Count > 0 Then
+            Dim selectedTechnologyType As espTechnologyType = DirectCast(selectedRows(0).DataBoundItem, TechnologyTypeDescriptor).TechnologyType
 
             ' A given unit is remembered; without one the last unit is reused, which before any is
             ' the default espUnitType value.

@@ -586,13 +586,13 @@ Partial Friend Class StartupForm
         If String.IsNullOrWhiteSpace(xmlFile) Then Exit Sub
 
         ' set the active captions' scheme
-        Dim caption As CustomSettingCaptionsSchemeLocalizable
+        Dim captionsSchemeLocalizable As CustomSettingCaptionsSchemeLocalizable
         Dim captionsScheme As CustomSettingCaptionsScheme
         ' the localized format is tried first, then the legacy one-language format; if both fail
         ' the current scheme is left unchanged.
-        If SerializationUtilities.TryReadXml(xmlFile, caption) Then
+        If SerializationUtilities.TryReadXml(xmlFile, captionsSchemeLocalizable) Then
             activeXmlFilePath = xmlFile
-            activeCaptionsScheme = caption
+            activeCaptionsScheme = captionsSchemeLocalizable
         ElseIf SerializationUtilities.TryReadXml(xmlFile, captionsScheme) Then
 
             ' creates a new activeCaptionsScheme
@@ -806,18 +806,18 @@ Partial Friend Class StartupForm
         For Each legacyItem In legacyScheme.Groups
 
             ' stores a pointer that indicates the group.
-            Dim adaptor = legacyItem.Value
+            Dim legacyGroup = legacyItem.Value
 
             ' groups are matched by key across language files, so every language's captions end up
             ' in one shared group.
-            Dim newLegacyAdaptor As ICustomSettingCaptionsGroupLocalizable
+            Dim localizableGroup As ICustomSettingCaptionsGroupLocalizable
 
             ' checks whether the active scheme contains a matching technology type
             ' group. If not, the group is added to the active scheme.
             If Not activeCaptionsScheme.Groups.ContainsKey(legacyItem.Key) Then
 
                 ' gets the legacy technology types
-                With CType(adaptor, ITechnologyTypeGroup)
+                With CType(legacyGroup, ITechnologyTypeGroup)
 
                     ' add the group 
                     Dim technologyTypeGroup = activeCaptionsScheme.AddGroup(legacyItem.Key)
@@ -827,30 +827,30 @@ Partial Friend Class StartupForm
 
                     ' the localizable group keeps the legacy group's kind and its
                     ' hide-empty-caption setting.
-                    If TypeOf adaptor Is CustomSettingCaptionsGroupForCustomCycle Then
+                    If TypeOf legacyGroup Is CustomSettingCaptionsGroupForCustomCycle Then
                         ' creates a localized custom setting captions group for custom cycle
-                        newLegacyAdaptor = New CustomSettingCaptionsGroupForCustomCycleLocalizable(technologyTypeGroup, adaptor.HideCustomSettingsWithEmptyCaption)
-                    ElseIf TypeOf adaptor Is CustomSettingCaptionsGroup Then
+                        localizableGroup = New CustomSettingCaptionsGroupForCustomCycleLocalizable(technologyTypeGroup, legacyGroup.HideCustomSettingsWithEmptyCaption)
+                    ElseIf TypeOf legacyGroup Is CustomSettingCaptionsGroup Then
                         ' creates a localized custom setting captions group
-                        newLegacyAdaptor = New CustomSettingCaptionsGroupLocalizable(technologyTypeGroup, adaptor.HideCustomSettingsWithEmptyCaption)
+                        localizableGroup = New CustomSettingCaptionsGroupLocalizable(technologyTypeGroup, legacyGroup.HideCustomSettingsWithEmptyCaption)
                     End If
 
-                    activeCaptionsScheme.Groups.Add(legacyItem.Key, newLegacyAdaptor)
+                    activeCaptionsScheme.Groups.Add(legacyItem.Key, localizableGroup)
 
                 End With
             Else
 
                 ' gets the matching localized custom setting captions group.
-                newLegacyAdaptor = activeCaptionsScheme.Groups(legacyItem.Key)
+                localizableGroup = activeCaptionsScheme.Groups(legacyItem.Key)
 
             End If
 
             ' adds custom settings in the current language to the 
             ' custom setting captions group.
-            Dim localizedCaptions = newLegacyAdaptor.AddCaptions(language)
+            Dim localizedCaptions = localizableGroup.AddCaptions(language)
             ' captions are keyed like the legacy dictionary; each entry goes into the language
             ' added for this file.
-            adaptor.Captions.CaptionDictionary.ToList().ForEach(Sub(entry) localizedCaptions.TrySetCaption(entry.Key, entry.Value))
+            legacyGroup.Captions.CaptionDictionary.ToList().ForEach(Sub(entry) localizedCaptions.TrySetCaption(entry.Key, entry.Value))
 
         Next
 
