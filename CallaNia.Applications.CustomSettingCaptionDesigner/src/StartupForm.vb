@@ -817,7 +817,7 @@ Partial Friend Class StartupForm
             If Not activeCaptionsScheme.Groups.ContainsKey(legacyItem.Key) Then
 
                 ' gets the legacy technology types
-                With CType(legacyGroup, ITechnologyTypeGroup)
+                With legacyGroup
 
                     ' add the group 
                     Dim technologyTypeGroup = activeCaptionsScheme.AddGroup(legacyItem.Key)
