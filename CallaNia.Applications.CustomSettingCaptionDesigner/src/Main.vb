@@ -56,7 +56,7 @@ Public Module Main
             ' Captions go on before the page control is built so the preview shows them.
             Global.CallaNia.Applications.CustomSettingCaptionManagement.ApplyCaptions(technology, activeCaptionsGroup)
             Dim technologyPageControl As TechPage = Nothing
-            If TechnologyEditorUtilities.TryGetTechnologyPageControl(technology, technologyPageControl, False, CType(0, espTechEditType)) Then
+            If TechnologyEditorUtilities.TryGetTechnologyPageControl(technology, technologyPageControl, False, espTechEditType.espTET_DEFAULT) Then
                 ShowTechnologyViewer(owner, technologyPageControl)
             Else
                 MessageBox.Show(owner, My.Resources.UnableToDisplayTechnology, My.Application.Info.Title)
