@@ -288,8 +288,7 @@ Public Class GapCheckDisplay
 		' same order as the list. At least one row must be selected.
 		returnSelectedRowIndex = dgvGaps.SelectedRows(0).Index
 
-		Dim gapData As GapCheckGapData = gaps(returnSelectedRowIndex)
-		Return gapData
+		Return gaps(returnSelectedRowIndex)
 	End Function
 
 	Private Sub Refresh(selectedGapData As GapCheckGapData)

@@ -124,8 +124,7 @@ Public Class PlungeMillTechnology
 
 
     Public Function EditPreDillTechnology() As espGuiReturnVal
-        Dim retVal = _document.GUI.EditTechnology(PreDrillTechnology)
-        Return retVal
+        Return _document.GUI.EditTechnology(PreDrillTechnology)
     End Function
 
     Public Function GetPlungeDrillTechnology() As Technology
