@@ -966,7 +966,7 @@ Public Class TurningPulloutOperation
                   clearancePositions(0) = ComGeometryUtilities.GetComPoint(clearancePositions(0), defaultRetractVector, clearanceDistance)
                End If
 
-               Dim profileItems As Queue(Of TurningToolPathItem) = profile.IQ
+               Dim profileItems As Queue(Of TurningToolPathItem) = profile.ItemsQueue
                Do While profileItems.Any
                   Dim turningItem As TurningToolPathItem = profileItems.Dequeue
                   Dim toolPathItem As Esprit.ToolPathItem = turningItem.ToolPathItem

@@ -143,7 +143,7 @@ End Class
 
 Public Class TurningToolPathProfile
 	Private cachedItemCount As Integer = 0
-	Private _IQ As Queue(Of TurningToolPathItem)
+	Private _ItemsQueue As Queue(Of TurningToolPathItem)
 	Private _BoundingBoxes As IEnumerable(Of BoundingBoxData)
 	Private _Items As List(Of TurningToolPathItem)
 	Private _MaximumX As Double?
@@ -160,13 +160,13 @@ Public Class TurningToolPathProfile
 		Me._Items = New List(Of TurningToolPathItem)()
 	End Sub
 
-	Public ReadOnly Property IQ() As Queue(Of TurningToolPathItem)
+	Public ReadOnly Property ItemsQueue() As Queue(Of TurningToolPathItem)
 		Get
-			If Me.CacheInvalidated() OrElse Me._IQ Is Nothing Then
+			If Me.CacheInvalidated() OrElse Me._ItemsQueue Is Nothing Then
 				cachedItemCount = Me._Items.Count
-				Me._IQ = New Queue(Of TurningToolPathItem)(Me._Items)
+				Me._ItemsQueue = New Queue(Of TurningToolPathItem)(Me._Items)
 			End If
-			Return Me._IQ
+			Return Me._ItemsQueue
 		End Get
 	End Property
 
@@ -190,7 +190,7 @@ Public Class TurningToolPathProfile
 
         If cachedItemCount = _Items.Count Then Return False
         cachedItemCount = _Items.Count
-        _IQ = Nothing
+        _ItemsQueue = Nothing
         _BoundingBoxes = Nothing
         _MaximumX = Nothing
         _MaximumY = Nothing
