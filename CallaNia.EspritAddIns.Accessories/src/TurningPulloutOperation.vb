@@ -111,7 +111,7 @@ Public Class TurningPulloutOperation
          '  Else original coolant can be:  0 for no coolant...as 7254 SF     So for clearance outbound, turn off, for clearance inbound, turn on previous value
 
          Dim coolantOverride As Integer? = Nothing
-         ' An override replaces the coolant taken from the tool. isAddandOvr then stays False, so
+         ' An override replaces the coolant taken from the tool. usesNewCoolant then stays False, so
          ' the coolant changes use NextCoolant_214.
          If GetCoolantOverride(pulloutOperation) Then
             ' Insert Override "Coolant On" after traverse into pullout, clearing in retract beyond feature without pullout
@@ -120,7 +120,7 @@ Public Class TurningPulloutOperation
                coolantOverride = CInt(pulloutOverrideCoolantCode.Value)
             End If
          End If
-         Dim isAddandOvr As Boolean = False
+         Dim usesNewCoolant As Boolean = False
          If coolantOverride.HasValue Then
             ' originalCoolant stays 0 when there is no override and no first tool, and then the
             ' position-marker branch below is used.
@@ -129,7 +129,7 @@ Public Class TurningPulloutOperation
             ' Determine original coolant from tool base points if not otherwise overridden
             Dim firstTool As EspritTechnology.Tool = Nothing
             If ToolUtilities.TryGetTool1(pulloutOperation, firstTool) Then
-               originalCoolant = ToolUtilities.GetCoolantValue(firstTool, isAddandOvr)
+               originalCoolant = ToolUtilities.GetCoolantValue(firstTool, usesNewCoolant)
             End If
          End If
 
@@ -143,7 +143,7 @@ Public Class TurningPulloutOperation
             ' Insert or override the coolant of the retract path in RETRACT BEYOND SELECTION
             ' 7254 original Coolant in SF   214 NEXT coolant in MF
 
-            Dim coolantCLCode As CLCodes.CL = If(isAddandOvr, CLCodes.CL.Coolant_7254, CLCodes.CL.NextCoolant_214)
+            Dim coolantCLCode As CLCodes.CL = If(usesNewCoolant, CLCodes.CL.Coolant_7254, CLCodes.CL.NextCoolant_214)
             clearanceOutboundItems = ToolPathUtilities.CreateCLCodeChangeItems(coolantCLCode, EspritConstants.espCoolantType.espCoolantOff, TurningPulloutCLCodes.CL_.InsertPullout, TurningPulloutCLCodes.CLCodeChangeType.ClearanceOutbound)
             clearanceInboundItems = ToolPathUtilities.CreateCLCodeChangeItems(coolantCLCode, originalCoolant, TurningPulloutCLCodes.CL_.InsertPullout, TurningPulloutCLCodes.CLCodeChangeType.ClearanceInbound)
          Else
