@@ -69,10 +69,10 @@ Public MustInherit Class DimensionTextBase
 			End If
 		Next
 
-		Dim d_ As IDimensionText
+		Dim dimensionText As IDimensionText
 		Select Case notesCount
 			Case 5
-				d_ = New DimensionTextUpperLower(d, noteText) With {
+				dimensionText = New DimensionTextUpperLower(d, noteText) With {
 							.PrefixIndex = 0,
 							.DimensionIndex = 1,
 							.UpperToleranceIndex = 2,
@@ -83,14 +83,14 @@ Public MustInherit Class DimensionTextBase
 				' Checked before the leading-number test, so four numeric notes are read as
 				' prefix, value and two tolerances, with no suffix.
 				If noteIsNumber(1) AndAlso noteIsNumber(2) AndAlso noteIsNumber(3) Then
-					d_ = New DimensionTextUpperLower(d, noteText) With {
+					dimensionText = New DimensionTextUpperLower(d, noteText) With {
 								.PrefixIndex = 0,
 								.DimensionIndex = 1,
 								.UpperToleranceIndex = 2,
 								.LowerToleranceIndex = 3
 					}
 				ElseIf noteIsNumber(0) AndAlso noteIsNumber(1) AndAlso noteIsNumber(2) Then
-					d_ = New DimensionTextUpperLower(d, noteText) With {
+					dimensionText = New DimensionTextUpperLower(d, noteText) With {
 								.DimensionIndex = 0,
 								.UpperToleranceIndex = 1,
 								.LowerToleranceIndex = 2,
@@ -102,9 +102,9 @@ Public MustInherit Class DimensionTextBase
 					Dim temp = GetDimensionText(d, noteText, noteHeight, noteValue, 1)
 					temp.PrefixIndex = 0
 					temp.SuffixIndex = 3
-					d_ = temp
+					dimensionText = temp
 				Else
-					d_ = New DimensionTextPlusMinus(d, noteText) With {
+					dimensionText = New DimensionTextPlusMinus(d, noteText) With {
 								.PrefixIndex = 0,
 								.DimensionIndex = 1,
 								.PlusMinusToleranceIndex = 2,
@@ -114,13 +114,13 @@ Public MustInherit Class DimensionTextBase
 			Case 3
 				If noteIsNumber(0) AndAlso noteIsNumber(1) AndAlso noteIsNumber(2) Then
 					If hasXYZ Then
-						d_ = New DimensionTextXYZ(d, noteText) With {
+						dimensionText = New DimensionTextXYZ(d, noteText) With {
 							.XIndex = 0,
 							.YIndex = 1,
 							.ZIndex = 2
 						}
 					Else
-						d_ = New DimensionTextUpperLower(d, noteText) With {
+						dimensionText = New DimensionTextUpperLower(d, noteText) With {
 									.DimensionIndex = 0,
 									.UpperToleranceIndex = 1,
 									.LowerToleranceIndex = 2
@@ -128,7 +128,7 @@ Public MustInherit Class DimensionTextBase
 					End If
 				ElseIf noteIsNumber(0) = False Then
 					If noteIsNumber(1) AndAlso noteIsNumber(2) = False Then
-						d_ = New DimensionText(d, noteText) With {
+						dimensionText = New DimensionText(d, noteText) With {
 									.PrefixIndex = 0,
 									.DimensionIndex = 1,
 									.SuffixIndex = 2
@@ -136,9 +136,9 @@ Public MustInherit Class DimensionTextBase
 					ElseIf noteIsNumber(1) AndAlso noteIsNumber(2) Then
 						Dim temp = GetDimensionText(d, noteText, noteHeight, noteValue, 1)
 						temp.PrefixIndex = 0
-						d_ = temp
+						dimensionText = temp
 					Else
-						d_ = New DimensionTextPlusMinus(d, noteText) With {
+						dimensionText = New DimensionTextPlusMinus(d, noteText) With {
 									.PrefixIndex = 0,
 									.DimensionIndex = 1,
 									.PlusMinusToleranceIndex = 2
@@ -148,16 +148,16 @@ Public MustInherit Class DimensionTextBase
 					If noteIsNumber(0) AndAlso noteIsNumber(1) Then
 						Dim temp = GetDimensionText(d, noteText, noteHeight, noteValue, 0)
 						temp.SuffixIndex = 2
-						d_ = temp
+						dimensionText = temp
 					Else
-						d_ = New DimensionTextPlusMinus(d, noteText) With {
+						dimensionText = New DimensionTextPlusMinus(d, noteText) With {
 									.DimensionIndex = 0,
 									.PlusMinusToleranceIndex = 1,
 									.SuffixIndex = 2
 						}
 					End If
 				Else
-					d_ = New DimensionText(d, noteText) With {
+					dimensionText = New DimensionText(d, noteText) With {
 								.PrefixIndex = 0,
 								.DimensionIndex = 1,
 								.SuffixIndex = 2
@@ -165,26 +165,26 @@ Public MustInherit Class DimensionTextBase
 				End If
 			Case 2
 				If noteIsNumber(0) = False AndAlso noteIsNumber(1) Then
-					d_ = New DimensionText(d, noteText) With {
+					dimensionText = New DimensionText(d, noteText) With {
 								.PrefixIndex = 0,
 								.DimensionIndex = 1
 					}
 				ElseIf noteIsNumber(0) AndAlso noteIsNumber(1) = False Then
-					d_ = New DimensionText(d, noteText) With {
+					dimensionText = New DimensionText(d, noteText) With {
 								.DimensionIndex = 0,
 								.SuffixIndex = 1
 					}
 				ElseIf noteIsNumber(0) AndAlso noteIsNumber(1) Then
 					If hasXYZ Then
-						d_ = New DimensionTextXYZ(d, noteText) With {
+						dimensionText = New DimensionTextXYZ(d, noteText) With {
 							.XIndex = 0,
 							.YIndex = 1
 						}
 					Else
-						d_ = GetDimensionText(d, noteText, noteHeight, noteValue, 0)
+						dimensionText = GetDimensionText(d, noteText, noteHeight, noteValue, 0)
 					End If
 				Else
-					d_ = New DimensionText(d, noteText) With {
+					dimensionText = New DimensionText(d, noteText) With {
 								.PrefixIndex = 0,
 								.SuffixIndex = 1
 					}
@@ -192,10 +192,10 @@ Public MustInherit Class DimensionTextBase
 			' Also covers a single note and more than five notes; only the first note is
 			' offered for editing.
 			Case Else
-				d_ = New DimensionOnly(d, noteText)
+				dimensionText = New DimensionOnly(d, noteText)
 		End Select
 
-		Return d_
+		Return dimensionText
 	End Function
 
 	''' <summary>
