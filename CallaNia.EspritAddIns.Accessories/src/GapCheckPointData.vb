@@ -113,8 +113,8 @@ Public Class GapCheckPointData
   ''' </summary>
   Public Function GetUnboundOrDefault() As EspritGeometryBase.ComGeoBase
     If Me.unboundOrDefaultGeometry Is Nothing Then
-      Dim ubg As EspritGeometryBase.ComGeoBoundUnbound = TryCast(Me.Geometry, EspritGeometryBase.ComGeoBoundUnbound)
-      Me.unboundOrDefaultGeometry = TryCast(ubg?.Unbound(), EspritGeometryBase.ComGeoBase)
+      Dim boundUnbound As EspritGeometryBase.ComGeoBoundUnbound = TryCast(Me.Geometry, EspritGeometryBase.ComGeoBoundUnbound)
+      Me.unboundOrDefaultGeometry = TryCast(boundUnbound?.Unbound(), EspritGeometryBase.ComGeoBase)
       If Me.unboundOrDefaultGeometry Is Nothing Then
         Me.unboundOrDefaultGeometry = Me.Geometry
       End If

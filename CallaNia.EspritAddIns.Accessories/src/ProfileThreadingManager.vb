@@ -938,11 +938,11 @@ Public Class ProfileThreadingManager
         Optional deletedOperations As IEnumerable(Of Esprit.PartOperation) = Nothing) _
         As Dictionary(Of Esprit.PartOperation, Esprit.FeatureChain)
 
-        Dim aeoOperations = operations.Cast(Of Esprit.PartOperation)()
+        Dim partOperations = operations.Cast(Of Esprit.PartOperation)()
 
         Dim elementsInUse As New Dictionary(Of Esprit.PartOperation, Esprit.FeatureChain)
 
-        Dim profileThreadingOperations = aeoOperations.Where( _
+        Dim profileThreadingOperations = partOperations.Where( _
             Function(item) IsProfileThreading(item))
 
         ' POP Mode, no deletedOperations

@@ -14,11 +14,11 @@ Public Class RectangleDialog
     Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
         OptionsManager.Save(data, dataPath)
 
-        Dim mys = My.Settings
+        Dim settings = My.Settings
         ' Picture visibility is saved as whether PictureBox1 is still inside the panel, not from
         ' its Visible property.
-        mys.RectangleDialogShowPicture = TableLayoutPanel1.Controls.Contains(PictureBox1)
-        mys.Save()
+        settings.RectangleDialogShowPicture = TableLayoutPanel1.Controls.Contains(PictureBox1)
+        settings.Save()
         MyBase.OnFormClosing(e)
     End Sub
 

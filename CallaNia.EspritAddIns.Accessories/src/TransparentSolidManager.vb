@@ -53,16 +53,16 @@ Public Class TransparentSolidManager
     End Sub
 
     Private Shared Function GetFaceVisualAttributes(ByVal solid As Solid) As List(Of VisualAttribute)
-        Dim sva As New List(Of VisualAttribute)
+        Dim faceVisualAttributes As New List(Of VisualAttribute)
         Dim body As EspritSolids.SolidBody = DirectCast(solid.SolidBody, EspritSolids.SolidBody)
 
         For Each sface As EspritSolids.SolidFace In body.SolidFaces
             ' There is one attribute per face, drawn in the solid's colour with the thickest solid
             ' line.
-            sva.Add(VisualAttributeUtilities.GetVisualAttribute(sface, solid.Color, espLineWeight.espThickest, espLineType.espSolid, True))
+            faceVisualAttributes.Add(VisualAttributeUtilities.GetVisualAttribute(sface, solid.Color, espLineWeight.espThickest, espLineType.espSolid, True))
         Next
 
-        Return sva
+        Return faceVisualAttributes
     End Function
 
     Private Sub SelectionSetHandler_OnAdd(ByVal objects() As Object, ByVal DigitizedInfo As Object, ByRef clearSelection As Boolean) Handles SelectionSetHandler.OnAdd
