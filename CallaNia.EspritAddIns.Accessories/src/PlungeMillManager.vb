@@ -154,7 +154,7 @@ Public Class PlungeMillManager
             Exit Sub
         End If
 
-        Dim cnnCycle As Dictionary(Of Integer, String) = New Dictionary(Of Integer, String) From
+        Dim cycleTypes As Dictionary(Of Integer, String) = New Dictionary(Of Integer, String) From
             {
                 {1, My.Resources.PlungeMillCycleTypeDrill},
                 {3, My.Resources.PlungeMillCycleTypePeck},
@@ -169,7 +169,7 @@ Public Class PlungeMillManager
                 {13, My.Resources.PlungeMillCycleTypeBore7}
             }
 
-        TechPageUtilities.AddEnumItems(CType(Items, ESPRIT.TechPageGUI.CustomEnum), cnnCycle)
+        TechPageUtilities.AddEnumItems(CType(Items, ESPRIT.TechPageGUI.CustomEnum), cycleTypes)
     End Sub
 
     Private Sub technologyUtility_OnTechPageUiLoaded(Technology As Object)
