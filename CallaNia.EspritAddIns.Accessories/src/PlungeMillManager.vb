@@ -150,7 +150,7 @@ Public Class PlungeMillManager
     Private Sub technologyUtility_OnGetCustomEnumValues(Technology As Object, ClCode As Integer, Items As Object)
         ' Only the CycleType enum (211) gets custom entries. Other enums keep their default lists.
         If Not TechnologyUtilities.SameTypeAndSubType(editedTechnology, Technology) OrElse
-           ClCode <> 211 Then
+           ClCode <> CLCodes.CL.CycleType Then
             Exit Sub
         End If
 
