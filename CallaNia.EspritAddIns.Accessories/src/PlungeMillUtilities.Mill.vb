@@ -55,7 +55,7 @@ Partial Public Class PlungeMillUtilities
         Dim depthPointFeature As ComTypes.FeaturePtop = Nothing
         ' Depths are reduced by this value when the prDrillClearz CL code is present. Example:
         ' total depth 10 and value 1 give 9.
-        Dim prDrillCletolDouble As Double = If(technology.HasClCode(CLCodes.CL.prDrillClearz),
+        Dim preDrillClearance As Double = If(technology.HasClCode(CLCodes.CL.prDrillClearz),
             CDbl(technology("272").Value), 0)
 
         ' Hiding happens before the copy below, so the new technology receives the forced values
@@ -73,7 +73,7 @@ Partial Public Class PlungeMillUtilities
         Dim typePlungeMillToolPathItems As List(Of ComTypes.ToolPathItem) = New Generic.List(Of ComTypes.ToolPathItem)()
         Dim plungeLocation As PlungeLocation = plungeLocations.Dequeue()
 
-        technology("176").Value = plungeLocation.TotalDepth - prDrillCletolDouble
+        technology("176").Value = plungeLocation.TotalDepth - preDrillClearance
 
         If existingPlungeDrillOperationForRebuild Is Nothing Then
             depthPointFeature = FeatureUtilities.CreatePtop(plungeLocation.TopPoint)
@@ -96,7 +96,7 @@ Partial Public Class PlungeMillUtilities
 
             '   create a new technology
             TechnologyUtilities.TryClone(technologies(0), technologies(1), False)
-            technologies(1)("176").Value = (plungeLocation.TotalDepth - prDrillCletolDouble)
+            technologies(1)("176").Value = (plungeLocation.TotalDepth - preDrillClearance)
 
             '   try to assign a unique entity number
             toolPathItems.Add _
@@ -115,7 +115,7 @@ Partial Public Class PlungeMillUtilities
                     CType(plungeLocation.TopPoint, ComGeometryBase.ComGeoBase))
 
             pointItem.ElementData(3) = toolRadius
-            pointItem.ElementData(4) = (plungeLocation.TotalDepth - prDrillCletolDouble)
+            pointItem.ElementData(4) = (plungeLocation.TotalDepth - preDrillClearance)
             pointItem.ElementData(6) = 1
             pointItem.ElementData(10) = 1
             toolPathItems.Add(pointItem)
