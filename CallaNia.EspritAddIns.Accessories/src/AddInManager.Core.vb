@@ -101,7 +101,7 @@ Partial Public Class AddInManager
         RemoveHandler document.OnDocumentMerge, AddressOf document_OnDocumentMerge
         DisableFreeFormFeatureCopier()
         diameterPropertyManager?.Disconnect()
-        customParameterManager?.Disconnnect()
+        customParameterManager?.Disconnect()
         customParameterManager = Nothing
         diameterPropertyManager = Nothing
         espritDocumentLockerManager?.Disconnect()

@@ -45,9 +45,9 @@ Partial Public Class CustomParameterManager
    ''' <summary>
    ''' Disconnecting runs the same cleanup as closing the document.
    ''' </summary>
-   Friend Sub Disconnnect()
+   Friend Sub Disconnect()
       document_BeforeDocumentClose()
-   End Sub  'Disconnnect
+   End Sub  'Disconnect
 
    ''' <summary>
    ''' This event is raised for every technology page, so anything other than the edited

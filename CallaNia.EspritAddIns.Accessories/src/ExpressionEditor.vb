@@ -59,7 +59,7 @@ Public Class ExpressionEditor
     Private selectedItems As List(Of TechnologyParameterData)
     Private selectedOperationKey As String
 
-    Private ingnore_graphicsCollection_OnModify As Boolean
+    Private ignore_graphicsCollection_OnModify As Boolean
 
     Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
@@ -902,8 +902,8 @@ Public Class ExpressionEditor
 
         ' Skips exactly one notification, the one raised by UpdateAllExpressions, and re-arms
         ' normal handling for every later one.
-        If ingnore_graphicsCollection_OnModify Then
-            ingnore_graphicsCollection_OnModify = False
+        If ignore_graphicsCollection_OnModify Then
+            ignore_graphicsCollection_OnModify = False
             Return
         End If
 
@@ -1479,7 +1479,7 @@ Public Class ExpressionEditor
                     ' Set before MakeDirty so the OnModify notification caused by this apply does not
                     ' throw away the cached parameter data that was just written. The flag is one-shot:
                     ' the next OnModify clears it and returns.
-                    ingnore_graphicsCollection_OnModify = True
+                    ignore_graphicsCollection_OnModify = True
 
                     operation.MakeDirty()
 

@@ -267,8 +267,8 @@ Public Class GapCheckDisplay
 			' point ends up in one gap at most. For example, with AB = 0.1, BC = 0.2 and AC = 0.5,
 			' only AB remains. Walking up from the shortest gap means only shorter gaps that were
 			' kept are compared, and the index advances only when its gap is kept.
-			Dim anyShaddowed As Boolean = gapsList.Take(gapIndex).Any(Function(item) item.Indices.Contains(indices(0)) OrElse item.Indices.Contains(indices(1)))
-			If anyShaddowed Then gapsList.RemoveAt(gapIndex) Else gapIndex += 1
+			Dim anyShadowed As Boolean = gapsList.Take(gapIndex).Any(Function(item) item.Indices.Contains(indices(0)) OrElse item.Indices.Contains(indices(1)))
+			If anyShadowed Then gapsList.RemoveAt(gapIndex) Else gapIndex += 1
 		Loop
 
 		' If gaps exist add them to the form.

@@ -7,7 +7,7 @@ Imports CallaNia.AnnexLibraries.EspritFieldMarshals
 Imports CallaNia.AnnexLibraries.UtilityAnnex
 
 Public Class MachiningAccessories
-    Friend Shared previuosVisualization As List(Of Esprit.VisualAttribute)
+    Friend Shared previousVisualization As List(Of Esprit.VisualAttribute)
     Friend Shared rapidVisualization As List(Of Esprit.VisualAttribute)
     Friend Shared insertTechnologyManager As InsertTechnologyManager
 
@@ -258,10 +258,10 @@ Public Class MachiningAccessories
 			' show only rapid moves, ignore exsiting visualization attributes
 			If GroupUtilities.OperationIsGrouped() Then
 				If doc.VisualAttributes.Count > 0 Then
-					previuosVisualization = (From item As Esprit.VisualAttribute In doc.VisualAttributes).ToList
+					previousVisualization = (From item As Esprit.VisualAttribute In doc.VisualAttributes).ToList
 				End If
 				' Attributes are removed only when some were captured to restore later.
-				If previuosVisualization IsNot Nothing AndAlso previuosVisualization.Any Then
+				If previousVisualization IsNot Nothing AndAlso previousVisualization.Any Then
 					doc.VisualAttributes.RemoveAll()
 				End If
 				rapidVisualization = New List(Of Esprit.VisualAttribute)
@@ -271,9 +271,9 @@ Public Class MachiningAccessories
 			' Clearing before re-adding keeps restored attributes from duplicating any added
 			' meanwhile.
 			doc.VisualAttributes.RemoveAll()
-			If previuosVisualization IsNot Nothing AndAlso previuosVisualization.Any Then
-				VisualAttributeUtilities.AddVisualizations(previuosVisualization)
-				previuosVisualization = Nothing
+			If previousVisualization IsNot Nothing AndAlso previousVisualization.Any Then
+				VisualAttributeUtilities.AddVisualizations(previousVisualization)
+				previousVisualization = Nothing
 			End If
 			doc.Refresh
 		End If

@@ -348,8 +348,8 @@ Public Class SelectionAssistant
                     Dim searchLoops As IEnumerable(Of SolidLoop) = SolidEntityUtilities.GetLoops(searchFaces)
                     searchResults = GetContainers(searchLoops)
                 Case SolidEntityType.igSolidVertex
-                    Dim searchVerices As IEnumerable(Of SolidVertex) = SolidEntityUtilities.GetVertices(searchFaces)
-                    searchResults = GetContainers(searchVerices)
+                    Dim searchVertices As IEnumerable(Of SolidVertex) = SolidEntityUtilities.GetVertices(searchFaces)
+                    searchResults = GetContainers(searchVertices)
             End Select
             ' GetBaseElement fills displayName by reference for the removal below.
             If solidEntity Is Nothing Then solidEntity = GetBaseElement(displayName)

@@ -539,8 +539,8 @@ Partial Public Class TransformationAccessories
             'Do nothing: keep going
         End Try
         If lengthAlong IsNot Nothing Then
-            Dim lenght As Double = Math.Abs(CDbl(lengthAlong))
-            If lenght < 0.0 OrElse lenght > curve.Length Then
+            Dim length As Double = Math.Abs(CDbl(lengthAlong))
+            If length < 0.0 OrElse length > curve.Length Then
                 result = False
             Else
                 result = CallaNia.AnnexLibraries.EspritAnnex.ComGeometryUtilities.CComPoint(curve.PointAlong(CDbl(lengthAlong))).IsSameTolerance(splitPoint, CallaNia.AnnexLibraries.EspritAnnex.SystemToleranceProvider.DefaultSystemTolerance.Value)
