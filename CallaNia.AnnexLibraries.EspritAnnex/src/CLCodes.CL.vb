@@ -3323,8 +3323,8 @@ Partial Public Class CLCodes
         ZStock = 268
         ZStockForFinish = 421
         ZStockForRough = 268
-        ' Names the Accessories add-in (014) uses: those ending in a number take it; the custom tool
-        ' geometries take the numbers 014 reads them by (440, 441, 2546); the others, whose host
+        ' Names the Accessories add-in uses: those ending in a number take it; the custom tool
+        ' geometries take the numbers Accessories reads them by (440, 441, 2546); the others, whose host
         ' numbers no file gives, take numbers of their own above the host's range.
         CL103_MACHINE_SETTINGS = 103
         CL198_SPINDLE_MAX_RPM = 198
