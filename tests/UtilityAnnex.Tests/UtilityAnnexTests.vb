@@ -1,6 +1,9 @@
 Imports CallaNia.AnnexLibraries.UtilityAnnex
 Imports Xunit
 
+' Mono's MONO_IOMAP, which the tests run with, crashes now and then when these tests run side by side.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class ProcessUtilitiesTests
 
     <Fact>
