@@ -858,11 +858,11 @@ Partial Public Class ComGeometryUtilities
     End Function
 
     Public Shared Function CombineBoxes(ByVal boxes As IEnumerable(Of EspritGeometryBase.IComPoint())) As EspritGeometry.ComPoint()
-        ' Boxes with a missing corner are skipped. The minimum comes only from first corners and
+        ' A missing box or corner is skipped. The minimum comes only from first corners and
         ' the maximum only from second corners, so each box must be ordered min then max. For
         ' example, (0, 0, 0)-(1, 1, 1) and (-1, 2, 0)-(0, 3, 5) give (-1, 0, 0)-(1, 3, 5). If no
         ' box is left, Min throws InvalidOperationException.
-        Dim extremityPoints = boxes.Where(Function(item) item(0) IsNot Nothing AndAlso item(1) IsNot Nothing)
+        Dim extremityPoints = boxes.Where(Function(item) item IsNot Nothing AndAlso item(0) IsNot Nothing AndAlso item(1) IsNot Nothing)
         Dim point0Collection = extremityPoints.SelectMany(Function(item) item.Take(1))
         Dim point1Collection = extremityPoints.SelectMany(Function(item) item.Skip(1))
         Dim minimumXCorner = point0Collection.Select(Function(item) item.X).Min
