@@ -1307,9 +1307,8 @@ Partial Public Class ComGeometryUtilities
                 endAngle = .EndAngle
                 startAngle = .StartAngle + TrigonometryUtilities.TwicePi
             End If
-            ' U and V are not passed, so the complement is built on the default X and Y axes, not
-            ' on the arc's own axes.
-            Return GetComArc(.CenterPoint, .Radius, endAngle, startAngle)
+            ' The complement is built on the arc's own U and V axes, so it lies in the arc's plane.
+            Return GetComArc(.CenterPoint, .Radius, endAngle, startAngle, .U, .V)
         End With
     End Function
 
