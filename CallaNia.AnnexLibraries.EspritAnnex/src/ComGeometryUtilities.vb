@@ -2539,9 +2539,9 @@ Partial Public Class ComGeometryUtilities
 
     Public Shared Function IsSameTolerance(ByVal vector1 As EspritGeometryBase.IComVector,
                                            ByVal vector2 As EspritGeometryBase.IComVector) As Boolean
-        ' Direction is checked first through AreCoincident, which compares the dot product with 1;
-        ' the two lengths are compared after that.
-        If Not AreCoincident(vector1, vector2) Then
+        ' Direction is checked first through AreCoincident on the unit vectors, which compares
+        ' their dot product with 1; the two lengths are compared after that.
+        If Not AreCoincident(GetUnitVector(vector1), GetUnitVector(vector2)) Then
             Return False
         End If
         Return SystemToleranceProvider.EqualWithinTolerance(GetLength(vector1), GetLength(vector2))
