@@ -8,9 +8,8 @@ Namespace CallaNia.EspritAddIns.SolidProperties
                 For Each pair As KeyValuePair(Of Drawing.Color, List(Of Integer)) In solidBodyData.ColorPalette
                     Dim item As FaceColorPaletteItem = Nothing
                     If Not paletteDictionary.TryGetValue(pair.Key, item) Then
-                        ' The item keeps the body's own list, so later AddRange calls also grow
-                        ' that list inside the first body's ColorPalette.
-                        item = New FaceColorPaletteItem With {.Color = pair.Key, .FaceTags = pair.Value}
+                        ' The item takes a copy, so later AddRange calls leave the body's ColorPalette as it is.
+                        item = New FaceColorPaletteItem With {.Color = pair.Key, .FaceTags = New List(Of Integer)(pair.Value)}
                         paletteDictionary.Add(pair.Key, item)
                     Else
                         item.FaceTags.AddRange(pair.Value)

@@ -492,6 +492,17 @@ Public Class SolidPropertiesTests
     End Sub
 
     <Fact>
+    Public Sub AllVisibleBodiesCountTheirSharedFaceColourOnce()
+        SelectFace(FaceOf(box1, 1))
+        SelectTab("FaceColorsTabPage")
+        ' The option rebuilds the palette (once for each radio button); both boxes' six faces share
+        ' one colour.
+        Member(Of RadioButton)("OptionFaceColorsAllVisibleBodies").Checked = True
+        Dim grid = Member(Of DataGridView)("FaceColorsGrid")
+        Assert.Equal(12, CType(grid.Rows(0).DataBoundItem, FaceColorPaletteItem).Count)
+    End Sub
+
+    <Fact>
     Public Sub WithViewPlaneMakesTheEvaluatedPlaneAViewPlane()
         SelectFace(FaceOf(box1, 6))
         SelectTab("EvaluateTabPage")
