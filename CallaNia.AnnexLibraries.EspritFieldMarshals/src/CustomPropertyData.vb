@@ -157,7 +157,7 @@ Public Class CustomPropertyData
 
                 Case espPropertyType.espPTList
 
-                    'Nothing.
+                    Value = .Value
 
             End Select
 
@@ -236,7 +236,7 @@ Public Class CustomPropertyData
 
                 Case espPropertyType.espPTList
 
-                    'Nothing.
+                    .Value = Me.Value
 
             End Select
 

@@ -75,6 +75,17 @@ Public Class EspritFieldMarshalsTests
     End Sub
 
     <Fact>
+    Public Sub AListPropertyKeepsItsSelectionThroughASnapshot()
+        Dim owner = EspritManager.Document.GetPoint(0, 0, 0)
+        owner.CustomProperties.Add("Coolant", "Coolant", espPropertyType.espPTList, "Mist")
+        Dim properties As CustomPropertiesData = Nothing
+        Assert.True(SerializationUtilities.TryDeserialize(SerializationUtilities.SerializeDataContract(New CustomPropertiesData(owner.CustomProperties)), properties))
+        Dim other = EspritManager.Document.GetPoint(1, 0, 0)
+        properties.CopyTo(other.CustomProperties)
+        Assert.Equal("Mist", other.CustomProperties.Item("Coolant").Value)
+    End Sub
+
+    <Fact>
     Public Sub ShapeFeaturesAreCreatedInTheDocumentFromTheirParameters()
         Dim center = EspritManager.Document.GetPoint(10, 20, 0)
         Dim dHole As DHoleFeature = Nothing, ddHole As DDHoleFeature = Nothing, rectangle As RectangleFeature = Nothing
