@@ -1,4 +1,6 @@
 Imports CallaNia.AnnexLibraries.EspritAnnex
+Imports EspritGeometry
+Imports EspritGeometryBase
 Imports EspritProperties
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -90,6 +92,30 @@ Public Class EspritAnnexTests
         Finally
             application.CloseDocument()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub AVectorIsTheSameAsAnEqualVectorOfAnyLength()
+        Assert.True(ComGeometryUtilities.IsSameTolerance(New ComVectorClass(0, 3, 4), New ComVectorClass(0, 3, 4)))
+        Assert.False(ComGeometryUtilities.IsSameTolerance(New ComVectorClass(0, 3, 4), New ComVectorClass(0, 6, 8)))
+    End Sub
+
+    <Fact>
+    Public Sub TheBoxOfAListLeavesOutAnElementThatHasNoBox()
+        Dim segment As New ComSegmentClass() With {.StartPoint = New ComPointClass(0, 0, 0), .EndPoint = New ComPointClass(3, 4, 0)}
+        Dim unfinished As New ComSegmentClass() With {.EndPoint = Nothing}
+        Dim box = ComGeometryUtilities.GetBoundingBox(New ComGeoBounded() {segment, unfinished})
+        Assert.Equal({0.0, 0.0, 3.0, 4.0}, {box(0).X, box(0).Y, box(1).X, box(1).Y})
+    End Sub
+
+    <Fact>
+    Public Sub TheComplementOfAnArcLiesInTheArcsPlane()
+        ' A quarter arc in the XZ plane; its complement runs on from its end, around the rest.
+        Dim arc As New ComArcClass() With {.CenterPoint = New ComPointClass(0, 0, 0), .Radius = 2, .StartAngle = 0, .EndAngle = Math.PI / 2,
+                                           .U = New ComVectorClass(1, 0, 0), .V = New ComVectorClass(0, 0, 1)}
+        Dim complement = ComGeometryUtilities.GetComplement(arc)
+        Assert.True(complement.SnapPoint(geoSnapType.geoSnapStart).IsSameTolerance(arc.SnapPoint(geoSnapType.geoSnapEnd), 0.000001))
+        Assert.Equal(0.0, complement.SnapPoint(geoSnapType.geoSnapMean).Y, 6)
     End Sub
 
 End Class
