@@ -92,8 +92,7 @@ Partial Public Class WrapUnwrapInputDialog
 
         ApplicationUtilities.StartProcessing()
         ' All geometry added by the wrap or unwrap goes into one undo step. On any exception the
-        ' step is closed with False and the exception is not rethrown. The dialog closes with OK
-        ' either way.
+        ' step is closed with False, the error is shown and the dialog closes with Abort, not OK.
         document.OpenUndoTransaction()
         Try
             If unwrap Then
@@ -105,11 +104,13 @@ Partial Public Class WrapUnwrapInputDialog
             document.CloseUndoTransaction(True)
         Catch ex As Exception
             document.CloseUndoTransaction(False)
+            Connect.HelpManager.ShowError(Me, ex.Message, Me.Text, helpTopic)
+            Me.DialogResult = System.Windows.Forms.DialogResult.Abort
         End Try
         document.Refresh()
 
         ApplicationUtilities.StopProcessing()
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        If Me.DialogResult <> System.Windows.Forms.DialogResult.Abort Then Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 

@@ -448,6 +448,30 @@ Public Class AccessoriesPart2Tests
     End Sub
 
     <Fact>
+    Public Sub AWrapThatFailsIsReportedAndItsDialogDoesNotCloseWithOK()
+        Dim chain As Esprit.FeatureChain = document.FeatureChains.Add(document.GetPoint(0, 0, 0))
+        chain.Add(document.GetSegment(document.GetPoint(0, 0, 0), document.GetPoint(1, 1, 0)))
+        chain.Grouped = True
+        Dim optionsPath As String = OptionsManager.GetOptions("WrapUnwrapInput", New WrapInputData())
+        Dim dialog As Windows.Forms.Form = Nothing
+        Try
+            ' A tolerance larger than the diameter leaves no step along the slanted segment: the
+            ' wrap fails, the user is told, and the dialog closes without OK.
+            AnswerDialogs(Sub() FeatureAccessories.WrapFeatures(),
+                          Sub(wrapDialog)
+                              dialog = wrapDialog
+                              Dim boxes = AllControls(wrapDialog).OfType(Of Windows.Forms.TextBox)().ToDictionary(Function(box) box.Name)
+                              boxes("txtDiameter").Text = "1"
+                              boxes("txtTolerance").Text = "2"
+                              Click("OK")(wrapDialog)
+                          End Sub, Click("OK"))
+            Assert.Equal(Windows.Forms.DialogResult.Abort, dialog.DialogResult)
+        Finally
+            File.Delete(optionsPath)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DimensioningParametersAreSavedToAFileAndOpenedBackAndAFileOfAnotherKindIsRefused()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "Accessories.Part2.Tests", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
