@@ -576,6 +576,9 @@ Partial Friend Class StartupForm
 
     Private Sub OpenButton_Click(sender As Object, e As EventArgs) Handles OpenButton.Click, OpenSchemeMenuItem.Click
 
+        ' asks the user whether to save the current document, if changes were made
+        If unsavedChanges AndAlso Not TrySaveChanges() Then Exit Sub
+
         ' specifies the initial file or folder as the data folder if the path to the active file is not defined.
         Dim initialFileOrDirectory = If(String.IsNullOrWhiteSpace(activeXmlFilePath), dataFolder + Path.DirectorySeparatorChar, activeXmlFilePath)
 
@@ -697,6 +700,9 @@ Partial Friend Class StartupForm
 
         ' enables the save functions
         SetSaveControlsEnabled(True)
+
+        ' the scheme just read has no unsaved changes.
+        unsavedChanges = False
 
     End Sub
 

@@ -303,4 +303,21 @@ Public Class CaptionDesignerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub OpenWithUnsavedChanges_OffersToSaveThemFirst()
+        NewGroup("Milling", espTechnologyType.espMillEndMill)
+        Dim edited = Scheme()
+        Dim other As String = Path.Combine(folder, "Mill_CustomCaptions.xml")
+        SerializationUtilities.SerializeDataContract(New CustomSettingCaptionsSchemeLocalizable(), other)
+
+        AnswerDialogs(Sub() form.OpenButton.PerformClick(), Click("Yes"), ChooseFile(Path.Combine(folder, "Lathe.mprj")), ChooseFile(other))
+
+        Dim saved As CustomSettingCaptionsSchemeLocalizable = Nothing
+        Assert.True(SerializationUtilities.TryReadXml(Path.Combine(folder, "Lathe_CustomCaptions.xml"), saved))
+        Assert.Equal({"Milling"}, saved.Groups.Keys.ToArray())
+        Assert.EndsWith("[Mill_CustomCaptions.xml]", form.Text)
+        Assert.False(Designer.Main.unsavedChanges)
+        edited.RemoveGroup(edited.Groups("Milling"))
+    End Sub
+
 End Class
