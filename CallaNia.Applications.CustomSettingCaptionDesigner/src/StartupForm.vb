@@ -601,6 +601,10 @@ Partial Friend Class StartupForm
             ' creates a new activeCaptionsScheme
             activeCaptionsScheme = New CustomSettingCaptionsSchemeLocalizable()
 
+            ' resets the active XML file path to force the user to 
+            ' request a file path on the next save.
+            activeXmlFilePath = Nothing
+
             ' the xml file uses the legacy format (previous to 2012 Q4 release).
             ' the same file is looked up for other languages so that all the
             ' custom settings can be localized in various languages.

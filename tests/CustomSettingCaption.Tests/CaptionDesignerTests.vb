@@ -320,4 +320,25 @@ Public Class CaptionDesignerTests
         edited.RemoveGroup(edited.Groups("Milling"))
     End Sub
 
+    <Fact>
+    Public Sub SaveAfterOpeningALegacyScheme_AsksForTheFile()
+        Dim lathe As String = Path.Combine(folder, "Lathe_CustomCaptions.xml")
+        SerializationUtilities.SerializeDataContract(New CustomSettingCaptionsSchemeLocalizable(), lathe)
+        Dim legacy As New CustomSettingCaptionsScheme()
+        Dim group As New CustomSettingCaptionsGroup(legacy.AddGroup("Milling"), True)
+        legacy.Groups.Add(group.Name, group)
+        Dim legacyFile As String = Path.Combine(folder, "Shop.xml")
+        SerializationUtilities.SerializeDataContract(legacy, legacyFile)
+        AnswerDialogs(Sub() form.OpenButton.PerformClick(), ChooseFile(lathe))
+        AnswerDialogs(Sub() form.OpenButton.PerformClick(), ChooseFile(legacyFile), Click("OK"))
+
+        AnswerDialogs(Sub() form.SaveButton.PerformClick(), ChooseFile(Path.Combine(folder, "Shop.mprj")))
+
+        Dim read As CustomSettingCaptionsSchemeLocalizable = Nothing
+        Assert.True(SerializationUtilities.TryReadXml(Path.Combine(folder, "Shop_CustomCaptions.xml"), read))
+        Assert.Equal({"Milling"}, read.Groups.Keys.ToArray())
+        Assert.True(SerializationUtilities.TryReadXml(lathe, read))
+        Assert.Empty(read.Groups)
+    End Sub
+
 End Class
