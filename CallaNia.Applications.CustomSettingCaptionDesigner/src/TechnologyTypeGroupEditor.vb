@@ -78,11 +78,11 @@ Public Class TechnologyTypeGroupEditor
                 Select Case MessageBox.Show(Me, My.Resources.MakeDefaultGroupMessage, My.Resources.MakeDefaultGroupCaption, MessageBoxButtons.YesNoCancel)
                     Case DialogResult.Yes
                         activeCaptionsScheme.DefaultGroupName = activeTechnologyTypeGroup.Name
-                    Case DialogResult.No
-                        ' No keeps the dialog open so types can still be added to the empty group.
-                        e.Cancel = True
                     Case DialogResult.Cancel
-                        ' Cancel lets the dialog close with the active group cleared.
+                        ' Cancel keeps the dialog open so types can still be added to the empty group.
+                        e.Cancel = True
+                    Case DialogResult.No
+                        ' No lets the dialog close with the active group cleared.
                         activeTechnologyTypeGroup = Nothing
                 End Select
             ElseIf activeCaptionsScheme.DefaultGroupName <> activeTechnologyTypeGroup.Name Then

@@ -341,4 +341,18 @@ Public Class CaptionDesignerTests
         Assert.Empty(read.Groups)
     End Sub
 
+    ''' <summary>The editor is closed; Cancel at the prompt leaves it open, so it is closed again.</summary>
+    Private Shared Sub CloseTwice(dialog As Form)
+        dialog.Close()
+        dialog.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EmptyGroupWithNoDefault_CancelGoesBackToTheEditor_NoDiscardsTheGroup()
+        AnswerDialogs(Sub() form.NewGroupButton.PerformClick(), Type("Spare"), AddressOf CloseTwice, Click("Cancel"), Click("No"))
+
+        Assert.Empty(Scheme().Groups)
+        Assert.Null(Scheme().DefaultGroupName)
+    End Sub
+
 End Class
