@@ -87,12 +87,12 @@ Public Class TechnologyTypeGroupEditor
                 End Select
             ElseIf activeCaptionsScheme.DefaultGroupName <> activeTechnologyTypeGroup.Name Then
                 ' Prompt the user to see if they want to proceed with the group made empty
-                If MessageBox.Show(Me, My.Resources.DefaultGroupAlreadyExistsMessage, My.Resources.DefaultGroupAlreadyExistsCaption, MessageBoxButtons.OKCancel) = DialogResult.OK Then
-                    ' OK keeps the dialog open, because another group is already the default and
+                If MessageBox.Show(Me, My.Resources.DefaultGroupAlreadyExistsMessage, My.Resources.DefaultGroupAlreadyExistsCaption, MessageBoxButtons.OKCancel) = DialogResult.Cancel Then
+                    ' Cancel keeps the dialog open, because another group is already the default and
                     ' this one is still empty.
                     e.Cancel = True
                 Else
-                    ' Cancel lets the dialog close with the active group cleared; an empty group
+                    ' OK lets the dialog close with the active group cleared; an empty group
                     ' that is already the default closes without any prompt.
                     activeTechnologyTypeGroup = Nothing
                 End If

@@ -355,4 +355,14 @@ Public Class CaptionDesignerTests
         Assert.Null(Scheme().DefaultGroupName)
     End Sub
 
+    <Fact>
+    Public Sub EmptyGroupWhileAnotherIsDefault_CancelGoesBackToTheEditor_OkDiscardsTheGroup()
+        AnswerDialogs(Sub() form.NewGroupButton.PerformClick(), Type("Everything Else"), Sub(dialog) dialog.Close(), Click("Yes"))
+
+        AnswerDialogs(Sub() form.NewGroupButton.PerformClick(), Type("Spare"), AddressOf CloseTwice, Click("Cancel"), Click("OK"))
+
+        Assert.Equal({"Everything Else"}, Scheme().Groups.Keys.ToArray())
+        Assert.Equal("Everything Else", Scheme().DefaultGroupName)
+    End Sub
+
 End Class
