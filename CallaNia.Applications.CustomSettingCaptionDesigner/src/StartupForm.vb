@@ -398,6 +398,9 @@ Partial Friend Class StartupForm
 
             .RemoveGroup(activeCaptionsGroup)
 
+            ' the first group left, if any, becomes the active group, as after opening a scheme.
+            activeCaptionsGroup = .Groups.Values.FirstOrDefault()
+
             ' enables the save menu items only if there's at least one 
             ' group remains in the scheme. 
             SetSaveControlsEnabled(.Groups.Any())

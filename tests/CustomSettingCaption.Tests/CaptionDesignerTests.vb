@@ -365,4 +365,28 @@ Public Class CaptionDesignerTests
         Assert.Equal("Everything Else", Scheme().DefaultGroupName)
     End Sub
 
+    ''' <summary>Opens a saved scheme with the groups Milling and Turning, each with a caption.</summary>
+    Private Sub OpenMillingAndTurning()
+        Dim saved As New CustomSettingCaptionsSchemeLocalizable()
+        For Each name In {"Milling", "Turning"}
+            Dim group As New CustomSettingCaptionsGroupLocalizable(saved.AddGroup(name), False)
+            saved.Groups.Add(name, group)
+            group.AddCaptions(espLanguage.espLangEnglish).TrySetCaption("CustomSetting2", name & " Caption")
+        Next
+        Dim schemeFile As String = Path.Combine(folder, "Lathe_CustomCaptions.xml")
+        SerializationUtilities.SerializeDataContract(saved, schemeFile)
+        AnswerDialogs(Sub() form.OpenButton.PerformClick(), ChooseFile(schemeFile))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteGroup_ShowsAGroupThatIsLeft()
+        OpenMillingAndTurning()
+
+        AnswerDialogs(Sub() form.DeleteGroupMenuItem.PerformClick(), Click("OK"))
+
+        Assert.Equal({"Turning"}, Scheme().Groups.Keys.ToArray())
+        Assert.Equal("Turning", form.TechnologyTypeGroupSelection.Text)
+        Assert.Equal("Turning Caption", CType(form.CustomCaptionsGrid.SelectedObject, CustomSettingCaptionsLocalizable).CustomSetting2)
+    End Sub
+
 End Class
