@@ -401,6 +401,9 @@ Partial Friend Class StartupForm
             ' the first group left, if any, becomes the active group, as after opening a scheme.
             activeCaptionsGroup = .Groups.Values.FirstOrDefault()
 
+            ' flags the deletion, so closing or opening another scheme asks to save it.
+            unsavedChanges = True
+
             ' enables the save menu items only if there's at least one 
             ' group remains in the scheme. 
             SetSaveControlsEnabled(.Groups.Any())

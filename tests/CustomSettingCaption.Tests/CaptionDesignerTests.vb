@@ -389,4 +389,18 @@ Public Class CaptionDesignerTests
         Assert.Equal("Turning Caption", CType(form.CustomCaptionsGrid.SelectedObject, CustomSettingCaptionsLocalizable).CustomSetting2)
     End Sub
 
+    ''' <summary>Closing the window asks to save the changes; No closes it.</summary>
+    Private Sub CloseAnsweringNo()
+        AnswerDialogs(Sub() form.Close(), Click("No"))
+        Assert.True(form.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteGroup_AsksToSaveOnClose()
+        OpenMillingAndTurning()
+        AnswerDialogs(Sub() form.DeleteGroupMenuItem.PerformClick(), Click("OK"))
+
+        CloseAnsweringNo()
+    End Sub
+
 End Class
