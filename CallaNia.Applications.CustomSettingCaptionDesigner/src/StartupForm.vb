@@ -752,6 +752,9 @@ Partial Friend Class StartupForm
                 activeCaptionsScheme.DefaultGroupName = groupName
             End If
 
+            ' flags the new name, so closing or opening another scheme asks to save it.
+            unsavedChanges = True
+
             ' updates the displayed property values
             SetDataSource()
 

@@ -403,4 +403,12 @@ Public Class CaptionDesignerTests
         CloseAnsweringNo()
     End Sub
 
+    <Fact>
+    Public Sub RenameGroup_AsksToSaveOnClose()
+        OpenMillingAndTurning()
+        AnswerDialogs(Sub() form.RenameGroupMenuItem.PerformClick(), Type("End Mills"))
+
+        CloseAnsweringNo()
+    End Sub
+
 End Class
