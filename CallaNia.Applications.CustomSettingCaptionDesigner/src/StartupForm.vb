@@ -385,6 +385,11 @@ Partial Friend Class StartupForm
         End If
     End Sub
 
+    Private Sub CustomCaptionsGrid_PropertyValueChanged(sender As Object, e As PropertyValueChangedEventArgs) Handles CustomCaptionsGrid.PropertyValueChanged
+        ' a caption entered in the grid is flagged at once, also while its row stays selected.
+        unsavedChanges = True
+    End Sub
+
     Private Sub DeleteGroupMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteGroupMenuItem.Click
 
         ' prompts the user to confirm deleting of the currently selected group.

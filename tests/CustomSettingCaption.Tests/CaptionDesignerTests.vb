@@ -411,4 +411,16 @@ Public Class CaptionDesignerTests
         CloseAnsweringNo()
     End Sub
 
+    <Fact>
+    Public Sub CaptionEnteredInTheGrid_AsksToSaveOnClose()
+        OpenMillingAndTurning()
+        ' Entered in the selected row, as the grid enters a typed caption; no other row is chosen.
+        Dim row = form.CustomCaptionsGrid.SelectedGridItem.Parent.GridItems(0)
+        form.CustomCaptionsGrid.SelectedGridItem = row
+        row.GetType().GetMethod("SetValue").Invoke(row, {"Spindle Probe", Nothing})
+        Assert.Equal("Spindle Probe", CType(form.CustomCaptionsGrid.SelectedObject, CustomSettingCaptionsLocalizable).CustomSetting1)
+
+        CloseAnsweringNo()
+    End Sub
+
 End Class
