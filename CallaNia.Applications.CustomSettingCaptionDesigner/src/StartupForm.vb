@@ -508,6 +508,9 @@ Partial Friend Class StartupForm
 
                 .Groups.Add(groupName, activeCaptionsGroup)
 
+                ' flags the new group, also when no technology type was added to it.
+                unsavedChanges = True
+
             ElseIf previousGroupSelectionIndex.HasValue Then
 
                 Dim groups = .Groups

@@ -423,4 +423,11 @@ Public Class CaptionDesignerTests
         CloseAnsweringNo()
     End Sub
 
+    <Fact>
+    Public Sub NewDefaultGroup_AsksToSaveOnClose()
+        AnswerDialogs(Sub() form.NewGroupButton.PerformClick(), Type("Everything Else"), Sub(dialog) dialog.Close(), Click("Yes"))
+
+        CloseAnsweringNo()
+    End Sub
+
 End Class
