@@ -14,7 +14,8 @@ Partial Friend Class StartupForm
 #Region " Private Fields "
 
     ''' <summary>
-    ''' the path to the XML file that was most recently opened or saved by the user.
+    ''' the path to the XML file that was most recently opened or saved by the user; Nothing for a
+    ''' new scheme or one imported from the legacy format.
     ''' </summary>
     Private activeXmlFilePath As String
 
@@ -887,8 +888,8 @@ Partial Friend Class StartupForm
 
         Select Case MessageBox.Show(Me, My.Resources.SaveChangesMessage, My.Resources.SaveChangesCaption, MessageBoxButtons.YesNoCancel)
             Case Windows.Forms.DialogResult.Yes
-                ' a failed or cancelled save returns False, which also cancels the close or the
-                ' new scheme that asked for it.
+                ' a failed or cancelled save returns False, which also cancels the close, the new
+                ' scheme or the open that asked for it.
                 Return Save()
             Case Windows.Forms.DialogResult.No
                 Return True
