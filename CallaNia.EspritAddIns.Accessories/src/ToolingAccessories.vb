@@ -45,7 +45,7 @@ Public Class ToolingAccessories
 
                 Dim allPlanarConnectedFaces = From item As SolidFace In allConnectedFaces Where item.SolidSurface.SurfaceType = 1
 
-                Dim localPlane As EspritGeometryBase.IComMatrix = Nothing
+                Dim localPlane As EspritGeometryBase.IComMatrix = PlaneUtilities.GetPlaneMatrix(EspritManager.Document.ActivePlane)
                 Dim planarFaces = SelectionSetUtilities.GetSelectionSet()
 
                 ' Check each face to see if it is on the local plane

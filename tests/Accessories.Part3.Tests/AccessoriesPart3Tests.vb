@@ -661,6 +661,21 @@ Public Class AccessoriesPart3Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CustomMillFromFacesPutsItsProfilePlaneOnTheAxesOfTheActivePlane()
+        host.Run("box b1 0 0 0 10 10 5")
+        document.Group.Add(CType(host.Items("b1"), Esprit.Solid).SolidBody.SolidFaces(1))
+        Dim active As Esprit.Plane = document.ActivePlane
+        Dim before = document.Planes.Cast(Of Esprit.Plane)().ToList()
+
+        ToolingAccessories.CustomMillFromFaces()
+
+        Dim plane As Esprit.Plane = document.Planes.Cast(Of Esprit.Plane)().Except(before).Single()
+        ' Its U along the active plane's W, its V along U and its W along V.
+        Assert.Equal({active.Wx, active.Wy, active.Wz, active.Ux, active.Uy, active.Uz, active.Vx, active.Vy, active.Vz},
+                     {plane.Ux, plane.Uy, plane.Uz, plane.Vx, plane.Vy, plane.Vz, plane.Wx, plane.Wy, plane.Wz})
+    End Sub
+
     ''' <summary>Types the path into a file dialog's name box, once it has listed its folder, and clicks the button.</summary>
     Private Shared Function ChooseFile(fileName As String, button As String) As Action(Of Windows.Forms.Form)
         Return Sub(dialog)
