@@ -332,6 +332,12 @@ Partial Public Class TurningPulloutParameters
                                            parkPositionForeground:=UnlockedParameterColor,
                                            dwellForeground:=LockedParameterColor)
         End Select
+
+        ' While parking, the axis modes lock the park positions and the return mode again.
+        If Me.PulloutType = TurningPulloutTechnology.PulloutType.Park Then
+            Me.ParkAxisModeChanged(Me.ParkAxisModeX, Me.ParkPositionX)
+            Me.ParkAxisModeChanged(Me.ParkAxisModeZ, Me.ParkPositionZ)
+        End If
     End Sub
 
     ''' <summary>

@@ -445,6 +445,26 @@ Public Class AccessoriesTests
     End Sub
 
     <Fact>
+    Public Sub AParkPulloutKeepsThePositionOfAnAxisWithoutAParkModeAndTheReturnModeLockedWhateverTheCriterion()
+        Dim document As Esprit.Document = host.Application.Document
+        ' Rough turning (394) parking (4069 = 1) by cut length (4071 = 0): X axis mode none (6503 = 0), Z axis mode position (6505 = 2).
+        Dim technology = CType(New EspritTechnology.TechnologyUtility().CreateTechnology(CType(394, EspritConstants.espTechnologyType), document.SystemUnit), EspritTechnology.Technology)
+        For Each clCodeAndValue In {({792, 1.0}), ({191, 200.0}), ({4069, 1.0}), ({4071, 0.0}), ({6503, 0.0}), ({6505, 2.0})}
+            technology.AddParameter(New EspritTechnology.Parameter With {.Name = CStr(clCodeAndValue(0)), .ClCode = CInt(clCodeAndValue(0)), .Value = clCodeAndValue(1)})
+        Next
+        Dim parameter = Function(clCode As Integer) CType(technology, EspritTechnology.ITechnology).Item(CStr(clCode))
+
+        ' Park positions X (425) and Z (427), return mode (428).
+        Dim locked = Function() {425, 427, 428}.Select(Function(clCode) CBool(parameter(clCode).Locked)).ToArray()
+
+        ' The page is shown, then the user picks the pullout by number of passes.
+        Call New TurningPulloutParameters(technology).OnTechPageUiLoaded()
+        Assert.Equal({True, False, True}, locked())
+        parameter(4071).Value = 1.0
+        Assert.Equal({True, False, True}, locked())
+    End Sub
+
+    <Fact>
     Public Sub AFaceSplitWhileTheAutomationIsOnKeepsItsFeatureElementOnBothNewFaces()
         host.Run("disconnect")
         Settings("SplitFaceAutomationTNG") = True
