@@ -37,6 +37,9 @@ Public Class AccessoriesPart2Tests
         Directory.CreateDirectory(folder)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", folder)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", folder)
+        ' The user's desktop, where the file dialogs start.
+        Directory.CreateDirectory(Path.Combine(folder, "Desktop"))
+        File.WriteAllText(Path.Combine(folder, "user-dirs.dirs"), "XDG_DESKTOP_DIR=""" & Path.Combine(folder, "Desktop") & """" & vbLf)
         Return folder
     End Function
 
