@@ -438,6 +438,7 @@ Partial Friend Class StartupForm
 
         ' gets the selected grid item
         Dim selectedItem = CustomCaptionsGrid.SelectedGridItem
+        If selectedItem Is Nothing Then Return Nothing
 
         ' gets the label of the selected item
         Dim selectedItemLabel = selectedItem.Label

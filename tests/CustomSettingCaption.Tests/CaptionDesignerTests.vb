@@ -424,6 +424,14 @@ Public Class CaptionDesignerTests
     End Sub
 
     <Fact>
+    Public Sub ArrowKeyInTheCaptionGridWithNoGroup_DoesNothing()
+        Raise(form.CustomCaptionsGrid, "OnEnter")
+        form.GetType().GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, {New KeyEventArgs(Keys.Down)})
+
+        Assert.Null(form.CustomCaptionsGrid.SelectedGridItem)
+    End Sub
+
+    <Fact>
     Public Sub NewDefaultGroup_AsksToSaveOnClose()
         AnswerDialogs(Sub() form.NewGroupButton.PerformClick(), Type("Everything Else"), Sub(dialog) dialog.Close(), Click("Yes"))
 
