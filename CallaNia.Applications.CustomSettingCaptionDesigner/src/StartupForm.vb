@@ -373,7 +373,7 @@ Partial Friend Class StartupForm
         If e.OldSelection IsNot Nothing Then
             ' changes are detected per item by comparing its text when it is left with the text
             ' captured when it was selected.
-            If e.OldSelection.Value.ToString() <> oldSelectionValue Then
+            If e.OldSelection.Value?.ToString() <> oldSelectionValue Then
                 ' flags the scheme as changed when the value of the
                 ' previously selected item differs from its value on selection
                 unsavedChanges = True
@@ -382,7 +382,7 @@ Partial Friend Class StartupForm
 
         If e.NewSelection IsNot Nothing Then
             ' captured here so the next selection change can tell whether this item was edited.
-            oldSelectionValue = e.NewSelection.Value.ToString()
+            oldSelectionValue = e.NewSelection.Value?.ToString()
         End If
     End Sub
 

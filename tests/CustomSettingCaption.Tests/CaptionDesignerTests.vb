@@ -371,7 +371,10 @@ Public Class CaptionDesignerTests
         For Each name In {"Milling", "Turning"}
             Dim group As New CustomSettingCaptionsGroupLocalizable(saved.AddGroup(name), False)
             saved.Groups.Add(name, group)
-            group.AddCaptions(espLanguage.espLangEnglish).TrySetCaption("CustomSetting2", name & " Caption")
+            Dim captions = group.AddCaptions(espLanguage.espLangEnglish)
+            captions.TrySetCaption("CustomSetting2", name & " Caption")
+            ' A caption the file does not hold reads back as Nothing.
+            captions.TrySetCaption("CustomSetting1", Nothing)
         Next
         Dim schemeFile As String = Path.Combine(folder, "Lathe_CustomCaptions.xml")
         SerializationUtilities.SerializeDataContract(saved, schemeFile)
@@ -429,6 +432,16 @@ Public Class CaptionDesignerTests
         form.GetType().GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, {New KeyEventArgs(Keys.Down)})
 
         Assert.Null(form.CustomCaptionsGrid.SelectedGridItem)
+    End Sub
+
+    <Fact>
+    Public Sub MovingOffAnUnsetCaption_FlagsNoChange()
+        OpenMillingAndTurning()
+        Dim rows = form.CustomCaptionsGrid.SelectedGridItem.Parent.GridItems
+        form.CustomCaptionsGrid.SelectedGridItem = rows(0)
+        form.CustomCaptionsGrid.SelectedGridItem = rows(1)
+
+        Assert.False(Designer.Main.unsavedChanges)
     End Sub
 
     <Fact>
